@@ -1,0 +1,3 @@
+Partial Public Class AlgorithmPipeline
+
+End Class

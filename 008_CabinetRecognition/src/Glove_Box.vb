@@ -1,0 +1,15 @@
+Imports Autodesk.AutoCAD.Geometry
+Imports Autodesk.AutoCAD.DatabaseServices
+
+<AlgorithmCodeAttribute("ZALVEBEX")>
+Partial Public Class Glove_Box
+    Implements IFeatureAlgorithm
+
+    Public ReadOnly Property Name As String Implements IFeatureAlgorithm.Name
+        Get
+            ' The reported name uses a space where the class name has an underscore.
+            Return "Glove Box"
+        End Get
+    End Property
+
+End Class

@@ -1,0 +1,8 @@
+Namespace TorraRex
+
+Partial Public Class clsNewData
+    Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
+
+End Class
+
+End Namespace

@@ -1,0 +1,64 @@
+''' <summary>
+''' In-memory AuditTrail list whose adds and removes are mirrored into the shared AutomationDB
+''' context.
+''' </summary>
+Public Class AuditTrail_List
+    Inherits clsBaseList(Of AuditTrail)
+
+    Enum SortFields
+        AUDITTRAILID = 0
+        AUDITTEXT = 1
+    End Enum
+
+    Public Sub New(ByVal psList As List(Of AuditTrail))
+        Me.SetList = psList
+    End Sub
+
+    Public Sub New()
+    End Sub
+
+    'Sort our list of data
+    Sub Sortme(ByVal psSortedField As SortFields)
+        ' A failing comparison, such as a null AuditText, is logged and not rethrown, and the list
+        ' order is then undefined.
+        Try
+            Select Case psSortedField
+                Case AuditTrail_List.SortFields.AUDITTRAILID
+                    Me.ToList.Sort(Function(x, y) x.AuditTrailID.CompareTo(y.AuditTrailID))
+                Case AuditTrail_List.SortFields.AUDITTEXT
+                    Me.ToList.Sort(Function(x, y) x.AuditText.CompareTo(y.AuditText))
+            End Select
+        Catch ex As Exception
+            objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
+        End Try
+
+    End Sub
+
+    Public Overloads Function Add(ByVal psEntity As AuditTrail, ByVal bAddToDB As Boolean) As clsReturnValueBase
+        Dim lrt As New clsReturnValueBase
+
+        MyBase.Add(psEntity)
+
+        ' This only marks the entity Added. SaveChanges on the context writes it.
+        bsGlobals.AutomationDB.AuditTrails.Add(psEntity)
+
+        Return lrt
+
+    End Function
+
+    Public Overloads Function Retrieve(ByVal objGUID As Integer) As AuditTrail
+        ' Returns Nothing when no ID matches.
+        Return Me.ToList.Find(Function(x) x.AuditTrailID = objGUID)
+    End Function
+
+    Public Overloads Function Remove(ByVal objItem As AuditTrail, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+        Dim lrt As New clsReturnValueBase
+        MyBase.Remove(objItem)
+
+        bsGlobals.AutomationDB.AuditTrails.Remove(objItem)
+
+        Return lrt
+    End Function
+
+
+End Class

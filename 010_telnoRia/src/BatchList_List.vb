@@ -1,0 +1,85 @@
+Option Compare Text
+
+''' <summary>
+''' BatchList list mirrored into the AutomationDB context.
+''' </summary>
+Public Class BatchList_List
+    Inherits clsBaseList(Of BatchList)
+
+    Enum SortFields
+        BATCHID = 0
+        BATCHGUID = 1
+        JOBGUID = 2
+    End Enum
+
+    ''' <summary>
+    ''' DES is 0, the default value of an unset SortOrderEnum variable.
+    ''' </summary>
+    Enum SortOrderEnum
+        DES = 0
+        ASC = 1
+    End Enum
+
+    Public Sub New(ByVal psList As List(Of BatchList))
+        Me.SetList = psList
+    End Sub
+
+    Public Sub New()
+    End Sub
+
+    'Sort our list of data
+    Sub SortMe(ByVal psSortedField As SortFields, ByVal psSortOrder As SortOrderEnum)
+        ' A null key makes the comparison throw. The error is logged and the list order may be
+        ' left mixed.
+        Try
+            Select Case psSortedField
+                Case BatchList_List.SortFields.BATCHID
+                    If psSortOrder = SortOrderEnum.DES Then
+                        Me.ToList.Sort(Function(x, y) x.BatchID.CompareTo(y.BatchID))
+                    Else
+                        Me.ToList.Sort(Function(x, y) y.BatchID.CompareTo(x.BatchID))
+                    End If
+                Case BatchList_List.SortFields.BATCHGUID
+                    If psSortOrder = SortOrderEnum.DES Then
+                        Me.ToList.Sort(Function(x, y) x.BatchGUID.CompareTo(y.BatchGUID))
+                    Else
+                        Me.ToList.Sort(Function(x, y) y.BatchGUID.CompareTo(x.BatchGUID))
+                    End If
+                Case BatchList_List.SortFields.JOBGUID
+                    Me.ToList.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+            End Select
+        Catch ex As Exception
+            objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
+        End Try
+
+    End Sub
+
+    Public Overloads Function Add(ByVal psEntity As BatchList, ByVal bAddToDB As Boolean) As clsReturnValueBase
+        Dim lrt As New clsReturnValueBase
+
+        MyBase.Add(psEntity)
+
+        ' Added to the in-memory list first, then marked Added in the context. SaveChanges writes
+        ' it.
+        bsGlobals.AutomationDB.BatchLists.Add(psEntity)
+
+        Return lrt
+
+    End Function
+
+    Public Overloads Function Retrieve(ByVal objGUID As String) As BatchList
+        ' Case-insensitive match under Option Compare Text. Returns Nothing when absent and the
+        ' first match when keys repeat.
+        Return Me.ToList.Find(Function(x) x.BatchGUID = objGUID)
+    End Function
+
+    Public Overloads Function Remove(ByVal objItem As BatchList, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+        Dim lrt As New clsReturnValueBase
+        MyBase.Remove(objItem)
+
+        bsGlobals.AutomationDB.BatchLists.Remove(objItem)
+
+        Return lrt
+    End Function
+
+End Class

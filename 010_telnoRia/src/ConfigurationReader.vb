@@ -1,0 +1,32 @@
+Imports System.Configuration
+Public Class ConfigurationReader
+    ''' <summary>
+    ''' Reads the .config file beside the assembly that defines typ, not the host executable's
+    ''' config. For example, Foo.dll reads Foo.dll.config.
+    ''' </summary>
+    Public Shared Function GetConfig(typ As Type) As Configuration
+
+        Dim ExeConfigName = typ.Assembly.Location + ".config"
+        If ExeConfigName Is Nothing Then
+            Throw New Exception("Could not find config file, add .config in DLL location")
+        End If
+        Dim ef As New ExeConfigurationFileMap()
+        ef.ExeConfigFilename = ExeConfigName
+        Dim config As Configuration = ConfigurationManager.OpenMappedExeConfiguration(ef, ConfigurationUserLevel.None)
+        Return config
+
+    End Function
+
+    Public Shared Function GetConfigProperty(key As String, typ As Type) As String
+
+        ' A missing key makes Settings(key) return Nothing, so reading .Value throws.
+        Return GetConfig(typ).AppSettings.Settings(key).Value
+
+    End Function
+
+    Public Shared Function GetConnectionString(connectionName As String, typ As Type) As String
+
+        Return GetConfig(typ).ConnectionStrings.ConnectionStrings(connectionName).ConnectionString
+
+    End Function
+End Class

@@ -1,0 +1,106 @@
+Option Compare Text
+Imports Microsoft.Win32
+
+''' <summary>
+''' Per-user (HKCU) service connection settings. WCFSettingsLM keeps the same values under HKLM.
+''' </summary>
+Public Class WCFSettings
+    ''' <summary>
+    ''' Field initializers run before this body, so these paths replace the "" defaults. For
+    ''' example, "C:\Work" gives "C:\Work\StartWCFServer.txt". A folder with a trailing backslash
+    ''' produces a doubled separator.
+    ''' </summary>
+    Sub New(ByVal ZALRELIOWorkFolder As String)
+        _WCFFlagFileName = ZALRELIOWorkFolder & "\StartWCFServer.txt"
+        _WCFFlagDiagFileName = ZALRELIOWorkFolder & "\1StartWCFServer.txt"
+
+    End Sub
+    Private _ZALRELIONamedPipeGateWay As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
+    Private _ZALRELIONamedPipeChannel As String = "PipeReverse"
+    Private _ZALRELIOPipeURL As String = ZALRELIONamedPipeGateWay & "/" & ZALRELIONamedPipeChannel
+
+    Private _ZALRELIOTempPipeChannel As String = ""
+    Private _WCFFlagFileName As String = ""
+    Private _WCFFlagDiagFileName As String = ""
+    Private _NoWCF As Boolean = False
+    Public Property NoWCF As Boolean
+        Get
+            ' Read on every get, so outside changes are picked up. Only an exact "1" gives True; a
+            ' missing value converts to "" and gives False.
+            If CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "NoWCF", "0")) = "1" Then
+                _NoWCF = True
+            Else
+                _NoWCF = False
+            End If
+            Return _NoWCF
+        End Get
+        Set(ByVal value As Boolean)
+            If value = True Then
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "NoWCF", "1")
+            Else
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "NoWCF", "0")
+            End If
+            _NoWCF = value
+        End Set
+    End Property
+    Public Property WCFFlagFileName As String
+        Get
+            Return _WCFFlagFileName
+        End Get
+        Set(ByVal value As String)
+            _WCFFlagFileName = value
+        End Set
+    End Property
+    Public Property WCFFlagDiagFileName As String
+        Get
+            Return _WCFFlagDiagFileName
+        End Get
+        Set(ByVal value As String)
+            _WCFFlagDiagFileName = value
+        End Set
+    End Property
+    Public Property ZALRELIONamedPipeGateWay As String
+        Get
+            If _ZALRELIONamedPipeGateWay = "" Then
+                Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
+                _ZALRELIONamedPipeGateWay = "net.pipe://localhost"
+            End If
+            Return _ZALRELIONamedPipeGateWay
+        End Get
+        Set(ByVal value As String)
+            Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", value)
+            _ZALRELIONamedPipeGateWay = value
+        End Set
+    End Property
+    Public Property ZALRELIONamedPipeChannel As String
+        Get
+            Return _ZALRELIONamedPipeChannel
+        End Get
+        Set(ByVal value As String)
+            _ZALRELIONamedPipeChannel = value
+
+
+        End Set
+    End Property
+    Public Property ZALRELIOPipeURL As String
+        Get
+            Return _ZALRELIOPipeURL
+        End Get
+        Set(ByVal value As String)
+            _ZALRELIOPipeURL = value
+
+        End Set
+    End Property
+    Public Property ZALRELIOTempPipeChannel As String
+        Get
+            Return _ZALRELIOTempPipeChannel
+        End Get
+        Set(ByVal value As String)
+            _ZALRELIOTempPipeChannel = value
+            ZALRELIOPipeURL = value
+            ZALRELIOPipeURL = ZALRELIONamedPipeGateWay & "/" & ZALRELIOTempPipeChannel
+
+        End Set
+    End Property
+
+End Class

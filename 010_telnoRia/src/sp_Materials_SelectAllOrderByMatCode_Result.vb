@@ -1,0 +1,70 @@
+''' <summary>
+''' One material record from the full material list query; the setters apply no checks, so any value
+''' read from the row is kept as is.
+''' </summary>
+Public Class sp_Materials_SelectAllOrderByMatCode_Result
+    Inherits clsReturnValueBase
+    ''' <summary>
+    ''' Long and not nullable, so an unset record reads 0 rather than Nothing.
+    ''' </summary>
+    Public Property MaterialID As Long
+    Public Property MatDesc As String
+    Public Property MatCode As String
+    ''' <summary>
+    ''' Thickness, sizes, allowances, spacings and cost are strings, so callers must parse them and
+    ''' handle empty or non-numeric text.
+    ''' </summary>
+    Public Property Thickness As String
+    Public Property MinDropOff As String
+    Public Property YDim As String
+    Public Property XDim As String
+    Public Property BridgeWidth As String
+    Public Property EdgeAllowance As String
+    Public Property Rotation As String
+    Public Property Attribute1 As String
+    Public Property Attribute2 As String
+    Public Property Attribute3 As String
+    Public Property Attribute4 As String
+    Public Property Attribute5 As String
+    ''' <summary>
+    ''' Nullable flags: Nothing differs from False, so callers must choose a default.
+    ''' </summary>
+    Public Property DisableScrap As Boolean?
+    Public Property MaterialHandlingCode As String
+    Public Property Deleted As Boolean?
+    Public Property LEdgeAllowance As String
+    Public Property REdgeAllowance As String
+    Public Property TEdgeAllowance As String
+    Public Property BEdgeAllowance As String
+    Public Property CutScrap As Boolean?
+    Public Property UseScrap As Boolean?
+    Public Property InventoryScrap As Boolean?
+    Public Property ScrapCutDistFromPart As String
+    Public Property Z0IsTop As Boolean?
+    Public Property Cost As String
+    Public Property NestType As String
+    Public Property IrEdgeAllowance As String
+    Public Property JobsPerCart As String
+    Public Property OpenCartThreshold As String
+    Public Property Qty As String
+    Public Property Priority As String
+    Public Property AltMatDecreaseQty As Boolean?
+    Public Property ScrapCutDistFromPartY As String
+    Public Property ScrapCutDefinition As Integer?
+    Public Property MinDropOffY As String
+    Public Property SKOffsetDistance As String
+    Public Property SKXSpacingReal As String
+    Public Property SKYSpacingReal As String
+    Public Property SKEqualSpacing As Boolean?
+    Public Property SKXSpacingEQ As String
+    Public Property SKYSpacingEQ As String
+    Public Property SKEnable As Boolean?
+    Public Property scrap_overcut As String
+    Public Property InventoryToDiffMat As Boolean?
+    Public Property InventoryScrapDiffMat As String
+    Public Property MaterialGUID As String
+    Public Property InventoryToDiffMat_SwapAxis As Boolean?
+    Public Property TwoSidedMaterial As Boolean?
+    Public Property SecondSideMaterial As String
+    Public Property VeneerMatch As Boolean?
+End Class

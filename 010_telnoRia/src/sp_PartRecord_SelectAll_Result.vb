@@ -1,0 +1,99 @@
+#Region "sp_PartRecord_SelectAll_Result Class"
+''' <summary>
+''' One row of the part list query, with one property per result column. Nothing is checked or
+''' converted here, so whatever the query returns is what callers get. Keep each property's name
+''' and type matching its column.
+''' </summary>
+Public Class sp_PartRecord_SelectAll_Result
+    Inherits clsReturnValueBase
+
+    Public Property PartGUID As String
+    Public Property JobGUID As String
+    Public Property PartName As String
+    Public Property PartMaterial As String
+    ''' <summary>
+    ''' Dimensions and quantity are held as text, not numbers. Callers must parse them and
+    ''' handle empty or non-numeric values themselves.
+    ''' </summary>
+    Public Property XDim As String
+    Public Property YDim As String
+    Public Property ZDim As String
+    Public Property Qty As String
+    Public Property Description As String
+    ''' <summary>
+    ''' Nullable flags carry three states. Nothing means the column was null, so test it
+    ''' separately rather than treating it as False.
+    ''' </summary>
+    Public Property IgnorePanel As Nullable(Of Boolean)
+    Public Property Backside As String
+    Public Property LabelInfo1 As String
+    Public Property LabelInfo2 As String
+    Public Property LabelInfo3 As String
+    Public Property LabelInfo4 As String
+    Public Property CabVisOrCbware As String
+    Public Property ManualOrgin As String
+    Public Property Expansion3 As String
+    Public Property Expansion4 As String
+    Public Property Expansion5 As String
+    Public Property Expansion6 As String
+    Public Property Expansion7 As String
+    Public Property Expansion8 As String
+    Public Property Expansion9 As String
+    Public Property Expansion10 As String
+    Public Property NumberOfVars As Nullable(Of Long)
+    Public Property PartType As String
+    Public Property IsAssembly As Nullable(Of Boolean)
+    Public Property AssemblyGUID As String
+    Public Property DOITFilePrimary As String
+    Public Property DOITFileSEcondary As String
+    Public Property KnowDrawPrim As String
+    Public Property KnowDrawSec As String
+    Public Property PostPrim As String
+    Public Property PostSec As String
+    Public Property RotatePart As Nullable(Of Boolean)
+    ''' <summary>
+    ''' No range is enforced on the angle, and it is stored independently of RotatePart. Either
+    ''' may be set without the other.
+    ''' </summary>
+    Public Property RotateAngle As Nullable(Of Integer)
+    Public Property PassedPartName As String
+    Public Property PartNum As Nullable(Of Long)
+    ''' <summary>
+    ''' Origin coordinates are text too and may be empty.
+    ''' </summary>
+    Public Property OrginX As String
+    Public Property OrginY As String
+    Public Property OrginZ As String
+    Public Property UseSecKnow As Nullable(Of Boolean)
+    Public Property UseSecPost As Nullable(Of Boolean)
+    Public Property UseSecDOIT As Nullable(Of Boolean)
+    Public Property InheritJobKnw As Nullable(Of Boolean)
+    Public Property StartPointLong As Nullable(Of Boolean)
+    Public Property InheritLabelData As Nullable(Of Boolean)
+    Public Property CNCFileNameComponent As String
+    Public Property InheritPrimDOIT As Nullable(Of Boolean)
+    Public Property InheritPrimKnow As Nullable(Of Boolean)
+    Public Property InheritPrimPost As Nullable(Of Boolean)
+    Public Property InheritSecDOIT As Nullable(Of Boolean)
+    Public Property InheritSecKnow As Nullable(Of Boolean)
+    Public Property InheritSecPost As Nullable(Of Boolean)
+    Public Property times As Nullable(Of Date)
+    Public Property ShapeDone As Nullable(Of Boolean)
+    Public Property LabelInfo5 As String
+    Public Property LabelInfo6 As String
+    Public Property LabelInfo7 As String
+    Public Property LabelInfo8 As String
+    Public Property MaterialID As Nullable(Of Long)
+    Public Property NestPartRotation As String
+    Public Property FillerQty As Nullable(Of Long)
+    Public Property OpenCartControlKey As String
+    Public Property Mirror As Nullable(Of Boolean)
+    Public Property MirrorType As String
+    Public Property ClusterName As String
+    Public Property ClusterLocationPoint As String
+    Public Property ClusterNormalVector As String
+    Public Property ClusterRotation As String
+    Public Property ClusterExpansion1 As String
+    Public Property ClusterExpansion2 As String
+End Class
+#End Region
