@@ -1,0 +1,26 @@
+#!/usr/bin/env bash
+# Builds the whole solution and runs every test project under tests/ with xunit's console runner under Mono.
+# Prints the closing line "N passed, N failed"; exits non-zero on a build error or a failed test.
+set -uo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+if [ -z "${DISPLAY:-}" ]; then
+  (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &) ; export DISPLAY=:99
+fi
+for s in */db/start-db.sh; do [ -f "$s" ] && bash "$s"; done
+dotnet build SCIM.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+dlls=$(ls tests/*/bin/Debug/*.Tests.dll 2>/dev/null)
+[ -n "$dlls" ] || { echo "0 passed, 1 failed"; exit 1; }
+out=$(mktemp)
+mono "$runner" $dlls -noappdomain -parallel none 2>&1 | tee "$out"
+total=0; failed=0
+while read -r t f; do total=$((total + t)); failed=$((failed + f)); done < <(
+  grep -E '^ +[^ ].*Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$out" | grep -v 'GRAND TOTAL' |
+  sed -E 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \3 \2 \4/' |
+  awk '{print $1-$4, $2+$3}')
+errors=$(grep -cE '^\[FATAL|Unhandled Exception' "$out")
+passed=$((total - failed))
+failed=$((failed + errors))
+echo "$passed passed, $failed failed"
+[ "$failed" -eq 0 ] && [ "$total" -gt 0 ]
