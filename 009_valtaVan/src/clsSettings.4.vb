@@ -134,7 +134,6 @@ Implements INotifyPropertyChanged
     End Property
 
 
-    Private _AlternativeNestEngineSettings As AlternativeNestEngineSettings
     <XmlIgnore()>
     Public Property AlternativeNestEngineSettings() As AlternativeNestEngineSettings
         Get

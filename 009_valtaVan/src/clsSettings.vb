@@ -34,7 +34,6 @@ Partial Public Class clsSettings
     Private _AutoCADViewWindowWidth As Int32
     Private _AutoCADViewWindowHeight As Int32
     Private _AutoCADMainWindowState As Int32
-    Private _AlternativeNestEngineSettings As AlternativeNestEngineSettings
     Private _RemoteLockHost As String
     Private _SpecifyRemoteLockHost As String
 
