@@ -1,3 +1,4 @@
+Namespace Old_CommonClasses
 ''' <summary>
 ''' Holds every setting as a property with a default in its backing field. Numeric limits and
 ''' extensions raise PropertyChanged, while most flags and strings do not.
@@ -1328,3 +1329,4 @@ Public Class SCIMSettings
     ''' </summary>
     Private _Transparency As Byte = 64
 End Class
+End Namespace

@@ -1,4 +1,5 @@
 Imports System.ComponentModel
+Namespace Old_CommonClasses
 
 Public Class Type
     Implements INotifyPropertyChanged
@@ -433,3 +434,4 @@ Public Class BevelColors
         B = CByte(Val("&H" & Mid(HexValue, 7, 2)))
     End Sub
 End Class
+End Namespace

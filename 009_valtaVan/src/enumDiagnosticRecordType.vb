@@ -5,7 +5,7 @@ Imports System.ComponentModel
 ''' The private constructor limits instances to the two shared fields, and ToString returns their
 ''' key.
 ''' </summary>
-Public Class enumDiagnosticRecordType
+Partial Public Class enumDiagnosticRecordType
     Private Key As String
 
     Private Sub New(ByVal key As String)

@@ -4,7 +4,7 @@ Imports System.ComponentModel
 ''' <summary>
 ''' The private constructor means the only instances are the shared fields built here.
 ''' </summary>
-Public Class enumLogSourceTypes
+Partial Public Class enumLogSourceTypes
     Private Key As String
 
     Private Sub New(ByVal key As String)
