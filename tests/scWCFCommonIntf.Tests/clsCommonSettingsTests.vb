@@ -1,0 +1,58 @@
+Imports Microsoft.Win32
+Imports Xunit
+Imports scWCFCommonIntf
+
+Public Class clsCommonSettingsTests
+
+    Private Const SCIM_KEY As String = "HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D"
+
+    ''' <summary>The settings program keeps the AutoCAD paths under the Solid-CIM3D key; the add-ins read them from there.</summary>
+    <Fact>
+    Public Sub ReadsTheAutoCADPathsTheSettingsProgramKeeps()
+        Registry.SetValue(SCIM_KEY, "ACAD1", "/opt/acad/2023/acad.exe")
+        Registry.SetValue(SCIM_KEY, "ACAD3", "/opt/acad/2025/acad.exe")
+        Registry.SetValue(SCIM_KEY, "CurrentAcadPath", Registry.GetValue(SCIM_KEY, "ACAD1", ""))
+        Registry.SetValue(SCIM_KEY, "AutocadFileNames", "acad.exe,acadm.exe")
+        Dim s As New clsCommonSettings
+        Assert.Equal("/opt/acad/2023/acad.exe", s.CurrentAcadPath)
+        Assert.Equal("/opt/acad/2025/acad.exe", s.ACAD3)
+        Assert.Equal({"acad.exe", "acadm.exe"}, s.AutocadFileNames.ToArray)
+        Assert.False(s.NoWCF)
+    End Sub
+
+    ''' <summary>The client's fallback sets CurrentAcadPath; the next run starts from the path it chose.</summary>
+    <Fact>
+    Public Sub APathAClientChoosesIsReadByTheNextInstance()
+        Dim s As New clsCommonSettings
+        s.CurrentAcadPath = "/opt/acad/2024/acad.exe"
+        s.DebugMode = False
+        Dim t As New clsCommonSettings
+        Assert.Equal("/opt/acad/2024/acad.exe", t.CurrentAcadPath)
+        Assert.False(t.DebugMode)
+    End Sub
+
+    ''' <summary>The channel the client writes to the flag file becomes the pipe it calls.</summary>
+    <Fact>
+    Public Sub TheRunChannelMovesThePipeURL()
+        Dim s As New clsCommonSettings
+        Assert.EndsWith("/PipeReverse", s.SCIMPipeURL)
+        s.SCIMTempPipeChannel = "1234"
+        Assert.Equal(s.SCIMNamedPipeGateWay & "/1234", s.SCIMPipeURL)
+    End Sub
+
+    ''' <summary>The database manager keeps the active database; 006 looks its connection string up by that name.</summary>
+    <Fact>
+    Public Sub ReadsTheActiveDatabaseTheDatabaseManagerKeeps()
+        Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager", "dbActiveDatabase", "Shop1")
+        Assert.Equal("Shop1", New clsCommonSettings().CurrentlyActiveDatabase)
+    End Sub
+
+    ''' <summary>The contract must load as a WCF service contract for the ChannelFactory client.</summary>
+    <Fact>
+    Public Sub TheContractIsAValidWCFContract()
+        Dim cd = System.ServiceModel.Description.ContractDescription.GetContract(GetType(interSCIM__AutoCad_WCF_API))
+        Assert.Contains(cd.Operations, Function(o) o.Name = "ActiveDocSendCommand")
+        Assert.Contains(cd.Operations, Function(o) o.Name = "AttemptContact")
+    End Sub
+
+End Class
