@@ -17,7 +17,7 @@ Public Class VM
     Dim DefaultProperties As List(Of ComboBoxField)
 
     Public Property Mats As New ObservableCollection(Of Materials)
-    Public Property TypeList As New ObservableCollection(Of Type)
+    Public Property TypeList As New ObservableCollection(Of scWCFCommonIntf.Old_CommonClasses.Type)
     Public Property NameList As New List(Of String)
     Public Property Holes As New ObservableCollection(Of HoleColors)
     Public Property BevelAngles As New ObservableCollection(Of BevelColors)

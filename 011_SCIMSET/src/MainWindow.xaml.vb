@@ -10,7 +10,6 @@ Imports System.Windows.Shell
 Namespace SCIMSET
 
 
-<Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
@@ -82,14 +81,12 @@ Partial Public Class MainWindow
     Friend WithEvents lblMaxThickness As System.Windows.Controls.Label
     Friend WithEvents txtMinThickness As System.Windows.Controls.TextBox
     Friend WithEvents lblMinThickness As System.Windows.Controls.Label
-    Friend WithEvents Rabbet As System.Windows.Controls.GroupBox
     Friend WithEvents RabbetCanvas As System.Windows.Controls.Canvas
     Friend WithEvents txtMaxWidthRabbet As System.Windows.Controls.TextBox
     Friend WithEvents lblMaxWidthRabbet As System.Windows.Controls.Label
     Friend WithEvents txtExtDistofRabbet As System.Windows.Controls.TextBox
     Friend WithEvents lblExtDistofRabbet As System.Windows.Controls.Label
     Friend WithEvents RabbetRecYes As System.Windows.Controls.CheckBox
-    Friend WithEvents Dado As System.Windows.Controls.GroupBox
     Friend WithEvents DadoCanvas As System.Windows.Controls.Canvas
     Friend WithEvents txtMaxWidthDado As System.Windows.Controls.TextBox
     Friend WithEvents lblMaxWidthDado As System.Windows.Controls.Label
@@ -102,7 +99,6 @@ Partial Public Class MainWindow
     Friend WithEvents lblDimForInch As System.Windows.Controls.Label
     Friend WithEvents txtDimForMetric As System.Windows.Controls.TextBox
     Friend WithEvents lblDimForMetric As System.Windows.Controls.Label
-    Friend WithEvents Hole As System.Windows.Controls.GroupBox
     Friend WithEvents HoleCanvas As System.Windows.Controls.Canvas
     Friend WithEvents HoleThruYes As System.Windows.Controls.CheckBox
     Friend WithEvents HoleDepthYes As System.Windows.Controls.CheckBox
@@ -239,68 +235,26 @@ Partial Public Class MainWindow
     Friend WithEvents ColoringAndLayersCanvas As System.Windows.Controls.Canvas
     Friend WithEvents ColorsAndLayers As System.Windows.Controls.GroupBox
     Friend WithEvents lblBevel As System.Windows.Controls.Label
-    Friend WithEvents txtBevel As System.Windows.Controls.TextBox
-    Friend WithEvents btnBevel As System.Windows.Controls.Button
     Friend WithEvents lblCBore As System.Windows.Controls.Label
-    Friend WithEvents txtCBore As System.Windows.Controls.TextBox
-    Friend WithEvents btnCBore As System.Windows.Controls.Button
     Friend WithEvents lblCSink As System.Windows.Controls.Label
-    Friend WithEvents txtCSink As System.Windows.Controls.TextBox
-    Friend WithEvents btnCSink As System.Windows.Controls.Button
     Friend WithEvents lblCutOut As System.Windows.Controls.Label
-    Friend WithEvents txtCutOut As System.Windows.Controls.TextBox
-    Friend WithEvents btnCutout As System.Windows.Controls.Button
     Friend WithEvents lblDado As System.Windows.Controls.Label
-    Friend WithEvents txtDado As System.Windows.Controls.TextBox
-    Friend WithEvents btnDado As System.Windows.Controls.Button
     Friend WithEvents lblDovetail As System.Windows.Controls.Label
-    Friend WithEvents txtDovetail As System.Windows.Controls.TextBox
-    Friend WithEvents btnDovetail As System.Windows.Controls.Button
     Friend WithEvents lblEmbossed As System.Windows.Controls.Label
-    Friend WithEvents txtEmbossed As System.Windows.Controls.TextBox
-    Friend WithEvents btnEmbossed As System.Windows.Controls.Button
     Friend WithEvents lblHole As System.Windows.Controls.Label
-    Friend WithEvents txtHole As System.Windows.Controls.TextBox
-    Friend WithEvents btnHole As System.Windows.Controls.Button
     Friend WithEvents lblBevelInside As System.Windows.Controls.Label
-    Friend WithEvents txtBevelInside As System.Windows.Controls.TextBox
-    Friend WithEvents btnBevelInside As System.Windows.Controls.Button
     Friend WithEvents lblMiterInside As System.Windows.Controls.Label
-    Friend WithEvents txtMiterInside As System.Windows.Controls.TextBox
-    Friend WithEvents btnMiterInside As System.Windows.Controls.Button
     Friend WithEvents lblMiter As System.Windows.Controls.Label
-    Friend WithEvents txtMiter As System.Windows.Controls.TextBox
-    Friend WithEvents btnMiter As System.Windows.Controls.Button
     Friend WithEvents lblOutside As System.Windows.Controls.Label
-    Friend WithEvents txtOutside As System.Windows.Controls.TextBox
-    Friend WithEvents btnOutside As System.Windows.Controls.Button
     Friend WithEvents lblPktCutOut As System.Windows.Controls.Label
-    Friend WithEvents txtPktCutOut As System.Windows.Controls.TextBox
-    Friend WithEvents btnPktCutout As System.Windows.Controls.Button
     Friend WithEvents lblPocket As System.Windows.Controls.Label
-    Friend WithEvents txtPocket As System.Windows.Controls.TextBox
-    Friend WithEvents btnPocket As System.Windows.Controls.Button
     Friend WithEvents lblPBore As System.Windows.Controls.Label
-    Friend WithEvents txtPBore As System.Windows.Controls.TextBox
-    Friend WithEvents btnPBore As System.Windows.Controls.Button
     Friend WithEvents lblProfile As System.Windows.Controls.Label
-    Friend WithEvents txtProfile As System.Windows.Controls.TextBox
-    Friend WithEvents btnProfile As System.Windows.Controls.Button
     Friend WithEvents lblRabbet As System.Windows.Controls.Label
-    Friend WithEvents txtRabbet As System.Windows.Controls.TextBox
-    Friend WithEvents btnRabbet As System.Windows.Controls.Button
     Friend WithEvents lblSideHole As System.Windows.Controls.Label
-    Friend WithEvents txtSideHole As System.Windows.Controls.TextBox
-    Friend WithEvents btnSideHole As System.Windows.Controls.Button
     Friend WithEvents lblSlotBall As System.Windows.Controls.Label
-    Friend WithEvents txtSlotBall As System.Windows.Controls.TextBox
-    Friend WithEvents btnSlotBall As System.Windows.Controls.Button
     Friend WithEvents lblSlotEnd As System.Windows.Controls.Label
-    Friend WithEvents txtSlotEnd As System.Windows.Controls.TextBox
-    Friend WithEvents btnSlotEnd As System.Windows.Controls.Button
     Friend WithEvents lblToeKick As System.Windows.Controls.Label
-    Friend WithEvents txtToeKick As System.Windows.Controls.TextBox
-    Friend WithEvents btnToeKick As System.Windows.Controls.Button
     Friend WithEvents PartNumberAndHatchCanvas As System.Windows.Controls.Canvas
     Friend WithEvents Hatch As System.Windows.Controls.GroupBox
     Friend WithEvents HatchCanvas As System.Windows.Controls.Canvas
@@ -323,12 +277,6 @@ Partial Public Class MainWindow
     Friend WithEvents CommandCenterCanvas As System.Windows.Controls.Canvas
     Friend WithEvents CCenterMonitoring As System.Windows.Controls.GroupBox
     Friend WithEvents CCenterMonitorCanvas As System.Windows.Controls.Canvas
-    Friend WithEvents CCTermAnomalyYes As System.Windows.Controls.CheckBox
-    Friend WithEvents CCRestartYes As System.Windows.Controls.CheckBox
-    Friend WithEvents CCSCIMMonitorYes As System.Windows.Controls.CheckBox
-    Friend WithEvents CCMessagesYes As System.Windows.Controls.CheckBox
-    Friend WithEvents CCStartCommandCenter As System.Windows.Controls.CheckBox
-    Friend WithEvents MonitoringParameters As System.Windows.Controls.GroupBox
     Friend WithEvents MonitoringParametersCanvas As System.Windows.Controls.Canvas
     Friend WithEvents lblHeartbeatInterval As System.Windows.Controls.Label
     Friend WithEvents lblMonitorInterval As System.Windows.Controls.Label
@@ -338,19 +286,9 @@ Partial Public Class MainWindow
     ''' explicit conversion. This applies to all four numeric editors, including
     ''' ScrollDelayBeforeTerminating.
     ''' </summary>
-    Friend WithEvents ScrollHearbeat As Infragistics.Windows.Editors.XamNumericEditor
-    Friend WithEvents ScrollInterval As Infragistics.Windows.Editors.XamNumericEditor
-    Friend WithEvents ScrollThreshold As Infragistics.Windows.Editors.XamNumericEditor
-    Friend WithEvents PostContractTermination As System.Windows.Controls.GroupBox
     Friend WithEvents CCenterMonitorCanvas1 As System.Windows.Controls.Canvas
-    Friend WithEvents CCSCIMMonitorForExit As System.Windows.Controls.CheckBox
-    Friend WithEvents CCSCIMTerminateOnFailToExit As System.Windows.Controls.CheckBox
-    Friend WithEvents lblDelayBeforeTerminating As System.Windows.Controls.Label
-    Friend WithEvents ScrollDelayBeforeTerminating As Infragistics.Windows.Editors.XamNumericEditor
     Friend WithEvents GroupSCIMSettingsUnits As System.Windows.Controls.GroupBox
     Friend WithEvents SCIMSettingUnits As System.Windows.Controls.Canvas
-    Friend WithEvents RadInch As System.Windows.Controls.RadioButton
-    Friend WithEvents RadMetric As System.Windows.Controls.RadioButton
     Friend WithEvents ComboBoxSettingsFiles As System.Windows.Controls.ComboBox
     Friend WithEvents btnSave As System.Windows.Controls.Button
     Friend WithEvents btnClose As System.Windows.Controls.Button

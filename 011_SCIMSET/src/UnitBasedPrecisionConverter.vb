@@ -26,7 +26,7 @@ Public Class UnitBasedPrecisionConverter
         Dim format = If(mode = VM.UnitMode.Metric, "F2", "F4")
         Return numericValue.ToString(format, culture)
     End Function
-    Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
+    Public Function ConvertBack(value As Object, targetTypes() As System.Type, parameter As Object, culture As Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
         Dim parsed As Double
         If Double.TryParse(value.ToString(), parsed) Then
             ' Only the number is written back. The unit mode source is left untouched.

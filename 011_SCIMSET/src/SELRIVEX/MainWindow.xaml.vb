@@ -16,7 +16,7 @@ Imports System.Data.OleDb
 Imports System.Data.SqlServerCe
 Imports System.Xml.Serialization
 Imports Infragistics.Windows.Editors
-Namespace SELRIVEX
+Namespace SCIMSET
 Partial Public Class MainWindow
     Inherits Window
 
