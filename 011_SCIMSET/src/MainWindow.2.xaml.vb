@@ -224,7 +224,7 @@ Partial Public Class MainWindow
         End If
 
         'Read the Shellern Settings Folder
-        TempString = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "SettingsFolder", "")
+        TempString = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "SettingsFolder", "")
         btnMappingAndFiltering.Visibility = Visibility.Visible
 
         'Get the Shellern Version, if not there get it from the other key
@@ -288,7 +288,7 @@ Partial Public Class MainWindow
 
 
         'Determine the last Tab that was clicked on and select it
-        Tab = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "Settings_Tab", "Geometric")
+        Tab = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "Settings_Tab", "Geometric")
         If Tab = "" Then Tab = Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "CurrentAcadPath", "")
 
         ' An unrecognised tab name selects no tab. Options and Custom fall back to Geometric when

@@ -24,7 +24,7 @@ Partial Public Class MainWindow
         ' Order must match the rows of Symbols: edge-band rows 0-3, then round-band rows 4-7.
         Dim edges As String() = {"EDGEBAND1", "EDGEBAND2", "EDGEBAND3", "EDGEBAND4", "ROUNDBAND1", "ROUNDBAND2", "ROUNDBAND3", "ROUNDBAND4"}
         Dim j As Integer = 0
-        Dim Symbol As SCIMSettings.Symbol
+        Dim Symbol As New SCIMSettings.Symbol
         Dim scolor As System.Windows.Media.SolidColorBrush = New System.Windows.Media.SolidColorBrush
         Settings = New SCIMSettings
         Settings.CubeLimit = CDbl(Me.txtCubeLimit.Text)
