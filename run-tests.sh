@@ -14,11 +14,9 @@ dlls=$(ls tests/*/bin/Debug/*.Tests.dll 2>/dev/null)
 [ -n "$dlls" ] || { echo "0 passed, 1 failed"; exit 1; }
 out=$(mktemp)
 mono "$runner" $dlls -noappdomain -parallel none 2>&1 | tee "$out"
-total=0; failed=0
-while read -r t f; do total=$((total + t)); failed=$((failed + f)); done < <(
-  grep -E '^ +[^ ].*Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+' "$out" | grep -v 'GRAND TOTAL' |
-  sed -E 's/.*Total: ([0-9]+), Errors: ([0-9]+), Failed: ([0-9]+), Skipped: ([0-9]+).*/\1 \3 \2 \4/' |
-  awk '{print $1-$4, $2+$3}')
+read -r total failed < <(grep -E 'Total: +[0-9]+, Errors: +[0-9]+, Failed: +[0-9]+, Skipped: +[0-9]+' "$out" |
+  sed -E 's/.*Total: +([0-9]+), Errors: +([0-9]+), Failed: +([0-9]+), Skipped: +([0-9]+).*/\1 \2 \3 \4/' |
+  awk '{t += $1 - $4; f += $2 + $3} END {print t + 0, f + 0}')
 errors=$(grep -cE '^\[FATAL|Unhandled Exception' "$out")
 passed=$((total - failed))
 failed=$((failed + errors))
