@@ -69,8 +69,7 @@ Class Ribbon2d
         If (control.CommandId = 0) Then
             Try
                 Dim text As String
-                objApp = System.Runtime.InteropServices.Marshal. _
-                    GetActiveObject("SolidEdge.Application")
+                objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                 PartRecognitionDictionary = New Dictionary(Of String, Integer)
                 version = objApp.Version
 
@@ -222,7 +221,7 @@ Class Ribbon2d
             Dim FolderOutputTool = DefaultDirectory & "\" & stepfilename1.Replace(".stp", "")
             Try
                 If stepfilename.Contains("asm") Then
-                    objApp = GetObject(, "SolidEdge.Application")
+                    objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
                     objOccus = objAsm.Occurrences
                     ' In the mode where DalvoRixSS is True, each sheet-metal part is exported to its
@@ -351,7 +350,7 @@ Class Ribbon2d
 
             Try
 
-                objApp = GetObject(, "SolidEdge.Application")
+                objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                 ObjSEDocument = CType(objApp.ActiveDocument, SolidEdgeFramework.SolidEdgeDocument)
                 ObjSEPropertySet = ObjSEDocument.Properties
                 ObjSEProperties = ObjSEPropertySet.Item("Custom")
@@ -430,7 +429,7 @@ Class Ribbon2d
         ElseIf (control.CommandId = 4) Then
             Try
                 Dim PropertySetDict As New Dictionary(Of String, Boolean)
-                objApp = GetObject(, "SolidEdge.Application")
+                objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                 ObjSEDocument = CType(objApp.ActiveDocument, SolidEdgeFramework.SolidEdgeDocument)
                 If ObjSEDocument.Type = 3 Then
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
