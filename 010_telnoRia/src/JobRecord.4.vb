@@ -10,12 +10,6 @@ Partial Public Class JobRecord
     ''' the defaults constructor carry them across explicitly, so any new field of this kind needs a
     ''' line in both places.
     ''' </summary>
-    Public SummaryReport As Boolean = False
-    Public IsPartMultiplierEnabled As Boolean = False
-    Public IsTextDisplayLongEdge As Boolean = False
-    Public IsTextDisplayPartRotation As Boolean = False
-    Public IsTextDisplayReduceScale As Boolean = False
-    Public HorizontalOnly As Boolean = False
 #End Region
 
     ''' <summary>

@@ -66,7 +66,7 @@ Partial Public Class clsInterface
     ' psSortedField  : What part record field list to sort by ?
     ' Return Values  : A return status object
     '
-    Function Job_Function_GetJobRecordAndAllChildRecords(ByVal psJobGUID As String, ByVal UseRecordLocksIfRequired As Boolean, Optional ByVal psSortedField As clsInterface.PartRecord_List.SortFields = PartRecord_List.SortFields.PartNum) As clsReturnValueBase
+    Function Job_Function_GetJobRecordAndAllChildRecords(ByVal psJobGUID As String, ByVal UseRecordLocksIfRequired As Boolean, Optional ByVal psSortedField As PartRecord_List.SortFields = PartRecord_List.SortFields.PartNum) As clsReturnValueBase
         ' Loads the job, its dynamic variables and its parts into the containers; ReturnStatus is
         ' True only when the job row was found.
         Dim ReturnStatus As New clsReturnValueBase
@@ -399,7 +399,7 @@ Partial Public Class clsInterface
         ' This module will check the passed in assemblyGuid to see if it 
         ' belongs to PartRecords. If it is a part in an assembly JobRecord then return the parts that belong to the assembly.
         Dim ReturnStatus As PartRecord_List = Nothing
-        Dim ReturnedPartsList As New clsInterface.PartRecord_List
+        Dim ReturnedPartsList As New PartRecord_List
         ' Does the assemblyGUID match a PartRecord in an Assembly in the database 
         ' then return true.
         Try
