@@ -71,7 +71,7 @@ Public Class DynVar_List
 
 #Region "List Methods: Add, Remove, Retrieve"
 
-    Public Function Add(ByVal psEntity As DynVar, ByVal bAddToDB As Boolean) As clsReturnValueBase
+    Public Overloads Function Add(ByVal psEntity As DynVar, ByVal bAddToDB As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 
@@ -95,7 +95,7 @@ Public Class DynVar_List
 
     End Function
 
-    Public Function Remove(ByVal objItem As DynVar, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+    Public Overloads Function Remove(ByVal objItem As DynVar, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
         Dim objRet As New clsReturnValueBase
 
         'Remove from the database.

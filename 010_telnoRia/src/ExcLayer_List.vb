@@ -38,7 +38,7 @@ Public Class ExcLayer_List
 
 #Region "List Methods: Add, Remove, Retrieve"
 
-    Public Function Add(ByVal psEntity As ExcLayer, ByVal bAddToDB As Boolean) As clsReturnValueBase
+    Public Overloads Function Add(ByVal psEntity As ExcLayer, ByVal bAddToDB As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 
@@ -63,7 +63,7 @@ Public Class ExcLayer_List
 
     End Function
 
-    Public Function Remove(ByVal objItem As ExcLayer, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+    Public Overloads Function Remove(ByVal objItem As ExcLayer, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 

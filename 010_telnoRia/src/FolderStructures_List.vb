@@ -47,7 +47,7 @@ Public Class FolderStructures_List
 
 #Region "List Methods: Add, Remove, Retrieve"
 
-    Public Function Add(ByVal psEntity As FolderStructure, ByVal bAddToDB As Boolean) As clsReturnValueBase
+    Public Overloads Function Add(ByVal psEntity As FolderStructure, ByVal bAddToDB As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 
@@ -67,7 +67,7 @@ Public Class FolderStructures_List
 
     End Function
 
-    Public Function Remove(ByVal objItem As FolderStructure, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+    Public Overloads Function Remove(ByVal objItem As FolderStructure, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
         Dim objRet As New clsReturnValueBase
 
         'Remove from the database.

@@ -38,7 +38,7 @@ Public Class IncLayer_List
 
 #Region "List Methods: Add, Remove, Retrieve"
 
-    Public Function Add(ByVal psEntity As IncLayer, ByVal bAddToDB As Boolean) As clsReturnValueBase
+    Public Overloads Function Add(ByVal psEntity As IncLayer, ByVal bAddToDB As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 
@@ -59,7 +59,7 @@ Public Class IncLayer_List
 
     End Function
 
-    Public Function Remove(ByVal objItem As IncLayer, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+    Public Overloads Function Remove(ByVal objItem As IncLayer, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 

@@ -17,7 +17,7 @@ Public Class JobRecord_List
 
 #Region "List Methods: Add, Remove, Retrieve"
 
-    Public Function Add(ByVal psEntity As JobRecord, ByVal bAddToDB As Boolean) As clsReturnValueBase
+    Public Overloads Function Add(ByVal psEntity As JobRecord, ByVal bAddToDB As Boolean) As clsReturnValueBase
 
         '-------------------------------------------------------------------------------------------------------'
         ' Use this function to add a Job to the Database.
@@ -41,7 +41,7 @@ Public Class JobRecord_List
 
     End Function
 
-    Public Function Remove(ByVal objItem As JobRecord, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
+    Public Overloads Function Remove(ByVal objItem As JobRecord, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
 
         Dim objRet As New clsReturnValueBase
 

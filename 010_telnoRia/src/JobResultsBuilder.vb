@@ -483,7 +483,7 @@ Public Class JobResultsBuilder
             ' Str puts a leading space before positive numbers, hence Trim: child "SIDE" with
             ' PartNum 3 becomes "SIDE_3". The counter runs across all assemblies in the build, so
             ' a repeated child name gets a different suffix each time.
-            newPart.PassedPartName = objCommonSettings.CheckNull(assmPart.PassedPartName, clsGlobalEnums.nVarType.vString) & "_" & Str(PartNum).Trim()
+            newPart.PassedPartName = objCommonSettings.CheckNull(assmPart.PassedPartName, clsGlobalEnums.nVarType.vrstring) & "_" & Str(PartNum).Trim()
             PartNum += 1
             ChooseCorrectLabelsForAssemblyPart(newPart, parentPart)
         Else
@@ -638,12 +638,12 @@ Public Class JobResultsBuilder
                 tmpParts = dbdata.PartRecord_Function_GetAllPartsByJobGUID(part.AssemblyGUID)
                 ' Assembly children follow the configured cut order; cut-by-barcode and the
                 ' default both sort by part number.
-                If objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.CutByMaterial Then
+                If objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.MATERIAL Then
 
 
                     tmpParts = tmpParts.SortMe(PartRecord_List.SortFields.PartMaterial)
 
-                ElseIf objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.CutByBarcode Then
+                ElseIf objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.PARTNUM Then
 
                     tmpParts = tmpParts.SortMe(PartRecord_List.SortFields.PartNum)
 
@@ -2019,11 +2019,11 @@ Public Class JobResultsBuilder
         Dim tmpLabel2 As Object
         Dim tmpLabel3 As Object
         Dim tmpSheetCount As Object
-        tmpJobName = objCommonSettings.CheckNull(jobResults.JobRecord.JobName, clsGlobalEnums.nVarType.vString)
-        tmpMaterialCode = objCommonSettings.CheckNull(stock.MaterialCode, clsGlobalEnums.nVarType.vString)
+        tmpJobName = objCommonSettings.CheckNull(jobResults.JobRecord.JobName, clsGlobalEnums.nVarType.vrstring)
+        tmpMaterialCode = objCommonSettings.CheckNull(stock.MaterialCode, clsGlobalEnums.nVarType.vrstring)
         tmpLabel1 = stock.Material.Material.Attribute1 'Shapetype
-        tmpLabel2 = objCommonSettings.CheckNull(jobResults.JobRecord.LabelInfo1, clsGlobalEnums.nVarType.vString) 'Profile
-        tmpLabel3 = objCommonSettings.CheckNull(jobResults.JobRecord.LabelInfo2, clsGlobalEnums.nVarType.vString) 'Project
+        tmpLabel2 = objCommonSettings.CheckNull(jobResults.JobRecord.LabelInfo1, clsGlobalEnums.nVarType.vrstring) 'Profile
+        tmpLabel3 = objCommonSettings.CheckNull(jobResults.JobRecord.LabelInfo2, clsGlobalEnums.nVarType.vrstring) 'Project
 
         ' The five name-space values are joined as text, not added: 1, 2, 0, 0, 0 give 12000.
         tmpSheetCount = CInt(tmpCNCNameSpace1 & tmpCNCNameSpace2 & tmpCNCNameSpace3 & tmpCNCNameSpace4 & tmpCNCNameSpace5)
@@ -2070,11 +2070,11 @@ Public Class JobResultsBuilder
         Dim tmpParts As PartRecord_List = dbdata.PartRecord_Function_GetAllPartsByJobGUID(jobResults.JobRecord.JobGUID)
 
         Dim sortedParts As List(Of PartRecord)
-        If objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.CutByMaterial Then
+        If objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.MATERIAL Then
 
             sortedParts = tmpParts.SortMe(PartRecord_List.SortFields.PartMaterial).ToList()
 
-        ElseIf objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.CutByBarcode Then
+        ElseIf objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.PARTNUM Then
 
             sortedParts = tmpParts.SortMe(PartRecord_List.SortFields.PartNum).ToList()
 
@@ -2092,12 +2092,12 @@ Public Class JobResultsBuilder
 
                 tmpassmparts = dbdata.PartRecord_Function_GetAllPartsByJobGUID(part.AssemblyGUID)
 
-                If objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.CutByMaterial Then
+                If objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.MATERIAL Then
 
 
                     tmpassmparts = tmpassmparts.SortMe(PartRecord_List.SortFields.PartMaterial)
 
-                ElseIf objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.CutByBarcode Then
+                ElseIf objCommonSettings.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.PARTNUM Then
 
                     tmpassmparts = tmpassmparts.SortMe(PartRecord_List.SortFields.PartNum)
 
@@ -2749,11 +2749,11 @@ Public Class JobResultsBuilder
             tmpCNCNameSpace4 = Str(jobRec.CNCNameSpace4).Trim()
             tmpCNCNameSpace5 = Str(jobRec.CNCNameSpace5).Trim()
 
-            tmpJobName = objCommonSettings.CheckNull(jobRec.JobName, clsGlobalEnums.nVarType.vString)
-            tmpMaterialCode = objCommonSettings.CheckNull(tmpMatCode, clsGlobalEnums.nVarType.vString)
-            tmpLabel1 = objCommonSettings.CheckNull(dbdata.Material_Function_Return_Attribute1_from_MatDesc(tmpMaterialCode), clsGlobalEnums.nVarType.vString) 'Shapetype
-            tmpLabel2 = objCommonSettings.CheckNull(jobRec.LabelInfo1, clsGlobalEnums.nVarType.vString) 'Profile
-            tmpLabel3 = objCommonSettings.CheckNull(jobRec.LabelInfo2, clsGlobalEnums.nVarType.vString) 'Project
+            tmpJobName = objCommonSettings.CheckNull(jobRec.JobName, clsGlobalEnums.nVarType.vrstring)
+            tmpMaterialCode = objCommonSettings.CheckNull(tmpMatCode, clsGlobalEnums.nVarType.vrstring)
+            tmpLabel1 = objCommonSettings.CheckNull(dbdata.Material_Function_Return_Attribute1_from_MatDesc(tmpMaterialCode), clsGlobalEnums.nVarType.vrstring) 'Shapetype
+            tmpLabel2 = objCommonSettings.CheckNull(jobRec.LabelInfo1, clsGlobalEnums.nVarType.vrstring) 'Profile
+            tmpLabel3 = objCommonSettings.CheckNull(jobRec.LabelInfo2, clsGlobalEnums.nVarType.vrstring) 'Project
 
             tmpSheetCount = CInt(tmpCNCNameSpace1 & tmpCNCNameSpace2 & tmpCNCNameSpace3 & tmpCNCNameSpace4 & tmpCNCNameSpace5)
             newcncname = objCommonSettings.GenCNCSheetName(tmpJobName, tmpMaterialCode, tmpLabel1, tmpLabel2, tmpLabel3, tmpSheetCount)

@@ -172,7 +172,7 @@ Public Class JobResultsOutputFormatter
                 part.RunningTotal = runningTotalDictionary(part.PassedPartName)
 
                 For Each Formatter As IJobResultsFormatter In FormatterList
-                    If Formatter.GetPartOutputType = IJobResultsFormatter.PartOutputEnum.parts Then
+                    If Formatter.GetPartOutputType = IJobResultsFormatter.PartOutputEnum.individual Then
                         Try
                             Formatter.AddPartData(jobRecord, part, Sheetname, sheetCntr, partsCtr)
 

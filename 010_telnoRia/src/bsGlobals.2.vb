@@ -23,6 +23,7 @@ Partial Module bsGlobals
     Public Enum PartCutOrderEnum
         PARTNAME = 0
         MATERIAL = 1
+        PART = PARTNAME
     End Enum
 
 End Module

@@ -26,6 +26,21 @@ Public Class clsBaseList(Of T)
     End Property
 
     ''' <summary>
+    ''' Appends the entities of another list to this one, keeping their order.
+    ''' </summary>
+    Public Sub InsertList(psList As IEnumerable(Of T))
+        If psList Is Nothing Then Return
+        For Each oItem As T In psList.ToList()
+            Me.Add(oItem)
+        Next
+    End Sub
+
+    'Outcome of the call that filled the list, as on clsReturnValueBase.
+    Public Property ReturnStatus As Boolean = True
+    Public Property ReturnStatusMessage As String = ""
+    Public Property ReturnValueBoolean As Boolean
+
+    ''' <summary>
     ''' The exception handler the lists report to: the one the interface made when it opened.
     ''' </summary>
     Protected ReadOnly Property objErrorHandler As rcGlobalExceptionHandler.clsExceptionHandler

@@ -531,7 +531,7 @@ Partial Public Class clsInterface
 
         Dim objReturnValue = New clsReturnValueBase
         ' The material list is loaded outside the Try, so a failure here goes to the caller.
-        Dim MaterialL As Material_Short_List = Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.eMatCode)
+        Dim MaterialL As Material_Short_List = Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatCode)
 
         Try
             objReturnValue.ReturnValueBoolean = False
@@ -565,7 +565,7 @@ Partial Public Class clsInterface
 
         Dim objReturnValue = New clsReturnValueBase
         ' This loads the full Material list, not the short list, and does so outside the Try.
-        Dim MaterialL As Material_List = Material_Function_Get_All_Materials(enumMatSortOrder.eMatDesc)
+        Dim MaterialL As Material_List = Material_Function_Get_All_Materials(enumMatSortOrder.MatDesc)
 
         Try
             objReturnValue.ReturnValueBoolean = False

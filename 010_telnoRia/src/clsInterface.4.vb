@@ -83,7 +83,7 @@ Partial Public Class clsInterface
         Try
             Dim othermat As Material = Material_Function_GetEntity_Using_BothCodeAndDesc(psMatDesc)
             If othermat.ReturnStatus Then
-                strAttribute1 = CStr(bsGlobals.objCommonSettings.CheckNull(othermat.Attribute1, nVarType.VT_STRING, ""))
+                strAttribute1 = CStr(bsGlobals.objCommonSettings.CheckNull(othermat.Attribute1, nVarType.vrstring, ""))
             End If
         Catch ex As Exception
             bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
@@ -381,7 +381,7 @@ Partial Public Class clsInterface
                     ' The duplicate check scans the list built so far. With 500 parts over 20
                     ' materials, that is up to 500 scans of at most 20 entries.
                     If Not lstMaterial.ToList.Exists(Function(x) x.MaterialID = mymat.MaterialID) Then
-                        lstMaterial.Add(mymat)
+                        CType(lstMaterial, clsBaseList(Of Material)).Add(mymat)
                     End If
                 End If
             Next
@@ -436,7 +436,7 @@ Partial Public Class clsInterface
                 Dim mymaterial As Material
                 mymaterial = bsGlobals.AutomationDB.sp_Materials_SelectRowByMatID(oitem.MaterialID).First
                 If Not lstMaterial.ToList.Exists(Function(x) x.MaterialID = mymaterial.MaterialID) Then
-                    lstMaterial.Add(mymaterial)
+                    CType(lstMaterial, clsBaseList(Of Material)).Add(mymaterial)
                 End If
             Next
 

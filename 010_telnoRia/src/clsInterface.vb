@@ -272,9 +272,9 @@ Partial Public Class clsInterface
             ' MatDescCode 1 sorts material drop-downs by material code. Any other value sorts them
             ' by description.
             If SysDef.MatDescCode = 1 Then
-                PopulateMaterialListForDropDowns(valtaVan.clsGlobalEnums.enumMatSortOrder.MaterialCode)
+                PopulateMaterialListForDropDowns(valtaVan.clsGlobalEnums.enumMatSortOrder.MatCode)
             Else
-                PopulateMaterialListForDropDowns(valtaVan.clsGlobalEnums.enumMatSortOrder.MaterialDescription)
+                PopulateMaterialListForDropDowns(valtaVan.clsGlobalEnums.enumMatSortOrder.MatDesc)
             End If
             ' Machine tables are rebuilt after the other lists, and time data last, since it
             ' follows the machine table.

@@ -327,7 +327,7 @@ Partial Public Class clsInterface
             Me.MaterialSelectionListPartsGrid.Clear()
 
             Select Case psSortOrder
-                Case valtaVan.clsGlobalEnums.enumMatSortOrder.ByMatCode
+                Case valtaVan.clsGlobalEnums.enumMatSortOrder.MatCode
                     Me.MaterialSelectionList.InsertList(New Material_Short_List(bsGlobals.AutomationDB.sp_Materials_SelectAllOrderByMatCode_Short.ToList))
                     Me.MaterialSelectionListPartsGrid.InsertList(New Material_Short_List(bsGlobals.AutomationDB.sp_Materials_SelectAllOrderByMatCode_Short.ToList))
                 Case Else
