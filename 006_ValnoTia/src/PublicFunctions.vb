@@ -932,7 +932,7 @@ Module PublicFunctions
             If Not ZalrelioData Is Nothing Then
                 dMsgBox("Router-CIM database returned data")
 
-                ZalrelioData.Material_Function_Get_All_Materials_ShortList(valtaVan.clsGlobalEnums.enumMatSortOrder.SortByMatCode)
+                ZalrelioData.Material_Function_Get_All_Materials_ShortList(valtaVan.clsGlobalEnums.enumMatSortOrder.MatCode)
 
                 ' Connect to SQL Server and load data into the DataTable.
                 connection = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", objCommonSettings.CurrentlyActiveDatabase, "")

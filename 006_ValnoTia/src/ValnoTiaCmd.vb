@@ -470,7 +470,7 @@ Partial Friend Class ValnoTiaCmd
 
             ' The BOM is written only when Excel is registered. Otherwise no file appears, and
             ' since this method swallows every error, the caller's BOM message never shows.
-            If Type.GetTypeFromProgID("Excel.Application") <> Nothing Then
+            If ExcelRegistered() Then
 
                 objBOMView.Export(sFileNameOnly, FileFormatEnum.kMicrosoftExcelFormat)
 

@@ -5,10 +5,11 @@ Imports System.ServiceModel.Description
 Imports scWCFCommonIntf
 Imports System.ServiceModel.Channels
 Imports System.Net
-Imports valtaVan
+' valtaVan holds twins of the log enums below; the add-in logs with scWCFCommonIntf's (SCIM members).
 Imports System.Threading
 Imports Microsoft.Win32
 
+Namespace ScCImConnectWcfLib
 Public Class clsWCFCommunicationLibrary
     Dim WithEvents tmWCFTimer As New System.Windows.Forms.Timer
     Dim nConnectionAttempts As Integer = 0
@@ -396,3 +397,4 @@ Public Class clsWCFCommunicationLibrary
     End Sub
 
 End Class
+End Namespace

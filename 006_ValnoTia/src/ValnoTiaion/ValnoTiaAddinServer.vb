@@ -21,8 +21,8 @@ Namespace ValnoTiaion
         Private m_MfgPropertiesCmd As MfgPropertiesCmd = Nothing
 
         Private m_addInCLSIDString As String
-        Private m_SolidCimSettingsCmd As SolidCIM3DSettings = Nothing
-        Private m_SolidCimHelpCmd As SolidCIM3DHelp
+        Private m_SolidCimSettingsCmd As SylaNia3DSettings = Nothing
+        Private m_SolidCimHelpCmd As SylaNia3DHelp
         Private m_userInterfaceEvents As UserInterfaceEvents
 
 #End Region
