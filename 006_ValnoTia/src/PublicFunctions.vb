@@ -896,7 +896,7 @@ Module PublicFunctions
         Dim ZalrelioMatCodesColl As Collection = New Collection
         Try
             Dim MatDs As System.Data.DataSet = New System.Data.DataSet
-            Dim objDataAdapter As System.Data.SqlClient.SqlDataAdapter = New System.Data.SqlClient.SqlDataAdapter
+            Dim objDataAdapter As MySqlConnector.MySqlDataAdapter = New MySqlConnector.MySqlDataAdapter
             Dim DataTbls As System.Data.DataTableCollection
             Dim objDataTable As System.Data.DataTable = New System.Data.DataTable
             Dim connection As String = ""
@@ -936,8 +936,8 @@ Module PublicFunctions
 
                 ' Connect to SQL Server and load data into the DataTable.
                 connection = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", objCommonSettings.CurrentlyActiveDatabase, "")
-                objDataAdapter.SelectCommand = New System.Data.SqlClient.SqlCommand
-                objDataAdapter.SelectCommand.Connection = New System.Data.SqlClient.SqlConnection(connection)
+                objDataAdapter.SelectCommand = New MySqlConnector.MySqlCommand
+                objDataAdapter.SelectCommand.Connection = New MySqlConnector.MySqlConnection(connection)
                 With objDataAdapter.SelectCommand
                     .CommandText = "sp_Materials_SelectAllOrderByMatCode_Short"
                     .CommandType = CommandType.StoredProcedure

@@ -1,0 +1,56 @@
+Imports System.IO
+Imports Xunit
+
+''' <summary>
+''' The Connect button (ValnoTiaCmd). CheckSoftwareVersion stays in force, so the job is run from the step
+''' after it: the steps of ExecuteCommand up to driving AutoCAD, in their order.
+''' </summary>
+Public Class ConnectTests
+
+    Private Shared Sub RunConnectStepsAfterTheGate(w As Workbench)
+        Dim cmd = w.Command("m_ValnoTiaCmd")
+        Workbench.CallOn(cmd, "ActiveDoc", w.App.ActiveDocument)
+        Workbench.CallOn(cmd, "SaveCopyAsDWG3D")
+        Workbench.CallOn("PublicFunctions", "ReadSCIMSettings")
+        Workbench.CallOn(cmd, "BOMExport")
+        Workbench.CallOn("PublicFunctions", "GetPartInfo", False)
+        Workbench.CallOn(cmd, "WriteConnectFile")
+    End Sub
+
+    <Fact>
+    Public Sub Connect_OnAnAssembly_WritesDrawingBomAndConnectFileForEveryPart()
+        Using w As New Workbench
+            RunConnectStepsAfterTheGate(w)
+
+            Dim iscc = File.ReadAllLines(Path.Combine("C:", "zalrelio_work", "temp.iscc"))
+            Assert.Equal("Inventor-Solid-CIM 3D Connection file", iscc(0))
+            Assert.Equal("c:\zalrelio_work\Cabinet.dwg", iscc(1))
+            ' Twelve lines a part: name, stock, grain, material, Label1..Label8. Side stands twice; the drawer's
+            ' parts come from the sub-assembly.
+            Dim parts = Enumerable.Range(0, (iscc.Length - 3) \ 12).Select(Function(i) iscc.Skip(3 + 12 * i).Take(12).ToArray()).ToList()
+            Assert.Equal({"Side", "Side", "Top", "Plain", "Front", "Bottom"}, parts.Select(Function(p) p(0)))
+            Assert.Equal({"Side", "MAP-075", "0", "Maple", "Left/Right", "", "Edge 1", "", "", "", "", ""}, parts(0))
+            Assert.Equal("45", parts(2)(2))
+            ' A part with no iProperties set: empty stock and labels.
+            Assert.Equal({"Plain", "", "0", "Generic", "", "", "", "", "", "", "", ""}, parts(3))
+
+            Dim dwg = File.ReadAllLines(Path.Combine("c:", "zalrelio_work", "Cabinet.dwg"))
+            Assert.Equal(6, dwg.Count(Function(l) l.StartsWith("SOLID ")))
+            Dim bom = File.ReadAllLines(Path.Combine("c:", "zalrelio_work", "Cabinet_BOM.xls")).Select(Function(l) l.Split(CChar(vbTab))).ToList()
+            Assert.Equal({"1", "Side", "2", "MAP-075", ""}, bom(1))
+            Assert.Equal(6, bom.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Connect_Pressed_WithoutAnApplicationGuid_IsRefusedBeforeAnyFileIsWritten()
+        Using w As New Workbench
+            Dim messages = Workbench.MessagesOf(Sub() w.App.CommandManager.ControlDefinitions("ValnoTia:ValnoTiaCmd").Execute())
+
+            Assert.Single(messages)
+            Assert.Contains("not compatible with this version of Autodesk Inventor", messages(0))
+            Assert.False(File.Exists(Path.Combine("c:", "zalrelio_work", "Cabinet.dwg")))
+        End Using
+    End Sub
+
+End Class
