@@ -1,0 +1,80 @@
+Imports System.IO
+Imports Microsoft.Win32
+Imports Xunit
+
+''' <summary>
+''' Opens the telnoRia database once for all tests, as the program does: New clsInterface with the
+''' connection name that db/start-db.sh registers. The settings it reads point at a folder of the
+''' test run; errors the code reports (and swallows) are collected from the trace.
+''' </summary>
+Public Class DatabaseFixture
+    Implements IDisposable
+
+    Public Const ConnectionName As String = "telnoRia"
+    Public ReadOnly Data As telnoRia.clsInterface
+    Public ReadOnly Folder As String
+    Public ReadOnly Errors As New ReportedErrors()
+    ''' <summary>A prefix no earlier run used, so records made by the tests never meet old ones.</summary>
+    Public ReadOnly RunTag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+
+    Public Sub New()
+        Folder = Path.Combine(Path.GetTempPath(), "telnoRia.Tests", RunTag)
+        Directory.CreateDirectory(Path.Combine(Folder, "rcim", "ncpost"))
+        Directory.CreateDirectory(Path.Combine(Folder, "work"))
+        Const key As String = "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM"
+        Registry.SetValue(key, "SuppressErrorDialogs", "1")
+        Registry.SetValue(key, "AppFolder", Path.Combine(Folder, "rcim"))
+        Registry.SetValue(key, "ZALRELIOWorkLoc", Path.Combine(Folder, "work"))
+        Trace.Listeners.Add(Errors)
+        Data = New telnoRia.clsInterface(False, False, ConnectionName, True)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Trace.Listeners.Remove(Errors)
+    End Sub
+
+End Class
+
+''' <summary>The error reports written to the trace while a test runs.</summary>
+Public Class ReportedErrors
+    Inherits TraceListener
+
+    Public ReadOnly Messages As New List(Of String)
+
+    Public Overrides Sub Write(message As String)
+    End Sub
+
+    Public Overrides Sub WriteLine(message As String)
+        SyncLock Messages
+            Messages.Add(message)
+        End SyncLock
+    End Sub
+
+    Public Overrides Sub TraceEvent(eventCache As TraceEventCache, source As String, eventType As TraceEventType, id As Integer, message As String)
+        If eventType <= TraceEventType.Error Then WriteLine(message)
+    End Sub
+
+    Public Overrides Sub TraceEvent(eventCache As TraceEventCache, source As String, eventType As TraceEventType, id As Integer, format As String, ParamArray args() As Object)
+        If eventType <= TraceEventType.Error Then WriteLine(If(args Is Nothing, format, String.Format(format, args)))
+    End Sub
+
+    ''' <summary>Fails with the reports when the code reported an error since the last call.</summary>
+    Public Sub AssertNone()
+        Dim all = TakeAll()
+        Assert.True(all = "", all)
+    End Sub
+
+    Public Function TakeAll() As String
+        SyncLock Messages
+            Dim all = String.Join(Environment.NewLine, Messages)
+            Messages.Clear()
+            Return all
+        End SyncLock
+    End Function
+
+End Class
+
+<CollectionDefinition("Database")>
+Public Class DatabaseCollection
+    Implements ICollectionFixture(Of DatabaseFixture)
+End Class
