@@ -1,0 +1,68 @@
+Imports telnoRia
+Imports valtaVan.clsGlobalEnums
+Imports Xunit
+
+<Collection("Database")>
+Public Class MaterialTests
+
+    Private ReadOnly Db As DatabaseFixture
+    Private ReadOnly Codes As String()
+
+    ''' <summary>Three materials whose code, description and id orders all differ.</summary>
+    Public Sub New(fixture As DatabaseFixture)
+        Db = fixture
+        Codes = {Db.RunTag & "-C", Db.RunTag & "-A", Db.RunTag & "-B"}
+        If Db.Data.Material_Function_GetEntity_Using_MatCode(Codes(0)).ReturnStatus Then Return
+        Dim descs = {"m " & Db.RunTag & " 2", "m " & Db.RunTag & " 3", "m " & Db.RunTag & " 1"}
+        For i = 0 To 2
+            Dim mat As New Material With {.MatCode = Codes(i), .MatDesc = descs(i), .Thickness = "0.75", .XDim = "96", .YDim = "48", .Cost = "12.5"}
+            Assert.True(Db.Data.Material_Function_Insert_Material(mat).ReturnStatus)
+        Next
+        Db.Errors.AssertNone()
+    End Sub
+
+    Private Function Ours(codesInOrder As IEnumerable(Of String)) As String()
+        Return codesInOrder.Where(Function(c) c.StartsWith(Db.RunTag)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub ListsMaterialsInEachOrder()
+        Assert.Equal({Codes(1), Codes(2), Codes(0)}, Ours(Db.Data.Material_Function_Get_All_Materials(enumMatSortOrder.MatCode).Select(Function(m) m.MatCode)))
+        Assert.Equal({Codes(2), Codes(0), Codes(1)}, Ours(Db.Data.Material_Function_Get_All_Materials(enumMatSortOrder.MatDesc).Select(Function(m) m.MatCode)))
+        Assert.Equal(Codes, Ours(Db.Data.Material_Function_Get_All_Materials(enumMatSortOrder.MatID).Select(Function(m) m.MatCode)))
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub ShortListFollowsEachSortOrder()
+        Assert.Equal({Codes(1), Codes(2), Codes(0)}, Ours(Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatCode).Select(Function(m) m.MatCode)))
+        Assert.Equal({Codes(2), Codes(0), Codes(1)}, Ours(Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatDesc).Select(Function(m) m.MatCode)))
+        Dim byId = Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatID).Where(Function(m) m.MatCode.StartsWith(Db.RunTag)).ToList()
+        Assert.Equal(Codes, byId.Select(Function(m) m.MatCode).ToArray())
+        Assert.Equal("0.75", byId(0).Thickness)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub FindsAMaterialByCodeAndById()
+        Dim byCode = Db.Data.Material_Function_GetEntity_Using_MatCode(Codes(2))
+        Assert.True(byCode.ReturnStatus)
+        Assert.Equal("96", byCode.XDim)
+        Dim id = Db.Data.Material_Function_Return_MaterialID_from_MatCode(Codes(2))
+        Assert.Equal(byCode.MaterialID, id)
+        Dim byId = Db.Data.Material_Function_GetEntity_Using_MaterialID(id)
+        Assert.True(byId.ReturnStatus)
+        Assert.Equal(Codes(2), byId.MatCode)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub AnUnknownCodeIsReportedAndATakenCodeIsFound()
+        Assert.False(Db.Data.Material_Function_GetEntity_Using_MatCode(Db.RunTag & "-none").ReturnStatus)
+        Assert.Equal(-1L, Db.Data.Material_Function_Return_MaterialID_from_MatCode(Db.RunTag & "-none"))
+        Assert.True(Db.Data.Material_Function_Validate_Material_Code(" " & Codes(1).ToLower() & " ").ReturnValueBoolean)
+        Assert.False(Db.Data.Material_Function_Validate_Material_Code(Db.RunTag & "-none").ReturnValueBoolean)
+        Db.Errors.AssertNone()
+    End Sub
+
+End Class
