@@ -37,8 +37,14 @@ Module Program
             Return 1
         End If
         Console.WriteLine("pressing " & pressed.DisplayName)
-        pressed.Execute()
-        server.Deactivate()
+        Try
+            pressed.Execute()
+        Catch ex As Exception
+            Console.WriteLine("the command failed: " & ex.Message)
+            Return 1
+        Finally
+            server.Deactivate()
+        End Try
         Return 0
     End Function
 

@@ -45,7 +45,9 @@ Public Class ConnectTests
     <Fact>
     Public Sub Connect_Pressed_WithoutAnApplicationGuid_IsRefusedBeforeAnyFileIsWritten()
         Using w As New Workbench
-            Dim messages = Workbench.MessagesOf(Sub() w.App.CommandManager.ControlDefinitions("ValnoTia:ValnoTiaCmd").Execute())
+            ' Pressed where Activate placed it: on the Router-CIM panel of the assembly ribbon.
+            Dim panel = w.App.UserInterfaceManager.Ribbons("Assembly").RibbonTabs("id_TabEnvironments").RibbonPanels.Single(Function(p) p.DisplayName = "Router-CIM")
+            Dim messages = Workbench.MessagesOf(Sub() panel.CommandControls.Single(Function(b) b.InternalName = "ValnoTia:ValnoTiaCmd").Execute())
 
             Assert.Single(messages)
             Assert.Contains("not compatible with this version of Autodesk Inventor", messages(0))
