@@ -221,7 +221,7 @@ Public Class SCIMSettings
     '$BEGIN Materials
     Public Property MaterialList As ObservableCollection(Of Materials)
 
-    Public Property MaterialTypeList As ObservableCollection(Of Type)
+    Public Property MaterialTypeList As ObservableCollection(Of Solid_CIM.Type)
 
     Public Property Holes As ObservableCollection(Of HoleColors)
 

@@ -58,7 +58,7 @@ Public Class SwSolidSelteviaAddin
 #Region "SolidWorks Registration"
 
     <ComRegisterFunction()>
-    Public Shared Sub RegisterFunction(ByVal t As Type)
+    Public Shared Sub RegisterFunction(ByVal t As System.Type)
 
         Dim SWattr As SwAddinAttribute = Nothing
         ' Reads the attribute from this class, not from t, so Title, Description and LoadAtStartup
@@ -100,7 +100,7 @@ Public Class SwSolidSelteviaAddin
     End Sub
 
     <ComUnregisterFunction()>
-    Public Shared Sub UnregisterFunction(ByVal t As Type)
+    Public Shared Sub UnregisterFunction(ByVal t As System.Type)
         Try
             Dim hklm As RegistryKey = Registry.LocalMachine
             Dim hkcu As RegistryKey = Registry.CurrentUser
