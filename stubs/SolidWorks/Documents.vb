@@ -155,7 +155,7 @@ Namespace SolidWorks.Interop.sldworks
             m_Title = Path.GetFileNameWithoutExtension(fileName)
         End Sub
 
-        Protected Shared Function StandardFeatures() As List(Of Feature)
+        Friend Shared Function StandardFeatures() As List(Of Feature)
             Return New List(Of Feature) From {
                 New Feature("Front Plane", "RefPlane", Nothing),
                 New Feature("Top Plane", "RefPlane", Nothing),
@@ -257,6 +257,11 @@ Namespace SolidWorks.Interop.sldworks
         Public Sub SetMaterialPropertyName2(ByVal ConfigName As String, ByVal Database As String, ByVal Name As String) Implements IPartDoc.SetMaterialPropertyName2
             Materials(If(ConfigName, "")) = {Database, Name}
         End Sub
+
+        ''' <summary>The part's bodies in order (BodyType is not looked at: all are solids).</summary>
+        Public Function GetBodies2(ByVal BodyType As Integer, ByVal BVisibleOnly As Boolean) As Object
+            Return Bodies.Where(Function(b) b.Visible OrElse Not BVisibleOnly).ToArray()
+        End Function
 
         Public Function IsWeldment() As Boolean Implements IPartDoc.IsWeldment
             Return Weldment
@@ -478,7 +483,7 @@ Namespace SolidWorks.Interop.sldworks
         ''' </summary>
         Public Function FirstFeature() As Feature
             If TypeOf m_Doc Is AssemblyDocClass Then
-                Return Feature.Chain(ReferenceFeatures(New List(Of Feature), Children()))
+                Return Feature.Chain(ReferenceFeatures(ModelDocBase.StandardFeatures(), Children()))
             End If
             Return m_Doc.FirstFeature()
         End Function
