@@ -33,6 +33,13 @@ Namespace SolidWorks.Interop.sldworks
             Return m_CmdMgr
         End Function
 
+        ''' <summary>
+        ''' Stand-in only: a click on the add-in's toolbar button of that name (see CommandManager.PressCommand).
+        ''' </summary>
+        Public Function PressCommand(ByVal name As String) As Boolean
+            Return m_CmdMgr IsNot Nothing AndAlso m_CmdMgr.PressCommand(name)
+        End Function
+
         Public ReadOnly Property ActiveDoc As Object
             Get
                 Return m_Active
