@@ -1,0 +1,66 @@
+' Start example for the SolidWorks stand-in: makes a small cabinet (saved parts and assembly under ./SolidWorksSample),
+' loads the add-in with ConnectToSW and presses the toolbar command given.
+' Usage: sldworks.exe <command name> [assembly|part|unsaved]
+Imports SolidWorks.Interop.sldworks
+
+Module Program
+
+    Function Main(args As String()) As Integer
+        If args.Length < 1 Then
+            Console.WriteLine("Usage: sldworks.exe <command name> [assembly|part|unsaved]")
+            Return 2
+        End If
+        Dim app As New SldWorks()
+        Dim dir = IO.Path.Combine(Environment.CurrentDirectory, "SolidWorksSample")
+        IO.Directory.CreateDirectory(dir)
+        Select Case If(args.Length > 1, args(1).ToLowerInvariant(), "assembly")
+            Case "part" : SamplePart(app, IO.Path.Combine(dir, "Side.sldprt"), "Maple 3/4", {"Side"})
+            Case "unsaved" : app.NewPart()
+            Case Else : SampleCabinet(app, dir)
+        End Select
+        Console.WriteLine("active document: " & app.IActiveDoc2.GetTitle() & " (" & app.IActiveDoc2.GetPathName() & ")")
+
+        Dim addin As New Solid_SELTEVIA.SwSolidSelteviaAddin
+        addin.ConnectToSW(app, 1)
+        For Each name In CType(app.GetCommandManager(1), CommandManager).CommandNames()
+            Console.WriteLine("command: " & name)
+        Next
+        Console.WriteLine("pressing " & args(0))
+        If Not app.PressCommand(args(0)) Then
+            Console.WriteLine("no such command, or not enabled: " & args(0))
+            Return 1
+        End If
+        Return 0
+    End Function
+
+    Function SamplePart(app As SldWorks, path As String, material As String, bodies As String(), ParamArray props As String()) As PartDocClass
+        Dim p = CType(app.NewPart(), PartDocClass)
+        Dim x As Double = 0
+        For Each b In bodies
+            Dim body = CType(app.GetModeler().CreateBodyFromBox3(New Double() {x, 0, 0.381, 0, 0, 1, 0.019, 0.59, 0.762}), Body2)
+            body.Name = b
+            p.CreateFeatureFromBody3(body, False, 0)
+            x += 0.1
+        Next
+        p.SetMaterialPropertyName2("", "SolidWorks Materials", material)
+        For Each kv In props
+            p.Extension.CustomPropertyManager("").Add3(kv.Split("="c)(0), 30, kv.Split("="c)(1), 1)
+        Next
+        p.Extension.SaveAs(path, 0, 1, Nothing, 0, 0)
+        Return p
+    End Function
+
+    ''' <summary>A cabinet: two sides, a top and a back.</summary>
+    Sub SampleCabinet(app As SldWorks, dir As String)
+        SamplePart(app, IO.Path.Combine(dir, "Side.sldprt"), "Maple 3/4", {"Side"}, "Label1=Left/Right")
+        SamplePart(app, IO.Path.Combine(dir, "Top.sldprt"), "Maple 3/4", {"Top"})
+        SamplePart(app, IO.Path.Combine(dir, "Back.sldprt"), "Birch 1/4", {"Back"})
+        Dim asm = CType(app.NewAssembly(), AssemblyDocClass)
+        asm.AddComponent4(IO.Path.Combine(dir, "Side.sldprt"), "", 0, 0, 0)
+        asm.AddComponent4(IO.Path.Combine(dir, "Side.sldprt"), "", 0.895, 0, 0)
+        asm.AddComponent4(IO.Path.Combine(dir, "Top.sldprt"), "", 0.45, 0, 0.75)
+        asm.AddComponent4(IO.Path.Combine(dir, "Back.sldprt"), "", 0.45, 0.3, 0)
+        asm.Extension.SaveAs(IO.Path.Combine(dir, "Cabinet.sldasm"), 0, 1, Nothing, 0, 0)
+    End Sub
+
+End Module
