@@ -21,6 +21,9 @@ Public Class Fixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Environment.CurrentDirectory = m_OldDir
+        Using k = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+            If k IsNot Nothing Then k.DeleteValue("SWExportOnly", False)
+        End Using
         Try
             Directory.Delete(Folder, True)
         Catch ex As Exception
