@@ -298,7 +298,7 @@ Namespace Autodesk.AutoCAD.Geometry
 
     ''' <summary>An infinite plane through a point with a unit normal; its 2D frame follows the arbitrary-axis rule.</summary>
     Public Class Plane
-        Inherits Entity3d
+        Inherits PlanarEntity
         Private _origin As Point3d
         Private _normal As Vector3d
         Private _u As Vector3d
@@ -349,11 +349,23 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Function ClosestPointTo(p As Point3d) As Point3d
             Return p - _normal * SignedDistanceTo(p)
         End Function
-        Public Function IsOn(p As Point3d) As Boolean
+        Public Overrides Function IsOn(p As Point3d) As Boolean
             Return DistanceTo(p) <= 0.0000001
         End Function
-        Public Function IsOn(p As Point3d, tol As Tolerance) As Boolean
+        Public Overrides Function IsOn(p As Point3d, tol As Tolerance) As Boolean
             Return DistanceTo(p) <= Math.Max(tol.EqualPoint, 0.0000001)
+        End Function
+        Public Overrides Function EvaluatePoint(uv As Point2d) As Point3d
+            Return New Point3d(Me, uv)
+        End Function
+        Public Overrides Function GetParameterOf(p As Point3d) As Point2d
+            Return p.Convert2d(Me)
+        End Function
+        Public Overrides Function NormalAt(uv As Point2d) As Vector3d
+            Return _normal
+        End Function
+        Public Overrides Function GetEnvelope() As Interval()
+            Return {New Interval(-1.0E+100, 1.0E+100, 0.000000001), New Interval(-1.0E+100, 1.0E+100, 0.000000001)}
         End Function
         Public Function IsParallelTo(pl As Plane) As Boolean
             Return _normal.IsParallelTo(pl.Normal)
