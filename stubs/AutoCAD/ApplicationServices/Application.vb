@@ -67,7 +67,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
     Public Class PreTranslateMessageEventArgs
         Inherits EventArgs
         Public Property Handled As Boolean
-        Public ReadOnly Property Message As System.Windows.Forms.Message
+        Public Property Message As Runtime.Interop.MSG
     End Class
     Public Delegate Sub UnknownCommandEventHandler(sender As Object, e As UnknownCommandEventArgs)
     Public Class UnknownCommandEventArgs
@@ -177,6 +177,10 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
         Public Function Downgrade() As Boolean
             Return True
+        End Function
+        ''' <summary>A preview bitmap (blank: nothing is drawn here).</summary>
+        Public Function CapturePreviewImage(width As UInteger, height As UInteger) As System.Drawing.Bitmap
+            Return New System.Drawing.Bitmap(CInt(width), CInt(height))
         End Function
         Public Function GetGridMode() As Boolean
             Return False
@@ -478,6 +482,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Public Shared Function GetCurrentTheme() As Object
             Return Nothing
         End Function
+        Public Shared Property DisplayTextScreen As Boolean
         Public Shared Event Idle As EventHandler
         Public Shared Event QuitWillStart As EventHandler
         Public Shared Event BeginQuit As EventHandler
@@ -526,6 +531,59 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                     Return ApplicationServices.Application.Version
                 End Get
             End Property
+            Public Shared Property DisplayTextScreen As Boolean
+                Get
+                    Return ApplicationServices.Application.DisplayTextScreen
+                End Get
+                Set(value As Boolean)
+                    ApplicationServices.Application.DisplayTextScreen = value
+                End Set
+            End Property
+            Public Shared ReadOnly Property AcadApplication As Object
+                Get
+                    Return ApplicationServices.Application.AcadApplication
+                End Get
+            End Property
+            Public Shared Custom Event Idle As EventHandler
+                AddHandler(value As EventHandler)
+                    AddHandler ApplicationServices.Application.Idle, value
+                End AddHandler
+                RemoveHandler(value As EventHandler)
+                    RemoveHandler ApplicationServices.Application.Idle, value
+                End RemoveHandler
+                RaiseEvent(sender As Object, e As EventArgs)
+                End RaiseEvent
+            End Event
+            Public Shared Custom Event QuitWillStart As EventHandler
+                AddHandler(value As EventHandler)
+                    AddHandler ApplicationServices.Application.QuitWillStart, value
+                End AddHandler
+                RemoveHandler(value As EventHandler)
+                    RemoveHandler ApplicationServices.Application.QuitWillStart, value
+                End RemoveHandler
+                RaiseEvent(sender As Object, e As EventArgs)
+                End RaiseEvent
+            End Event
+            Public Shared Custom Event BeginQuit As EventHandler
+                AddHandler(value As EventHandler)
+                    AddHandler ApplicationServices.Application.BeginQuit, value
+                End AddHandler
+                RemoveHandler(value As EventHandler)
+                    RemoveHandler ApplicationServices.Application.BeginQuit, value
+                End RemoveHandler
+                RaiseEvent(sender As Object, e As EventArgs)
+                End RaiseEvent
+            End Event
+            Public Shared Custom Event PreTranslateMessage As PreTranslateMessageEventHandler
+                AddHandler(value As PreTranslateMessageEventHandler)
+                    AddHandler ApplicationServices.Application.PreTranslateMessage, value
+                End AddHandler
+                RemoveHandler(value As PreTranslateMessageEventHandler)
+                    RemoveHandler ApplicationServices.Application.PreTranslateMessage, value
+                End RemoveHandler
+                RaiseEvent(sender As Object, e As PreTranslateMessageEventArgs)
+                End RaiseEvent
+            End Event
         End Class
     End Namespace
 

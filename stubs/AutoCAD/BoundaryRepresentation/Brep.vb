@@ -4,6 +4,7 @@
 ' winding loops). Face surfaces, areas, edge curves and vertices are computed from the lump geometry.
 Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.DatabaseServices
+Imports Surface = Autodesk.AutoCAD.Geometry.Surface
 
 Namespace Autodesk.AutoCAD.BoundaryRepresentation
 
@@ -43,27 +44,64 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(items As IEnumerable(Of T))
             Me.Items = items.ToList()
         End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
         Default Public ReadOnly Property Item(i As Integer) As T
             Get
                 Return Items(i)
             End Get
         End Property
-        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+        Private Function GetEnumerator2() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
             Return Items.GetEnumerator()
         End Function
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return GetEnumerator()
+            Return Items.GetEnumerator()
         End Function
+    End Class
+    Public Class BrepEnumerator(Of T)
+        Implements IEnumerator(Of T)
+        Private ReadOnly _items As List(Of T)
+        Private _i As Integer = -1
+        Friend Sub New(items As List(Of T))
+            _items = items
+        End Sub
+        Public ReadOnly Property Current As T Implements IEnumerator(Of T).Current
+            Get
+                Return _items(_i)
+            End Get
+        End Property
+        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
+            Get
+                Return Current
+            End Get
+        End Property
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            _i += 1
+            Return _i < _items.Count
+        End Function
+        Public Sub Reset() Implements IEnumerator.Reset
+            _i = -1
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+    Public Class BrepFaceEnumerator
+        Inherits BrepEnumerator(Of Face)
+        Friend Sub New(items As List(Of Face))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class BrepFaceCollection
         Inherits BrepCollection(Of Face)
         Friend Sub New(i As IEnumerable(Of Face))
             MyBase.New(i)
+        End Sub
+        Public Function GetEnumerator() As Brep.BrepFaceEnumerator
+            Return New Brep.BrepFaceEnumerator(Items)
+        End Function
+    End Class
+    Public Class BrepEdgeEnumerator
+        Inherits BrepEnumerator(Of Edge)
+        Friend Sub New(items As List(Of Edge))
+            MyBase.New(items)
         End Sub
     End Class
     Public Class BrepEdgeCollection
@@ -71,11 +109,29 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(i As IEnumerable(Of Edge))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As BrepEdgeEnumerator
+            Return New BrepEdgeEnumerator(Items)
+        End Function
+    End Class
+    Public Class BrepVertexEnumerator
+        Inherits BrepEnumerator(Of Vertex)
+        Friend Sub New(items As List(Of Vertex))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class BrepVertexCollection
         Inherits BrepCollection(Of Vertex)
         Friend Sub New(i As IEnumerable(Of Vertex))
             MyBase.New(i)
+        End Sub
+        Public Function GetEnumerator() As BrepVertexEnumerator
+            Return New BrepVertexEnumerator(Items)
+        End Function
+    End Class
+    Public Class BrepComplexEnumerator
+        Inherits BrepEnumerator(Of Complex)
+        Friend Sub New(items As List(Of Complex))
+            MyBase.New(items)
         End Sub
     End Class
     Public Class BrepComplexCollection
@@ -83,11 +139,29 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(i As IEnumerable(Of Complex))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As BrepComplexEnumerator
+            Return New BrepComplexEnumerator(Items)
+        End Function
+    End Class
+    Public Class BrepShellEnumerator
+        Inherits BrepEnumerator(Of Shell)
+        Friend Sub New(items As List(Of Shell))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class BrepShellCollection
         Inherits BrepCollection(Of Shell)
         Friend Sub New(i As IEnumerable(Of Shell))
             MyBase.New(i)
+        End Sub
+        Public Function GetEnumerator() As BrepShellEnumerator
+            Return New BrepShellEnumerator(Items)
+        End Function
+    End Class
+    Public Class ComplexShellEnumerator
+        Inherits BrepEnumerator(Of Shell)
+        Friend Sub New(items As List(Of Shell))
+            MyBase.New(items)
         End Sub
     End Class
     Public Class ComplexShellCollection
@@ -95,11 +169,29 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(i As IEnumerable(Of Shell))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As ComplexShellEnumerator
+            Return New ComplexShellEnumerator(Items)
+        End Function
+    End Class
+    Public Class ShellFaceEnumerator
+        Inherits BrepEnumerator(Of Face)
+        Friend Sub New(items As List(Of Face))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class ShellFaceCollection
         Inherits BrepCollection(Of Face)
         Friend Sub New(i As IEnumerable(Of Face))
             MyBase.New(i)
+        End Sub
+        Public Function GetEnumerator() As ShellFaceEnumerator
+            Return New ShellFaceEnumerator(Items)
+        End Function
+    End Class
+    Public Class FaceLoopEnumerator
+        Inherits BrepEnumerator(Of BoundaryLoop)
+        Friend Sub New(items As List(Of BoundaryLoop))
+            MyBase.New(items)
         End Sub
     End Class
     Public Class FaceLoopCollection
@@ -107,11 +199,29 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(i As IEnumerable(Of BoundaryLoop))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As FaceLoopEnumerator
+            Return New FaceLoopEnumerator(Items)
+        End Function
+    End Class
+    Public Class LoopEdgeEnumerator
+        Inherits BrepEnumerator(Of Edge)
+        Friend Sub New(items As List(Of Edge))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class LoopEdgeCollection
         Inherits BrepCollection(Of Edge)
         Friend Sub New(i As IEnumerable(Of Edge))
             MyBase.New(i)
+        End Sub
+        Public Function GetEnumerator() As LoopEdgeEnumerator
+            Return New LoopEdgeEnumerator(Items)
+        End Function
+    End Class
+    Public Class LoopVertexEnumerator
+        Inherits BrepEnumerator(Of Vertex)
+        Friend Sub New(items As List(Of Vertex))
+            MyBase.New(items)
         End Sub
     End Class
     Public Class LoopVertexCollection
@@ -119,11 +229,29 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(i As IEnumerable(Of Vertex))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As LoopVertexEnumerator
+            Return New LoopVertexEnumerator(Items)
+        End Function
+    End Class
+    Public Class EdgeLoopEnumerator
+        Inherits BrepEnumerator(Of BoundaryLoop)
+        Friend Sub New(items As List(Of BoundaryLoop))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class EdgeLoopCollection
         Inherits BrepCollection(Of BoundaryLoop)
         Friend Sub New(i As IEnumerable(Of BoundaryLoop))
             MyBase.New(i)
+        End Sub
+        Public Function GetEnumerator() As EdgeLoopEnumerator
+            Return New EdgeLoopEnumerator(Items)
+        End Function
+    End Class
+    Public Class VertexEdgeEnumerator
+        Inherits BrepEnumerator(Of Edge)
+        Friend Sub New(items As List(Of Edge))
+            MyBase.New(items)
         End Sub
     End Class
     Public Class VertexEdgeCollection
@@ -131,12 +259,24 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Friend Sub New(i As IEnumerable(Of Edge))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As VertexEdgeEnumerator
+            Return New VertexEdgeEnumerator(Items)
+        End Function
+    End Class
+    Public Class VertexLoopEnumerator
+        Inherits BrepEnumerator(Of BoundaryLoop)
+        Friend Sub New(items As List(Of BoundaryLoop))
+            MyBase.New(items)
+        End Sub
     End Class
     Public Class VertexLoopCollection
         Inherits BrepCollection(Of BoundaryLoop)
         Friend Sub New(i As IEnumerable(Of BoundaryLoop))
             MyBase.New(i)
         End Sub
+        Public Function GetEnumerator() As VertexLoopEnumerator
+            Return New VertexLoopEnumerator(Items)
+        End Function
     End Class
 
     Public MustInherit Class BrepEntity
@@ -254,7 +394,7 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         End Function
         Public Overrides ReadOnly Property BoundBlock As BoundBlock3d
             Get
-                Return Box(_curve.GetSamplePoints(73))
+                Return Box(_curve.SamplePts(73))
             End Get
         End Property
         Friend Overrides ReadOnly Property SubType As SubentityType
@@ -290,9 +430,18 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
                 Return New LoopVertexCollection(VertexList)
             End Get
         End Property
+        Public Function GetPerimeterLength() As Double
+            Return EdgeList.Sum(Function(e) e.GetPerimeterLength())
+        End Function
+        ''' <summary>The loop's edges in order, starting from the given one.</summary>
+        Public Function GetEdgesStartingFrom(start As Edge) As LoopEdgeCollection
+            Dim i = EdgeList.IndexOf(start)
+            If i < 0 Then i = 0
+            Return New LoopEdgeCollection(EdgeList.Skip(i).Concat(EdgeList.Take(i)))
+        End Function
         Public Overrides ReadOnly Property BoundBlock As BoundBlock3d
             Get
-                Return Box(EdgeList.SelectMany(Function(e) e._curve.GetSamplePoints(73)))
+                Return Box(EdgeList.SelectMany(Function(e) e._curve.SamplePts(73)))
             End Get
         End Property
         Friend Overrides ReadOnly Property SubType As SubentityType
@@ -332,7 +481,7 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
             Return New NurbSurface(DirectCast(_surface.Clone(), Surface), Envelope())
         End Function
         Private Function Envelope() As Interval()
-            Dim uv = LoopList.SelectMany(Function(l) l.EdgeList).SelectMany(Function(e) e._curve.GetSamplePoints(33)).Select(Function(p) _surface.GetParameterOf(p)).ToList()
+            Dim uv = LoopList.SelectMany(Function(l) l.EdgeList).SelectMany(Function(e) e._curve.SamplePts(33)).Select(Function(p) _surface.GetParameterOf(p)).ToList()
             If uv.Count = 0 Then Return _surface.GetEnvelope()
             Return {New Interval(uv.Min(Function(p) p.X), uv.Max(Function(p) p.X), 0.000000001), New Interval(uv.Min(Function(p) p.Y), uv.Max(Function(p) p.Y), 0.000000001)}
         End Function
@@ -342,7 +491,15 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         Public Function GetArea(tol As Double) As Double
             Return _area
         End Function
+        Public Function GetArea(tol As Double, ByRef tolAchieved As Double) As Double
+            tolAchieved = 0
+            Return _area
+        End Function
         Public Function GetSurfaceArea() As Double
+            Return _area
+        End Function
+        Public Function GetSurfaceArea(tol As Double, ByRef tolAchieved As Double) As Double
+            tolAchieved = 0
             Return _area
         End Function
         Public ReadOnly Property Area As Double
@@ -360,7 +517,7 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         End Property
         Public Overrides ReadOnly Property BoundBlock As BoundBlock3d
             Get
-                Return Box(LoopList.SelectMany(Function(l) l.EdgeList).SelectMany(Function(e) e._curve.GetSamplePoints(73)))
+                Return Box(LoopList.SelectMany(Function(l) l.EdgeList).SelectMany(Function(e) e._curve.SamplePts(73)))
             End Get
         End Property
         Friend Overrides ReadOnly Property SubType As SubentityType
@@ -448,7 +605,7 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         End Property
         Public Overrides ReadOnly Property BoundBlock As BoundBlock3d
             Get
-                Return Box(ShellList.SelectMany(Function(s) s.FaceList).SelectMany(Function(f) f.LoopList).SelectMany(Function(l) l.EdgeList).SelectMany(Function(e) e._curve.GetSamplePoints(33)))
+                Return Box(ShellList.SelectMany(Function(s) s.FaceList).SelectMany(Function(f) f.LoopList).SelectMany(Function(l) l.EdgeList).SelectMany(Function(e) e._curve.SamplePts(33)))
             End Get
         End Property
         Friend Overrides ReadOnly Property SubType As SubentityType
@@ -460,6 +617,13 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
 
     Public Class Brep
         Implements IDisposable
+        ''' <summary>The face enumerator as the project names it (Brep.BrepFaceEnumerator).</summary>
+        Public Class BrepFaceEnumerator
+            Inherits BoundaryRepresentation.BrepFaceEnumerator
+            Friend Sub New(items As List(Of Face))
+                MyBase.New(items)
+            End Sub
+        End Class
         Friend ReadOnly Solid As Solid3d
         Private ReadOnly _faces As New List(Of Face)
         Private ReadOnly _edges As New List(Of Edge)
@@ -516,7 +680,7 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         End Property
         Public ReadOnly Property BoundBlock As BoundBlock3d
             Get
-                Return BrepEntity.Box(_edges.SelectMany(Function(e) e._curve.GetSamplePoints(73)))
+                Return BrepEntity.Box(_edges.SelectMany(Function(e) e._curve.SamplePts(73)))
             End Get
         End Property
         Public ReadOnly Property IsNull As Boolean
@@ -531,6 +695,10 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
         End Property
         Public Function GetSurfaceArea() As Double
             Return _faces.Sum(Function(f) f._area)
+        End Function
+        Public Function GetSurfaceArea(tol As Double, ByRef tolAchieved As Double) As Double
+            tolAchieved = 0
+            Return GetSurfaceArea()
         End Function
         Public Function GetVolume() As Double
             Return If(Solid Is Nothing, 0, Solid.MassProperties.Volume)

@@ -222,6 +222,10 @@ Namespace Autodesk.AutoCAD.Colors
                 Return _m = ColorMethod.ByAci
             End Get
         End Property
+        ''' <summary>The ACI index nearest to an RGB colour.</summary>
+        Public Shared Function LookUpAci(r As Byte, g As Byte, b As Byte) As Byte
+            Return CByte(Color.FromRgb(r, g, b).ColorIndex)
+        End Function
         Public Shared Function LookUpRgb(index As Byte) As Integer
             Dim c = Color.FromColorIndex(ColorMethod.ByAci, index)
             Return (CInt(c.Red) << 16) Or (CInt(c.Green) << 8) Or c.Blue
@@ -239,9 +243,11 @@ Namespace Autodesk.AutoCAD.Colors
         Public Sub New(alpha As Byte)
             Me.Alpha = alpha : TransparencyMethod = TransparencyMethod.ByAlpha
         End Sub
-        Public Sub New(method As TransparencyMethod)
-            TransparencyMethod = method : Alpha = 255
-        End Sub
+        Friend Shared Function ByMethod(method As TransparencyMethod) As Transparency
+            Dim t As New Transparency(255)
+            t._TransparencyMethod = method
+            Return t
+        End Function
         Public ReadOnly Property Alpha As Byte
         Public ReadOnly Property TransparencyMethod As TransparencyMethod
         Public ReadOnly Property IsByAlpha As Boolean

@@ -425,6 +425,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function LoopTypeAt(i As Integer) As HatchLoopTypes
             Return _loops(i).LoopType
         End Function
+        Public Sub RemoveAssociatedObjectIds()
+            Associative = False
+        End Sub
         Public Function GetAssociatedObjectIds() As ObjectIdCollection
             Return New ObjectIdCollection()
         End Function

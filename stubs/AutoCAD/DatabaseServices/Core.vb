@@ -147,6 +147,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
     Public Class ObjectIdCollection
         Inherits System.Collections.ObjectModel.Collection(Of ObjectId)
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
         Public Sub New()
         End Sub
         Public Sub New(ids As IEnumerable(Of ObjectId))
@@ -296,6 +299,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Sub SwapIdWith(otherId As ObjectId, swapXdata As Boolean, swapExtDict As Boolean)
         End Sub
         Public Sub RecordGraphicsModified(setModified As Boolean)
+        End Sub
+        Public Sub DisableUndoRecording(disable As Boolean)
         End Sub
         Public Sub AssertWriteEnabled()
         End Sub
@@ -768,8 +773,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             End Get
         End Property
         Public Property TreatElementsAsHard As Boolean
-        Public Function GetEnumerator() As IEnumerator(Of DBDictionaryEntry) Implements IEnumerable(Of DBDictionaryEntry).GetEnumerator
-            Return Entries.Where(Function(e) Not e.Value.IsErased).ToList().GetEnumerator()
+        Public Function GetEnumerator() As DbDictionaryEnumerator
+            Return New DbDictionaryEnumerator(Entries.Where(Function(e) Not e.Value.IsErased).ToList().GetEnumerator())
+        End Function
+        Private Function GetEnumerator2() As IEnumerator(Of DBDictionaryEntry) Implements IEnumerable(Of DBDictionaryEntry).GetEnumerator
+            Return GetEnumerator()
         End Function
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
@@ -830,6 +838,87 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
+    End Class
+
+    Public NotInheritable Class SymbolUtilityServices
+        Private Sub New()
+        End Sub
+        Public Const BlockModelSpaceName As String = "*Model_Space"
+        Public Const BlockPaperSpaceName As String = "*Paper_Space"
+        Private Shared ReadOnly Bad As Char() = "<>/\"":;?*|,=`".ToCharArray()
+        ''' <summary>Replaces the characters a symbol name may not hold with underscores.</summary>
+        Public Shared Function RepairSymbolName(name As String, allowVerticalBar As Boolean) As String
+            Dim sb As New Text.StringBuilder()
+            For Each c In name
+                sb.Append(If(Bad.Contains(c) AndAlso Not (allowVerticalBar AndAlso c = "|"c), "_"c, c))
+            Next
+            Return sb.ToString().Trim()
+        End Function
+        Public Shared Sub ValidateSymbolName(name As String, allowVerticalBar As Boolean)
+            If String.IsNullOrEmpty(name) OrElse name.IndexOfAny(Bad.Where(Function(c) Not (allowVerticalBar AndAlso c = "|"c)).ToArray()) >= 0 Then Throw New Runtime.Exception(ErrorStatus.InvalidInput, "Invalid symbol name: " & name)
+        End Sub
+        Public Shared Function IsBlockModelSpaceName(name As String) As Boolean
+            Return String.Equals(name, BlockModelSpaceName, StringComparison.OrdinalIgnoreCase)
+        End Function
+        Public Shared Function IsBlockPaperSpaceName(name As String) As Boolean
+            Return name.StartsWith(BlockPaperSpaceName, StringComparison.OrdinalIgnoreCase)
+        End Function
+        Public Shared Function GetBlockModelSpaceId(db As Database) As ObjectId
+            Return DirectCast(db.BlockTableId.Obj, BlockTable)(BlockModelSpaceName)
+        End Function
+        Public Shared Function GetBlockPaperSpaceId(db As Database) As ObjectId
+            Return DirectCast(db.BlockTableId.Obj, BlockTable)(BlockPaperSpaceName)
+        End Function
+        Public Shared Function GetLayerZeroId(db As Database) As ObjectId
+            Return db.LayerZero
+        End Function
+        Public Shared Function GetLinetypeContinuousId(db As Database) As ObjectId
+            Return db.ContinuousLinetype
+        End Function
+        Public Shared Function GetTextStyleStandardId(db As Database) As ObjectId
+            Return DirectCast(db.TextStyleTableId.Obj, TextStyleTable)("Standard")
+        End Function
+    End Class
+
+    Public Class DbDictionaryEnumerator
+        Implements IEnumerator(Of DBDictionaryEntry)
+        Private ReadOnly _e As IEnumerator(Of DBDictionaryEntry)
+        Friend Sub New(e As IEnumerator(Of DBDictionaryEntry))
+            _e = e
+        End Sub
+        Public ReadOnly Property Current As DBDictionaryEntry Implements IEnumerator(Of DBDictionaryEntry).Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+        Public ReadOnly Property Key As String
+            Get
+                Return _e.Current.Key
+            End Get
+        End Property
+        Public ReadOnly Property Value As ObjectId
+            Get
+                Return _e.Current.Value
+            End Get
+        End Property
+        Public ReadOnly Property Entry As DBDictionaryEntry
+            Get
+                Return _e.Current
+            End Get
+        End Property
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            Return _e.MoveNext()
+        End Function
+        Public Sub Reset() Implements IEnumerator.Reset
+            _e.Reset()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
 End Namespace

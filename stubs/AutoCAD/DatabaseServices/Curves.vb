@@ -345,6 +345,13 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property RadiusRatio As Double = 1
         Public Property StartAngle As Double
         Public Property EndAngle As Double = 2 * Math.PI
+        ''' <summary>Parameter of the point seen at the given angle from the major axis.</summary>
+        Public Function GetParameterAtAngle(angle As Double) As Double
+            Return Math.Atan2(Math.Sin(angle) / RadiusRatio, Math.Cos(angle))
+        End Function
+        Public Function GetAngleAtParameter(value As Double) As Double
+            Return Math.Atan2(RadiusRatio * Math.Sin(value), Math.Cos(value))
+        End Function
         Public ReadOnly Property MinorAxis As Vector3d
             Get
                 Return Normal.CrossProduct(MajorAxis) * RadiusRatio
@@ -446,6 +453,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Overrides Function GeSegments() As List(Of Curve3d)
             If _pts.Count < 2 Then Return New List(Of Curve3d)
             Return New List(Of Curve3d) From {New PolylineCurve3d(New Point3dCollection(_pts))}
+        End Function
+        Public Function ToPolylineWithPrecision(precision As Integer) As Curve
+            Return ToPolyline()
+        End Function
+        Public Function ToPolylineWithPrecision(precision As Integer, simplify As Boolean, checkForSelfIntersection As Boolean) As Curve
+            Return ToPolyline()
         End Function
         Public Function ToPolyline() As Curve
             Return New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(_pts), False)

@@ -4,6 +4,7 @@
 Imports Autodesk.AutoCAD.Runtime
 Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.Colors
+Imports Autodesk.AutoCAD.GraphicsInterface
 
 Namespace Autodesk.AutoCAD.DatabaseServices
 
@@ -437,6 +438,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             src.ReadDwgFile(fileName, FileOpenMode.OpenForReadAndAllShare, False, "")
             Return Insert(blockName, src, False)
         End Function
+        Public Sub DisableUndoRecording(disable As Boolean)
+        End Sub
         Public Sub SetSystemVariable(name As String, value As Object)
             HeaderVars(name) = value
         End Sub
@@ -468,12 +471,18 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Class ObjectIdGraph
     End Class
     Public Class ObjectContextManager
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
         Public Function GetContextCollection(name As String) As ObjectContextCollection
             Return New ObjectContextCollection()
         End Function
     End Class
     Public Class ObjectContextCollection
         Inherits List(Of Object)
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
         Public ReadOnly Property CurrentContext As Object
             Get
                 Return Nothing
@@ -785,8 +794,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Sub RemoveEntity(e As Entity)
             _entities.Remove(e)
         End Sub
-        Public Function GetEnumerator() As IEnumerator(Of ObjectId) Implements IEnumerable(Of ObjectId).GetEnumerator
-            Return _entities.Where(Function(e) Not e.IsErased).Select(Function(e) e.ObjectId).ToList().GetEnumerator()
+        Public Function GetEnumerator() As BlockTableRecordEnumerator
+            Return New BlockTableRecordEnumerator(_entities.Where(Function(e) Not e.IsErased).Select(Function(e) e.ObjectId).ToList().GetEnumerator())
+        End Function
+        Private Function GetEnumerator2() As IEnumerator(Of ObjectId) Implements IEnumerable(Of ObjectId).GetEnumerator
+            Return GetEnumerator()
         End Function
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
@@ -819,6 +831,32 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             _entities = New List(Of Entity)
         End Sub
     End Class
+    Public Class BlockTableRecordEnumerator
+        Implements IEnumerator(Of ObjectId)
+        Private ReadOnly _e As IEnumerator(Of ObjectId)
+        Friend Sub New(e As IEnumerator(Of ObjectId))
+            _e = e
+        End Sub
+        Public ReadOnly Property Current As ObjectId Implements IEnumerator(Of ObjectId).Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
+            Get
+                Return _e.Current
+            End Get
+        End Property
+        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
+            Return _e.MoveNext()
+        End Function
+        Public Sub Reset() Implements IEnumerator.Reset
+            _e.Reset()
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
     Public Enum BlockScaling
         Any = 0
         Uniform = 1
@@ -923,6 +961,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
     Public Class ViewportTableRecord
         Inherits AbstractViewTableRecord
+        Public Property IconAtOrigin As Boolean
         Public Property GridEnabled As Boolean
         Public Property IconEnabled As Boolean = True
         Public Property LowerLeftCorner As Point2d
@@ -962,74 +1001,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Luminance As Double
         Public Property IsRenamable As Boolean = True
     End Class
-    Public Class MaterialColor
-        Public Sub New()
-        End Sub
-        Public Sub New(method As Method, factor As Double, color As EntityColor)
-            Me.Method = method : Me.Factor = factor : Me.Color = color
-        End Sub
-        Public Property Method As Method = Method.UseCurrent
-        Public Property Factor As Double = 1
-        Public Property Color As EntityColor
-    End Class
-    Public Enum Method
-        UseCurrent = 0
-        Override = 1
-    End Enum
-    Public Class MaterialMap
-        Public Sub New()
-        End Sub
-        Public Sub New(source As Source, texture As Object, blendFactor As Double, mapper As Object)
-            Me.Source = source : Me.BlendFactor = blendFactor
-        End Sub
-        Public Property Source As Source
-        Public Property BlendFactor As Double = 1
-        Public Property Texture As Object
-        Public Property Mapper As Object
-    End Class
-    Public Enum Source
-        Scene = 0
-        File = 1
-        Procedural = 2
-    End Enum
-    Public Class MaterialDiffuseComponent
-        Public Sub New()
-        End Sub
-        Public Sub New(color As MaterialColor, map As MaterialMap)
-            Me.Color = color : Me.Map = map
-        End Sub
-        Public Property Color As New MaterialColor()
-        Public Property Map As New MaterialMap()
-    End Class
-    Public Class MaterialSpecularComponent
-        Public Sub New()
-        End Sub
-        Public Sub New(color As MaterialColor, map As MaterialMap, gloss As Double)
-            Me.Color = color : Me.Map = map : Me.Gloss = gloss
-        End Sub
-        Public Property Color As New MaterialColor()
-        Public Property Map As New MaterialMap()
-        Public Property Gloss As Double = 0.5
-    End Class
-    Public Class MaterialOpacityComponent
-        Public Sub New()
-        End Sub
-        Public Sub New(percentage As Double, map As MaterialMap)
-            Me.Percentage = percentage : Me.Map = map
-        End Sub
-        Public Property Percentage As Double = 1
-        Public Property Map As New MaterialMap()
-    End Class
-    Public Class MaterialRefractionComponent
-        Public Sub New()
-        End Sub
-        Public Sub New(index As Double, map As MaterialMap)
-            Me.Index = index : Me.Map = map
-        End Sub
-        Public Property Index As Double = 1
-        Public Property Map As New MaterialMap()
-    End Class
-
     Public Class Group
         Inherits DBObject
         Private _ids As New List(Of ObjectId)
@@ -1051,6 +1022,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
         Public Sub Append(ids As ObjectIdCollection)
             _ids.AddRange(ids)
+        End Sub
+        Public Sub InsertAt(index As Integer, ids As ObjectIdCollection)
+            _ids.InsertRange(Math.Min(index, _ids.Count), ids)
+        End Sub
+        Public Sub InsertAt(index As Integer, id As ObjectId)
+            _ids.Insert(Math.Min(index, _ids.Count), id)
         End Sub
         Public Sub Remove(id As ObjectId)
             _ids.Remove(id)

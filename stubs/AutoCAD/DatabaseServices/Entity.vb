@@ -26,7 +26,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property Visible As Boolean = True
         Public Property LineWeight As LineWeight = LineWeight.ByLayer
         Public Property LinetypeScale As Double = 1
-        Public Property Transparency As Transparency = New Transparency(TransparencyMethod.ByLayer)
+        Public Property Transparency As Transparency = Transparency.ByMethod(TransparencyMethod.ByLayer)
         Public Property PlotStyleName As String = "ByLayer"
         Public Property CastShadows As Boolean = True
         Public Property ReceiveShadows As Boolean = True
@@ -241,14 +241,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Next
             Next
         End Sub
-        Public Sub IntersectWith(other As Entity, intersectType As Intersect, points As Point3dCollection, thisGsMarker As Long, otherGsMarker As Long)
-            IntersectWith(other, intersectType, points, IntPtr.Zero, IntPtr.Zero)
-        End Sub
         Public Sub IntersectWith(other As Entity, intersectType As Intersect, projectionPlane As Plane, points As Point3dCollection, thisGsMarker As IntPtr, otherGsMarker As IntPtr)
             IntersectWith(other, intersectType, points, thisGsMarker, otherGsMarker)
-        End Sub
-        Public Sub IntersectWith(other As Entity, intersectType As Intersect, projectionPlane As Plane, points As Point3dCollection, thisGsMarker As Long, otherGsMarker As Long)
-            IntersectWith(other, intersectType, points, IntPtr.Zero, IntPtr.Zero)
         End Sub
         Public Sub Highlight()
         End Sub
@@ -462,7 +456,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 pts.Add(segs.Last().EndPoint)
                 Return Polyline.FromSegments(segs.ToList())
             End If
-            Return New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(c.GetSamplePoints(64)), c.IsClosed())
+            Return New Polyline3d(Poly3dType.SimplePoly, New Point3dCollection(c.SamplePts(64)), c.IsClosed())
         End Function
         Public Overridable Function GetProjectedCurve(pl As Plane, dir As Vector3d) As Curve
             Dim c = DirectCast(Clone(), Curve)
@@ -509,7 +503,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Friend Overrides Function ExtentPoints() As List(Of Point3d)
             Dim r As New List(Of Point3d)
             For Each s In GeSegments()
-                r.AddRange(s.GetSamplePoints(73))
+                r.AddRange(s.SamplePts(73))
             Next
             Return r
         End Function

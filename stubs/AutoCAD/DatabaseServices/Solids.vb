@@ -173,23 +173,44 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         BoolSubtract = 2
     End Enum
 
-    Public Class Solid3dMassProperties
+    Public Class MassProperties
         Public Property Volume As Double
         Public Property Centroid As Point3d
-        Public Property MomentsOfInertia As Double()
-        Public Property ProductsOfInertia As Double()
-        Public Property PrincipalMoments As Double()
+        Public Property MomentsOfInertia As Vector3d
+        Public Property ProductsOfInertia As Vector3d
+        Public Property PrincipalMoments As Vector3d
         Public Property PrincipalAxes As Vector3d()
-        Public Property RadiiOfGyration As Double()
+        Public Property RadiiOfGyration As Vector3d
         Public Property Extents As Extents3d
-        Public ReadOnly Property MomentsOfIntertia As Double()
+        Public ReadOnly Property MomentsOfIntertia As Vector3d
             Get
                 Return MomentsOfInertia
             End Get
         End Property
     End Class
+    Public Class Solid3dMassProperties
+        Inherits MassProperties
+    End Class
 
     Public Class SweepOptions
+        ''' <summary>Checks that the entity is a closed planar curve or region (what can be extruded).</summary>
+        Public Function CheckSweepCurve(sweepEntity As Entity, displayErrorMessages As Boolean) As Boolean
+            Try
+                Region.FromEntity(sweepEntity)
+                Return True
+            Catch ex As Runtime.Exception
+                Return False
+            End Try
+        End Function
+        Public Function CheckSweepCurve(sweepEntity As Entity, ByRef planarity As Integer, ByRef pnt As Point3d, ByRef vec As Vector3d, ByRef closed As Boolean, ByRef approxArcLen As Double, displayErrorMessages As Boolean) As Boolean
+            Dim ok = CheckSweepCurve(sweepEntity, displayErrorMessages)
+            closed = ok : planarity = If(ok, 1, 0)
+            If ok Then
+                Dim r = Region.FromEntity(sweepEntity)
+                vec = r.Normal : pnt = Point3d.Origin.TransformBy(r.Frame)
+            End If
+            Return ok
+        End Function
         Public Property TaperAngle As Double
         Public Property DraftAngle As Double
         Public Property Align As SweepOptionsAlignOption
@@ -373,9 +394,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 mp.Volume = vol
                 If vol > 0 Then cen = cen / vol
                 mp.Centroid = Point3d.Origin + cen
-                mp.MomentsOfInertia = {T(1, 1) + T(2, 2), T(0, 0) + T(2, 2), T(0, 0) + T(1, 1)}
-                mp.ProductsOfInertia = {T(0, 1), T(1, 2), T(0, 2)}
-                mp.RadiiOfGyration = mp.MomentsOfInertia.Select(Function(x) If(vol > 0, Math.Sqrt(Math.Abs(x) / vol), 0)).ToArray()
+                mp.MomentsOfInertia = New Vector3d(T(1, 1) + T(2, 2), T(0, 0) + T(2, 2), T(0, 0) + T(1, 1))
+                mp.ProductsOfInertia = New Vector3d(T(0, 1), T(1, 2), T(0, 2))
+                Dim mi = mp.MomentsOfInertia
+                mp.RadiiOfGyration = If(vol > 0, New Vector3d(Math.Sqrt(Math.Abs(mi.X) / vol), Math.Sqrt(Math.Abs(mi.Y) / vol), Math.Sqrt(Math.Abs(mi.Z) / vol)), New Vector3d(0, 0, 0))
                 ' principal moments and axes about the centroid
                 Dim C(2, 2) As Double
                 For i = 0 To 2
@@ -392,7 +414,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Next
                 Dim vals(2) As Double, vecs(2) As Vector3d
                 Jacobi(Inert, vals, vecs)
-                mp.PrincipalMoments = vals : mp.PrincipalAxes = vecs
+                mp.PrincipalMoments = New Vector3d(vals) : mp.PrincipalAxes = vecs
                 If Lumps.Count > 0 Then mp.Extents = GeometricExtents
                 Return mp
             End Get
@@ -603,6 +625,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim s As Solid3d = Nothing
             Return CheckInterference(other, False, s)
         End Function
+        Public Sub RemoveFaces(faceSubentIds As SubentityId())
+            Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Removing faces is not supported by this stand-in.")
+        End Sub
         Public Sub ExtrudeFaces(faceSubentIds As SubentityId(), height As Double, taper As Double)
             Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Face extrusion is not supported by this stand-in.")
         End Sub
@@ -869,6 +894,43 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 .MomentsOfInertia = {am(4), am(3)}, .ProductOfInertia = am(5), .PrincipalMoments = {am(3), am(4)},
                 .PrincipalAxes = {Vector2d.XAxis, Vector2d.YAxis}, .RadiiOfGyration = {0, 0},
                 .MinPoint = e.MinPoint.Convert2d(pl), .MaxPoint = e.MaxPoint.Convert2d(pl)}
+        End Function
+    End Class
+
+    ''' <summary>Surface entities: an extruded surface keeps its profile and direction.</summary>
+    Public Class Surface
+        Inherits Entity
+        Public Property UIsolineDensity As Short
+        Public Property VIsolineDensity As Short
+        Public Overridable Function GetArea() As Double
+            Return 0
+        End Function
+    End Class
+    Public Class ExtrudedSurface
+        Inherits Surface
+        Friend Profile As Entity
+        Public Property SweepVector As Vector3d
+        Public Sub CreateExtrudedSurface(sweepEntity As Entity, directionVec As Vector3d, sweepOptions As SweepOptions)
+            Profile = DirectCast(sweepEntity.Clone(), Entity) : SweepVector = directionVec
+        End Sub
+        Public ReadOnly Property Height As Double
+            Get
+                Return SweepVector.Length
+            End Get
+        End Property
+        Public Overrides Sub TransformBy(m As Matrix3d)
+            If Profile IsNot Nothing Then Profile.TransformBy(m)
+            SweepVector = SweepVector.TransformBy(m)
+        End Sub
+        Friend Overrides Function ExtentPoints() As List(Of Point3d)
+            If Profile Is Nothing Then Return New List(Of Point3d)
+            Dim p = Profile.ExtentPoints()
+            Return p.Concat(p.Select(Function(q) q + SweepVector)).ToList()
+        End Function
+        Public Overrides Function GetArea() As Double
+            Dim c = TryCast(Profile, Curve)
+            If c Is Nothing Then Return 0
+            Return c.GetDistanceAtParameter(c.EndParam) * SweepVector.Length
         End Function
     End Class
 

@@ -363,7 +363,9 @@ Namespace Autodesk.AutoCAD.EditorInput
     End Class
 
     Public Class SelectionSet
-        Implements IEnumerable
+        Implements IEnumerable, IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
         Private ReadOnly _ids As List(Of ObjectId)
         Friend Sub New(ids As IEnumerable(Of ObjectId))
             _ids = ids.ToList()

@@ -4,6 +4,9 @@ Namespace Autodesk.AutoCAD.Geometry
 
     Public Class GeCollection(Of T)
         Inherits System.Collections.ObjectModel.Collection(Of T)
+        Implements IDisposable
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
         Public Sub New()
         End Sub
         Public Sub New(items As IEnumerable(Of T))
@@ -94,74 +97,20 @@ Namespace Autodesk.AutoCAD.Geometry
         End Sub
     End Class
 
-    Public Structure Extents3d
-        Private _min, _max As Point3d
-        Private _set As Boolean
-        Public Sub New(min As Point3d, max As Point3d)
-            _min = min : _max = max : _set = True
+    Public Class PointEntity3d
+        Inherits Entity3d
+        Public Sub New(p As Point3d)
+            Point3d = p
         End Sub
-        Public ReadOnly Property MinPoint As Point3d
-            Get
-                Return _min
-            End Get
-        End Property
-        Public ReadOnly Property MaxPoint As Point3d
-            Get
-                Return _max
-            End Get
-        End Property
-        Public Sub AddPoint(p As Point3d)
-            If Not _set Then
-                _min = p : _max = p : _set = True
-            Else
-                _min = New Point3d(Math.Min(_min.X, p.X), Math.Min(_min.Y, p.Y), Math.Min(_min.Z, p.Z))
-                _max = New Point3d(Math.Max(_max.X, p.X), Math.Max(_max.Y, p.Y), Math.Max(_max.Z, p.Z))
-            End If
-        End Sub
-        Public Sub AddExtents(e As Extents3d)
-            AddPoint(e.MinPoint) : AddPoint(e.MaxPoint)
-        End Sub
-        Public Sub [Set](min As Point3d, max As Point3d)
-            _min = min : _max = max : _set = True
-        End Sub
-        Public Sub TransformBy(m As Matrix3d)
-            Dim pts As New List(Of Point3d)
-            For Each x In {_min.X, _max.X}
-                For Each y In {_min.Y, _max.Y}
-                    For Each z In {_min.Z, _max.Z}
-                        pts.Add(New Point3d(x, y, z).TransformBy(m))
-                    Next
-                Next
-            Next
-            _set = False
-            For Each p In pts
-                AddPoint(p)
-            Next
-        End Sub
-        Public Sub ExpandBy(v As Vector3d)
-            AddPoint(_min + v) : AddPoint(_max + v)
-        End Sub
-        Public Function IsEqualTo(e As Extents3d) As Boolean
-            Return _min.IsEqualTo(e._min) AndAlso _max.IsEqualTo(e._max)
+        Public Property Point3d As Point3d
+        Public Overrides Function TransformBy(m As Matrix3d) As Entity3d
+            Point3d = Point3d.TransformBy(m)
+            Return Me
         End Function
-        Public Function IsEqualTo(e As Extents3d, tol As Tolerance) As Boolean
-            Return _min.IsEqualTo(e._min, tol) AndAlso _max.IsEqualTo(e._max, tol)
+        Public Overrides Function Clone() As Object
+            Return New PointEntity3d(Point3d)
         End Function
-        Public Overrides Function ToString() As String
-            Return "(" & _min.ToString() & "," & _max.ToString() & ")"
-        End Function
-    End Structure
-
-    Public Structure Extents2d
-        Public Sub New(min As Point2d, max As Point2d)
-            MinPoint = min : MaxPoint = max
-        End Sub
-        Public Sub New(minX As Double, minY As Double, maxX As Double, maxY As Double)
-            Me.New(New Point2d(minX, minY), New Point2d(maxX, maxY))
-        End Sub
-        Public ReadOnly Property MinPoint As Point2d
-        Public ReadOnly Property MaxPoint As Point2d
-    End Structure
+    End Class
 
     Public Class BoundBlock3d
         Inherits Entity3d
@@ -181,6 +130,26 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _min
             End Get
         End Property
+        Public ReadOnly Property Direction1 As Vector3d
+            Get
+                Return New Vector3d(_max.X - _min.X, 0, 0)
+            End Get
+        End Property
+        Public ReadOnly Property Direction2 As Vector3d
+            Get
+                Return New Vector3d(0, _max.Y - _min.Y, 0)
+            End Get
+        End Property
+        Public ReadOnly Property Direction3 As Vector3d
+            Get
+                Return New Vector3d(0, 0, _max.Z - _min.Z)
+            End Get
+        End Property
+        Public ReadOnly Property IsBox As Boolean
+            Get
+                Return True
+            End Get
+        End Property
         Public Function GetMinimumPoint() As Point3d
             Return _min
         End Function
@@ -198,9 +167,18 @@ Namespace Autodesk.AutoCAD.Geometry
             Return b._min.X > _max.X OrElse b._max.X < _min.X OrElse b._min.Y > _max.Y OrElse b._max.Y < _min.Y OrElse b._min.Z > _max.Z OrElse b._max.Z < _min.Z
         End Function
         Public Overrides Function TransformBy(m As Matrix3d) As Entity3d
-            Dim e = New Extents3d(_min, _max)
-            e.TransformBy(m)
-            [Set](e.MinPoint, e.MaxPoint)
+            Dim pts As New List(Of Point3d)
+            For Each x In {_min.X, _max.X}
+                For Each y In {_min.Y, _max.Y}
+                    For Each z In {_min.Z, _max.Z}
+                        pts.Add(New Point3d(x, y, z).TransformBy(m))
+                    Next
+                Next
+            Next
+            [Set](pts(0), pts(0))
+            For Each p In pts
+                Extend(p)
+            Next
             Return Me
         End Function
         Public Overrides Function Clone() As Object

@@ -105,13 +105,39 @@ Namespace Autodesk.AutoCAD.Geometry
             Next
             Return (lo + hi) / 2
         End Function
-        Public Overridable Function GetSamplePoints(numSample As Integer) As Point3d()
+        Public Function GetSamplePoints(numSample As Integer) As PointOnCurve3d()
+            Dim iv = GetInterval()
+            Dim r As New List(Of PointOnCurve3d)
+            For i = 0 To numSample - 1
+                r.Add(New PointOnCurve3d(Me, iv.LowerBound + iv.Length * i / Math.Max(1, numSample - 1)))
+            Next
+            Return r.ToArray()
+        End Function
+        Public Function GetSamplePoints(fromParam As Double, toParam As Double, approxEps As Double, ByRef pointArray As Point3dCollection, ByRef paramArr As DoubleCollection) As Boolean
+            pointArray = New Point3dCollection() : paramArr = New DoubleCollection()
+            For i = 0 To 32
+                Dim t = fromParam + (toParam - fromParam) * i / 32
+                pointArray.Add(EvaluatePoint(t)) : paramArr.Add(t)
+            Next
+            Return True
+        End Function
+        ''' <summary>Evenly spaced points along the parameter range.</summary>
+        Friend Overridable Function SamplePts(numSample As Integer) As Point3d()
             Dim iv = GetInterval()
             Dim r As New List(Of Point3d)
             For i = 0 To numSample - 1
                 r.Add(EvaluatePoint(iv.LowerBound + iv.Length * i / Math.Max(1, numSample - 1)))
             Next
             Return r.ToArray()
+        End Function
+        ''' <summary>True for a curve of (almost) no length; then degenerateEntity is the point it shrinks to.</summary>
+        Public Function IsDegenerate(ByRef degenerateEntity As Entity3d) As Boolean
+            Dim iv = GetInterval()
+            If Math.Abs(iv.Length) < 1.0E+99 AndAlso GetLength(iv.LowerBound, iv.UpperBound) <= Tolerance.Global.EqualPoint Then
+                degenerateEntity = New PointEntity3d(StartPoint)
+                Return True
+            End If
+            Return False
         End Function
         Public Overrides Function IsOn(p As Point3d) As Boolean
             Return ClosestPointTo(p).DistanceTo(p) <= 0.000001
@@ -120,11 +146,11 @@ Namespace Autodesk.AutoCAD.Geometry
             Return GetInterval().Contains(param)
         End Function
         Public Overridable Function GetReverseParameterCurve() As Curve3d
-            Return New PolylineCurve3d(New Point3dCollection(GetSamplePoints(33).Reverse()))
+            Return New PolylineCurve3d(New Point3dCollection(SamplePts(33).Reverse()))
         End Function
         Public Overridable Function GetBoundingBox() As BoundBlock3d
             Dim b As BoundBlock3d = Nothing
-            For Each p In GetSamplePoints(65)
+            For Each p In SamplePts(65)
                 If b Is Nothing Then b = New BoundBlock3d(p, p) Else b.Extend(p)
             Next
             Return b
@@ -140,7 +166,7 @@ Namespace Autodesk.AutoCAD.Geometry
             End Get
         End Property
         Public Overridable Function IsPlanar(ByRef pl As Plane) As Boolean
-            Dim pts = GetSamplePoints(17)
+            Dim pts = SamplePts(17)
             Dim n As Vector3d
             For i = 1 To pts.Length - 2
                 n = pts(0).GetVectorTo(pts(i)).CrossProduct(pts(0).GetVectorTo(pts(i + 1)))
@@ -157,7 +183,7 @@ Namespace Autodesk.AutoCAD.Geometry
             Return True
         End Function
         Public Overridable Function IsLinear(ByRef ln As Line3d) As Boolean
-            Dim pts = GetSamplePoints(9)
+            Dim pts = SamplePts(9)
             Dim d = pts(0).GetVectorTo(pts(pts.Length - 1))
             If d.Length < 0.0000001 Then Return False
             ln = New Line3d(pts(0), d)
@@ -576,13 +602,64 @@ Namespace Autodesk.AutoCAD.Geometry
         End Sub
     End Class
 
+    Public Enum OffsetCurveExtensionType
+        Fillet = 0
+        Chamfer = 1
+        Extend = 2
+    End Enum
+
     Public MustInherit Class Curve2d
         Inherits Entity2d
         Public MustOverride ReadOnly Property StartPoint As Point2d
         Public MustOverride ReadOnly Property EndPoint As Point2d
         Public MustOverride Function EvaluatePoint(param As Double) As Point2d
         Public MustOverride Function GetInterval() As Interval
-        Public Overridable Function GetSamplePoints(n As Integer) As Point2d()
+        Public Overridable Function GetParameterOf(p As Point2d) As Double
+            Dim iv = GetInterval()
+            Dim best = iv.LowerBound, bd = Double.MaxValue
+            For i = 0 To 400
+                Dim t = iv.LowerBound + iv.Length * i / 400
+                Dim d = EvaluatePoint(t).DistanceTo(p)
+                If d < bd Then bd = d : best = t
+            Next
+            Return best
+        End Function
+        Public Function GetDistanceTo(p As Point2d) As Double
+            Return EvaluatePoint(GetParameterOf(p)).DistanceTo(p)
+        End Function
+        Public Function GetDistanceTo(p As Point2d, tol As Tolerance) As Double
+            Return GetDistanceTo(p)
+        End Function
+        Public ReadOnly Property BoundBlock As BoundBlock2d
+            Get
+                Dim b As BoundBlock2d = Nothing
+                For Each p In GetSamplePoints(65)
+                    If b Is Nothing Then b = New BoundBlock2d(p, p) Else b.Extend(p)
+                Next
+                Return b
+            End Get
+        End Property
+        ''' <summary>Offset to the right of the direction for positive distances (lines and arcs).</summary>
+        Public Function GetTrimmedOffset(distance As Double, extensionType As OffsetCurveExtensionType) As Curve2d()
+            Return GetTrimmedOffset(distance, extensionType, Tolerance.Global)
+        End Function
+        Public Overridable Function GetTrimmedOffset(distance As Double, extensionType As OffsetCurveExtensionType, tol As Tolerance) As Curve2d()
+            Dim l = TryCast(Me, LinearEntity2d)
+            If l IsNot Nothing Then
+                Dim d = l.Direction.GetNormal()
+                Dim off = New Vector2d(d.Y, -d.X) * distance
+                If TypeOf Me Is LineSegment2d Then Return {New LineSegment2d(StartPoint + off, EndPoint + off)}
+                Return {New Line2d(l.PointOnLine + off, l.Direction)}
+            End If
+            Dim a = TryCast(Me, CircularArc2d)
+            If a IsNot Nothing Then
+                Dim r = If(a.IsClockWise, a.Radius - distance, a.Radius + distance)
+                If r <= 0 Then Return New Curve2d() {}
+                Return {a.WithRadius(r)}
+            End If
+            Return New Curve2d() {}
+        End Function
+        Public Function GetSamplePoints(n As Integer) As Point2d()
             Dim iv = GetInterval()
             Return Enumerable.Range(0, n).Select(Function(i) EvaluatePoint(iv.LowerBound + iv.Length * i / Math.Max(1, n - 1))).ToArray()
         End Function
@@ -613,8 +690,17 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Overrides Function EvaluatePoint(param As Double) As Point2d
             Return _p + _d * param
         End Function
-        Public Function GetParameterOf(p As Point2d) As Double
+        Public Overrides Function GetParameterOf(p As Point2d) As Double
             Return _p.GetVectorTo(p).DotProduct(_d) / _d.LengthSqrd
+        End Function
+        Public Function IntersectWith(l As LinearEntity2d, tol As Tolerance) As Point2d()
+            Return IntersectWith(l)
+        End Function
+        Public Function IntersectWith(a As CircularArc2d) As Point2d()
+            Return a.IntersectWith(Me)
+        End Function
+        Public Function IntersectWith(a As CircularArc2d, tol As Tolerance) As Point2d()
+            Return a.IntersectWith(Me)
         End Function
         Public Function IntersectWith(l As LinearEntity2d) As Point2d()
             Dim den = _d.CrossProduct(l.Direction)
@@ -766,6 +852,38 @@ Namespace Autodesk.AutoCAD.Geometry
                 Return _cw
             End Get
         End Property
+        Friend Function WithRadius(r As Double) As CircularArc2d
+            Dim c = DirectCast(MemberwiseClone(), CircularArc2d)
+            c._r = r
+            Return c
+        End Function
+        Friend Function To3d() As CircularArc3d
+            Return New CircularArc3d(New Point3d(_c.X, _c.Y, 0), Vector3d.ZAxis, Vector3d.XAxis, _r, _sa, _ea)
+        End Function
+        Public Overrides Function GetParameterOf(p As Point2d) As Double
+            Dim a = _c.GetVectorTo(p).Angle
+            While a < _sa - 0.000000001
+                a += 2 * Math.PI
+            End While
+            Return a
+        End Function
+        Private Shared Function Lift(p As Point2d) As Point3d
+            Return New Point3d(p.X, p.Y, 0)
+        End Function
+        Public Function IntersectWith(l As LinearEntity2d) As Point2d()
+            Dim l3 As Curve3d
+            If TypeOf l Is LineSegment2d Then l3 = New LineSegment3d(Lift(l.StartPoint), Lift(l.EndPoint)) Else l3 = New Line3d(Lift(l.PointOnLine), New Vector3d(l.Direction.X, l.Direction.Y, 0))
+            Return GeIntersect.Curves(To3d(), l3).Select(Function(p) New Point2d(p.X, p.Y)).ToArray()
+        End Function
+        Public Function IntersectWith(l As LinearEntity2d, tol As Tolerance) As Point2d()
+            Return IntersectWith(l)
+        End Function
+        Public Function IntersectWith(a As CircularArc2d) As Point2d()
+            Return GeIntersect.Curves(To3d(), a.To3d()).Select(Function(p) New Point2d(p.X, p.Y)).ToArray()
+        End Function
+        Public Function IntersectWith(a As CircularArc2d, tol As Tolerance) As Point2d()
+            Return IntersectWith(a)
+        End Function
         Public Overrides ReadOnly Property StartPoint As Point2d
             Get
                 Return EvaluatePoint(If(_cw, _ea, _sa))

@@ -152,8 +152,13 @@ Namespace Autodesk.AutoCAD.Geometry
     End Class
 
     ''' <summary>NURBS form of a native curve: degree 1 for lines (two control points), 2 for arcs; evaluation follows the native curve.</summary>
-    Public Class NurbCurve3d
+    Public MustInherit Class SplineEntity3d
         Inherits Curve3d
+        Public MustOverride ReadOnly Property Degree As Integer
+    End Class
+
+    Public Class NurbCurve3d
+        Inherits SplineEntity3d
         Private ReadOnly _n As Curve3d
         Public Sub New(native As Curve3d)
             _n = native
@@ -170,7 +175,7 @@ Namespace Autodesk.AutoCAD.Geometry
         Public Sub New(fitPoints As Point3dCollection, fitTolerance As Tolerance)
             _n = New PolylineCurve3d(fitPoints)
         End Sub
-        Public ReadOnly Property Degree As Integer
+        Public Overrides ReadOnly Property Degree As Integer
             Get
                 Return If(TypeOf _n Is CircularArc3d OrElse TypeOf _n Is EllipticalArc3d, 2, 1)
             End Get
@@ -382,7 +387,7 @@ Namespace Autodesk.AutoCAD.Geometry
             c = Unwrap(c)
             If TypeOf c Is LinearEntity3d OrElse TypeOf c Is CircularArc3d Then Return New List(Of Curve3d) From {c}
             If TypeOf c Is CompositeCurve3d Then Return DirectCast(c, CompositeCurve3d).GetCurves().SelectMany(Function(x) Pieces(x)).ToList()
-            Dim pts = c.GetSamplePoints(65)
+            Dim pts = c.SamplePts(65)
             Dim r As New List(Of Curve3d)
             For i = 0 To pts.Length - 2
                 r.Add(New LineSegment3d(pts(i), pts(i + 1)))

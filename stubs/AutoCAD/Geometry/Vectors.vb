@@ -298,6 +298,11 @@ Namespace Autodesk.AutoCAD.Geometry
             Dim n = normalToPlane.GetNormal()
             Return Me - n * (2 * DotProduct(n))
         End Function
+        ''' <summary>Angle of the vector projected on the plane, from the plane's X axis (0..2pi).</summary>
+        Public Function AngleOnPlane(plane As Plane) As Double
+            Dim v = Convert2d(plane)
+            Return v.Angle
+        End Function
         Public Function Convert2d(pl As Plane) As Vector2d
             Dim cs = pl.GetCoordinateSystem()
             Return New Vector2d(DotProduct(cs.Xaxis), DotProduct(cs.Yaxis))
@@ -386,6 +391,9 @@ Namespace Autodesk.AutoCAD.Geometry
         End Property
         Public Function DistanceTo(p As Point2d) As Double
             Return Math.Sqrt((p._x - _x) ^ 2 + (p._y - _y) ^ 2)
+        End Function
+        Public Function GetDistanceTo(p As Point2d) As Double
+            Return DistanceTo(p)
         End Function
         Public Function GetVectorTo(p As Point2d) As Vector2d
             Return New Vector2d(p._x - _x, p._y - _y)
