@@ -14,7 +14,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
         Public Shared Property Input As TextReader = Console.In
         Public Shared Property Output As TextWriter = Console.Out
-        ''' <summary>Echo each input read from the host's input (as AutoCAD echoes script lines).</summary>
+        ''' <summary>Echo each input after its prompt (as AutoCAD echoes script input); off for a typing user.</summary>
         Public Shared Property EchoInput As Boolean = True
         Private Shared ReadOnly _queue As New LinkedList(Of String)
         Private Shared _buffer As String
@@ -44,6 +44,8 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         ''' <summary>Queues text as if typed: each line of it is read before the host's input. At the front when runNow.</summary>
         Public Shared Sub Enqueue(text As String, Optional atFront As Boolean = False)
             If text Is Nothing Then Return
+            ' ESC cancels a running command; at the command prompt it does nothing
+            text = text.Replace(ChrW(27), "")
             Dim lines = text.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split({vbLf(0)})
             ' a trailing newline ends the last line, it does not add an empty one
             Dim n = lines.Length
@@ -72,7 +74,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Dim l = Input.ReadLine()
             If l Is Nothing Then Return False
             _buffer = l : _bufferFromInput = True
-            If EchoInput Then WriteLine(l)
             Return True
         End Function
 
@@ -118,8 +119,18 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                 End If
             End If
             _buffer = rest
+            If EchoInput OrElse Not _bufferFromInput Then WriteLine(tok) Else Output.Flush()
             Return tok
         End Function
+        ''' <summary>Queues the lines of a script file before anything else still to be read.</summary>
+        Public Shared Sub RunScript(fileName As String)
+            Dim lines = IO.File.ReadAllLines(fileName)
+            ' the rest of the current line stays after the script
+            If _buffer IsNot Nothing Then _queue.AddFirst(_buffer) : _buffer = Nothing
+            For i = lines.Length - 1 To 0 Step -1
+                _queue.AddFirst(lines(i).Replace(ChrW(27), ""))
+            Next
+        End Sub
 
         ' ---------------- registration ----------------
         Public Shared Sub RegisterBuiltin(name As String, body As Action)
@@ -188,6 +199,8 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Public Shared Sub RunLoop()
             Do
                 If QuitRequested Then Exit Do
+                Application.RaiseIdle()
+                If QuitRequested Then Exit Do
                 Write("Command: ")
                 Dim tok = ReadToken(False)
                 If tok Is Nothing Then
@@ -217,10 +230,46 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Dim name = StripPrefixes(token)
             Dim entry As CommandEntry = Nothing
             If Not _commands.TryGetValue(name, entry) Then
+                ' a system variable's name works as a command that sets it
+                If Application.TryGetSystemVariable(name) IsNot Nothing Then
+                    SetVariableInteractive(name)
+                    Return
+                End If
                 WriteLine("Unknown command """ & token.ToUpperInvariant() & """.  Press F1 for help.")
                 Return
             End If
             RunCommand(entry)
+        End Sub
+
+        ''' <summary>Prompts for a system variable's new value (Enter keeps it) and sets it with the variable's type.</summary>
+        Public Shared Sub SetVariableInteractive(name As String)
+            Dim cur = Application.TryGetSystemVariable(name)
+            If cur Is Nothing Then
+                WriteLine("Unknown variable name.")
+                Return
+            End If
+            Write("Enter new value for " & name.ToUpperInvariant() & " <" & Convert.ToString(cur, Globalization.CultureInfo.InvariantCulture) & ">: ")
+            Dim v = ReadToken(TypeOf cur Is String)
+            If String.IsNullOrEmpty(v) Then Return
+            Try
+                Dim value As Object = v
+                If TypeOf cur Is Short Then
+                    value = Short.Parse(v, Globalization.CultureInfo.InvariantCulture)
+                ElseIf TypeOf cur Is Integer Then
+                    value = Integer.Parse(v, Globalization.CultureInfo.InvariantCulture)
+                ElseIf TypeOf cur Is Double Then
+                    value = Double.Parse(v, Globalization.CultureInfo.InvariantCulture)
+                ElseIf TypeOf cur Is Geometry.Point3d OrElse TypeOf cur Is Geometry.Point2d Then
+                    Dim p As Geometry.Point3d
+                    If Not EditorInput.Editor.ParsePoint(v, p) Then WriteLine("Requires a point.") : Return
+                    value = If(TypeOf cur Is Geometry.Point2d, CObj(New Geometry.Point2d(p.X, p.Y)), p)
+                ElseIf v = "." Then
+                    value = ""
+                End If
+                Application.SetSystemVariable(name, value)
+            Catch ex As System.Exception
+                WriteLine("Invalid value for " & name.ToUpperInvariant() & ": " & ex.Message)
+            End Try
         End Sub
 
         Public Shared Sub RunCommand(entry As CommandEntry)

@@ -265,7 +265,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ' ---- files: the stand-in's own drawing format (see DrawingFile.vb) ----
         Public Sub SaveAs(fileName As String, version As DwgVersion)
             DrawingFile.Save(Me, fileName)
-            Filename = fileName
+            Me.Filename = fileName
         End Sub
         Public Sub SaveAs(fileName As String, bBakAndRename As Boolean, version As DwgVersion, security As Object)
             SaveAs(fileName, version)
@@ -278,7 +278,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
         Public Sub ReadDwgFile(fileName As String, mode As FileOpenMode, allowCPConversion As Boolean, password As String)
             DrawingFile.Load(Me, fileName)
-            Filename = fileName
+            Me.Filename = fileName
         End Sub
         Public Sub ReadDwgFile(fileName As String, mode As IO.FileShare, allowCPConversion As Boolean, password As String)
             ReadDwgFile(fileName, FileOpenMode.OpenForReadAndAllShare, allowCPConversion, password)

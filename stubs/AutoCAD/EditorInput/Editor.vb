@@ -110,7 +110,7 @@ Namespace Autodesk.AutoCAD.EditorInput
         End Sub
         Friend Function PromptText() As String
             Dim m = If(Message, "")
-            If AppendKeywordsToMessage AndAlso Keywords.Count > 0 Then m = m.TrimEnd(":"c, " "c) & " " & Keywords.GetDisplayString(True) & ": "
+            If AppendKeywordsToMessage AndAlso Keywords.Count > 0 AndAlso Not m.Contains("[") Then m = m.TrimEnd(":"c, " "c) & " " & Keywords.GetDisplayString(True) & ": "
             Return m.Replace(vbLf, "")
         End Function
     End Class
