@@ -298,7 +298,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Private Shared Sub Report(name As String, ex As System.Exception)
             WriteLine("Unhandled exception in command " & name.ToUpperInvariant() & ": " & ex.GetType().FullName & ": " & ex.Message)
             Dim st = ex.StackTrace
-            If st IsNot Nothing Then WriteLine(String.Join(Environment.NewLine, st.Split({Environment.NewLine}, StringSplitOptions.None).Take(6)))
+            If st IsNot Nothing Then WriteLine(String.Join(Environment.NewLine, st.Split({Environment.NewLine}, StringSplitOptions.None).Where(Function(l) Not l.Contains("System.Reflection") AndAlso Not l.Contains("wrapper managed-to-native")).Take(8)))
         End Sub
         Private Shared Function InstanceFor(doc As Document, t As Type) As Object
             Dim key = If(doc, Application.DocumentManager.NoDocument)

@@ -644,8 +644,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return r.ObjectId
             End Get
         End Property
-        Public Function GetEnumerator() As IEnumerator(Of ObjectId) Implements IEnumerable(Of ObjectId).GetEnumerator
-            Return Records.Where(Function(r) Not r.IsErased).Select(Function(r) r.ObjectId).ToList().GetEnumerator()
+        Public Function GetEnumerator() As SymbolTableEnumerator
+            Return New SymbolTableEnumerator(Records.Where(Function(r) Not r.IsErased).Select(Function(r) r.ObjectId).ToList().GetEnumerator())
+        End Function
+        Private Function GetEnumerator2() As IEnumerator(Of ObjectId) Implements IEnumerable(Of ObjectId).GetEnumerator
+            Return GetEnumerator()
         End Function
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
@@ -663,8 +666,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Class SymbolTableEnumerator
         Implements IEnumerator(Of ObjectId)
         Private ReadOnly _e As IEnumerator(Of ObjectId)
-        Public Sub New(t As SymbolTable)
-            _e = t.GetEnumerator()
+        Friend Sub New(e As IEnumerator(Of ObjectId))
+            _e = e
         End Sub
         Public ReadOnly Property Current As ObjectId Implements IEnumerator(Of ObjectId).Current
             Get
