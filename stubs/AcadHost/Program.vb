@@ -2,7 +2,8 @@
 ' Usage: acad.exe [plugin.dll ...] [/ld plugin.dll] [/b script.scr] [drawing.dwg] [/nologo] [/t template] [/p profile]
 ' It loads the plug-in assemblies in the order given (plus those listed one per line in acad.autoload beside the
 ' exe), calls each IExtensionApplication.Initialize, opens the drawing (or starts a new one), runs the /b script and
-' then reads commands from standard input until it ends or QUIT. Input is read like AutoCAD's command line: a space or
+' then reads commands from standard input until it ends or QUIT (with /b it stays open after the input ends, as
+' AutoCAD started by another program does, running commands other threads queue, until QUIT). Input is read like AutoCAD's command line: a space or
 ' the end of a line ends an input, a command's prompts take the next inputs.
 Imports System.IO
 Imports System.Reflection
@@ -44,6 +45,8 @@ Public Module Program
         End While
 
         CommandLine.EchoInput = Console.IsInputRedirected
+        ' started with /b (as the add-ins start AutoCAD) it stays open after its input ends, until QUIT
+        CommandLine.KeepRunningAfterInput = script IsNot Nothing
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf Resolve
         HostCommands.Register()
 

@@ -50,31 +50,77 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             ' a trailing newline ends the last line, it does not add an empty one
             Dim n = lines.Length
             If n > 1 AndAlso lines(n - 1) = "" Then n -= 1
-            If atFront Then
-                For i = n - 1 To 0 Step -1
-                    _queue.AddFirst(lines(i))
-                Next
-            Else
-                For i = 0 To n - 1
-                    _queue.AddLast(lines(i))
-                Next
-            End If
+            SyncLock _lock
+                If atFront Then
+                    For i = n - 1 To 0 Step -1
+                        _queue.AddFirst(lines(i))
+                    Next
+                Else
+                    For i = 0 To n - 1
+                        _queue.AddLast(lines(i))
+                    Next
+                End If
+                Threading.Monitor.PulseAll(_lock)
+            End SyncLock
         End Sub
         Public Shared ReadOnly Property HasQueuedInput As Boolean
             Get
-                Return _queue.Count > 0 OrElse (_buffer IsNot Nothing AndAlso Not _bufferFromInput)
+                SyncLock _lock
+                    Return _queue.Count > 0 OrElse (_buffer IsNot Nothing AndAlso Not _bufferFromInput)
+                End SyncLock
             End Get
         End Property
 
+        Private Shared ReadOnly _lock As New Object()
+        Private Shared ReadOnly _inputLines As New Queue(Of String)
+        Private Shared _inputEnded As Boolean
+        Private Shared _reader As Threading.Thread
+        ''' <summary>Keep waiting for queued commands (from other threads) after the host's input has ended.</summary>
+        Public Shared Property KeepRunningAfterInput As Boolean
+
+        ''' <summary>Reads the host's input on its own thread, so text queued by other threads runs while it waits.</summary>
+        Private Shared Sub StartReader()
+            If _reader IsNot Nothing Then Return
+            _reader = New Threading.Thread(AddressOf ReadInput) With {.IsBackground = True, .Name = "command line input"}
+            _reader.Start()
+        End Sub
+        Private Shared Sub ReadInput()
+            Do
+                Dim l As String
+                Try
+                    l = Input.ReadLine()
+                Catch ex As IO.IOException
+                    l = Nothing
+                End Try
+                SyncLock _lock
+                    If l Is Nothing Then
+                        _inputEnded = True
+                    Else
+                        _inputLines.Enqueue(l)
+                    End If
+                    Threading.Monitor.PulseAll(_lock)
+                End SyncLock
+                If l Is Nothing Then Exit Do
+            Loop
+        End Sub
+
         Private Shared Function NextLine() As Boolean
-            If _queue.Count > 0 Then
-                _buffer = _queue.First.Value : _queue.RemoveFirst() : _bufferFromInput = False
-                Return True
-            End If
-            Dim l = Input.ReadLine()
-            If l Is Nothing Then Return False
-            _buffer = l : _bufferFromInput = True
-            Return True
+            StartReader()
+            SyncLock _lock
+                Do
+                    If _queue.Count > 0 Then
+                        _buffer = _queue.First.Value : _queue.RemoveFirst() : _bufferFromInput = False
+                        Return True
+                    End If
+                    If _inputLines.Count > 0 Then
+                        _buffer = _inputLines.Dequeue() : _bufferFromInput = True
+                        Return True
+                    End If
+                    If QuitRequested Then Return False
+                    If _inputEnded AndAlso Not KeepRunningAfterInput Then Return False
+                    Threading.Monitor.Wait(_lock, 250)
+                Loop
+            End SyncLock
         End Function
 
         ''' <summary>The next input: up to a space (or the whole rest of the line when allowSpaces). Nothing at the end of input.</summary>
@@ -125,11 +171,14 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         ''' <summary>Queues the lines of a script file before anything else still to be read.</summary>
         Public Shared Sub RunScript(fileName As String)
             Dim lines = IO.File.ReadAllLines(fileName)
-            ' the rest of the current line stays after the script
-            If _buffer IsNot Nothing Then _queue.AddFirst(_buffer) : _buffer = Nothing
-            For i = lines.Length - 1 To 0 Step -1
-                _queue.AddFirst(lines(i).Replace(ChrW(27), ""))
-            Next
+            SyncLock _lock
+                ' the rest of the current line stays after the script
+                If _buffer IsNot Nothing Then _queue.AddFirst(_buffer) : _buffer = Nothing
+                For i = lines.Length - 1 To 0 Step -1
+                    _queue.AddFirst(lines(i).Replace(ChrW(27), ""))
+                Next
+                Threading.Monitor.PulseAll(_lock)
+            End SyncLock
         End Sub
 
         ' ---------------- registration ----------------
@@ -213,7 +262,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
         ''' <summary>Runs the queued text (from SendStringToExecute) now, as AutoCAD does when the command ends.</summary>
         Public Shared Sub DrainQueue()
-            While _queue.Count > 0 OrElse (_buffer IsNot Nothing AndAlso Not _bufferFromInput)
+            While HasQueuedInput
                 Dim tok = ReadToken(False)
                 If tok Is Nothing Then Exit While
                 If tok = "" Then Continue While
