@@ -148,7 +148,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function AreaMoments() As Double()
             Dim A = 0.0, Mx = 0.0, My = 0.0, Ixx = 0.0, Iyy = 0.0, Ixy = 0.0
             For Each lp In {Outer}.Concat(Holes)
-                Dim poly = lp.Sample(48)
+                Dim poly = lp.Sample(180)
                 If lp.IsCircle AndAlso lp IsNot Outer Then poly.Reverse()
                 Dim n = poly.Count
                 For i = 0 To n - 1
@@ -364,7 +364,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Dim T(2, 2) As Double  ' second moments ∫ r_i r_j dV about the world origin
                 For Each l In Lumps
                     Dim am = l.AreaMoments()
-                    Dim Ar = am(0), H = l.Z1 - l.Z0
+                    Dim Ar = l.Area2d, H = l.Z1 - l.Z0
                     If Ar = 0 OrElse H = 0 Then Continue For
                     Dim det = Math.Abs(l.Frame.Determinant)
                     Dim v = Ar * H * det
