@@ -491,6 +491,19 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                    ea.MaxPoint.Y <= eb.MinPoint.Y + tol OrElse eb.MaxPoint.Y <= ea.MinPoint.Y + tol OrElse
                    ea.MaxPoint.Z <= eb.MinPoint.Z + tol OrElse eb.MaxPoint.Z <= ea.MinPoint.Z + tol
         End Function
+        Private Shared Function Touching(a As Lump, b As Lump) As Boolean
+            Dim ea As New Extents3d(), eb As New Extents3d()
+            For Each p In a.WorldPoints()
+                ea.AddPoint(p)
+            Next
+            For Each p In b.WorldPoints()
+                eb.AddPoint(p)
+            Next
+            Dim tol = 0.000001
+            Return Not (ea.MaxPoint.X < eb.MinPoint.X - tol OrElse eb.MaxPoint.X < ea.MinPoint.X - tol OrElse
+                        ea.MaxPoint.Y < eb.MinPoint.Y - tol OrElse eb.MaxPoint.Y < ea.MinPoint.Y - tol OrElse
+                        ea.MaxPoint.Z < eb.MinPoint.Z - tol OrElse eb.MaxPoint.Z < ea.MinPoint.Z - tol)
+        End Function
         Private Shared Function LoopInside(inner As ProfileLoop, outer As ProfileLoop) As Boolean
             Return inner.Sample(8).All(Function(p) outer.Contains(p))
         End Function
@@ -499,7 +512,22 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If solid Is Nothing Then Throw New Runtime.Exception(ErrorStatus.InvalidInput)
             Select Case operation
                 Case BooleanOperationType.BoolUnite
-                    Lumps.AddRange(solid.Lumps.Select(Function(l) l.Clone()))
+                    For Each o In solid.Lumps
+                        Dim merged = False
+                        For i = 0 To Lumps.Count - 1
+                            Dim l = Lumps(i)
+                            If Disjoint(l, o) AndAlso Not Touching(l, o) Then Continue For
+                            Dim ol = InFrameOf(l, o)
+                            If ol Is Nothing OrElse Math.Abs(ol.Z0 - l.Z0) > 0.000001 OrElse Math.Abs(ol.Z1 - l.Z1) > 0.000001 Then Continue For
+                            Dim pcs = ProfileBoolean.Combine(l.Outer, l.Holes, ol.Outer, ol.Holes, ProfileOp.Union)
+                            If pcs.Count <> 1 Then Continue For
+                            Dim m = New Lump With {.Frame = l.Frame, .Outer = pcs(0).Item1, .Holes = pcs(0).Item2, .Z0 = l.Z0, .Z1 = l.Z1}
+                            m.Normalize()
+                            Lumps(i) = m : merged = True
+                            Exit For
+                        Next
+                        If Not merged Then Lumps.Add(o.Clone())
+                    Next
                 Case BooleanOperationType.BoolSubtract
                     Dim result As New List(Of Lump)
                     For Each l In Lumps
@@ -518,17 +546,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Dim result As New List(Of Lump)
                     For Each l In Lumps
                         For Each o In solid.Lumps
-                            If Disjoint(l, o) Then Continue For
-                            Dim ol = InFrameOf(l, o)
-                            If ol IsNot Nothing AndAlso LoopInside(l.Outer, ol.Outer) AndAlso ol.Holes.Count = 0 Then
-                                Dim c = l.Clone() : c.Z0 = Math.Max(l.Z0, ol.Z0) : c.Z1 = Math.Min(l.Z1, ol.Z1)
-                                If c.Z1 > c.Z0 Then result.Add(c)
-                            ElseIf ol IsNot Nothing AndAlso LoopInside(ol.Outer, l.Outer) AndAlso l.Holes.Count = 0 Then
-                                Dim c = ol.Clone() : c.Z0 = Math.Max(l.Z0, ol.Z0) : c.Z1 = Math.Min(l.Z1, ol.Z1)
-                                If c.Z1 > c.Z0 Then result.Add(c)
-                            Else
-                                Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Intersection not supported by this stand-in.")
-                            End If
+                            result.AddRange(CombineLump(l, o, ProfileOp.Intersection))
                         Next
                     Next
                     Lumps = result
@@ -536,41 +554,30 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             solid.Lumps.Clear()
         End Sub
         Private Shared Function SubtractLump(l As Lump, o As Lump) As List(Of Lump)
-            If Disjoint(l, o) Then Return New List(Of Lump) From {l}
+            Return CombineLump(l, o, ProfileOp.Difference)
+        End Function
+        ''' <summary>l minus / and o for prisms on the same axis: the profile boolean over the common heights,
+        ''' l unchanged above and below (difference) or nothing there (intersection).</summary>
+        Private Shared Function CombineLump(l As Lump, o As Lump, op As ProfileOp) As List(Of Lump)
+            If Disjoint(l, o) Then Return If(op = ProfileOp.Difference, New List(Of Lump) From {l}, New List(Of Lump))
             Dim ol = InFrameOf(l, o)
-            If ol Is Nothing Then Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Subtraction not supported by this stand-in.")
-            Dim through = ol.Z0 <= l.Z0 + 0.000001 AndAlso ol.Z1 >= l.Z1 - 0.000001
-            If Not (ol.Z0 < l.Z1 - 0.000001 AndAlso ol.Z1 > l.Z0 + 0.000001) Then Return New List(Of Lump) From {l}
-            ' whole lump inside the tool
-            If LoopInside(l.Outer, ol.Outer) AndAlso ol.Holes.Count = 0 Then
-                Dim r As New List(Of Lump)
-                If ol.Z0 > l.Z0 + 0.000001 Then
-                    Dim a = l.Clone() : a.Z1 = ol.Z0 : r.Add(a)
-                End If
-                If ol.Z1 < l.Z1 - 0.000001 Then
-                    Dim b = l.Clone() : b.Z0 = ol.Z1 : r.Add(b)
-                End If
-                Return r
+            If ol Is Nothing Then Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Booleans of solids on different axes are not supported by this stand-in.")
+            Dim tz = Math.Max(1.0E-09, (l.Z1 - l.Z0) * 0.000000001)
+            Dim zc0 = Math.Max(l.Z0, ol.Z0), zc1 = Math.Min(l.Z1, ol.Z1)
+            If zc1 <= zc0 + tz Then Return If(op = ProfileOp.Difference, New List(Of Lump) From {l}, New List(Of Lump))
+            Dim r As New List(Of Lump)
+            If op = ProfileOp.Difference AndAlso zc0 > l.Z0 + tz Then
+                Dim a = l.Clone() : a.Z1 = zc0 : r.Add(a)
             End If
-            ' tool inside the profile: a hole (through) or a pocket (from one face: kept as two stacked lumps)
-            If LoopInside(ol.Outer, l.Outer) AndAlso Not l.Holes.Any(Function(h) LoopInside(h, ol.Outer) OrElse LoopInside(ol.Outer, h)) Then
-                Dim hole = ol.Outer.Clone()
-                If Not hole.IsCircle Then hole.Reverse()
-                If through Then
-                    Dim c = l.Clone() : c.Holes.Add(hole) : Return New List(Of Lump) From {c}
-                End If
-                Dim r As New List(Of Lump)
-                Dim zc0 = Math.Max(l.Z0, ol.Z0), zc1 = Math.Min(l.Z1, ol.Z1)
-                If zc0 > l.Z0 + 0.000001 Then
-                    Dim a = l.Clone() : a.Z1 = zc0 : r.Add(a)
-                End If
-                Dim m = l.Clone() : m.Z0 = zc0 : m.Z1 = zc1 : m.Holes.Add(hole) : r.Add(m)
-                If zc1 < l.Z1 - 0.000001 Then
-                    Dim b = l.Clone() : b.Z0 = zc1 : r.Add(b)
-                End If
-                Return r
+            For Each pc In ProfileBoolean.Combine(l.Outer, l.Holes, ol.Outer, ol.Holes, op)
+                Dim m = New Lump With {.Frame = l.Frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = zc0, .Z1 = zc1}
+                m.Normalize()
+                r.Add(m)
+            Next
+            If op = ProfileOp.Difference AndAlso zc1 < l.Z1 - tz Then
+                Dim b = l.Clone() : b.Z0 = zc1 : r.Add(b)
             End If
-            Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Subtraction not supported by this stand-in.")
+            Return r
         End Function
 
         ''' <summary>Keeps the part on the side the plane normal points to; cuts across the extrusion axis are exact.</summary>
@@ -592,6 +599,33 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Else
                         keep.Add(b) : neg.Add(a)
                     End If
+                    Continue For
+                End If
+                If l.Axis.IsPerpendicularTo(pl.Normal, New Tolerance(0.000001, 0.000001)) Then
+                    ' a cut along the extrusion: the profile is split by the plane's trace line
+                    Dim toLocal = l.Frame.Inverse()
+                    Dim cs = pl.GetCoordinateSystem()
+                    Dim p0 = pl.PointOnPlane.TransformBy(toLocal)
+                    Dim pu = (pl.PointOnPlane + cs.Xaxis).TransformBy(toLocal), pv = (pl.PointOnPlane + cs.Yaxis).TransformBy(toLocal)
+                    Dim nl = p0.GetVectorTo(pu).CrossProduct(p0.GetVectorTo(pv))
+                    Dim n2 = New Vector2d(nl.X, nl.Y)
+                    Dim pos = (pl.PointOnPlane + pl.Normal).TransformBy(toLocal)
+                    If n2.DotProduct(New Vector2d(pos.X - p0.X, pos.Y - p0.Y)) < 0 Then n2 = n2.Negate()
+                    n2 = n2.GetNormal()
+                    Dim along = New Vector2d(-n2.Y, n2.X)
+                    Dim sample = l.Outer.Sample(8)
+                    Dim big = 4 * (sample.Max(Function(q) Math.Abs(q.X - p0.X) + Math.Abs(q.Y - p0.Y)) + 1)
+                    Dim o2 = New Point2d(p0.X, p0.Y)
+                    Dim half = New ProfileLoop With {.Pts = New List(Of Point2d) From {o2 - along * big, o2 + along * big, o2 + along * big + n2 * big, o2 - along * big + n2 * big}, .Bulges = New List(Of Double) From {0, 0, 0, 0}}
+                    If half.SignedArea < 0 Then half.Reverse()
+                    For Each pc In ProfileBoolean.Combine(l.Outer, l.Holes, half, New List(Of ProfileLoop), ProfileOp.Intersection)
+                        Dim m = New Lump With {.Frame = l.Frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = l.Z0, .Z1 = l.Z1}
+                        m.Normalize() : keep.Add(m)
+                    Next
+                    For Each pc In ProfileBoolean.Combine(l.Outer, l.Holes, half, New List(Of ProfileLoop), ProfileOp.Difference)
+                        Dim m = New Lump With {.Frame = l.Frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = l.Z0, .Z1 = l.Z1}
+                        m.Normalize() : neg.Add(m)
+                    Next
                     Continue For
                 End If
                 Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Slice not supported by this stand-in.")
@@ -845,19 +879,24 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                           End Function, toLocal.Determinant < 0)
             If o.SignedArea < 0 Then o.Reverse()
             Select Case operation
-                Case BooleanOperationType.BoolSubtract
-                    If o.Sample(8).All(Function(p) Outer.Contains(p)) Then
-                        If Not o.IsCircle Then o.Reverse()
-                        Holes.Add(o)
-                    ElseIf Outer.Sample(8).All(Function(p) o.Contains(p)) Then
+                Case BooleanOperationType.BoolSubtract, BooleanOperationType.BoolIntersect, BooleanOperationType.BoolUnite
+                    Dim op = If(operation = BooleanOperationType.BoolSubtract, ProfileOp.Difference, If(operation = BooleanOperationType.BoolIntersect, ProfileOp.Intersection, ProfileOp.Union))
+                    Dim oh = otherRegion.Holes.Select(Function(h)
+                                                          Dim c = h.Clone()
+                                                          c.Transform2d(Function(p)
+                                                                            Dim q = New Point3d(p.X, p.Y, 0).TransformBy(toLocal)
+                                                                            Return New Point2d(q.X, q.Y)
+                                                                        End Function, toLocal.Determinant < 0)
+                                                          Return c
+                                                      End Function).ToList()
+                    Dim pcs = ProfileBoolean.Combine(Outer, Holes, o, oh, op)
+                    ' a region here holds one piece: the largest
+                    Dim best = pcs.OrderByDescending(Function(pc) Math.Abs(pc.Item1.SignedArea)).FirstOrDefault()
+                    If best Is Nothing Then
                         Outer = Nothing : Holes.Clear()
-                    ElseIf Outer.Sample(8).Any(Function(p) o.Contains(p)) OrElse o.Sample(8).Any(Function(p) Outer.Contains(p)) Then
-                        Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Region subtraction not supported by this stand-in.")
+                    Else
+                        Outer = best.Item1 : Holes = best.Item2
                     End If
-                Case BooleanOperationType.BoolUnite
-                    If Outer.Sample(8).All(Function(p) o.Contains(p)) Then Outer = o : Holes.Clear()
-                Case BooleanOperationType.BoolIntersect
-                    If o.Sample(8).All(Function(p) Outer.Contains(p)) Then Outer = o : Holes.Clear()
             End Select
             otherRegion.Outer = Nothing
         End Sub
