@@ -642,9 +642,7 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
                 End If
                 Throw New Exception(ErrorStatus.WrongObjectType)
             End If
-            For Each l In Solid.Lumps
-                BuildLump(l)
-            Next
+            BuildSolid(Solid.Lumps)
         End Sub
         Public Sub New(path As FullSubentityPath)
             Me.New(DirectCast(path.ObjectIds(path.ObjectIds.Length - 1).GetObject(OpenMode.ForRead), Entity))
@@ -769,91 +767,227 @@ Namespace Autodesk.AutoCAD.BoundaryRepresentation
             Public VB As New List(Of Vertex), VT As New List(Of Vertex)
         End Class
 
-        Private Sub BuildLump(l As Lump)
-            Dim cx = New Complex() With {._brep = Me, .Index = _complexes.Count + 1}
-            _complexes.Add(cx)
-            Dim sh = New Shell() With {._brep = Me, ._complex = cx}
-            cx.ShellList.Add(sh)
-            Dim axisW = l.Axis
-            Dim hW = (l.Z1 - l.Z0) * axisW.Length
+        ' ---- shared vertices and edges of one derivation ----
+        Private ReadOnly _vertexAt As New Dictionary(Of String, Vertex)
+        Private ReadOnly _edgeAt As New Dictionary(Of String, Edge)
+        Private _keyTol As Double = 0.000001
+        Private Function Key(p As Point3d) As String
+            Dim r = Function(x As Double) Math.Round(x / _keyTol).ToString(Globalization.CultureInfo.InvariantCulture)
+            Return r(p.X) & "," & r(p.Y) & "," & r(p.Z)
+        End Function
+        Private Function VertexAt(p As Point3d) As Vertex
+            Dim k = Key(p)
+            Dim v As Vertex = Nothing
+            If Not _vertexAt.TryGetValue(k, v) Then v = NewVertex(p) : _vertexAt(k) = v
+            Return v
+        End Function
+        Private Function EdgeFor(c As Curve3d) As Edge
+            Dim iv = c.GetInterval()
+            Dim v1 = VertexAt(c.StartPoint), v2 = VertexAt(c.EndPoint)
+            Dim km = Key(c.EvaluatePoint((iv.LowerBound + iv.UpperBound) / 2))
+            Dim k1 = Key(v1.Point), k2 = Key(v2.Point)
+            Dim k = If(String.CompareOrdinal(k1, k2) <= 0, k1 & "|" & k2, k2 & "|" & k1) & "|" & km
+            Dim e As Edge = Nothing
+            If Not _edgeAt.TryGetValue(k, e) Then e = NewEdge(c, v1, v2) : _edgeAt(k) = e
+            Return e
+        End Function
+
+        ''' <summary>Lumps on one axis are derived together, in the first one's frame: side faces of the same profile
+        ''' segment in stacked lumps join into one face, and at each height only the exposed parts of the lumps' ends
+        ''' become faces.</summary>
+        Private Sub BuildSolid(lumps As List(Of Lump))
+            If lumps.Count = 0 Then Return
+            Dim all = lumps.SelectMany(Function(l) l.WorldPoints()).ToList()
+            Dim ex As New Extents3d()
+            For Each p In all
+                ex.AddPoint(p)
+            Next
+            _keyTol = Math.Max(0.000000001, ex.MinPoint.DistanceTo(ex.MaxPoint) * 0.0000000001)
+            Dim groups As New List(Of List(Of Lump))
+            For Each l In lumps
+                Dim placed = False
+                For Each g In groups
+                    Dim inG = Solid3d.InFrameOf(g(0), l)
+                    If inG IsNot Nothing Then g.Add(inG) : placed = True : Exit For
+                Next
+                If Not placed Then groups.Add(New List(Of Lump) From {l.Clone()})
+            Next
+            For Each g In groups
+                BuildGroup(g)
+            Next
+        End Sub
+
+        Private Sub BuildGroup(g As List(Of Lump))
+            Dim l0 = g(0)
+            Dim frame = l0.Frame
+            Dim axisW = l0.Axis
             Dim axisN = axisW.GetNormal()
-            Dim mirror = l.Frame.Determinant < 0
-            Dim xyScale = Vector3d.XAxis.TransformBy(l.Frame).CrossProduct(Vector3d.YAxis.TransformBy(l.Frame)).Length
+            Dim zScale = axisW.Length
+            Dim mirror = frame.Determinant < 0
+            Dim xyScale = Vector3d.XAxis.TransformBy(frame).CrossProduct(Vector3d.YAxis.TransformBy(frame)).Length
+            Dim height0 = g.Max(Function(l) l.Z1) - g.Min(Function(l) l.Z0)
+            Dim tz = Math.Max(0.000000001, height0 * 0.000000001)
+            Dim W = Function(p As Point2d, z As Double) New Point3d(p.X, p.Y, z).TransformBy(frame)
 
-            ' bottom and top faces first, their loops are filled as the side faces are made
-            Dim pBottom = New Plane(l.ToWorld(Point2d.Origin, l.Z0), If(mirror, axisN, axisN.Negate()))
-            Dim pTop = New Plane(l.ToWorld(Point2d.Origin, l.Z1), If(mirror, axisN.Negate(), axisN))
-            Dim fb = NewFace(pBottom, True, sh, l, 0)
-            Dim ft = NewFace(pTop, True, sh, l, 1)
-            fb._area = l.Area2d * xyScale : ft._area = fb._area
+            ' bodies: lumps joined when stacked on each other with overlapping profiles
+            Dim comp = Enumerable.Range(0, g.Count).ToArray()
+            Dim find As Func(Of Integer, Integer) = Nothing
+            find = Function(i) If(comp(i) = i, i, find(comp(i)))
+            For i = 0 To g.Count - 1
+                For j = i + 1 To g.Count - 1
+                    Dim a = g(i), b = g(j)
+                    If Math.Abs(a.Z1 - b.Z0) < tz OrElse Math.Abs(b.Z1 - a.Z0) < tz Then
+                        If ProfileBoolean.Combine(a.Outer, a.Holes, b.Outer, b.Holes, ProfileOp.Intersection).Count > 0 Then comp(find(i)) = find(j)
+                    End If
+                Next
+            Next
+            Dim shells As New Dictionary(Of Integer, Shell)
+            Dim shellOf = Function(i As Integer) As Shell
+                              Dim r = find(i)
+                              Dim s As Shell = Nothing
+                              If Not shells.TryGetValue(r, s) Then
+                                  Dim cx = New Complex() With {._brep = Me, .Index = _complexes.Count + 1}
+                                  _complexes.Add(cx)
+                                  s = New Shell() With {._brep = Me, ._complex = cx}
+                                  cx.ShellList.Add(s)
+                                  shells(r) = s
+                              End If
+                              Return s
+                          End Function
 
-            Dim loops = New List(Of ProfileLoop) From {l.Outer}
-            loops.AddRange(l.Holes)
-            For li = 0 To loops.Count - 1
-                Dim lp = loops(li)
-                Dim isOuter = li = 0
-                Dim g As New LoopGeo()
-                If lp.IsCircle Then
-                    Dim cB = l.ToWorld(lp.Center, l.Z0), cT = l.ToWorld(lp.Center, l.Z1)
-                    Dim sB = l.ToWorld(New Point2d(lp.Center.X + lp.Radius, lp.Center.Y), l.Z0)
-                    Dim sT = l.ToWorld(New Point2d(lp.Center.X + lp.Radius, lp.Center.Y), l.Z1)
-                    Dim r = cB.DistanceTo(sB)
-                    Dim vb = NewVertex(sB), vt = NewVertex(sT)
-                    ' outer circles run counter-clockwise about the axis, holes clockwise
-                    Dim n = If(isOuter Xor mirror, axisN, axisN.Negate())
-                    Dim eb = NewEdge(New CircularArc3d(cB, n, cB.GetVectorTo(sB), r, 0, 2 * Math.PI), vb, vb)
-                    Dim et = NewEdge(New CircularArc3d(cT, n, cT.GetVectorTo(sT), r, 0, 2 * Math.PI), vt, vt)
-                    g.Bottom.Add(eb) : g.Top.Add(et) : g.VB.Add(vb) : g.VT.Add(vt)
-                    Dim cyl = New Cylinder(r, cB, axisN, cB.GetVectorTo(sB), New Interval(0, hW, 0.000000001), 0, 2 * Math.PI)
-                    Dim fs = NewFace(cyl, isOuter, sh, l, 2)
-                    fs._area = 2 * Math.PI * r * hW
-                    AddLoop(fs, LoopType.LoopWinding, {eb}, {vb})
-                    AddLoop(fs, LoopType.LoopWinding, {et}, {vt})
-                Else
-                    Dim n = lp.Pts.Count
-                    For i = 0 To n - 1
-                        g.VB.Add(NewVertex(l.ToWorld(lp.Pts(i), l.Z0)))
-                        g.VT.Add(NewVertex(l.ToWorld(lp.Pts(i), l.Z1)))
+            ' curves of a profile segment at a height
+            Dim segAt = Function(s As Seg2, z As Double) As Curve3d
+                            Dim a = W(s.P0, z), b = W(s.P1, z)
+                            If Not s.IsArc Then Return New LineSegment3d(a, b)
+                            Dim c = W(s.Center, z)
+                            Dim n = If((s.Sweep > 0) Xor mirror, axisN, axisN.Negate())
+                            Return New CircularArc3d(c, n, c.GetVectorTo(a), c.DistanceTo(a), 0, Math.Abs(s.Sweep))
+                        End Function
+            Dim circleAt = Function(lp As ProfileLoop, z As Double, ccw As Boolean) As Curve3d
+                               Dim c = W(lp.Center, z), s0 = W(New Point2d(lp.Center.X + lp.Radius, lp.Center.Y), z)
+                               Dim n = If(ccw Xor mirror, axisN, axisN.Negate())
+                               Return New CircularArc3d(c, n, c.GetVectorTo(s0), c.DistanceTo(s0), 0, 2 * Math.PI)
+                           End Function
+            Dim addLoopAt = Sub(f As Face, lp As ProfileLoop, z As Double, type As LoopType)
+                                If lp.IsCircle Then
+                                    Dim e = EdgeFor(circleAt(lp, z, lp Is Nothing OrElse type = LoopType.LoopExterior))
+                                    AddLoop(f, type, {e}, {e.Vertex1})
+                                    Return
+                                End If
+                                Dim es = ProfileBoolean.ToSegs(lp).Select(Function(s) EdgeFor(segAt(s, z))).ToList()
+                                Dim vs = ProfileBoolean.ToSegs(lp).Select(Function(s) VertexAt(W(s.P0, z))).ToList()
+                                AddLoop(f, type, es, vs)
+                            End Sub
+
+            ' ends: at each height the exposed part of the lumps ending there (up) or starting there (down)
+            Dim levels As New List(Of Double)
+            For Each l In g
+                For Each z In {l.Z0, l.Z1}
+                    If Not levels.Any(Function(x) Math.Abs(x - z) < tz) Then levels.Add(z)
+                Next
+            Next
+            For Each z In levels.OrderBy(Function(x) x)
+                For Each up In {False, True}
+                    For i = 0 To g.Count - 1
+                        Dim l = g(i)
+                        If Math.Abs(If(up, l.Z1, l.Z0) - z) >= tz Then Continue For
+                        Dim pieces = New List(Of Tuple(Of ProfileLoop, List(Of ProfileLoop))) From {Tuple.Create(l.Outer, l.Holes)}
+                        For Each o In g
+                            If o Is l OrElse Math.Abs(If(up, o.Z0, o.Z1) - z) >= tz Then Continue For
+                            pieces = pieces.SelectMany(Function(pc) ProfileBoolean.Combine(pc.Item1, pc.Item2, o.Outer, o.Holes, ProfileOp.Difference)).ToList()
+                        Next
+                        For Each pc In pieces
+                            Dim outward = If(up Xor mirror, axisN, axisN.Negate())
+                            Dim f = NewFace(New Plane(W(Point2d.Origin, z), outward), True, shellOf(i), New Lump With {.Frame = frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = z, .Z1 = z}, If(up, 1, 0))
+                            f._area = (Math.Abs(pc.Item1.SignedArea) - pc.Item2.Sum(Function(h) Math.Abs(h.SignedArea))) * xyScale
+                            addLoopAt(f, pc.Item1, z, LoopType.LoopExterior)
+                            For Each h In pc.Item2
+                                addLoopAt(f, h, z, LoopType.LoopInterior)
+                            Next
+                        Next
                     Next
-                    Dim verticals As New List(Of Edge)
-                    For i = 0 To n - 1
-                        verticals.Add(NewEdge(New LineSegment3d(g.VB(i).Point, g.VT(i).Point), g.VB(i), g.VT(i)))
+                Next
+            Next
+
+            ' sides: one face per profile segment, joined over stacked lumps
+            Dim sides As New Dictionary(Of String, List(Of Tuple(Of Double, Double, Integer, Object, Boolean)))
+            Dim order As New List(Of String)
+            For i = 0 To g.Count - 1
+                Dim l = g(i)
+                Dim loops = New List(Of ProfileLoop) From {l.Outer}
+                loops.AddRange(l.Holes)
+                For li = 0 To loops.Count - 1
+                    Dim lp = loops(li)
+                    Dim items As New List(Of Object)
+                    If lp.IsCircle Then
+                        items.Add(lp)
+                    Else
+                        items.AddRange(ProfileBoolean.ToSegs(lp))
+                    End If
+                    For Each it In items
+                        Dim k As String
+                        If TypeOf it Is ProfileLoop Then
+                            k = "C" & Key(W(lp.Center, 0)) & "|" & Math.Round(lp.Radius / _keyTol).ToString(Globalization.CultureInfo.InvariantCulture) & "|" & (li = 0).ToString()
+                        Else
+                            Dim s = DirectCast(it, Seg2)
+                            k = "S" & Key(W(s.P0, 0)) & "|" & Key(W(s.P1, 0)) & "|" & Key(W(s.PointAt(0.5), 0))
+                        End If
+                        If Not sides.ContainsKey(k) Then sides(k) = New List(Of Tuple(Of Double, Double, Integer, Object, Boolean)) : order.Add(k)
+                        sides(k).Add(Tuple.Create(l.Z0, l.Z1, i, it, li = 0))
                     Next
-                    For i = 0 To n - 1
-                        Dim j = (i + 1) Mod n
-                        Dim bl = lp.Bulges(i)
-                        Dim curB As Curve3d, curT As Curve3d, surf As Surface, orient As Boolean, area As Double
-                        If bl = 0 Then
-                            curB = New LineSegment3d(g.VB(i).Point, g.VB(j).Point)
-                            curT = New LineSegment3d(g.VT(i).Point, g.VT(j).Point)
-                            Dim d = g.VB(i).Point.GetVectorTo(g.VB(j).Point)
+                Next
+            Next
+            For Each k In order
+                Dim spans = sides(k).OrderBy(Function(t) t.Item1).ToList()
+                Dim merged As New List(Of Tuple(Of Double, Double, Integer, Object, Boolean))
+                For Each sp In spans
+                    If merged.Count > 0 AndAlso Math.Abs(merged.Last().Item2 - sp.Item1) < tz Then
+                        Dim m = merged.Last()
+                        merged(merged.Count - 1) = Tuple.Create(m.Item1, sp.Item2, m.Item3, m.Item4, m.Item5)
+                    Else
+                        merged.Add(sp)
+                    End If
+                Next
+                For Each sp In merged
+                    Dim zb = sp.Item1, zt = sp.Item2
+                    Dim hW = (zt - zb) * zScale
+                    Dim src = g(sp.Item3)
+                    If TypeOf sp.Item4 Is ProfileLoop Then
+                        Dim lp = DirectCast(sp.Item4, ProfileLoop)
+                        Dim isOuter = sp.Item5
+                        Dim eb = EdgeFor(circleAt(lp, zb, isOuter)), et = EdgeFor(circleAt(lp, zt, isOuter))
+                        Dim cB = W(lp.Center, zb)
+                        Dim r = cB.DistanceTo(eb.Vertex1.Point)
+                        Dim cyl = New Cylinder(r, cB, axisN, cB.GetVectorTo(eb.Vertex1.Point), New Interval(0, hW, 0.000000001), 0, 2 * Math.PI)
+                        Dim fs = NewFace(cyl, isOuter, shellOf(sp.Item3), src, 2)
+                        fs._area = 2 * Math.PI * r * hW
+                        AddLoop(fs, LoopType.LoopWinding, {eb}, {eb.Vertex1})
+                        AddLoop(fs, LoopType.LoopWinding, {et}, {et.Vertex1})
+                    Else
+                        Dim s = DirectCast(sp.Item4, Seg2)
+                        Dim curB = segAt(s, zb), curT = segAt(s, zt)
+                        Dim eB = EdgeFor(curB), eT = EdgeFor(curT)
+                        Dim vS = EdgeFor(New LineSegment3d(W(s.P0, zb), W(s.P0, zt))), vE = EdgeFor(New LineSegment3d(W(s.P1, zb), W(s.P1, zt)))
+                        Dim surf As Surface, orient As Boolean, area As Double
+                        If Not s.IsArc Then
+                            Dim d = W(s.P0, zb).GetVectorTo(W(s.P1, zb))
                             Dim outward = d.CrossProduct(axisN).GetNormal()
                             If mirror Then outward = outward.Negate()
-                            surf = New Plane(g.VB(i).Point, outward) : orient = True
+                            surf = New Plane(W(s.P0, zb), outward) : orient = True
                             area = d.Length * hW
                         Else
-                            Dim a2 = New CircularArc2d(lp.Pts(i), lp.Pts(j), bl, False)
-                            Dim aB = l.ToWorld(a2.Center, l.Z0), aT = l.ToWorld(a2.Center, l.Z1)
-                            Dim r = aB.DistanceTo(g.VB(i).Point)
-                            Dim sweep = 4 * Math.Atan(Math.Abs(bl))
-                            Dim n3 = If((bl > 0) Xor mirror, axisN, axisN.Negate())
-                            curB = New CircularArc3d(aB, n3, aB.GetVectorTo(g.VB(i).Point), r, 0, sweep)
-                            curT = New CircularArc3d(aT, n3, aT.GetVectorTo(g.VT(i).Point), r, 0, sweep)
-                            Dim refV = aB.GetVectorTo(If(bl > 0, g.VB(i).Point, g.VB(j).Point))
-                            surf = New Cylinder(r, aB, axisN, refV, New Interval(0, hW, 0.000000001), 0, sweep)
-                            orient = bl > 0
-                            area = r * sweep * hW
+                            Dim aB = W(s.Center, zb)
+                            Dim r = aB.DistanceTo(W(s.P0, zb))
+                            Dim refV = aB.GetVectorTo(If(s.Sweep > 0, W(s.P0, zb), W(s.P1, zb)))
+                            surf = New Cylinder(r, aB, axisN, refV, New Interval(0, hW, 0.000000001), 0, Math.Abs(s.Sweep))
+                            orient = s.Sweep > 0
+                            area = r * Math.Abs(s.Sweep) * hW
                         End If
-                        Dim eB = NewEdge(curB, g.VB(i), g.VB(j)), eT = NewEdge(curT, g.VT(i), g.VT(j))
-                        g.Bottom.Add(eB) : g.Top.Add(eT)
-                        Dim fs = NewFace(surf, orient, sh, l, 2)
+                        Dim fs = NewFace(surf, orient, shellOf(sp.Item3), src, 2)
                         fs._area = area
-                        AddLoop(fs, LoopType.LoopExterior, {eB, verticals(j), eT, verticals(i)}, {g.VB(i), g.VB(j), g.VT(j), g.VT(i)})
-                    Next
-                End If
-                Dim t = If(isOuter, LoopType.LoopExterior, LoopType.LoopInterior)
-                AddLoop(fb, t, g.Bottom, g.VB)
-                AddLoop(ft, t, g.Top, g.VT)
+                        AddLoop(fs, LoopType.LoopExterior, {eB, vE, eT, vS}, {VertexAt(W(s.P0, zb)), VertexAt(W(s.P1, zb)), VertexAt(W(s.P1, zt)), VertexAt(W(s.P0, zt))})
+                    End If
+                Next
             Next
         End Sub
 

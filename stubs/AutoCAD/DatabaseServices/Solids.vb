@@ -459,7 +459,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ' ---------------- booleans and slices ----------------
 
         ''' <summary>Lumps of other in this lump's frame: same axis, with their Z range; Nothing if the axes differ.</summary>
-        Private Shared Function InFrameOf(target As Lump, other As Lump) As Lump
+        Friend Shared Function InFrameOf(target As Lump, other As Lump) As Lump
             If Not target.Axis.IsParallelTo(other.Axis, New Tolerance(0.000001, 0.000001)) Then Return Nothing
             Dim toLocal = target.Frame.Inverse() * other.Frame
             Dim r = other.Clone()
