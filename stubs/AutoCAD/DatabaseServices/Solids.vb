@@ -135,15 +135,49 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return Vector3d.ZAxis.TransformBy(Frame)
             End Get
         End Property
+        ''' <summary>Points whose box is the lump's world extents: vertices plus the extreme points of arcs and circles.</summary>
         Public Function WorldPoints() As List(Of Point3d)
             Dim r As New List(Of Point3d)
             For Each lp In {Outer}.Concat(Holes)
-                For Each p In lp.Sample()
-                    r.Add(ToWorld(p, Z0)) : r.Add(ToWorld(p, Z1))
+                For Each z In {Z0, Z1}
+                    If lp.IsCircle Then
+                        AddArcExtremes(r, lp.Center, New Point2d(lp.Center.X + lp.Radius, lp.Center.Y), 2 * Math.PI, z)
+                        Continue For
+                    End If
+                    Dim n = lp.Pts.Count
+                    For i = 0 To n - 1
+                        r.Add(ToWorld(lp.Pts(i), z))
+                        If lp.Bulges(i) <> 0 Then
+                            Dim s = New Seg2(lp.Pts(i), lp.Pts((i + 1) Mod n), lp.Bulges(i))
+                            AddArcExtremes(r, s.Center, lp.Pts(i), s.Sweep, z)
+                        End If
+                    Next
                 Next
             Next
             Return r
         End Function
+        Private Sub AddArcExtremes(r As List(Of Point3d), c2 As Point2d, start2 As Point2d, sweep As Double, z As Double)
+            Dim c = ToWorld(c2, z)
+            Dim u = c.GetVectorTo(ToWorld(start2, z))
+            Dim rad = New Vector2d(start2.X - c2.X, start2.Y - c2.Y)
+            Dim v = c.GetVectorTo(ToWorld(c2 + New Vector2d(-rad.Y, rad.X), z))
+            If sweep < 0 Then v = v.Negate()
+            Dim total = Math.Abs(sweep)
+            r.Add(c + u * Math.Cos(total) + v * Math.Sin(total))
+            For k = 0 To 2
+                Dim th = Math.Atan2(v(k), u(k))
+                For Each t In {th, th + Math.PI}
+                    Dim a = t
+                    While a < 0
+                        a += 2 * Math.PI
+                    End While
+                    While a >= 2 * Math.PI
+                        a -= 2 * Math.PI
+                    End While
+                    If a <= total + 0.000000001 Then r.Add(c + u * Math.Cos(a) + v * Math.Sin(a))
+                Next
+            Next
+        End Sub
         ''' <summary>Area moments about the 2D centroid: A, cx, cy, Sxx=∫x², Syy=∫y², Sxy=∫xy (holes subtracted).</summary>
         Public Function AreaMoments() As Double()
             Dim A = 0.0, Mx = 0.0, My = 0.0, Ixx = 0.0, Iyy = 0.0, Ixy = 0.0
