@@ -585,6 +585,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Next
                     Lumps = result
             End Select
+            Coalesce()
             solid.Lumps.Clear()
         End Sub
         Private Shared Function SubtractLump(l As Lump, o As Lump) As List(Of Lump)
@@ -665,9 +666,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Slice not supported by this stand-in.")
             Next
             Lumps = keep
+            Coalesce()
             If Not getNegHalfToo Then Return Nothing
             Dim r = New Solid3d() With {.LayerId = LayerId, .Color = Color}
             r.Lumps = neg
+            r.Coalesce()
             Return r
         End Function
         Public Sub Slice(pl As Plane)
@@ -676,11 +679,59 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function Slice(surface As Entity, getNegHalfToo As Boolean) As Solid3d
             Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Slice by a surface is not supported by this stand-in.")
         End Function
-        ''' <summary>Each lump becomes its own solid.</summary>
+        ''' <summary>Stacked lumps (one on the other, profiles overlapping) belong to one body.</summary>
+        Friend Shared Function Connected(a As Lump, b As Lump) As Boolean
+            Dim ob = InFrameOf(a, b)
+            If ob Is Nothing Then Return Not Disjoint(a, b)
+            Dim tz = Math.Max(0.000000001, Math.Max(a.Z1 - a.Z0, ob.Z1 - ob.Z0) * 0.000000001)
+            If Math.Abs(a.Z1 - ob.Z0) < tz OrElse Math.Abs(ob.Z1 - a.Z0) < tz Then
+                Return ProfileBoolean.Combine(a.Outer, a.Holes, ob.Outer, ob.Holes, ProfileOp.Intersection).Count > 0
+            End If
+            If a.Z1 <= ob.Z0 + tz OrElse ob.Z1 <= a.Z0 + tz Then Return False
+            Return ProfileBoolean.Combine(a.Outer, a.Holes, ob.Outer, ob.Holes, ProfileOp.Intersection).Count > 0
+        End Function
+        Friend Shared Function Bodies(lumps As List(Of Lump)) As List(Of List(Of Lump))
+            Dim comp = Enumerable.Range(0, lumps.Count).ToArray()
+            Dim find As Func(Of Integer, Integer) = Nothing
+            find = Function(i) If(comp(i) = i, i, find(comp(i)))
+            For i = 0 To lumps.Count - 1
+                For j = i + 1 To lumps.Count - 1
+                    If find(i) <> find(j) AndAlso Connected(lumps(i), lumps(j)) Then comp(find(i)) = find(j)
+                Next
+            Next
+            Return Enumerable.Range(0, lumps.Count).GroupBy(Function(i) find(i)).Select(Function(grp) grp.Select(Function(i) lumps(i)).ToList()).ToList()
+        End Function
+        ''' <summary>Joins stacked lumps that have the same profile into one.</summary>
+        Private Sub Coalesce()
+            Dim changed = True
+            While changed
+                changed = False
+                For i = 0 To Lumps.Count - 1
+                    For j = 0 To Lumps.Count - 1
+                        If i = j Then Continue For
+                        Dim a = Lumps(i)
+                        Dim b = InFrameOf(a, Lumps(j))
+                        If b Is Nothing Then Continue For
+                        Dim tz = Math.Max(0.000000001, (a.Z1 - a.Z0) * 0.000000001)
+                        If Math.Abs(a.Z1 - b.Z0) >= tz Then Continue For
+                        If ProfileBoolean.Combine(a.Outer, a.Holes, b.Outer, b.Holes, ProfileOp.Difference).Count > 0 Then Continue For
+                        If ProfileBoolean.Combine(b.Outer, b.Holes, a.Outer, a.Holes, ProfileOp.Difference).Count > 0 Then Continue For
+                        Dim m = a.Clone() : m.Z1 = b.Z1
+                        Lumps(i) = m
+                        Lumps.RemoveAt(j)
+                        changed = True
+                        Exit For
+                    Next
+                    If changed Then Exit For
+                Next
+            End While
+        End Sub
+        ''' <summary>Each separate body becomes its own solid.</summary>
         Public Function SeparateBody() As Solid3d()
-            If Lumps.Count <= 1 Then Return New Solid3d() {}
-            Dim rest = Lumps.Skip(1).Select(Function(l) New Solid3d() With {.Lumps = New List(Of Lump) From {l}, .LayerId = LayerId, .Color = Color}).ToArray()
-            Lumps = New List(Of Lump) From {Lumps(0)}
+            Dim bodies = Solid3d.Bodies(Lumps)
+            If bodies.Count <= 1 Then Return New Solid3d() {}
+            Dim rest = bodies.Skip(1).Select(Function(b) New Solid3d() With {.Lumps = b, .LayerId = LayerId, .Color = Color}).ToArray()
+            Lumps = bodies(0)
             Return rest
         End Function
         Public Sub CleanBody()
