@@ -82,7 +82,7 @@ Partial Public Class clsInterface
                 LockedList = AutomationDB.sp_JobRecord_SelectRow_and_Lock(psJobGUID, objCommonSettings.SystemName).ToList
                 If LockedList.Count = 0 Then
                     LockedList = Nothing
-                    LockedList = AutomationDB.sp_JobRecord_SelectRow(psJobGUID).ToList
+                    LockedList = AutomationDB.sp_JobRecord_SelectRow(psJobGUID, System.Data.Entity.Core.Objects.MergeOption.OverwriteChanges).ToList
                     ' Both flags set to True mark the loaded job and its parts as read-only. The
                     ' flags change only on the managed-locking path, so with locking off they keep
                     ' whatever value they had.

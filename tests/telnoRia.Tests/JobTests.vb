@@ -1,0 +1,99 @@
+Imports MySqlConnector
+Imports telnoRia
+Imports Xunit
+
+<Collection("Database")>
+Public Class JobTests
+
+    Private ReadOnly Db As DatabaseFixture
+
+    Public Sub New(fixture As DatabaseFixture)
+        Db = fixture
+    End Sub
+
+    ''' <summary>A job with three parts numbered 5, 2, 9 and two dynamic variables.</summary>
+    Private Function NewJob(name As String) As String
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = name}
+        Assert.True(Db.Data.Job_Function_InsertNewJobRecord(job).ReturnStatus)
+        For Each p In {(5L, "Side"), (2L, "Top"), (9L, "Back")}
+            Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID,
+                .PartName = p.Item2, .PassedPartName = p.Item2, .PartNum = p.Item1, .PartMaterial = "PLY", .XDim = "30", .YDim = "20", .ZDim = "0.75", .Qty = "1"})
+        Next
+        For Each v In {("WIDTH", "30"), ("DEPTH", "24")}
+            Db.Data.DynVar_Functions_Insert_New_DynVar(New DynVar With {.DynGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID, .DynVarName = v.Item1, .VarValue = v.Item2})
+        Next
+        Db.Errors.AssertNone()
+        Return job.JobGUID
+    End Function
+
+    <Fact>
+    Public Sub CreatesAJobAndLoadsItWithItsParts()
+        Dim guid = NewJob(Db.RunTag & " kitchen")
+        Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(guid, False).ReturnStatus)
+        Assert.Equal(Db.RunTag & " kitchen", Db.Data.Container_JobRecord.JobName)
+        ' Parts come in PartNum order and are renumbered from 1.
+        Assert.Equal({"Top", "Side", "Back"}, Db.Data.Entity_List_PartRecord.Select(Function(p) p.PartName).ToArray())
+        Assert.Equal({1L, 2L, 3L}, Db.Data.Entity_List_PartRecord.Select(Function(p) p.PartNum).ToArray())
+        Assert.Equal({"DEPTH", "WIDTH"}, Db.Data.Entity_List_DynamicVariables.Select(Function(v) v.DynVarName).OrderBy(Function(n) n).ToArray())
+        Assert.True(Db.Data.DynVar_Functions_DoesVarExistByJobAndName(guid, "WIDTH").ReturnValueBoolean)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub AnUnknownJobIsNotLoaded()
+        Assert.False(Db.Data.Job_Function_GetJobRecordAndAllChildRecords("{" & Guid.NewGuid().ToString() & "}", False).ReturnStatus)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub LocksAJobAndOpensItReadOnlyWhileAnotherStationHoldsIt()
+        Dim guid = NewJob(Db.RunTag & " bath")
+        Dim locked As New List(Of String), unlocked As Integer = 0
+        Dim onLocked As clsInterface.JobLockedEventHandler = Sub(info) locked.Add(info.LockedBy)
+        Dim onUnlocked As clsInterface.JobUnlockedEventHandler = Sub() unlocked += 1
+        AddHandler Db.Data.JobLocked, onLocked
+        AddHandler Db.Data.JobUnlocked, onUnlocked
+        Dim managed = Db.Data.SysDef.ManagedRecordLocking
+        Db.Data.SysDef.ManagedRecordLocking = True
+        Try
+            ' This station takes the lock.
+            Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(guid, True).ReturnStatus)
+            Assert.Equal(1, unlocked)
+            Assert.Equal(Environment.MachineName, Db.Data.Container_JobRecord.LockedBy)
+            Assert.False(Db.Data.EntityRecordLockStatus.JobRecord)
+
+            ' Another station holds it: the job opens read-only and JobLocked names the holder.
+            HoldLock(guid, "OTHER-STATION")
+            Assert.Contains(guid, Db.Data.ReturnLockedJobs())
+            Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(guid, True).ReturnStatus)
+            Assert.Equal({"OTHER-STATION"}, locked.ToArray())
+            Assert.True(Db.Data.EntityRecordLockStatus.JobRecord)
+
+            ' Breaking that lock lets this station have the job again.
+            Assert.True(Db.Data.Job_Function_Clear_Specific_Lock(guid).ReturnStatus)
+            Assert.DoesNotContain(guid, Db.Data.ReturnLockedJobs())
+            Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(guid, True).ReturnStatus)
+            Assert.Equal(2, unlocked)
+        Finally
+            Db.Data.SysDef.ManagedRecordLocking = managed
+            RemoveHandler Db.Data.JobLocked, onLocked
+            RemoveHandler Db.Data.JobUnlocked, onUnlocked
+            Db.Data.ClearMyLocks()
+        End Try
+        Db.Errors.AssertNone()
+    End Sub
+
+    ''' <summary>What another station's lock leaves in the job row.</summary>
+    Private Shared Sub HoldLock(jobGuid As String, station As String)
+        Dim connection = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", DatabaseFixture.ConnectionName, ""))
+        Using conn As New MySqlConnection(connection)
+            conn.Open()
+            Using cmd As New MySqlCommand("UPDATE JobRecord SET RecordLocked = 1, LockedBy = @station WHERE JobGUID = @job", conn)
+                cmd.Parameters.AddWithValue("@station", station)
+                cmd.Parameters.AddWithValue("@job", jobGuid)
+                Assert.Equal(1, cmd.ExecuteNonQuery())
+            End Using
+        End Using
+    End Sub
+
+End Class
