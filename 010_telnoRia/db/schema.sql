@@ -1207,6 +1207,11 @@ CREATE PROCEDURE `sp_TagVars_GetByPartGUID`(IN p_PartGUID LONGTEXT)
 BEGIN
   SELECT * FROM `TagVar` WHERE `PartGUId` = p_PartGUID ORDER BY `SortID`;
 END//
+DROP PROCEDURE IF EXISTS `sp_TagVars_GetByPartGUIDAndVarName`//
+CREATE PROCEDURE `sp_TagVars_GetByPartGUIDAndVarName`(IN p_PartGUID LONGTEXT, IN p_VarName LONGTEXT)
+BEGIN
+  SELECT * FROM `TagVar` WHERE `PartGUId` = p_PartGUID AND `VarName` = p_VarName ORDER BY `SortID`;
+END//
 DROP PROCEDURE IF EXISTS `spInsertLabelConfiguration`//
 CREATE PROCEDURE `spInsertLabelConfiguration`(IN p_PrimGUID LONGTEXT, IN p_SingleLabelEnabled TINYINT(1), IN p_SheetLabelEnabled TINYINT(1), IN p_PartLabelEnabled TINYINT(1), IN p_JobLabelEnabled TINYINT(1), IN p_NcCodeLabelEnabled TINYINT(1), IN p_ScrapLabelEnabled TINYINT(1), IN p_MaterialLabelEnabled TINYINT(1), IN p_BorderEnabled TINYINT(1), IN p_LabelImage TINYINT(1), IN p_LabelImageDPI INT, IN p_LabelPrint TINYINT(1), IN p_LabelPrinter LONGTEXT, IN p_LabelPrinterResolution LONGTEXT, IN p_SheetLabelTemplate LONGTEXT, IN p_NCCodeLabelTemplate LONGTEXT, IN p_MaterialLabelTemplate LONGTEXT, IN p_JobLabelTemplate LONGTEXT, IN p_ScrapLabelTemplate LONGTEXT, IN p_PartLabelTemplate LONGTEXT, IN p_PartLabelNamingScheme LONGTEXT, IN p_ImageFormat LONGTEXT, IN p_Name LONGTEXT, IN p_NCCodeLabelEnabled_2 TINYINT(1))
 BEGIN

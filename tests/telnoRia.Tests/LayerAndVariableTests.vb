@@ -1,0 +1,73 @@
+Imports telnoRia
+Imports Xunit
+
+<Collection("Database")>
+Public Class LayerAndVariableTests
+
+    Private ReadOnly Db As DatabaseFixture
+
+    Public Sub New(fixture As DatabaseFixture)
+        Db = fixture
+    End Sub
+
+    Private Function NewGuid() As String
+        Return Guid.NewGuid().ToString("B")
+    End Function
+
+    <Fact>
+    Public Sub StoresAndReloadsTheLayerLists()
+        For Each p In {(2L, "CUT"), (1L, "PROFILE")}
+            Db.Data.InsertNewOutsideLayer(New OutsideLayer With {.OutsideLayerGUID = NewGuid(), .LayerName = Db.RunTag & p.Item2, .Priority = p.Item1})
+            Db.Data.InsertNewInsideLayer(New InsideLayer With {.InsideLayerGUID = NewGuid(), .LayerName = Db.RunTag & p.Item2, .Priority = p.Item1})
+        Next
+        Db.Data.InsertNewExcludedeLayer(New ExcLayer With {.ExcLayerGUID = NewGuid(), .LayerName = Db.RunTag & "DIM"})
+        Db.Errors.AssertNone()
+
+        Assert.True(Db.Data.Ancillary_List_Functions_LoadOutsideLayers().ReturnStatus)
+        Assert.True(Db.Data.Ancillary_List_Functions_LoadInsideLayers().ReturnStatus)
+        Assert.True(Db.Data.Ancillary_List_Functions_LoadExcludeLayers().ReturnStatus)
+        ' Outside and inside layers come by priority.
+        Assert.Equal({Db.RunTag & "PROFILE", Db.RunTag & "CUT"}, Db.Data.Entity_List_OutsideLayers.Select(Function(l) l.LayerName).Where(Function(n) n.StartsWith(Db.RunTag)).ToArray())
+        Assert.Equal({Db.RunTag & "PROFILE", Db.RunTag & "CUT"}, Db.Data.Entity_List_InsideLayers.Select(Function(l) l.LayerName).Where(Function(n) n.StartsWith(Db.RunTag)).ToArray())
+        Assert.Single(Db.Data.Entity_List_ExcludeLayers.Where(Function(l) l.LayerName = Db.RunTag & "DIM"))
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub ALayerStoredTwiceIsReportedAndKeptOnce()
+        Dim layer As New ExcLayer With {.ExcLayerGUID = NewGuid(), .LayerName = Db.RunTag & "TWICE"}
+        Db.Data.InsertNewExcludedeLayer(layer)
+        Db.Data.InsertNewExcludedeLayer(layer)
+        Assert.Contains("InsertNewExcludedeLayer", Db.Errors.TakeAll())
+        Db.Data.Ancillary_List_Functions_LoadExcludeLayers()
+        Assert.Single(Db.Data.Entity_List_ExcludeLayers.Where(Function(l) l.LayerName = layer.LayerName))
+    End Sub
+
+    <Fact>
+    Public Sub StoresTaggedVariablesOfAPart()
+        Dim part = NewGuid()
+        For Each v In {("EDGE", "1", ""), ("GRAIN", "H", ""), ("AREA", "600", "X*Y")}
+            Db.Data.TagVar_Functions_InsertNewTaggedVar(New TagVar With {.TaggedVarGUID = NewGuid(), .PartGUId = part, .VarName = v.Item1, .VarValue = v.Item2, .VarFormula = v.Item3})
+        Next
+        Dim vars = Db.Data.TagVar_Functions_GetTaggedVarsByPart(part)
+        Assert.Equal({"AREA", "EDGE", "GRAIN"}, vars.Select(Function(v) v.VarName).OrderBy(Function(n) n).ToArray())
+        Assert.Equal("X*Y", vars.First(Function(v) v.VarName = "AREA").VarFormula)
+        Assert.True(Db.Data.TagVar_Functions_GetVarsByPartAndName(part, "GRAIN").ReturnValueBoolean)
+        Assert.False(Db.Data.TagVar_Functions_GetVarsByPartAndName(part, "COLOR").ReturnValueBoolean)
+        Assert.Empty(Db.Data.TagVar_Functions_GetTaggedVarsByPart(NewGuid()))
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub DynamicVariablesAreFoundByJobAndName()
+        Dim job = NewGuid()
+        For Each v In {("WIDTH", "30"), ("HEIGHT", "34.5")}
+            Db.Data.DynVar_Functions_Insert_New_DynVar(New DynVar With {.DynGUID = NewGuid(), .JobGUID = job, .DynVarName = v.Item1, .VarValue = v.Item2})
+        Next
+        Assert.Equal({"30", "34.5"}, Db.Data.DynVar_Functions_GetDynVarsByJobGUID(job).Select(Function(v) v.VarValue).OrderBy(Function(x) x).ToArray())
+        Assert.True(Db.Data.DynVar_Functions_DoesVarExistByJobAndName(job, "HEIGHT").ReturnValueBoolean)
+        Assert.False(Db.Data.DynVar_Functions_DoesVarExistByJobAndName(job, "COLOR").ReturnValueBoolean)
+        Db.Errors.AssertNone()
+    End Sub
+
+End Class
