@@ -1213,9 +1213,9 @@ BEGIN
   SELECT * FROM `TagVar` WHERE `PartGUId` = p_PartGUID AND `VarName` = p_VarName ORDER BY `SortID`;
 END//
 DROP PROCEDURE IF EXISTS `spInsertLabelConfiguration`//
-CREATE PROCEDURE `spInsertLabelConfiguration`(IN p_PrimGUID LONGTEXT, IN p_SingleLabelEnabled TINYINT(1), IN p_SheetLabelEnabled TINYINT(1), IN p_PartLabelEnabled TINYINT(1), IN p_JobLabelEnabled TINYINT(1), IN p_NcCodeLabelEnabled TINYINT(1), IN p_ScrapLabelEnabled TINYINT(1), IN p_MaterialLabelEnabled TINYINT(1), IN p_BorderEnabled TINYINT(1), IN p_LabelImage TINYINT(1), IN p_LabelImageDPI INT, IN p_LabelPrint TINYINT(1), IN p_LabelPrinter LONGTEXT, IN p_LabelPrinterResolution LONGTEXT, IN p_SheetLabelTemplate LONGTEXT, IN p_NCCodeLabelTemplate LONGTEXT, IN p_MaterialLabelTemplate LONGTEXT, IN p_JobLabelTemplate LONGTEXT, IN p_ScrapLabelTemplate LONGTEXT, IN p_PartLabelTemplate LONGTEXT, IN p_PartLabelNamingScheme LONGTEXT, IN p_ImageFormat LONGTEXT, IN p_Name LONGTEXT, IN p_NCCodeLabelEnabled_2 TINYINT(1))
+CREATE PROCEDURE `spInsertLabelConfiguration`(IN p_PrimGUID LONGTEXT, IN p_SingleLabelEnabled TINYINT(1), IN p_SheetLabelEnabled TINYINT(1), IN p_PartLabelEnabled TINYINT(1), IN p_JobLabelEnabled TINYINT(1), IN p_NcCodeLabelEnabled TINYINT(1), IN p_ScrapLabelEnabled TINYINT(1), IN p_MaterialLabelEnabled TINYINT(1), IN p_BorderEnabled TINYINT(1), IN p_LabelImage TINYINT(1), IN p_LabelImageDPI INT, IN p_LabelPrint TINYINT(1), IN p_LabelPrinter LONGTEXT, IN p_LabelPrinterResolution LONGTEXT, IN p_SheetLabelTemplate LONGTEXT, IN p_NCCodeLabelTemplate LONGTEXT, IN p_MaterialLabelTemplate LONGTEXT, IN p_JobLabelTemplate LONGTEXT, IN p_ScrapLabelTemplate LONGTEXT, IN p_PartLabelTemplate LONGTEXT, IN p_PartLabelNamingScheme LONGTEXT, IN p_ImageFormat LONGTEXT, IN p_Name LONGTEXT)
 BEGIN
-  INSERT INTO `LabelConfiguration` (`PrimGUID`, `SingleLabelEnabled`, `SheetLabelEnabled`, `PartLabelEnabled`, `JobLabelEnabled`, `NcCodeLabelEnabled`, `ScrapLabelEnabled`, `MaterialLabelEnabled`, `BorderEnabled`, `LabelImage`, `LabelImageDPI`, `LabelPrint`, `LabelPrinter`, `LabelPrinterResolution`, `SheetLabelTemplate`, `NCCodeLabelTemplate`, `MaterialLabelTemplate`, `JobLabelTemplate`, `ScrapLabelTemplate`, `PartLabelTemplate`, `PartLabelNamingScheme`, `ImageFormat`, `Name`) VALUES (p_PrimGUID, COALESCE(p_SingleLabelEnabled, 0), COALESCE(p_SheetLabelEnabled, 0), COALESCE(p_PartLabelEnabled, 0), COALESCE(p_JobLabelEnabled, 0), COALESCE(COALESCE(p_NcCodeLabelEnabled, p_NCCodeLabelEnabled_2), 0), COALESCE(p_ScrapLabelEnabled, 0), COALESCE(p_MaterialLabelEnabled, 0), COALESCE(p_BorderEnabled, 0), COALESCE(p_LabelImage, 0), COALESCE(p_LabelImageDPI, 0), COALESCE(p_LabelPrint, 0), p_LabelPrinter, p_LabelPrinterResolution, p_SheetLabelTemplate, p_NCCodeLabelTemplate, p_MaterialLabelTemplate, p_JobLabelTemplate, p_ScrapLabelTemplate, p_PartLabelTemplate, p_PartLabelNamingScheme, p_ImageFormat, p_Name);
+  INSERT INTO `LabelConfiguration` (`PrimGUID`, `SingleLabelEnabled`, `SheetLabelEnabled`, `PartLabelEnabled`, `JobLabelEnabled`, `NcCodeLabelEnabled`, `ScrapLabelEnabled`, `MaterialLabelEnabled`, `BorderEnabled`, `LabelImage`, `LabelImageDPI`, `LabelPrint`, `LabelPrinter`, `LabelPrinterResolution`, `SheetLabelTemplate`, `NCCodeLabelTemplate`, `MaterialLabelTemplate`, `JobLabelTemplate`, `ScrapLabelTemplate`, `PartLabelTemplate`, `PartLabelNamingScheme`, `ImageFormat`, `Name`) VALUES (p_PrimGUID, COALESCE(p_SingleLabelEnabled, 0), COALESCE(p_SheetLabelEnabled, 0), COALESCE(p_PartLabelEnabled, 0), COALESCE(p_JobLabelEnabled, 0), COALESCE(p_NcCodeLabelEnabled, 0), COALESCE(p_ScrapLabelEnabled, 0), COALESCE(p_MaterialLabelEnabled, 0), COALESCE(p_BorderEnabled, 0), COALESCE(p_LabelImage, 0), COALESCE(p_LabelImageDPI, 0), COALESCE(p_LabelPrint, 0), p_LabelPrinter, p_LabelPrinterResolution, p_SheetLabelTemplate, p_NCCodeLabelTemplate, p_MaterialLabelTemplate, p_JobLabelTemplate, p_ScrapLabelTemplate, p_PartLabelTemplate, p_PartLabelNamingScheme, p_ImageFormat, p_Name);
 END//
 DROP PROCEDURE IF EXISTS `spGetLabelConfigurations`//
 CREATE PROCEDURE `spGetLabelConfigurations`()
@@ -1240,6 +1240,31 @@ END//
 DROP PROCEDURE IF EXISTS `sp_XREF_SelectConfigsByJobGUID`//
 CREATE PROCEDURE `sp_XREF_SelectConfigsByJobGUID`(IN p_JobGUID LONGTEXT)
 BEGIN
-  SELECT c.* FROM `LabelConfiguration` c JOIN `XREF_JobRecord_LabelConfiguration` x ON x.`ConfigGUID` = c.`PrimGUID` WHERE x.`JobGUID` = p_JobGUID AND x.`Active` = 1 ORDER BY c.`Name`;
+  SELECT c.* FROM `LabelConfiguration` c JOIN `XREF_JobRecord_LabelConfiguration` x ON x.`ConfigGUID` = c.`PrimGUID` WHERE x.`JobGUID` = p_JobGUID ORDER BY c.`Name`;
+END//
+DROP PROCEDURE IF EXISTS `sp_XREF_SelectAssocByConfigGUID`//
+CREATE PROCEDURE `sp_XREF_SelectAssocByConfigGUID`(IN p_ConfigGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `XREF_JobRecord_LabelConfiguration` WHERE `ConfigGUID` = p_ConfigGUID;
+END//
+DROP PROCEDURE IF EXISTS `spUpdateLabelConfiguration`//
+CREATE PROCEDURE `spUpdateLabelConfiguration`(IN p_PrimGUID LONGTEXT, IN p_SingleLabelEnabled TINYINT(1), IN p_SheetLabelEnabled TINYINT(1), IN p_PartLabelEnabled TINYINT(1), IN p_JobLabelEnabled TINYINT(1), IN p_NcCodeLabelEnabled TINYINT(1), IN p_ScrapLabelEnabled TINYINT(1), IN p_MaterialLabelEnabled TINYINT(1), IN p_BorderEnabled TINYINT(1), IN p_LabelImage TINYINT(1), IN p_LabelImageDPI INT, IN p_LabelPrint TINYINT(1), IN p_LabelPrinter LONGTEXT, IN p_LabelPrinterResolution LONGTEXT, IN p_SheetLabelTemplate LONGTEXT, IN p_NCCodeLabelTemplate LONGTEXT, IN p_MaterialLabelTemplate LONGTEXT, IN p_JobLabelTemplate LONGTEXT, IN p_ScrapLabelTemplate LONGTEXT, IN p_PartLabelTemplate LONGTEXT, IN p_PartLabelNamingScheme LONGTEXT, IN p_ImageFormat LONGTEXT, IN p_Name LONGTEXT)
+BEGIN
+  UPDATE `LabelConfiguration` SET `SingleLabelEnabled` = COALESCE(p_SingleLabelEnabled, 0), `SheetLabelEnabled` = COALESCE(p_SheetLabelEnabled, 0), `PartLabelEnabled` = COALESCE(p_PartLabelEnabled, 0), `JobLabelEnabled` = COALESCE(p_JobLabelEnabled, 0), `NcCodeLabelEnabled` = COALESCE(p_NcCodeLabelEnabled, 0), `ScrapLabelEnabled` = COALESCE(p_ScrapLabelEnabled, 0), `MaterialLabelEnabled` = COALESCE(p_MaterialLabelEnabled, 0), `BorderEnabled` = COALESCE(p_BorderEnabled, 0), `LabelImage` = COALESCE(p_LabelImage, 0), `LabelImageDPI` = COALESCE(p_LabelImageDPI, 0), `LabelPrint` = COALESCE(p_LabelPrint, 0), `LabelPrinter` = p_LabelPrinter, `LabelPrinterResolution` = p_LabelPrinterResolution, `SheetLabelTemplate` = p_SheetLabelTemplate, `NCCodeLabelTemplate` = p_NCCodeLabelTemplate, `MaterialLabelTemplate` = p_MaterialLabelTemplate, `JobLabelTemplate` = p_JobLabelTemplate, `ScrapLabelTemplate` = p_ScrapLabelTemplate, `PartLabelTemplate` = p_PartLabelTemplate, `PartLabelNamingScheme` = p_PartLabelNamingScheme, `ImageFormat` = p_ImageFormat, `Name` = p_Name WHERE `PrimGUID` = p_PrimGUID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteLabelConfiguration`//
+CREATE PROCEDURE `spDeleteLabelConfiguration`(IN p_primGUID LONGTEXT)
+BEGIN
+  DELETE FROM `LabelConfiguration` WHERE `PrimGUID` = p_primGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_LabelConfiguration_GetConfigByConfigGUID`//
+CREATE PROCEDURE `sp_LabelConfiguration_GetConfigByConfigGUID`(IN p_PrimGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `LabelConfiguration` WHERE `PrimGUID` = p_PrimGUID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteXREF_JobRecord_LabelConfiguration`//
+CREATE PROCEDURE `spDeleteXREF_JobRecord_LabelConfiguration`(IN p_primGUID LONGTEXT)
+BEGIN
+  DELETE FROM `XREF_JobRecord_LabelConfiguration` WHERE `PrimGUID` = p_primGUID;
 END//
 DELIMITER ;

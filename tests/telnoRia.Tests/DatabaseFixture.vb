@@ -14,6 +14,8 @@ Public Class DatabaseFixture
     Public ReadOnly Data As telnoRia.clsInterface
     Public ReadOnly Folder As String
     Public ReadOnly Errors As New ReportedErrors()
+    ''' <summary>The errors reported while the database was opened.</summary>
+    Public ReadOnly OpenErrors As String
     ''' <summary>A prefix no earlier run used, so records made by the tests never meet old ones.</summary>
     Public ReadOnly RunTag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
 
@@ -27,6 +29,7 @@ Public Class DatabaseFixture
         Registry.SetValue(key, "ZALRELIOWorkLoc", Path.Combine(Folder, "work"))
         Trace.Listeners.Add(Errors)
         Data = New telnoRia.clsInterface(False, False, ConnectionName, True)
+        OpenErrors = Errors.TakeAll()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

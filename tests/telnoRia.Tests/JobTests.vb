@@ -9,6 +9,7 @@ Public Class JobTests
 
     Public Sub New(fixture As DatabaseFixture)
         Db = fixture
+        Db.Errors.TakeAll()
     End Sub
 
     ''' <summary>A job with three parts numbered 5, 2, 9 and two dynamic variables.</summary>

@@ -8,6 +8,7 @@ Public Class LayerAndVariableTests
 
     Public Sub New(fixture As DatabaseFixture)
         Db = fixture
+        Db.Errors.TakeAll()
     End Sub
 
     Private Function NewGuid() As String

@@ -11,6 +11,7 @@ Public Class MaterialTests
     ''' <summary>Three materials whose code, description and id orders all differ.</summary>
     Public Sub New(fixture As DatabaseFixture)
         Db = fixture
+        Db.Errors.TakeAll()
         Codes = {Db.RunTag & "-C", Db.RunTag & "-A", Db.RunTag & "-B"}
         If Db.Data.Material_Function_GetEntity_Using_MatCode(Codes(0)).ReturnStatus Then Return
         Dim descs = {"m " & Db.RunTag & " 2", "m " & Db.RunTag & " 3", "m " & Db.RunTag & " 1"}

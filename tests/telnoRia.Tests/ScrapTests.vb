@@ -8,6 +8,7 @@ Public Class ScrapTests
 
     Public Sub New(fixture As DatabaseFixture)
         Db = fixture
+        Db.Errors.TakeAll()
     End Sub
 
     Private Function NewMaterial(code As String) As Material
