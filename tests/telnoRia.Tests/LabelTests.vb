@@ -14,7 +14,7 @@ Public Class LabelTests
     Private Function NewConfig(name As String, template As String) As LabelConfiguration
         Dim config As New LabelConfiguration With {.PrimGUID = Guid.NewGuid().ToString("B"), .Name = name, .PartLabelEnabled = True,
             .PartLabelTemplate = template, .LabelImageDPI = 300, .ImageFormat = "PNG", .PartLabelNamingScheme = "{JOB}_{PART}"}
-        Assert.True(Db.Data.LabelConfiguration_InsertLabelConfiguration(config).ReturnStatus)
+        Assert.True(Db.Data.LabelConfiguration_InsertLabelConfiguration(config).ReturnStatus, Db.Errors.TakeAll())
         Return config
     End Function
 
