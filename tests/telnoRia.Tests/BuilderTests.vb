@@ -34,4 +34,34 @@ Public Class BuilderTests
         Assert.Equal("", types("NotAProperty"))
     End Sub
 
+    ''' <summary>A nested job result: one material, one layout cut twice (sheets 3 and 4), two parts on it.</summary>
+    Private Function NestedResults() As JobResults
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = "cabinet", .RepeatedLayout = False, .SheetNumberPersist = False}
+        Dim nestedJob As New NestedJob(Db.Data.SysDef, job)
+        Dim material As New NestedMaterial(nestedJob) With {.Material = New Material With {.MatCode = "PLY", .ScrapCutDistFromPart = "1"}, .SymFileName = "PLY", .NestNameBase = "N"}
+        Dim stock As New NestedStock(material) With {.NestedQty = 2, .CNCFileCounterIndex = 3, .NCCodeFileName = New List(Of String) From {"N3.nc", "N4.nc"}}
+        For Each p In {(1L, "Side", "7"), (2L, "Top", "12")}
+            Dim record As New PartRecord With {.PartNum = p.Item1, .PartName = p.Item2, .PassedPartName = p.Item3}
+            record.VerifyNullValues()
+            stock.Parts.Add(New NestedPartRecord(job, record) With {.Name = p.Item2, .Stock = stock})
+        Next
+        material.Stocks.Add(stock)
+        nestedJob.Materials.Add(material)
+        Return New JobResults With {.JobRecord = job, .NestedJobResults = nestedJob, .SawParts = New List(Of PartRecord), .JobMaterials = New List(Of Material)}
+    End Function
+
+    <Fact>
+    Public Sub WritesTheLabelFileAndNameListOfANestedJob()
+        Dim file = Path.Combine(Db.Folder, "labels", "LabelFilenames.txt")
+        Dim names As New List(Of Tuple(Of String, String))
+        Dim output As New JobResultsOutputFormatter(False)
+        output.AddFormatter(New PostProcessorLabelFormatter(file, ".png", "PartName"))
+        output.AddFormatter(New LabelListFormatter(names, "PartNameNew"))
+        output.OutputjobResults(NestedResults())
+
+        ' Sheet, part number, name, label file: each sheet of the layout, running totals per part.
+        Assert.Equal({"3,1,Side,N3007_1.png", "3,2,Top,N3012_1.png", "4,1,Side,N4007_2.png", "4,2,Top,N4012_2.png"}, System.IO.File.ReadAllLines(file))
+        Assert.Equal({"1:007_1", "2:012_1", "1:007_2", "2:012_2"}, names.Select(Function(t) t.Item1 & ":" & t.Item2).ToArray())
+    End Sub
+
 End Class
