@@ -34,20 +34,21 @@ Public Class BuilderTests
         Assert.Equal("", types("NotAProperty"))
     End Sub
 
-    ''' <summary>A nested job result: one material, one layout cut twice (sheets 3 and 4), two parts on it.</summary>
-    Private Function NestedResults() As JobResults
-        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = "cabinet", .RepeatedLayout = False, .SheetNumberPersist = False}
+    ''' <summary>A nested job: one material, one layout cut twice (sheets 3 and 4), two parts on it.</summary>
+    Private Function NewNestedJob(Optional repeatedLayout As Boolean = False, Optional labelsOfTop As Integer = 1) As NestedJob
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = "cabinet", .RepeatedLayout = repeatedLayout, .SheetNumberPersist = False}
         Dim nestedJob As New NestedJob(Db.Data.SysDef, job)
         Dim material As New NestedMaterial(nestedJob) With {.Material = New Material With {.MatCode = "PLY", .ScrapCutDistFromPart = "1"}, .SymFileName = "PLY", .NestNameBase = "N"}
         Dim stock As New NestedStock(material) With {.NestedQty = 2, .CNCFileCounterIndex = 3, .NCCodeFileName = New List(Of String) From {"N3.nc", "N4.nc"}}
         For Each p In {(1L, "Side", "7"), (2L, "Top", "12")}
             Dim record As New PartRecord With {.PartNum = p.Item1, .PartName = p.Item2, .PassedPartName = p.Item3}
+            If p.Item2 = "Top" AndAlso labelsOfTop > 1 Then record.LabelInfo2 = "label" : record.LabelInfo6 = "&$~&" & labelsOfTop
             record.VerifyNullValues()
             stock.Parts.Add(New NestedPartRecord(job, record) With {.Name = p.Item2, .Stock = stock})
         Next
         material.Stocks.Add(stock)
         nestedJob.Materials.Add(material)
-        Return New JobResults With {.JobRecord = job, .NestedJobResults = nestedJob, .SawParts = New List(Of PartRecord), .JobMaterials = New List(Of Material)}
+        Return nestedJob
     End Function
 
     <Fact>
@@ -57,11 +58,55 @@ Public Class BuilderTests
         Dim output As New JobResultsOutputFormatter(False)
         output.AddFormatter(New PostProcessorLabelFormatter(file, ".png", "PartName"))
         output.AddFormatter(New LabelListFormatter(names, "PartNameNew"))
-        output.OutputjobResults(NestedResults())
+        Dim nested = NewNestedJob()
+        output.OutputjobResults(New JobResults With {.JobRecord = nested.JobRecord, .NestedJobResults = nested, .SawParts = New List(Of PartRecord), .JobMaterials = New List(Of Material)})
 
         ' Sheet, part number, name, label file: each sheet of the layout, running totals per part.
         Assert.Equal({"3,1,Side,N3007_1.png", "3,2,Top,N3012_1.png", "4,1,Side,N4007_2.png", "4,2,Top,N4012_2.png"}, System.IO.File.ReadAllLines(file))
         Assert.Equal({"1:007_1", "2:012_1", "1:007_2", "2:012_2"}, names.Select(Function(t) t.Item1 & ":" & t.Item2).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub WalksAJobDataThroughItsFormattersSheetBySheet()
+        Dim file = Path.Combine(Db.Folder, "jobdata", "walk.txt")
+        Dim output As New JobDataOutputFormatter(False)
+        output.AddFormatter(New RecordingFormatter(file))
+        Dim nested = NewNestedJob(repeatedLayout:=True, labelsOfTop:=2)
+        Dim sawPart As New PartRecord With {.PartName = "Shelf", .MaterialID = 5}
+        output.OutputJobData(New JobData With {.JobRecord = nested.JobRecord, .NestedJobResults = nested, .SawParts = New List(Of PartRecord) From {sawPart},
+                                               .JobMaterials = New List(Of Material) From {New Material With {.MaterialID = 5, .MatCode = "MDF"}}})
+        ' A repeated layout numbers its copies from the total sheet count and gives each copy sheet data;
+        ' the Top part carries two labels.
+        Assert.Equal({"job cabinet", "material PLY", "sheet 0", "part 0 1 Side 1", "part 0 2 Top 1", "part 0 3 Top 2",
+                      "sheet 1", "part 1 1 Side 2", "part 1 2 Top 3", "part 1 3 Top 4", "saw Shelf MDF"}, System.IO.File.ReadAllLines(file))
+    End Sub
+
+    ''' <summary>A formatter that writes one line for each call it gets.</summary>
+    Private Class RecordingFormatter
+        Inherits JobDataFormatterBase
+
+        Public Sub New(file As String)
+            MyBase.New(file)
+        End Sub
+        Public Overrides Sub AddJobData(ByRef jobdata As JobRecord)
+            WriteLine("job " & jobdata.JobName)
+        End Sub
+        Public Overrides Sub AddMaterialData(ByRef jobRecord As JobRecord, ByRef material As NestedMaterial)
+            WriteLine("material " & material.Material.MatCode)
+        End Sub
+        Public Overrides Sub AddSheetData(ByRef jobRecord As JobRecord, ByRef data As NestedStock, repeatedIndex As Integer)
+            WriteLine("sheet " & repeatedIndex)
+        End Sub
+        Public Overrides Sub AddPartData(ByRef jobRecord As JobRecord, ByRef partdata As NestedPartRecord, ncCodeFileName As String, sheetCntr As Integer, partsOnSheetCount As Integer)
+            WriteLine("part " & sheetCntr & " " & partsOnSheetCount & " " & partdata.Name & " " & partdata.RunningTotal)
+        End Sub
+        Public Overrides Sub AddSawPartData(ByRef jobRecord As JobRecord, ByRef material As Material, ByRef partdata As PartRecord)
+            WriteLine("saw " & partdata.PartName & " " & material.MatCode)
+        End Sub
+        Public Overrides Sub AddScrapData(ByRef jobRecord As JobRecord, ByRef objScrap As JobData.ScrapData, ByRef material As Material, counter As Integer)
+        End Sub
+        Public Overrides Sub AddCodeSingleData(ByRef jobRecord As JobRecord, ByRef codeSingleData As CodeSinglePartRecord)
+        End Sub
+    End Class
 
 End Class
