@@ -81,6 +81,24 @@ Public Class BuilderTests
                       "sheet 1", "part 1 1 Side 2", "part 1 2 Top 3", "part 1 3 Top 4", "saw Shelf MDF"}, System.IO.File.ReadAllLines(file))
     End Sub
 
+    <Fact>
+    Public Sub LabelTemplatesTakeTheConfigurationsNameAndGoWithIt()
+        Dim templates = Path.Combine(Db.Folder, "rcim", "LabelTemplates")
+        Directory.CreateDirectory(templates)
+        System.IO.File.WriteAllText(Path.Combine(templates, "part.xaml"), "<part/>")
+        System.IO.File.WriteAllText(Path.Combine(templates, "Friday_job.xaml"), "<job/>")
+        Dim config As New LabelConfiguration With {.Name = "Friday", .PartLabelTemplate = "part.xaml", .JobLabelTemplate = "Friday_job.xaml"}
+        LabelConfigurationHelper.CheckLabelTemplatesAgainstLabelConfiguration(config)
+
+        ' The part template is copied under the configuration's name; the job template has it already.
+        Assert.Equal("<part/>", System.IO.File.ReadAllText(Path.Combine(templates, "Friday_part.xaml")))
+        Assert.Equal({"Friday_job.xaml", "Friday_part.xaml", "part.xaml"}, Directory.GetFiles(templates).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+        Assert.EndsWith("LabelTemplates\Friday_scrap.xaml", config.ScrapLabelTemplate)
+
+        LabelConfigurationHelper.DeleteConfigurationSupportingFiles(New LabelConfiguration With {.PartLabelTemplate = "Friday_part.xaml", .JobLabelTemplate = "Friday_job.xaml", .ScrapLabelTemplate = "none.xaml"})
+        Assert.Equal({"part.xaml"}, Directory.GetFiles(templates).Select(Function(f) Path.GetFileName(f)).ToArray())
+    End Sub
+
     ''' <summary>A formatter that writes one line for each call it gets.</summary>
     Private Class RecordingFormatter
         Inherits JobDataFormatterBase
