@@ -99,6 +99,50 @@ Public Class BuilderTests
         Assert.Equal({"part.xaml"}, Directory.GetFiles(templates).Select(Function(f) Path.GetFileName(f)).ToArray())
     End Sub
 
+    <Fact>
+    Public Sub ShapeDoneStatusComesFromTheMarkerFilesOfEachPart()
+        Dim code = Db.RunTag & "-SD"
+        Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "shape done " & code})
+        Dim materialId = Db.Data.Material_Function_Return_MaterialID_from_MatCode(code)
+        Dim drawings = Path.Combine(Db.Folder, "drawings")
+        Dim markers = Path.Combine(Db.Folder, "shapedone", "kitchen", code)
+        Directory.CreateDirectory(drawings)
+        Directory.CreateDirectory(markers)
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " shapes", .ShapeDone = True, .PrimaryDrawing = "kitchen.dwg"}
+        Db.Data.Job_Function_InsertNewJobRecord(job)
+        Dim guids As New Dictionary(Of String, String)
+        For Each name In {"Side", "Top", "Back"}
+            guids(name) = Guid.NewGuid().ToString("B")
+            Dim drawing = Path.Combine(drawings, name & ".dwg")
+            System.IO.File.WriteAllText(drawing, name)
+            System.IO.File.SetLastWriteTime(drawing, Date.Now.AddHours(-1))
+            Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = guids(name), .JobGUID = job.JobGUID, .PartName = drawing, .PassedPartName = name,
+                .MaterialID = materialId, .ShapeDone = True, .Backside = "0", .PartType = "DWG"})
+        Next
+        ' Side and Top were marked after their drawings were saved; Side's marking is finished.
+        System.IO.File.WriteAllText(Path.Combine(markers, "Side.dwg"), "")
+        System.IO.File.WriteAllText(Path.Combine(markers, "Side.dat"), "True")
+        System.IO.File.WriteAllText(Path.Combine(markers, "Top.dwg"), "")
+        Db.Errors.AssertNone()
+
+        Dim sysDef = Db.Data.SysDef
+        Dim before = (sysDef.ShapeDone, sysDef.ShapeDoneFolder)
+        Try
+            sysDef.ShapeDone = True
+            sysDef.ShapeDoneFolder = Path.Combine(Db.Folder, "shapedone")
+            Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(job.JobGUID, False).ReturnStatus)
+            Dim helper As New ShapeDoneListHelper(Db.Data)
+            helper.ProcessShapeDoneLayers(job.JobGUID)
+            Assert.Equal({2S, 1S, 0S}, {"Side", "Top", "Back"}.Select(Function(n) helper.GetShapeDoneStatus(guids(n), code)).ToArray())
+            ' Another material's list has no entry for the part.
+            Assert.Equal(0S, helper.GetShapeDoneStatus(guids("Side"), "OTHER"))
+        Finally
+            sysDef.ShapeDone = before.Item1
+            sysDef.ShapeDoneFolder = before.Item2
+        End Try
+        Db.Errors.AssertNone()
+    End Sub
+
     ''' <summary>A formatter that writes one line for each call it gets.</summary>
     Private Class RecordingFormatter
         Inherits JobDataFormatterBase

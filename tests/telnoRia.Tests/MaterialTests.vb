@@ -7,12 +7,17 @@ Public Class MaterialTests
 
     Private ReadOnly Db As DatabaseFixture
     Private ReadOnly Codes As String()
+    Private ReadOnly Property Prefix As String
+        Get
+            Return Db.RunTag & "-M-"
+        End Get
+    End Property
 
     ''' <summary>Three materials whose code, description and id orders all differ.</summary>
     Public Sub New(fixture As DatabaseFixture)
         Db = fixture
         Db.Errors.TakeAll()
-        Codes = {Db.RunTag & "-C", Db.RunTag & "-A", Db.RunTag & "-B"}
+        Codes = {Prefix & "C", Prefix & "A", Prefix & "B"}
         If Db.Data.Material_Function_GetEntity_Using_MatCode(Codes(0)).ReturnStatus Then Return
         Dim descs = {"m " & Db.RunTag & " 2", "m " & Db.RunTag & " 3", "m " & Db.RunTag & " 1"}
         For i = 0 To 2
@@ -23,7 +28,7 @@ Public Class MaterialTests
     End Sub
 
     Private Function Ours(codesInOrder As IEnumerable(Of String)) As String()
-        Return codesInOrder.Where(Function(c) c.StartsWith(Db.RunTag)).ToArray()
+        Return codesInOrder.Where(Function(c) c.StartsWith(Prefix)).ToArray()
     End Function
 
     <Fact>
@@ -38,7 +43,7 @@ Public Class MaterialTests
     Public Sub ShortListFollowsEachSortOrder()
         Assert.Equal({Codes(1), Codes(2), Codes(0)}, Ours(Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatCode).Select(Function(m) m.MatCode)))
         Assert.Equal({Codes(2), Codes(0), Codes(1)}, Ours(Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatDesc).Select(Function(m) m.MatCode)))
-        Dim byId = Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatID).Where(Function(m) m.MatCode.StartsWith(Db.RunTag)).ToList()
+        Dim byId = Db.Data.Material_Function_Get_All_Materials_ShortList(enumMatSortOrder.MatID).Where(Function(m) m.MatCode.StartsWith(Prefix)).ToList()
         Assert.Equal(Codes, byId.Select(Function(m) m.MatCode).ToArray())
         Assert.Equal("0.75", byId(0).Thickness)
         Db.Errors.AssertNone()
