@@ -143,6 +143,36 @@ Public Class BuilderTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub ResultsBuilderGathersTheJobsMaterialsAndReadsTheSheetList()
+        Dim codes = {Db.RunTag & "-RB1", Db.RunTag & "-RB2"}
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " results"}
+        Db.Data.Job_Function_InsertNewJobRecord(job)
+        For Each code In codes
+            Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "results " & code})
+            Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID, .PartName = code,
+                .MaterialID = Db.Data.Material_Function_Return_MaterialID_from_MatCode(code)})
+        Next
+        Dim output = Path.Combine(Db.Folder, "results")
+        Directory.CreateDirectory(output)
+        System.IO.File.WriteAllLines(Path.Combine(output, "MATERIAL-DPS.dat"), {
+            "1,Plywood,12.5,90,40,-2," & codes(0) & ",N1.nc,48,96,1,Y",
+            "2,MDF,8,60,30,1," & codes(1) & ",N2.nc,49,97,2,N",
+            "3,cut short"})
+
+        Dim builder As New JobResultsBuilder(0, output, job, Db.Data)
+        Dim sheets = builder.ReadCodeFileData()
+        ' The short third line ends the reading; the lines before it stay.
+        Assert.Equal({"N1.nc", "N2.nc"}, sheets.Select(Function(c) c.NCCodeFileName).ToArray())
+        Assert.Equal(2, sheets(0).Quantity)
+        Assert.Equal(12.5F, sheets(0).CutTimePerSheet)
+        Assert.Equal(codes(1), sheets(1).MaterialCode)
+
+        Dim data = builder.BuildLabelData(codes(0), job, Db.Data.PartRecord_Function_GetAllPartsByJobGUID(job.JobGUID))
+        Assert.Equal(codes, data.JobMaterials.Select(Function(m) m.MatCode).OrderBy(Function(c) c).ToArray())
+        Db.Errors.AssertNone()
+    End Sub
+
     ''' <summary>A formatter that writes one line for each call it gets.</summary>
     Private Class RecordingFormatter
         Inherits JobDataFormatterBase
