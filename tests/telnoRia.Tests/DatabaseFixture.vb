@@ -32,6 +32,20 @@ Public Class DatabaseFixture
         OpenErrors = Errors.TakeAll()
     End Sub
 
+    ''' <summary>Runs a statement on the database straight, past the code under test, with its values as parameters.</summary>
+    Public Function Execute(sql As String, ParamArray values() As Object) As Object
+        Dim connection = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", ConnectionName, ""))
+        Using conn As New MySqlConnector.MySqlConnection(connection)
+            conn.Open()
+            Using cmd As New MySqlConnector.MySqlCommand(sql, conn)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Trace.Listeners.Remove(Errors)
     End Sub

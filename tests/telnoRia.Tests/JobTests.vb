@@ -1,4 +1,3 @@
-Imports MySqlConnector
 Imports telnoRia
 Imports Xunit
 
@@ -64,7 +63,7 @@ Public Class JobTests
             Assert.False(Db.Data.EntityRecordLockStatus.JobRecord)
 
             ' Another station holds it: the job opens read-only and JobLocked names the holder.
-            HoldLock(guid, "OTHER-STATION")
+            Db.Execute("UPDATE JobRecord SET RecordLocked = 1, LockedBy = @p0 WHERE JobGUID = @p1", "OTHER-STATION", guid)
             Assert.Contains(guid, Db.Data.ReturnLockedJobs())
             Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(guid, True).ReturnStatus)
             Assert.Equal({"OTHER-STATION"}, locked.ToArray())
@@ -82,19 +81,6 @@ Public Class JobTests
             Db.Data.ClearMyLocks()
         End Try
         Db.Errors.AssertNone()
-    End Sub
-
-    ''' <summary>What another station's lock leaves in the job row.</summary>
-    Private Shared Sub HoldLock(jobGuid As String, station As String)
-        Dim connection = CStr(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", DatabaseFixture.ConnectionName, ""))
-        Using conn As New MySqlConnection(connection)
-            conn.Open()
-            Using cmd As New MySqlCommand("UPDATE JobRecord SET RecordLocked = 1, LockedBy = @station WHERE JobGUID = @job", conn)
-                cmd.Parameters.AddWithValue("@station", station)
-                cmd.Parameters.AddWithValue("@job", jobGuid)
-                Assert.Equal(1, cmd.ExecuteNonQuery())
-            End Using
-        End Using
     End Sub
 
 End Class

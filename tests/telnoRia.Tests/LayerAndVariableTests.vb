@@ -35,6 +35,21 @@ Public Class LayerAndVariableTests
     End Sub
 
     <Fact>
+    Public Sub SavesLayersAddedToTheListAndEditsOfLoadedOnes()
+        Dim added As New OutsideLayer With {.OutsideLayerGUID = NewGuid(), .LayerName = Db.RunTag & "ADDED", .Priority = 7}
+        Db.Data.Entity_List_OutsideLayers.Add(added, True)
+        Db.Data.SaveChanges("test")
+        Db.Data.Ancillary_List_Functions_LoadOutsideLayers()
+        Dim loaded = Db.Data.Entity_List_OutsideLayers.Single(Function(l) l.LayerName = Db.RunTag & "ADDED")
+        Assert.Equal(7L, loaded.Priority)
+
+        loaded.LayerName = Db.RunTag & "RENAMED"
+        Db.Data.SaveChanges("test")
+        Assert.Equal(Db.RunTag & "RENAMED", Db.Execute("SELECT LayerName FROM OutsideLayer WHERE OutsideLayerGUID = @p0", added.OutsideLayerGUID))
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
     Public Sub ALayerStoredTwiceIsReportedAndKeptOnce()
         Dim layer As New ExcLayer With {.ExcLayerGUID = NewGuid(), .LayerName = Db.RunTag & "TWICE"}
         Db.Data.InsertNewExcludedeLayer(layer)
