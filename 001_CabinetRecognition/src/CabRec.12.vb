@@ -8,10 +8,10 @@ Partial Public Class CabRec
     '-------------------------------------------------------------------
     '-------------------------------------------------------------------
     '-------------------------------------------------------------------
-    Public Property PreviousTable() As Table
-    Public Property LayerStates As Collection
-    Public Property CurrentTable As Table
-    Public Property CabAsmbly As CabAssembly
+    '     Public Property PreviousTable() As Table ' declared in CabRec.vb
+    '     Public Property LayerStates As Collection ' declared in CabRec.vb
+    '     Public Property CurrentTable As Table ' declared in CabRec.vb
+    '     Public Property CabAsmbly As CabAssembly ' declared in CabRec.vb
     '-------------------------------------------------------------------
     Public Sub AfterTableShow()
         Dim gpid As ObjectId

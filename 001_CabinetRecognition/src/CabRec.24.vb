@@ -45,6 +45,7 @@ Partial Public Class CabRec
                                    ByVal PartTotal As Integer) As Boolean
 
         Dim ext_sol As Extents3d
+        Dim proNewMax, proNewMin As Point3d ' extents of the solid being tested, read by the pocket-screw checks
         Dim fsol_L As Double
         Dim fsol_w As Double
         Dim fsol_th As Double

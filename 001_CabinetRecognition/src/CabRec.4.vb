@@ -22,11 +22,11 @@ Partial Public Class CabRec
     ''' <summary>
     ''' Cabinet Assembly Collection
     ''' </summary>
-    Public Property CabAsmbly As CabAssembly
+    '     Public Property CabAsmbly As CabAssembly ' declared in CabRec.vb
     ''' <summary>
     ''' Current Part Assembly Index
     ''' </summary>
-    Private Property CurrentPartAsmIndex As Integer
+    '     Private Property CurrentPartAsmIndex As Integer ' declared in CabRec.vb
 
 #End Region
 

@@ -47,7 +47,7 @@ Partial Public Class CabRec
     ''' The profile outline that shapes are compared with. ExtendCutOutForOpenShape accepts a Circle
     ''' or a Polyline here; IsPlineProfilePL accepts only a Polyline.
     ''' </summary>
-    Private _CurrentProfileEnt As Entity
+    '     Private _CurrentProfileEnt As Entity ' declared in CabRec.vb
 
     ''' <summary>
     ''' Returns the cut-out with its part along the panel outline replaced by an offset copy, as a

@@ -7,11 +7,11 @@ Imports Autodesk.AutoCAD.Runtime
 Imports Autodesk.AutoCAD.ApplicationServices.Core
 
 Partial Public Class SpecialFeatures
-    Dim DWG As Document
-    Dim Trans As Transaction
-    Dim BT As BlockTable
-    Dim BTR As BlockTableRecord
-    Dim LT As LayerTable
+    '     Dim DWG As Document ' declared in SpecialFeatures.vb
+    '     Dim Trans As Transaction ' declared in SpecialFeatures.vb
+    '     Dim BT As BlockTable ' declared in SpecialFeatures.vb
+    '     Dim BTR As BlockTableRecord ' declared in SpecialFeatures.vb
+    '     Dim LT As LayerTable ' declared in SpecialFeatures.vb
 
 
     ''' <summary>

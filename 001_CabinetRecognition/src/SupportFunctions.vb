@@ -589,14 +589,13 @@ Partial Module SupportFunctions
         Dim p2 As Vector3d = New Vector3d(NewPoint.X, NewPoint.Y, NewPoint.Z)
         Dim p As Vector3d = p1.Subtract(p2)
 
-        Dim p3 As System.Windows.Media.Media3D.Vector3D = New System.Windows.Media.Media3D.Vector3D(p.X, p.Y, p.Z)
-        Dim norm As System.Windows.Media.Media3D.Vector3D = New System.Windows.Media.Media3D.Vector3D(normal.X, normal.Y, normal.Z)
+        ' The WPF Vector3D of the first commit is not in Mono; the AutoCAD Vector3d gives the same dot product.
 
         ' The normal is not normalised here, so the 0.001 limit applies to the distance from the
         ' plane times the normal's length. Example: with normal (0,0,1), a plane through z = 5 and
         ' a point at z = 5.0005, the dot product is -0.0005 and the point counts as on the plane.
         ' This tolerance is not scaled by Units.
-        If Math.Abs(System.Windows.Media.Media3D.Vector3D.DotProduct(p3, norm)) < 0.001 Then
+        If Math.Abs(p.DotProduct(normal)) < 0.001 Then
             IsPointOnPlane = True
         Else
             IsPointOnPlane = False
