@@ -4,6 +4,7 @@ Public Class Feature
     ''' Nothing until assigned.
     ''' </summary>
     Public Faces As List(Of Face)
+    Public FlatFaces As List(Of Face)
     ''' <summary>
     ''' A structure, so list items are copies; replace the whole element to change it.
     ''' </summary>
