@@ -21,6 +21,7 @@ Public Class AcadWCFController
     Friend docs As Autodesk.AutoCAD.ApplicationServices.DocumentCollection = Core.Application.DocumentManager
     Friend nNotQuiescent As Integer = 0
     Public bTrapAutoCADQuit As Boolean = False
+    Public TerminateEvent As New System.Threading.ManualResetEvent(False) ' set by clsWCFServiceHost.TerminateACAD
     Private _CommunicationWithCommandCenterHasOccurred As Boolean = False
 
     Public Sub CancelCommands()

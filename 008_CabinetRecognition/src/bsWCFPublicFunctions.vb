@@ -123,6 +123,7 @@ Module bsWCFPublicFunctions
     Public Sub LogEntry(psProcName As String)
 
         Try
+            bsWCF.objEventLogHandler.LogDiagnosticData("Entering " & psProcName)
 
         Catch ex As Exception
 
@@ -134,6 +135,7 @@ Module bsWCFPublicFunctions
     Public Sub LogExit(psProcName As String)
 
         Try
+            bsWCF.objEventLogHandler.LogDiagnosticData("Exiting " & psProcName)
 
         Catch ex As Exception
 
@@ -190,6 +192,7 @@ Module bsWCFPublicFunctions
     Public Sub LogDiagnosticData(psDiagData As String)
 
         Try
+            bsWCF.objEventLogHandler.LogDiagnosticData(psDiagData)
 
         Catch ex As Exception
 

@@ -33,7 +33,7 @@ Public Class clsWCFServiceHost
     Public Sub TerminateACAD()
 
         ' Kill(True) ends this process and all its child processes.
-        Process.GetCurrentProcess().Kill(True)
+        Process.GetCurrentProcess().Kill() ' .NET Framework has no Kill(entireProcessTree)
 
 
         AutoCADController.TerminateEvent.Set()
