@@ -147,7 +147,7 @@ Public Class AutoCIMServiceHost
 
         'create the binding and set the timeouts
 
-        Dim netPipeBinding As New ServiceModel.NetNamedPipeBinding(ServiceModel.NetNamedPipeSecurityMode.None)
+        Dim netPipeBinding As New NetNamedPipeBinding(ServiceModel.NetNamedPipeSecurityMode.None)
         netPipeBinding.OpenTimeout = TimeSpan.FromMinutes(30)
         netPipeBinding.CloseTimeout = TimeSpan.FromMinutes(30)
         ' SendTimeout also bounds every callback to the client. A callback to an unresponsive

@@ -26,7 +26,7 @@ Public Class AutomationHost
             ' The service object itself is the singleton instance, so every client shares it and
             ' CallbackCommands holds the channel of whichever client last made contact.
             Me.WCFHost = New ServiceModel.ServiceHost(Me, New Uri() {New Uri(Me.hostServiceChannel)})
-            Dim tcpBinding_Service As New System.ServiceModel.NetNamedPipeBinding(ServiceModel.NetNamedPipeSecurityMode.None)
+            Dim tcpBinding_Service As New NetNamedPipeBinding(ServiceModel.NetNamedPipeSecurityMode.None)
 
             ' A TimeSpan of (0, 30, 0) is 30 minutes for each binding timeout.
             tcpBinding_Service.OpenTimeout = New System.TimeSpan(0, 30, 0)

@@ -97,7 +97,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
   End Sub
 
-  Public Property Connected() As Boolean Implements IWCFBase.Connected
+  Public Property Connected() As Boolean
     Get
       Return _connected
     End Get
@@ -165,7 +165,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
   End Property
 
-  Public ReadOnly Property Transmitting() As Boolean Implements IWCFBase.Transmitting
+  Public ReadOnly Property Transmitting() As Boolean
     Get
       Return _transmitting
     End Get
@@ -218,7 +218,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
   End Sub
 
-  Public Function StartWCFTransmitter() As CompositeType Implements IWCFBase.StartWCFTransmitter
+  Public Function StartWCFTransmitter() As CompositeType
     Dim MethodName As String = MethodBase.GetCurrentMethod.Name
     Static KeepCount As Integer = 1
     Dim local As New CompositeType
@@ -229,7 +229,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
   End Function
 
-  Public Overridable Function StopWCFTransmitter() As Boolean Implements IWCFBase.StopWCFTransmitter
+  Public Overridable Function StopWCFTransmitter() As Boolean
     Dim MethodName As String = MethodBase.GetCurrentMethod.Name
     _transmitting = False
     Dim sucess As Boolean = True
@@ -348,7 +348,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
 #Region "Class Subroutines"
 
-  Public Sub ClientInitiatedHostShutdown()
+  Public Sub ClientInitiatedHostShutdown() Implements IWCFBase.ClientInitiatedHostShutdown
     ' The transmitter is stopped first, so HostShutdownEvent handlers already see Transmitting and
     ' Connected as False.
     StopWCFTransmitter()

@@ -376,7 +376,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
         End Function
 
-        Protected Function ExecuteCustomActionPostContractTerminationAppStillActive() As rcCimHealth_Public_Interface.CustomReturnTypes Implements braviNorwcfRemoteCommAPI.IWCFBase.ExecuteCustomActionPostContractTerminationAppStillActive
+        Protected Function ExecuteCustomActionPostContractTerminationAppStillActive() As CustomReturnTypes Implements braviNorwcfRemoteCommAPI.IWCFBase.ExecuteCustomActionPostContractTerminationAppStillActive
 
             Return Nothing
 

@@ -230,7 +230,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
         Return True
     End Function
 
-    Public Sub ClientInitiatedHostShutdown()
+    Public Sub ClientInitiatedHostShutdown() Implements IWCFBase.ClientInitiatedHostShutdown
         ' The transmitter is stopped first, so ConnectionInactive handlers run before
         ' HostShutdownEvent handlers.
         StopWCFTransmitter()

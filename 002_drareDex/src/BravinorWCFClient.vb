@@ -14,7 +14,15 @@ Imports cimGlobalErrorHandler
 Public MustInherit Class BravinorWCFClient
     Protected _connected As Boolean = False
     Protected _transmitting As Boolean = False
-    Protected clientServiceChannel As String = ""
+    Protected Property clientServiceChannel As String
+        Get
+            Return _clientServiceChannel
+        End Get
+        Set(ByVal value As String)
+            _clientServiceChannel = WCFTransport.ChannelAddress(value)
+        End Set
+    End Property
+    Private _clientServiceChannel As String = ""
     ''' <summary>
     ''' This initializer runs in this class's constructor, so GetCurrentMethod returns that
     ''' constructor and FileName is always "BravinorWCFClient", even in derived classes.

@@ -128,7 +128,15 @@ Public MustInherit Class BravinorWCFHost
     ''' <summary>
     ''' The base class only stores this value; it is for the derived InitializeHost to use.
     ''' </summary>
-    Protected hostServiceChannel As String = ""
+    Protected Property hostServiceChannel As String
+        Get
+            Return _hostServiceChannel
+        End Get
+        Set(ByVal value As String)
+            _hostServiceChannel = WCFTransport.ChannelAddress(value)
+        End Set
+    End Property
+    Private _hostServiceChannel As String = ""
 
     Private _LastHeartBeatReceived As Date
 

@@ -3,7 +3,6 @@ Imports System.Collections.Generic
 Imports System.ServiceModel
 Imports drareDex.BravinorWCFClient
 Imports drareDex.ServiceDataContracts
-Imports drareDex.IWCFCimWinServH
 Imports System.Net.Security
 
 ''' <summary>

@@ -7,7 +7,6 @@ Imports System.Net.Security
 
 Imports drareDex.BravinorWCFHost
 Imports drareDex.ServiceDataContracts
-Imports drareDex.IWCFCimWinServH
 Imports System.Threading.Tasks
 Imports BraviNorMonitor
 

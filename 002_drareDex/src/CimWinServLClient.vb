@@ -1,7 +1,6 @@
 Imports System
 Imports System.ServiceModel
 Imports drareDex.BravinorWCFClient
-Imports drareDex.IWCFCimWinServL
 Imports System.Net.Security
 
 ''' <summary>

@@ -6,7 +6,6 @@ Imports System.Net.Security
 
 Imports drareDex.BravinorWCFHost
 Imports drareDex.ServiceDataContracts
-Imports drareDex.IWCFCimWinServL
 Imports System.Threading.Tasks
 
 ''' <summary>

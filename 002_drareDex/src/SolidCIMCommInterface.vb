@@ -183,7 +183,7 @@ Public Class SolidCIMHost
         ' Passing Me makes this single object serve every call. WCF accepts a service instance
         ' here only when the service runs in single-instance mode.
         WCFHost = New ServiceHost(Me, New Uri(hostServiceChannel))
-        Dim pipeBinding As New System.ServiceModel.NetNamedPipeBinding(NetNamedPipeSecurityMode.None)
+        Dim pipeBinding As New NetNamedPipeBinding(NetNamedPipeSecurityMode.None)
         ' All four timeouts are 30 minutes. With this ReceiveTimeout, a channel that carries no
         ' message for 30 minutes is dropped.
         pipeBinding.OpenTimeout = New System.TimeSpan(0, 30, 0)

@@ -1,6 +1,8 @@
 Imports SelteviaTechMonitor.FrameworkDictionary
 Imports System.Reflection
 Imports Microsoft.Win32
+Imports SelteviaWinServHHost = drareDex.CimWinServHHost
+Imports SelteviaWinServHClient = drareDex.CimWinServHClient
 
 Public Class SystemHealthMonitor
 

@@ -1,0 +1,48 @@
+Imports System.ServiceModel
+
+''' <summary>
+''' The transport of every WCF host and client of this library, in one place. The hosts and
+''' clients name net.pipe addresses and a NetNamedPipeBinding; a duplex channel over named pipes
+''' does not work under Mono, so here each net.pipe://localhost/... address is carried over TCP on
+''' 127.0.0.1, on a port taken from the pipe path (TcpBasePort + 0..9999), and the binding the
+''' files name is a NetTcpBinding without security. To go back to named pipes on Windows, remove
+''' this file: the files then use System.ServiceModel.NetNamedPipeBinding and their own addresses.
+''' </summary>
+Public Module WCFTransport
+
+    Public Const TcpBasePort As Integer = 40000
+
+    ''' <summary>
+    ''' net.pipe://localhost/A/B becomes net.tcp://127.0.0.1:port/A/B; any other address is
+    ''' returned as it is.
+    ''' </summary>
+    Public Function ChannelAddress(ByVal psChannel As String) As String
+        If String.IsNullOrEmpty(psChannel) Then Return psChannel
+        Dim uri As Uri = Nothing
+        If Not Uri.TryCreate(psChannel, UriKind.Absolute, uri) OrElse uri.Scheme <> "net.pipe" Then Return psChannel
+        Dim path As String = uri.AbsolutePath
+        Dim hash As Integer = 0
+        For Each c As Char In path.ToLowerInvariant()
+            hash = (hash * 31 + AscW(c)) Mod 10000
+        Next
+        Return "net.tcp://127.0.0.1:" & (TcpBasePort + hash).ToString() & path
+    End Function
+
+End Module
+
+''' <summary>
+''' The binding behind every "New NetNamedPipeBinding(...)" of this library: TCP without security
+''' (see WCFTransport).
+''' </summary>
+Public Class NetNamedPipeBinding
+    Inherits NetTcpBinding
+
+    Public Sub New()
+        MyBase.New(SecurityMode.None)
+    End Sub
+
+    Public Sub New(ByVal securityMode As NetNamedPipeSecurityMode)
+        MyBase.New(System.ServiceModel.SecurityMode.None)
+    End Sub
+
+End Class
