@@ -289,7 +289,7 @@ Public Class AutomationHost
 
                 Dim lCount As Integer = 0
                 ' An empty CSVFiles still raises the event, with six empty lists.
-                For Each CSVFile In CSVFiles
+                For Each CSVFile As Object In CSVFiles
                     CSVFileLocList.Add(CStr(CSVFile))
                     impTemplateList.Add(bsAppProperties.ZALRELIOTemplate)
                     jobTemplateList.Add(Machines.MachineList(lCount).JobTemplate)

@@ -324,7 +324,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
             Try
 
-                Return Diagnostics.Process.GetCurrentProcess.Id
+                Return System.Diagnostics.Process.GetCurrentProcess.Id
 
             Catch ex As Exception
 
