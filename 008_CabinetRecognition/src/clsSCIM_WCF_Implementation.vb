@@ -138,7 +138,7 @@ Public Class clsSCIM_WCF_Implementation
         End If
     End Sub
 
-    Public Sub Zoom(pMin As Autodesk.AutoCAD.Geometry.Point3d, pMax As Autodesk.AutoCAD.Geometry.Point3d, pCenter As Autodesk.AutoCAD.Geometry.Point3d, dFactor As Double) Implements interSCIM__AutoCad_WCF_API.Zoom
+    Public Sub Zoom(pMin As Autodesk.AutoCAD.Geometry.Point3d, pMax As Autodesk.AutoCAD.Geometry.Point3d, pCenter As Autodesk.AutoCAD.Geometry.Point3d, dFactor As Double) ' not in the shared contract (it would carry AutoCAD types)
 
 
     End Sub
