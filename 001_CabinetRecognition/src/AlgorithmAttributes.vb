@@ -15,10 +15,10 @@ Public Class AlgorithmRegistry
     ''' codes, compared ignoring case. Results follow GetTypes order, not code order, and no
     ''' codes gives an empty list.
     ''' </summary>
-    Public Shared Function GetAlgorithmTypesByCodes(ParamArray codes() As String) As List(Of Type)
+    Public Shared Function GetAlgorithmTypesByCodes(ParamArray codes() As String) As List(Of System.Type)
         ' Use reflection to find all types that implement IFeatureAlgorithm
         Dim featureInterfaceType = GetType(IFeatureAlgorithm)
-        Dim algorithmTypes As New List(Of Type)
+        Dim algorithmTypes As New List(Of System.Type)
 
         ' Scan the assembly for types that implement IFeatureAlgorithm
         For Each assembly In {System.Reflection.Assembly.GetExecutingAssembly()}
