@@ -8,6 +8,7 @@ Imports Autodesk.AutoCAD.EditorInput
 Imports Autodesk.AutoCAD.Geometry
 Imports Autodesk.AutoCAD.Runtime
 Imports Microsoft.VisualBasic
+Imports OpenMode = Autodesk.AutoCAD.DatabaseServices.OpenMode
 Imports System.IO.Packaging
 Imports System.Windows
 Imports System.Windows.Forms

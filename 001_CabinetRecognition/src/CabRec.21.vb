@@ -5,6 +5,7 @@ Imports System.Math
 Imports System.Windows.Forms
 Imports System.ServiceModel
 Imports Microsoft.VisualBasic
+Imports OpenMode = Autodesk.AutoCAD.DatabaseServices.OpenMode
 Imports Microsoft.VisualBasic.Interaction
 Imports Microsoft.VisualBasic.Strings
 Imports Microsoft.VisualBasic.Collection

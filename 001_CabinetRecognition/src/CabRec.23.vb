@@ -10,6 +10,7 @@ Imports acDb = Autodesk.AutoCAD.DatabaseServices
 Imports acGeo = Autodesk.AutoCAD.Geometry
 Imports acBr = Autodesk.AutoCAD.BoundaryRepresentation
 Imports Autodesk.AutoCAD.Runtime
+Imports Exception = System.Exception
 Imports acEd = Autodesk.AutoCAD.EditorInput
 
 Imports ciENUM = drareDex.General.ENUM

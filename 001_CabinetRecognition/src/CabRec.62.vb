@@ -170,7 +170,7 @@ Partial Public Class CabRec
     ''' found, or 0 if none. Radius and chamfer results are the largest found over all vertices. Any
     ''' exception ends the scan with partial results, and the post-processing below still runs.
     ''' </summary>
-    Private Sub GetDepthCornerRadiusChamferAngleWidth(ByRef lp As BoundaryLoop, ByRef depth As Double, ByRef cornerradius As Double, ByRef RndNormal As Vector3d, ByRef chamferangle As Double, ByRef chamferwidth As Double, normalin As Vector3d, UseNormal As Boolean, ByRef offDist As Object)
+    Private Sub GetDepthCornerRadiusChamferAngleWidth(ByRef lp As BoundaryLoop, ByRef depth As Double, ByRef cornerradius As Double, ByRef RndNormal As Vector3d, ByRef chamferangle As Double, ByRef chamferwidth As Double, normalin As Vector3d, UseNormal As Boolean, Optional ByRef offDist As Object = Nothing)
         Dim depth2, cdepth As Double
         Dim vpt, endpt As New Point3d
         Dim nextvrt As Vertex

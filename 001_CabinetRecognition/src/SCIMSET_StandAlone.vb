@@ -38,16 +38,16 @@ Module SCIMSET_StandAlone
             ' GenerateXML writes Settings.xml to AppSettingsFolder, and the next call picks it up
             ' in the first branch.
             Call READSCIMSETTINGS(AppSettingsFolder & "Settings.scim")
-            Dim SCIMSettings As New CabRec.SCIMSettings
+            Dim SCIMSettings As New CabinetRecognition.SCIMSettings
             Call GenerateXML(SCIMSettings)
         ElseIf File.Exists("C:\Router-CIM\Solid-CIM3D\Settings.scim") Then
             ' Convert to XML
             READSCIMSETTINGS("C:\Router-CIM\Solid-CIM3D\Settings.scim")
-            Dim SCIMSettings As New CabRec.SCIMSettings
+            Dim SCIMSettings As New CabinetRecognition.SCIMSettings
             Call GenerateXML(SCIMSettings)
         Else
             ' Import all Defaults
-            Dim SCIMSettings As New CabRec.SCIMSettings
+            Dim SCIMSettings As New CabinetRecognition.SCIMSettings
             ' Defaults are written to the XML file and read back through LinkSettings, so metric
             ' scaling and the collections are filled the same way as for a saved file.
             SCIMSettings.PopulateDefaultLayersAndColors(SCIMSettings)
@@ -401,7 +401,7 @@ Module SCIMSET_StandAlone
     Private Sub ReadCurrentSymbolSettings()
         Dim CurrentSymbolSettingsFileName As String = AppSettingsFolder & "Symbols\CurrentSymbolSettings.scim"
         Dim Line As String
-        Dim Symbol As CabRec.Appearance
+        Dim Symbol As CabinetRecognition.Appearance
         Dim SymbolType As String
 
         'make default settings equal no until read from the setting file
@@ -490,7 +490,7 @@ Module SCIMSET_StandAlone
                             Settings.XSymbolDirection = Line
                         End If
                     Else
-                        Symbol = New CabRec.Appearance
+                        Symbol = New CabinetRecognition.Appearance
                         Symbol.SymType = SymbolType
                         Line = objStreamReader.ReadLine.Trim ' Next is My matching style
                         Symbol.SymAppearance = Line ' my STYLE now becomes STYLE
@@ -665,7 +665,7 @@ Module SCIMSET_StandAlone
     Public Sub READSCIMSETTINGS(FileName As String)
         Dim Line As String = ""
         Dim ColumnsAdded As Boolean = False
-        Dim Symbol As CabRec.Appearance
+        Dim Symbol As CabinetRecognition.Appearance
         Dim SymbolType As String
         Dim LayerNameAndColor As LayerNameAndColorStruc
 
@@ -1274,7 +1274,7 @@ Module SCIMSET_StandAlone
                         End If
                     Else
                         ' assign the updated rec values to the same place as before
-                        Symbol = New CabRec.Appearance
+                        Symbol = New CabinetRecognition.Appearance
 
                         Symbol.SymType = SymbolType
                         Line = objStreamReader.ReadLine.Trim ' Next is My matching style

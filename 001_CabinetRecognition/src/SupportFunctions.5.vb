@@ -14,7 +14,7 @@ Partial Module SupportFunctions
     ''' when the whole outline has the same shape as the profile. _CurrentProfileEnt must be set
     ''' before the call.
     ''' </summary>
-    Public Function ExtendCutOutUsingProfile(ByVal ent As Entity, ByVal cornerradius As Double, ByVal chamferwidth As Double, ByRef IsProfile As Boolean) As Entity
+    Public Function ExtendCutOutUsingProfile(ByVal ent As Entity, ByVal cornerradius As Double, ByVal chamferwidth As Double, ByRef IsProfile As Boolean, Optional ByVal SideProfile As Entity = Nothing) As Entity
         IsProfile = False
         If ent.GetType().Name.ToUpper = "CIRCLE" Then Return ent
         Dim IsProfileRotCircle As Boolean = False
