@@ -92,7 +92,7 @@ Partial Public Class CabRec
 
         'resolution from the number of decimal places
         res1 = 1.0
-        If Settings.Measurement = DpiType.Metric Then
+        If Settings.Measurement = MeasureSetting.Metric Then
             For z = 1 To Settings.Decs - 1
                 res1 = res1 * 0.1
             Next
