@@ -45,7 +45,7 @@ Partial Module SupportFunctions
                          ByRef maxpt As Autodesk.AutoCAD.Geometry.Point3d, _
                          ByRef minpt As Autodesk.AutoCAD.Geometry.Point3d, _
                          ByRef CutPlaneLayerName As String, _
-                         ByVal Flipped As Boolean, Optional ByRef IsGroove As Boolean = False, Optional ByRef tmat As Autodesk.AutoCAD.Geometry.Matrix3d = Nothing)
+                         ByVal Flipped As Boolean, Optional ByRef IsGroove As Boolean = False, Optional ByRef ptmat As Autodesk.AutoCAD.Geometry.Matrix3d = Nothing)
 
         Dim msolbbx As Autodesk.AutoCAD.Geometry.BoundBlock3d = Nothing
 

@@ -2,6 +2,7 @@ Imports System.Data.Common
 Imports System.Net.Sockets
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.ApplicationServices.Core
+Imports Application = Autodesk.AutoCAD.ApplicationServices.Application
 Imports Autodesk.AutoCAD.Runtime
 Imports Microsoft.VisualBasic.ApplicationServices
 Imports scWCFCommonIntf

@@ -1,6 +1,7 @@
 Imports Autodesk
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.ApplicationServices.Core
+Imports Application = Autodesk.AutoCAD.ApplicationServices.Application
 Imports drareDex
 Imports scWCFCommonIntf
  
