@@ -24,7 +24,7 @@ Public Class ConvertLoopToEntityTests
         ' 10 x 5 rectangle plus a half disc of radius 2.5 on the right.
         Assert.Equal(50 + Math.PI * 2.5 * 2.5 / 2, pline.Area, 6)
         Dim bulges = Enumerable.Range(0, 4).Select(Function(i) Math.Abs(pline.GetBulgeAt(i))).ToList()
-        Assert.Equal(1, bulges.Count(Function(b) Math.Abs(b - 1) < 0.000001))
+        Assert.Equal(1, bulges.Where(Function(b) Math.Abs(b - 1) < 0.000001).Count())
     End Sub
 
     <Fact>
