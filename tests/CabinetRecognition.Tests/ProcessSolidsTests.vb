@@ -1,0 +1,81 @@
+Imports Autodesk.AutoCAD.ApplicationServices
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports Autodesk.AutoCAD.Geometry
+Imports CabinetRecognition
+Imports Xunit
+
+' The SCIM command sits behind the licence gate; these tests start after it, at CabRec, with the
+' drawing set up the way SCIM sets it up (its layers, an empty assembly, the solids selected).
+Public Class ProcessSolidsTests
+
+    Private Shared Function Box(x As Double, y As Double, z As Double, at As Vector3d) As Solid3d
+        Dim s As New Solid3d()
+        s.CreateBox(x, y, z)
+        s.TransformBy(Matrix3d.Displacement(at))
+        Return s
+    End Function
+
+    Private Shared Function RecognizeInNewDrawing(ParamArray solids() As Solid3d) As CabRec
+        CommandLine.Input = New IO.StringReader("")
+        Settings.Decs = 4   ' as SCIM sets it for an imperial drawing
+        Dim doc As Document = Core.Application.DocumentManager.Add("")
+        Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(doc.Database.BlockTableId, OpenMode.ForRead)
+            Dim ms As BlockTableRecord = tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
+            For Each s In solids
+                ms.AppendEntity(s)
+                tr.AddNewlyCreatedDBObject(s, True)
+            Next
+            Dim lt As LayerTable = tr.GetObject(doc.Database.LayerTableId, OpenMode.ForWrite)
+            For Each n In {"_CabzIgnoredParts", "_CabzzHatch", "_CabzzzTable", "_CabzzzReverseSide"}
+                Dim l As New LayerTableRecord With {.Name = n}
+                lt.Add(l)
+                tr.AddNewlyCreatedDBObject(l, True)
+            Next
+            tr.Commit()
+        End Using
+        doc.Editor.SetImpliedSelection(doc.Editor.SelectAll().Value)
+        Dim rec As New CabRec With {.CabAsmbly = New CabAssembly, .CabMats = New CabMaterials}
+        rec.CabAsmbly = rec.ProcessSolids(False)
+        Return rec
+    End Function
+
+    <Fact>
+    Public Sub PanelsBecomePartsWithThicknessAndOutline()
+        Dim rec = RecognizeInNewDrawing(Box(24, 30, 0.75, New Vector3d(12, 15, 0.375)),
+                                        Box(24, 12, 0.75, New Vector3d(60, 6, 0.375)),
+                                        Box(2, 2, 2, New Vector3d(100, 100, 1)))
+        Dim asm As CabAssembly = rec.CabAsmbly
+
+        Assert.NotNull(asm)
+        Assert.Equal(2, asm.Count)      ' the 2" cube is under CubeLimit and is ignored
+        For i As Integer = 0 To asm.Count - 1
+            Assert.Equal(0.75, asm(i).Thickness, 3)
+        Next
+        Dim doc = Core.Application.DocumentManager.MdiActiveDocument
+        Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+            Dim ents = ms.Cast(Of ObjectId).Select(Function(id) CType(tr.GetObject(id, OpenMode.ForRead), Entity)).ToList()
+            Assert.Equal(2, ents.Where(Function(e) TypeOf e Is Polyline AndAlso e.Layer.ToUpper.StartsWith("OUTSIDE")).Count())
+            Assert.Equal(1, ents.Where(Function(e) e.Layer = "_CabzIgnoredParts").Count())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesOneDrawingPerPartAndTheJobXml()
+        Dim rec = RecognizeInNewDrawing(Box(24, 30, 0.75, New Vector3d(12, 15, 0.375)),
+                                        Box(24, 12, 0.75, New Vector3d(60, 6, 0.375)))
+        Dim outDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cabrec-export-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        rec.ExportArgs = New Collection From {outDir, "JOB"}
+
+        Dim result As String = rec.ExportAssembly()
+
+        Assert.Equal(outDir & "JOB", result)
+        Assert.Equal(2, IO.Directory.GetFiles(outDir, "*.dwg").Length)
+        Dim xml = XDocument.Load(outDir & "JOB.xml")
+        Assert.Equal(2, xml.Descendants("Part").Count())
+        Assert.Equal(outDir, Settings.LastExportDirectory)
+        IO.Directory.Delete(outDir, True)
+    End Sub
+
+End Class
