@@ -14,7 +14,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
         Public Shared Property Input As TextReader = Console.In
         Public Shared Property Output As TextWriter = Console.Out
-        ''' <summary>Echo each input read from the host's input (as AutoCAD echoes script lines).</summary>
+        ''' <summary>Echo each input after its prompt (as AutoCAD echoes script input); off for a typing user.</summary>
         Public Shared Property EchoInput As Boolean = True
         Private Shared ReadOnly _queue As New LinkedList(Of String)
         Private Shared _buffer As String
@@ -44,36 +44,83 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         ''' <summary>Queues text as if typed: each line of it is read before the host's input. At the front when runNow.</summary>
         Public Shared Sub Enqueue(text As String, Optional atFront As Boolean = False)
             If text Is Nothing Then Return
+            ' ESC cancels a running command; at the command prompt it does nothing
+            text = text.Replace(ChrW(27), "")
             Dim lines = text.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split({vbLf(0)})
             ' a trailing newline ends the last line, it does not add an empty one
             Dim n = lines.Length
             If n > 1 AndAlso lines(n - 1) = "" Then n -= 1
-            If atFront Then
-                For i = n - 1 To 0 Step -1
-                    _queue.AddFirst(lines(i))
-                Next
-            Else
-                For i = 0 To n - 1
-                    _queue.AddLast(lines(i))
-                Next
-            End If
+            SyncLock _lock
+                If atFront Then
+                    For i = n - 1 To 0 Step -1
+                        _queue.AddFirst(lines(i))
+                    Next
+                Else
+                    For i = 0 To n - 1
+                        _queue.AddLast(lines(i))
+                    Next
+                End If
+                Threading.Monitor.PulseAll(_lock)
+            End SyncLock
         End Sub
         Public Shared ReadOnly Property HasQueuedInput As Boolean
             Get
-                Return _queue.Count > 0 OrElse (_buffer IsNot Nothing AndAlso Not _bufferFromInput)
+                SyncLock _lock
+                    Return _queue.Count > 0 OrElse (_buffer IsNot Nothing AndAlso Not _bufferFromInput)
+                End SyncLock
             End Get
         End Property
 
+        Private Shared ReadOnly _lock As New Object()
+        Private Shared ReadOnly _inputLines As New Queue(Of String)
+        Private Shared _inputEnded As Boolean
+        Private Shared _reader As Threading.Thread
+        ''' <summary>Keep waiting for queued commands (from other threads) after the host's input has ended.</summary>
+        Public Shared Property KeepRunningAfterInput As Boolean
+
+        ''' <summary>Reads the host's input on its own thread, so text queued by other threads runs while it waits.</summary>
+        Private Shared Sub StartReader()
+            If _reader IsNot Nothing Then Return
+            _reader = New Threading.Thread(AddressOf ReadInput) With {.IsBackground = True, .Name = "command line input"}
+            _reader.Start()
+        End Sub
+        Private Shared Sub ReadInput()
+            Do
+                Dim l As String
+                Try
+                    l = Input.ReadLine()
+                Catch ex As IO.IOException
+                    l = Nothing
+                End Try
+                SyncLock _lock
+                    If l Is Nothing Then
+                        _inputEnded = True
+                    Else
+                        _inputLines.Enqueue(l)
+                    End If
+                    Threading.Monitor.PulseAll(_lock)
+                End SyncLock
+                If l Is Nothing Then Exit Do
+            Loop
+        End Sub
+
         Private Shared Function NextLine() As Boolean
-            If _queue.Count > 0 Then
-                _buffer = _queue.First.Value : _queue.RemoveFirst() : _bufferFromInput = False
-                Return True
-            End If
-            Dim l = Input.ReadLine()
-            If l Is Nothing Then Return False
-            _buffer = l : _bufferFromInput = True
-            If EchoInput Then WriteLine(l)
-            Return True
+            StartReader()
+            SyncLock _lock
+                Do
+                    If _queue.Count > 0 Then
+                        _buffer = _queue.First.Value : _queue.RemoveFirst() : _bufferFromInput = False
+                        Return True
+                    End If
+                    If _inputLines.Count > 0 Then
+                        _buffer = _inputLines.Dequeue() : _bufferFromInput = True
+                        Return True
+                    End If
+                    If QuitRequested Then Return False
+                    If _inputEnded AndAlso Not KeepRunningAfterInput Then Return False
+                    Threading.Monitor.Wait(_lock, 250)
+                Loop
+            End SyncLock
         End Function
 
         ''' <summary>The next input: up to a space (or the whole rest of the line when allowSpaces). Nothing at the end of input.</summary>
@@ -118,8 +165,21 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                 End If
             End If
             _buffer = rest
+            If EchoInput OrElse Not _bufferFromInput Then WriteLine(tok) Else Output.Flush()
             Return tok
         End Function
+        ''' <summary>Queues the lines of a script file before anything else still to be read.</summary>
+        Public Shared Sub RunScript(fileName As String)
+            Dim lines = IO.File.ReadAllLines(fileName)
+            SyncLock _lock
+                ' the rest of the current line stays after the script
+                If _buffer IsNot Nothing Then _queue.AddFirst(_buffer) : _buffer = Nothing
+                For i = lines.Length - 1 To 0 Step -1
+                    _queue.AddFirst(lines(i).Replace(ChrW(27), ""))
+                Next
+                Threading.Monitor.PulseAll(_lock)
+            End SyncLock
+        End Sub
 
         ' ---------------- registration ----------------
         Public Shared Sub RegisterBuiltin(name As String, body As Action)
@@ -188,6 +248,8 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Public Shared Sub RunLoop()
             Do
                 If QuitRequested Then Exit Do
+                Application.RaiseIdle()
+                If QuitRequested Then Exit Do
                 Write("Command: ")
                 Dim tok = ReadToken(False)
                 If tok Is Nothing Then
@@ -200,7 +262,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
         ''' <summary>Runs the queued text (from SendStringToExecute) now, as AutoCAD does when the command ends.</summary>
         Public Shared Sub DrainQueue()
-            While _queue.Count > 0 OrElse (_buffer IsNot Nothing AndAlso Not _bufferFromInput)
+            While HasQueuedInput
                 Dim tok = ReadToken(False)
                 If tok Is Nothing Then Exit While
                 If tok = "" Then Continue While
@@ -217,10 +279,46 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Dim name = StripPrefixes(token)
             Dim entry As CommandEntry = Nothing
             If Not _commands.TryGetValue(name, entry) Then
+                ' a system variable's name works as a command that sets it
+                If Application.TryGetSystemVariable(name) IsNot Nothing Then
+                    SetVariableInteractive(name)
+                    Return
+                End If
                 WriteLine("Unknown command """ & token.ToUpperInvariant() & """.  Press F1 for help.")
                 Return
             End If
             RunCommand(entry)
+        End Sub
+
+        ''' <summary>Prompts for a system variable's new value (Enter keeps it) and sets it with the variable's type.</summary>
+        Public Shared Sub SetVariableInteractive(name As String)
+            Dim cur = Application.TryGetSystemVariable(name)
+            If cur Is Nothing Then
+                WriteLine("Unknown variable name.")
+                Return
+            End If
+            Write("Enter new value for " & name.ToUpperInvariant() & " <" & Convert.ToString(cur, Globalization.CultureInfo.InvariantCulture) & ">: ")
+            Dim v = ReadToken(TypeOf cur Is String)
+            If String.IsNullOrEmpty(v) Then Return
+            Try
+                Dim value As Object = v
+                If TypeOf cur Is Short Then
+                    value = Short.Parse(v, Globalization.CultureInfo.InvariantCulture)
+                ElseIf TypeOf cur Is Integer Then
+                    value = Integer.Parse(v, Globalization.CultureInfo.InvariantCulture)
+                ElseIf TypeOf cur Is Double Then
+                    value = Double.Parse(v, Globalization.CultureInfo.InvariantCulture)
+                ElseIf TypeOf cur Is Geometry.Point3d OrElse TypeOf cur Is Geometry.Point2d Then
+                    Dim p As Geometry.Point3d
+                    If Not EditorInput.Editor.ParsePoint(v, p) Then WriteLine("Requires a point.") : Return
+                    value = If(TypeOf cur Is Geometry.Point2d, CObj(New Geometry.Point2d(p.X, p.Y)), p)
+                ElseIf v = "." Then
+                    value = ""
+                End If
+                Application.SetSystemVariable(name, value)
+            Catch ex As System.Exception
+                WriteLine("Invalid value for " & name.ToUpperInvariant() & ": " & ex.Message)
+            End Try
         End Sub
 
         Public Shared Sub RunCommand(entry As CommandEntry)
@@ -249,7 +347,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Private Shared Sub Report(name As String, ex As System.Exception)
             WriteLine("Unhandled exception in command " & name.ToUpperInvariant() & ": " & ex.GetType().FullName & ": " & ex.Message)
             Dim st = ex.StackTrace
-            If st IsNot Nothing Then WriteLine(String.Join(Environment.NewLine, st.Split({Environment.NewLine}, StringSplitOptions.None).Take(6)))
+            If st IsNot Nothing Then WriteLine(String.Join(Environment.NewLine, st.Split({Environment.NewLine}, StringSplitOptions.None).Where(Function(l) Not l.Contains("System.Reflection") AndAlso Not l.Contains("wrapper managed-to-native")).Take(8)))
         End Sub
         Private Shared Function InstanceFor(doc As Document, t As Type) As Object
             Dim key = If(doc, Application.DocumentManager.NoDocument)

@@ -265,7 +265,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ' ---- files: the stand-in's own drawing format (see DrawingFile.vb) ----
         Public Sub SaveAs(fileName As String, version As DwgVersion)
             DrawingFile.Save(Me, fileName)
-            Filename = fileName
+            Me.Filename = fileName
         End Sub
         Public Sub SaveAs(fileName As String, bBakAndRename As Boolean, version As DwgVersion, security As Object)
             SaveAs(fileName, version)
@@ -278,7 +278,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
         Public Sub ReadDwgFile(fileName As String, mode As FileOpenMode, allowCPConversion As Boolean, password As String)
             DrawingFile.Load(Me, fileName)
-            Filename = fileName
+            Me.Filename = fileName
         End Sub
         Public Sub ReadDwgFile(fileName As String, mode As IO.FileShare, allowCPConversion As Boolean, password As String)
             ReadDwgFile(fileName, FileOpenMode.OpenForReadAndAllShare, allowCPConversion, password)
@@ -644,8 +644,11 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return r.ObjectId
             End Get
         End Property
-        Public Function GetEnumerator() As IEnumerator(Of ObjectId) Implements IEnumerable(Of ObjectId).GetEnumerator
-            Return Records.Where(Function(r) Not r.IsErased).Select(Function(r) r.ObjectId).ToList().GetEnumerator()
+        Public Function GetEnumerator() As SymbolTableEnumerator
+            Return New SymbolTableEnumerator(Records.Where(Function(r) Not r.IsErased).Select(Function(r) r.ObjectId).ToList().GetEnumerator())
+        End Function
+        Private Function GetEnumerator2() As IEnumerator(Of ObjectId) Implements IEnumerable(Of ObjectId).GetEnumerator
+            Return GetEnumerator()
         End Function
         Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
             Return GetEnumerator()
@@ -663,8 +666,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Class SymbolTableEnumerator
         Implements IEnumerator(Of ObjectId)
         Private ReadOnly _e As IEnumerator(Of ObjectId)
-        Public Sub New(t As SymbolTable)
-            _e = t.GetEnumerator()
+        Friend Sub New(e As IEnumerator(Of ObjectId))
+            _e = e
         End Sub
         Public ReadOnly Property Current As ObjectId Implements IEnumerator(Of ObjectId).Current
             Get
