@@ -62,6 +62,27 @@ Public Class ProcessSolidsTests
     End Sub
 
     <Fact>
+    Public Sub ThroughHoleBecomesCircleFeature()
+        Dim panel = Box(24, 30, 0.75, New Vector3d(12, 15, 0.375))
+        Dim drill As New Solid3d()
+        drill.CreateFrustum(2, 0.25, 0.25, 0.25)
+        drill.TransformBy(Matrix3d.Displacement(New Vector3d(6, 6, 0.375)))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, drill)
+
+        Dim rec = RecognizeInNewDrawing(panel)
+
+        Assert.Equal(1, rec.CabAsmbly.Count)
+        Dim doc = Core.Application.DocumentManager.MdiActiveDocument
+        Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(doc.Database.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+            Dim holes = ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of Circle)().ToList()
+            Assert.Equal(1, holes.Count)
+            Assert.Equal(0.25, holes(0).Radius, 4)
+            Assert.Contains("HOLE", holes(0).Layer.ToUpper)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportWritesOneDrawingPerPartAndTheJobXml()
         Dim rec = RecognizeInNewDrawing(Box(24, 30, 0.75, New Vector3d(12, 15, 0.375)),
                                         Box(24, 12, 0.75, New Vector3d(60, 6, 0.375)))
