@@ -14,6 +14,9 @@ Partial Public Class CabRec
     ''' through WblockCloneObjects, the HMI/ZALVEBEX features first passing through
     ''' modEvroTro.ExportEvroTroFeatures, which writes their tool paths. Each part goes to its own
     ''' file, or with MergeExportFiles all parts go side by side into one file named after the job.
+    ''' With BackSideDwg and BackSideFileSeparate, a part's back-side features go to a second file
+    ''' (name plus BackSideFileSuffix), which may also take the outline (IncludeOutSideWithBackSide)
+    ''' and the side features (IncludeSideFeaturesWithBackSide).
     ''' Settings.ExportType picks DWG, DXF or Both. The job's Microvellum XML is written with
     ''' MVTools, angled parts are handed to Receive_AngledParts, and the directory is kept in
     ''' Settings.LastExportDirectory and USERS4. Returns directory plus job name (the PDF cut-list
@@ -71,6 +74,17 @@ Partial Public Class CabRec
                 Dim newBT As BlockTable = newTrans.GetObject(newDB.BlockTableId, OpenMode.ForRead)
                 Dim newBTR As BlockTableRecord = newTrans.GetObject(newBT(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
                 Dim newLT As LayerTable = newTrans.GetObject(newDB.LayerTableId, OpenMode.ForWrite)
+                ' With BackSideDwg and BackSideFileSeparate, the back-side features of a part that
+                ' has them go to a drawing of their own (name plus BackSideFileSuffix).
+                Dim SeparateBack As Boolean = Not MergeExportFiles AndAlso Settings.BackSideDwg AndAlso Settings.BackSideFileSeparate AndAlso Part.HasBackSide
+                Dim backDB As Database = Nothing, backTrans As Transaction = Nothing
+                Dim backBTR As BlockTableRecord = Nothing, backLT As LayerTable = Nothing
+                If SeparateBack Then
+                    backDB = New Database(True, True)
+                    backTrans = backDB.TransactionManager.StartTransaction()
+                    backBTR = backTrans.GetObject(CType(backTrans.GetObject(backDB.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
+                    backLT = backTrans.GetObject(backDB.LayerTableId, OpenMode.ForWrite)
+                End If
 
                 ' The part solid, laid flat on a clone; the matrix flattens its features as well.
                 Dim PartSolid As Solid3d = Trans.GetObject(DB.GetObjectId(False, New Handle(Convert.ToInt64(Part.HCabAsmSolid, 16)), 0), OpenMode.ForRead)
@@ -120,7 +134,18 @@ Partial Public Class CabRec
                     If Not BlockFeature And Not Skip And Not ent.IsErased Then
                         If Settings.CutriteLayers Then ConvertLayersforCutrite(ent)
                         ent.TransformBy(PlaceMat)
-                        CloneToExportDB(ent, newDB, newBTR, newLT)
+                        ' Laid flat, a back-side feature faces down (normal -Z) and a side feature
+                        ' faces sideways; the outline is neither.
+                        Dim FaceZ As Double = 1
+                        If TypeOf ent Is Polyline Then FaceZ = CType(ent, Polyline).Normal.Z
+                        If TypeOf ent Is Circle Then FaceZ = CType(ent, Circle).Normal.Z
+                        If TypeOf ent Is Arc Then FaceZ = CType(ent, Arc).Normal.Z
+                        Dim IsOutside As Boolean = ent.Layer.ToUpper.StartsWith("OUTSIDE")
+                        Dim ToBack As Boolean = SeparateBack AndAlso Not IsOutside AndAlso FaceZ < -0.5
+                        Dim AlsoBack As Boolean = SeparateBack AndAlso ((IsOutside AndAlso Settings.IncludeOutSideWithBackSide) OrElse
+                                                                        (Not IsOutside AndAlso Math.Abs(FaceZ) < 0.5 AndAlso Settings.IncludeSideFeaturesWithBackSide))
+                        If Not ToBack Then CloneToExportDB(ent, newDB, newBTR, newLT)
+                        If ToBack Or AlsoBack Then CloneToExportDB(ent, backDB, backBTR, backLT)
                     End If
                     If Not ent.IsErased Then ent.Erase()
                 Next
@@ -138,6 +163,16 @@ Partial Public Class CabRec
                     SaveExportDB(newDB, DirName & UniqueExportName(PartName, FileNames))
                     newDB.Dispose()
                     newDB = Nothing
+                    If SeparateBack Then
+                        MapUserLayerNamesAndColors(backDB, backTrans, backBTR, backLT, Part.Thickness)
+                        If Settings.ShiftOutSideToZero Then
+                            ShiftNewDBObjects(backDB, backTrans, backBTR, Matrix3d.Displacement(Point3d.Origin - New Point3d(FlatExtents.MinPoint.X, FlatExtents.MinPoint.Y, 0)))
+                        End If
+                        backTrans.Commit()
+                        backTrans.Dispose()
+                        SaveExportDB(backDB, DirName & UniqueExportName(PartName & Settings.BackSideFileSuffix, FileNames))
+                        backDB.Dispose()
+                    End If
                 End If
             Next
             If MergeExportFiles AndAlso newDB IsNot Nothing Then

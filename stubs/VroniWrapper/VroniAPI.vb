@@ -29,8 +29,12 @@ Public Class VroniAPI
     Public Function FileInput(ByVal FileType As Integer) As Byte
         _segments.Clear()
         Dim fileName As String = Folder & "VroniInput.dat"
-        If Not IO.File.Exists(fileName) Then Return 0
-        Dim lines As String() = IO.File.ReadAllLines(fileName)
+        Dim lines As String()
+        Try
+            lines = IO.File.ReadAllLines(fileName)
+        Catch ex As IO.IOException
+            Return 0
+        End Try
         Dim inv = Globalization.CultureInfo.InvariantCulture
         Dim i As Integer = 1
         Dim count As Integer = CInt(lines(i)) : i += 1

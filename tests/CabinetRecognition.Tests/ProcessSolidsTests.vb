@@ -99,4 +99,42 @@ Public Class ProcessSolidsTests
         IO.Directory.Delete(outDir, True)
     End Sub
 
+    Private Shared Function CirclesIn(file As String) As Integer
+        Using db As New Database(False, True)
+            db.ReadDwgFile(file, IO.FileShare.Read, True, "")
+            Using tr As Transaction = db.TransactionManager.StartTransaction()
+                Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+                Return ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of Circle)().Count()
+            End Using
+        End Using
+    End Function
+
+    Private Shared Function Drill(radius As Double, depth As Double, at As Vector3d) As Solid3d
+        Dim s As New Solid3d()
+        s.CreateFrustum(depth, radius, radius, radius)
+        s.TransformBy(Matrix3d.Displacement(at))
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub BackSideHoleGoesToItsOwnFile()
+        Dim panel = Box(24, 30, 0.75, New Vector3d(12, 15, 0.375))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.25, 1, New Vector3d(6, 6, 0.75)))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.25, 1, New Vector3d(16, 20, 0)))
+        Dim rec = RecognizeInNewDrawing(panel)
+        Dim outDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cabrec-back-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        rec.ExportArgs = New Collection From {outDir, "JOB"}
+        Settings.BackSideDwg = True : Settings.BackSideFileSeparate = True
+        Try
+            rec.ExportAssembly()
+        Finally
+            Settings.BackSideDwg = False : Settings.BackSideFileSeparate = False
+        End Try
+
+        Dim name As String = rec.CabAsmbly(0).Name
+        Assert.Equal(1, CirclesIn(outDir & name & ".dwg"))
+        Assert.Equal(1, CirclesIn(outDir & name & Settings.BackSideFileSuffix & ".dwg"))
+        IO.Directory.Delete(outDir, True)
+    End Sub
+
 End Class
