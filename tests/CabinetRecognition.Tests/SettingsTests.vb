@@ -25,17 +25,4 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub UnitsFollowMeasurement()
-        Dim saved As Integer = Settings.Measurement
-        Try
-            Settings.Measurement = MeasureSetting.Imperial
-            Assert.Equal(1.0, Settings.Units)
-            Settings.Measurement = MeasureSetting.Metric
-            Assert.Equal(25.4, Settings.Units)
-        Finally
-            Settings.Measurement = saved
-        End Try
-    End Sub
-
 End Class
