@@ -31,13 +31,26 @@ Public Class clsCommonSettingsTests
         Assert.False(t.DebugMode)
     End Sub
 
-    ''' <summary>The channel the client writes to the flag file becomes the pipe it calls.</summary>
+    ''' <summary>
+    ''' The channel the client writes to the flag file becomes the pipe it calls; the gateway and the
+    ''' flag file come from settings, so both ends can be pointed at this machine.
+    ''' </summary>
     <Fact>
-    Public Sub TheRunChannelMovesThePipeURL()
-        Dim s As New clsCommonSettings
-        Assert.EndsWith("/PipeReverse", s.SCIMPipeURL)
-        s.SCIMTempPipeChannel = "1234"
-        Assert.Equal(s.SCIMNamedPipeGateWay & "/1234", s.SCIMPipeURL)
+    Public Sub TheRunChannelMovesThePipeURLUnderTheGatewaySet()
+        Assert.EndsWith("/PipeReverse", New clsCommonSettings().SCIMPipeURL)
+        Registry.SetValue(SCIM_KEY, "SCIMNamedPipeGateWay", "/tmp")
+        Registry.SetValue(SCIM_KEY, "WCFFlagFileName", "/tmp/scim/StartWCFServer.txt")
+        Try
+            Dim s As New clsCommonSettings
+            s.SCIMTempPipeChannel = "1234"
+            Assert.Equal("/tmp/1234", s.SCIMPipeURL)
+            Assert.Equal("/tmp/scim/StartWCFServer.txt", s.WCFFlagFileName)
+        Finally
+            Using k = Registry.CurrentUser.OpenSubKey("SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                k.DeleteValue("SCIMNamedPipeGateWay", False)
+                k.DeleteValue("WCFFlagFileName", False)
+            End Using
+        End Try
     End Sub
 
     ''' <summary>The database manager keeps the active database; 006 looks its connection string up by that name.</summary>

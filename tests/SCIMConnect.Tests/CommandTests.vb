@@ -1,0 +1,70 @@
+Imports System.IO
+Imports Xunit
+Imports Autodesk.Revit.DB
+Imports Autodesk.Revit.UI
+
+Public Class CommandTests
+
+    Private Function TempDir() As String
+        Dim d = Path.Combine(Path.GetTempPath(), "scimconnect-" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    ''' <summary>An executable standing at the path the command names; it leaves a mark when started.</summary>
+    Private Function Program(dir As String, name As String) As String
+        Dim marker = Path.Combine(dir, name & ".started")
+        File.WriteAllText(Path.Combine(dir, name), "#!/bin/sh" & vbLf & "touch '" & marker & "'" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(dir, name) & """").WaitForExit()
+        Return marker
+    End Function
+
+    Private Shared Function Started(marker As String) As Boolean
+        For i = 1 To 50
+            If File.Exists(marker) Then Return True
+            Threading.Thread.Sleep(100)
+        Next
+        Return False
+    End Function
+
+    Private Function Run(cmd As IExternalCommand, doc As Document) As Result
+        Dim uiapp As New UIApplication With {.ActiveUIDocument = New UIDocument(doc)}
+        Return cmd.Execute(New ExternalCommandData(uiapp), "", New ElementSet)
+    End Function
+
+    <Fact>
+    Public Sub SettingsAndHelpStartWhatTheyName()
+        Dim dir = TempDir() & "/"
+        Dim settingsMark = Program(dir, "Solid-Cim Settings.exe")
+        Dim helpMark = Program(dir, "Solid-CIM3D.chm")
+        Assert.Equal(Result.Succeeded, Run(New Global.SCIMConnect.SCIMSettingsCommand With {.AppFolder = dir}, New Document("Empty")))
+        Assert.True(Started(settingsMark))
+        Assert.Equal(Result.Succeeded, Run(New Global.SCIMConnect.SCIMHelpCommand With {.AppFolder = dir}, New Document("Empty")))
+        Assert.True(Started(helpMark))
+    End Sub
+
+    ''' <summary>
+    ''' A view with no parts: the connection file gets its header only, no drawing is exported and
+    ''' AutoCAD is not started.
+    ''' </summary>
+    <Fact>
+    Public Sub ConnectOnADocumentWithNoPartsWritesOnlyTheHeader()
+        Dim dir = TempDir()
+        Dim work = Path.Combine(dir, "C:", "zalrelio_work")
+        Directory.CreateDirectory(work)
+        Dim doc As New Document("Empty Model")
+        doc.Add(New Material With {.Name = "Maple 3/4"})
+        Dim keep = Environment.CurrentDirectory
+        Environment.CurrentDirectory = dir
+        Try
+            Assert.Equal(Result.Succeeded, Run(New Global.SCIMConnect.SCIMConnectCommand, doc))
+        Finally
+            Environment.CurrentDirectory = keep
+        End Try
+        Dim lines = File.ReadAllLines(Path.Combine(work, "temp.iscc"))
+        Assert.Equal(3, lines.Length)
+        Assert.Equal("C:\zalrelio_work\Empty Model.dwg", lines(1))
+        Assert.Empty(Directory.GetFiles(work, "*.dwg"))
+    End Sub
+
+End Class
