@@ -23,5 +23,4 @@ Public Interface interSCIM__AutoCad_WCF_API
     <OperationContract> Function AttemptContact() As Boolean
     <OperationContract> Sub VPoint()
     <OperationContract> Sub Rotate()
-    <OperationContract> Sub Zoom(pMin As Autodesk.AutoCAD.Geometry.Point3d, pMax As Autodesk.AutoCAD.Geometry.Point3d, pCenter As Autodesk.AutoCAD.Geometry.Point3d, dFactor As Double)
 End Interface
