@@ -141,4 +141,21 @@ Public Class AddInTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AddLabelsAndEditPropertiesWorkOnTheActiveDocument()
+        Dim app As New SolidEdgeFramework.Application
+        Dim part As New PartDocument(Path.Combine(TempDir(), "Side.par"), "Maple 3/4")
+        app.Documents.Add(part)
+        Dim controller As New RibbonController
+        SolidEdgeAddIn.Load(GetType(SECIMAddIn.SolidCIMAddIn), app, controller)
+        Using m As New Messages
+            controller.Press("Add Labels")
+            Assert.Equal("Addition Of Custom Labels Complete", m.All)
+        End Using
+        Assert.Equal(8, part.Properties("Custom").Count)
+        Assert.Contains("PROPERTY Custom|Label8|", File.ReadAllText(part.FullName))
+        controller.Press("Edit Properties")
+        Assert.True(part.PropertiesEdited)
+    End Sub
+
 End Class
