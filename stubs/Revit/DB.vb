@@ -2,7 +2,8 @@
 ' parameters, made by code, views that isolate elements inside a transaction, and a DWG export that
 ' writes the drawing file of the isolated parts. Only the members the Revit add-in calls.
 Imports System.IO
-Imports System.Text
+Imports Autodesk.AutoCAD.Geometry
+Imports Acad = Autodesk.AutoCAD.DatabaseServices
 
 Namespace Autodesk.Revit.DB
 
@@ -141,8 +142,8 @@ Namespace Autodesk.Revit.DB
         End Sub
 
         ''' <summary>
-        ''' Exports the given views to folder\name.dwg: each part visible in them becomes a box solid
-        ''' named by its Mark (or name) with its material, lengths in inches.
+        ''' Exports the given views to folder\name.dwg as a drawing the AutoCAD stand-in opens: each part
+        ''' visible in them becomes a box solid in model space, in inches, with its material, in element order.
         ''' </summary>
         Public Function Export(folder As String, name As String, views As ICollection(Of ElementId), options As DWGExportOptions) As Boolean
             ' Exporting a view in a temporary isolate mode asks the user first; an add-in may answer.
@@ -151,25 +152,36 @@ Namespace Autodesk.Revit.DB
                     Throw New InvalidOperationException("Export stopped at a dialog nobody answered: TaskDialog_Really_Print_Or_Export_Temp_View_Modes")
                 End If
             End If
-            Dim sb As New StringBuilder
-            sb.AppendLine("DRAWING " & name)
-            For Each vid In views
-                Dim v = TryCast(GetElement(vid), View)
-                If v Is Nothing Then Continue For
-                For Each p In _elements.OfType(Of Part).Where(Function(x) v.IsVisible(x.Id))
-                    Dim mat = TryCast(GetElement(If(p.PaintMaterialId, p.MaterialId)), Material)
-                    Dim mark = p.LookupParameter("Mark")?.AsString
-                    sb.AppendLine(String.Join("|", {If(options.ExportOfSolids = SolidGeometry.ACIS, "SOLID3D", "MESH"),
-                        If(String.IsNullOrEmpty(mark), p.Name, mark), If(mat?.Name, ""),
-                        F(p.X), F(p.Y), F(p.Z), F(p.X + p.DX), F(p.Y + p.DY), F(p.Z + p.DZ)}))
+            Dim db As New Acad.Database(True, True)
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
+                Dim ms = CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForWrite), Acad.BlockTableRecord)
+                Dim mats = CType(tr.GetObject(db.MaterialDictionaryId, Acad.OpenMode.ForWrite), Acad.DBDictionary)
+                For Each vid In views
+                    Dim v = TryCast(GetElement(vid), View)
+                    If v Is Nothing Then Continue For
+                    For Each p In _elements.OfType(Of Part).Where(Function(x) v.IsVisible(x.Id))
+                        Dim s As New Acad.Solid3d
+                        s.SetDatabaseDefaults(db)
+                        s.CreateBox(p.DX * 12, p.DY * 12, p.DZ * 12)
+                        s.TransformBy(Matrix3d.Displacement(New Vector3d((p.X + p.DX / 2) * 12, (p.Y + p.DY / 2) * 12, (p.Z + p.DZ / 2) * 12)))
+                        Dim mat = TryCast(GetElement(If(p.PaintMaterialId, p.MaterialId)), Material)
+                        If mat IsNot Nothing Then
+                            If Not mats.Contains(mat.Name) Then
+                                Dim m As New Acad.Material With {.Name = mat.Name}
+                                mats.SetAt(mat.Name, m)
+                                tr.AddNewlyCreatedDBObject(m, True)
+                            End If
+                            s.MaterialId = mats.GetAt(mat.Name)
+                        End If
+                        ms.AppendEntity(s)
+                        tr.AddNewlyCreatedDBObject(s, True)
+                    Next
                 Next
-            Next
-            File.WriteAllText(folder & "\" & name & ".dwg", sb.ToString)
+                tr.Commit()
+            End Using
+            db.SaveAs(folder & "\" & name & ".dwg", Acad.DwgVersion.Current)
             Return True
-        End Function
-
-        Private Shared Function F(feet As Double) As String
-            Return (feet * 12).ToString("0.0###", Globalization.CultureInfo.InvariantCulture)
         End Function
     End Class
 
