@@ -3,8 +3,32 @@ Imports Xunit
 Imports scWCFCommonIntf
 
 Public Class clsCommonSettingsTests
+    Implements IDisposable
 
     Private Const SCIM_KEY As String = "HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D"
+    Private Const DB_KEY As String = "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager"
+    Private ReadOnly _kept As New List(Of Tuple(Of String, String, Object))
+
+    ''' <summary>The values these tests set are put back as they were afterwards.</summary>
+    Public Sub New()
+        For Each k In {SCIM_KEY, DB_KEY}
+            For Each v In {"ACAD1", "ACAD3", "CurrentAcadPath", "AutocadFileNames", "DebugMode", "SCIMNamedPipeGateWay", "WCFFlagFileName", "dbActiveDatabase"}
+                _kept.Add(Tuple.Create(k, v, Registry.GetValue(k, v, Nothing)))
+            Next
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each t In _kept
+            If t.Item3 IsNot Nothing Then
+                Registry.SetValue(t.Item1, t.Item2, t.Item3)
+            Else
+                Using k = Registry.CurrentUser.OpenSubKey(t.Item1.Substring("HKEY_CURRENT_USER\".Length), True)
+                    If k IsNot Nothing Then k.DeleteValue(t.Item2, False)
+                End Using
+            End If
+        Next
+    End Sub
 
     ''' <summary>The settings program keeps the AutoCAD paths under the Solid-CIM3D key; the add-ins read them from there.</summary>
     <Fact>
@@ -40,23 +64,16 @@ Public Class clsCommonSettingsTests
         Assert.EndsWith("/PipeReverse", New clsCommonSettings().SCIMPipeURL)
         Registry.SetValue(SCIM_KEY, "SCIMNamedPipeGateWay", "/tmp")
         Registry.SetValue(SCIM_KEY, "WCFFlagFileName", "/tmp/scim/StartWCFServer.txt")
-        Try
-            Dim s As New clsCommonSettings
-            s.SCIMTempPipeChannel = "1234"
-            Assert.Equal("/tmp/1234", s.SCIMPipeURL)
-            Assert.Equal("/tmp/scim/StartWCFServer.txt", s.WCFFlagFileName)
-        Finally
-            Using k = Registry.CurrentUser.OpenSubKey("SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", True)
-                k.DeleteValue("SCIMNamedPipeGateWay", False)
-                k.DeleteValue("WCFFlagFileName", False)
-            End Using
-        End Try
+        Dim s As New clsCommonSettings
+        s.SCIMTempPipeChannel = "1234"
+        Assert.Equal("/tmp/1234", s.SCIMPipeURL)
+        Assert.Equal("/tmp/scim/StartWCFServer.txt", s.WCFFlagFileName)
     End Sub
 
     ''' <summary>The database manager keeps the active database; 006 looks its connection string up by that name.</summary>
     <Fact>
     Public Sub ReadsTheActiveDatabaseTheDatabaseManagerKeeps()
-        Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager", "dbActiveDatabase", "Shop1")
+        Registry.SetValue(DB_KEY, "dbActiveDatabase", "Shop1")
         Assert.Equal("Shop1", New clsCommonSettings().CurrentlyActiveDatabase)
     End Sub
 
