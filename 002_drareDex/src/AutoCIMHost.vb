@@ -42,7 +42,7 @@ Public Class AutoCIMHost
         mybind.SendTimeout = New TimeSpan(0, 30, 0)
         mybind.ReceiveTimeout = New TimeSpan(0, 30, 0)
 
-        WCFHost.AddServiceEndpoint(GetType(IWCFAcad), mybind, hostServiceChannel)
+        WCFHost.AddServiceEndpoint(GetType(IWCFAutoCIM), mybind, hostServiceChannel)
     End Sub
 
     Public CallbackCommands As IWCFAutoCIMCallbacks

@@ -15,6 +15,7 @@ Public Class CloudNestClient
   ''' <remarks></remarks>
   Private WithEvents Commands As IWCFCloudNest
   Private WithEvents channelFactory As DuplexChannelFactory(Of IWCFCloudNest)
+  Public Property Callbacks As CloudNestCommandsCallbacks
 
   ''' <summary>
   ''' The default address must match CloudNestHost's default, or the pipe is never found.
@@ -32,7 +33,8 @@ Public Class CloudNestClient
   Protected Overrides Sub CreateChannel(ServiceChannel As String)
       ' Me is the callback object: calls the host makes on the duplex channel are dispatched to
       ' this instance.
-      channelFactory = New DuplexChannelFactory(Of IWCFCloudNest)(Me, New NetNamedPipeBinding(), New EndpointAddress(ServiceChannel))
+      If Callbacks Is Nothing Then Callbacks = New CloudNestCommandsCallbacks
+      channelFactory = New DuplexChannelFactory(Of IWCFCloudNest)(Callbacks, New NetNamedPipeBinding(), New EndpointAddress(ServiceChannel))
       Commands = channelFactory.CreateChannel()
       ReinitializePipe(channelFactory, Commands)
 

@@ -4,7 +4,7 @@ Imports System.ServiceModel
 ''' No name, namespace, session mode or callback contract is set, so WCF uses the interface name and
 ''' its defaults. Renaming the interface changes the wire contract.
 ''' </summary>
-<ServiceContract()> _
+<ServiceContract(CallbackContract:=GetType(IWCFCloudNestCallbacks))> _
 Public Interface IWCFCloudNest
     Inherits IWCFBase
     <OperationContract()> Function SuccessfulContact() As Boolean
