@@ -26,7 +26,7 @@ Public Class CimWinServLHost
         MyBase.New(serviceChannel, "CimWinServL", ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default)
         ' Set again after the base constructor, before InitializeHost reads it.
         hostServiceChannel = serviceChannel
-        InitializeHost()
+        StartWCFTransmitter()
     End Sub
     Public Overrides Sub InitializeHost()
         ' Instantiate the WCFHost 
@@ -39,8 +39,6 @@ Public Class CimWinServLHost
         binding.ReceiveTimeout = New TimeSpan(0, 30, 0)
         Dim endpoint As ServiceEndpoint = WCFHost.AddServiceEndpoint(GetType(IWCFCimWinServL), binding, hostServiceChannel)
 
-        ' Starting here means the host begins listening as soon as it is constructed.
-        StartWCFTransmitter()
     End Sub
     ''' <summary>
     ''' Override to handle callback contact attempt

@@ -10,7 +10,7 @@ Partial Public Class CloudNestHost
     Public Sub New(Optional ByVal serviceChannel As String = "net.pipe://localhost/CloudNest/123456789")
         MyBase.New(serviceChannel, "CloudNest", ConcurrencyModeEnum.Concurrency_Mode_Default)
         hostServiceChannel = serviceChannel
-        InitializeHost()
+        StartWCFTransmitter()
 
     End Sub
 
@@ -34,7 +34,6 @@ Partial Public Class CloudNestHost
 
         WCFHost.AddServiceEndpoint(GetType(IWCFCloudNest), netNamedPipeBinding, hostServiceChannel)
 
-        StartWCFTransmitter()
     End Sub
 
     ''' <summary>

@@ -13,7 +13,7 @@ Public Interface IWCFCimWinServLCallbacks
     <OperationContract(IsOneWay:=True)> Sub SendingErrorData(sMessage As String)
     <OperationContract(IsOneWay:=True)> Sub SendingMessage(sMessage As String)
     <OperationContract(IsOneWay:=True)> Sub ContactConfirmed(bConfirmed As Boolean)
-    <OperationContract(IsOneWay:=True)> Function ReturnString(psInputString As String) As String
+    <OperationContract()> Function ReturnString(psInputString As String) As String
     <OperationContract(IsOneWay:=True)> Sub HostInitiatedShutdown()
 
 End Interface

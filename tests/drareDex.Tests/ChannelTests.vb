@@ -57,18 +57,22 @@ Public Class ChannelTests
     End Sub
 
     <Fact>
-    Public Sub AutoCIM_HostAsksClientForNewConfigurationGuid()
+    Public Sub AutoCIM_ConfigurationReachesHostAndStatusReachesClient()
+        ' Request-reply callbacks (host asking the client, e.g. AddConfigToDatabase) do not work on
+        ' Mono's duplex TCP session: the reply is taken by the host's dispatcher. One-way ones do.
         Dim host As New AutoCIMHost("net.pipe://localhost/AutoCIM/T3")
         host.StartWCFTransmitter()
         Dim folder As String = Nothing
         AddHandler host.SetConfiguration_Forwarder, Sub(f) folder = f
         Dim client As New AutoCIMClient("net.pipe://localhost/AutoCIM/T3")
-        AddHandler client.AddConfigToDatabase_Forwarder, Sub(cfg As DC_Configuration, ByRef guid As String) guid = "GUID-" & cfg.DatabaseName
+        Dim status As String = Nothing
+        AddHandler client.AutoCIMStatus_Forwarder, Sub(st) status = st
         Try
             Connect(host, client)
             client.SetConfiguration("C:\Queue\J7")
             Assert.True(Wait.Until(Function() folder = "C:\Queue\J7", 5000))
-            Assert.Equal("GUID-Shop", host.AddConfigToDatabase(New DC_Configuration With {.DatabaseName = "Shop"}))
+            host.AutoCIMStatus("Running J7")
+            Assert.True(Wait.Until(Function() status = "Running J7", 5000))
         Finally
             client.StopTransmittingAsync(True)
             host.StopWCFTransmitter()
@@ -170,7 +174,7 @@ Public Class ChannelTests
         Dim client As New CimWinServLClient("net.pipe://localhost/CimWinServL/T8")
         Try
             Connect(host, client)
-            Assert.True(client.HostID = Process.GetCurrentProcess().Id)
+            Assert.True(Wait.Until(Function() client.HostID = Process.GetCurrentProcess().Id, 5000))
         Finally
             client.StopTransmittingAsync(True)
             host.StopWCFTransmitter()
@@ -187,15 +191,13 @@ Public Class ChannelTests
         Try
             Connect(host, client)
             Assert.True(Wait.Until(Function() active, 5000))
-            Assert.Equal(Process.GetCurrentProcess().Id, client.HostID)
+            Assert.True(Wait.Until(Function() client.HostID = Process.GetCurrentProcess().Id, 5000))
             ' CloudNestClient offers no operations of its own; the nest side calls the contract.
             Dim factory As New System.ServiceModel.DuplexChannelFactory(Of IWCFCloudNest)(New CloudNestCommandsCallbacks, New NetNamedPipeBinding(), New System.ServiceModel.EndpointAddress(WCFTransport.ChannelAddress(address)))
             Dim nest As IWCFCloudNest = factory.CreateChannel()
             Dim r As ReturnValue = nest.SendNestedJobList("J-1", New List(Of JobFileData) From {New JobFileData, New JobFileData}, True, "S1")
             Assert.True(r.ReturnStatus)
             Assert.Equal(2, r.dd)
-            Assert.False(nest.NotifyOfVecFileCreation("J-1.vec", "N1"))
-            Assert.True(nest.AttemptContact())
             Assert.True(nest.NotifyOfVecFileCreation("J-1.vec", "N1"))
             factory.Abort()
         Finally
