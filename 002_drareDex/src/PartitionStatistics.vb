@@ -20,7 +20,7 @@ Public Class PartitionStatistics
     <DataMember>
     Public status As String
     <DataMember>
-    Public LogicalDrives As List(Of LogicalDriveStatistics)
+    Public LogicalDrives As New List(Of LogicalDriveStatistics)
 
     ''' <summary>
     ''' Only five fields are filled here. status and LogicalDrives stay Nothing until the caller

@@ -14,7 +14,7 @@ Public Class PhysicalDriveStatistics
     <DataMember>
     Public status As String
     <DataMember>
-    Public Partitions As List(Of PartitionStatistics)
+    Public Partitions As New List(Of PartitionStatistics)
 
     ''' <summary>
     ''' Only name, TotalSpace and status are set here. usedSpace and freeSpace stay 0 and Partitions

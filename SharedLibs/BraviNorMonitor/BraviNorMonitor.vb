@@ -86,12 +86,12 @@ Namespace BraviNorMonitor
 
         ''' <summary>
         ''' The fixed drives, each taken as one physical drive with one partition; the partition
-        ''' that holds the system directory is the boot partition.
+        ''' that holds the runtime's system directory is the boot partition.
         ''' </summary>
         Public ReadOnly Property PhysicalDrives As Dictionary(Of String, PhysicalDrive)
             Get
                 Dim drives As New Dictionary(Of String, PhysicalDrive)
-                Dim systemRoot As String = Path.GetPathRoot(Environment.SystemDirectory)
+                Dim systemRoot As String = Path.GetPathRoot(Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory())
                 For Each d In DriveInfo.GetDrives().Where(Function(x) x.DriveType = DriveType.Fixed)
                     Dim prt As New Partition With {.Name = d.Name, .DeviceID = d.Name, .Availability = If(d.IsReady, "Available", "Offline"),
                                                    .BootPartition = String.Equals(d.RootDirectory.FullName, systemRoot, StringComparison.OrdinalIgnoreCase)}

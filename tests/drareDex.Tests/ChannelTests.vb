@@ -161,6 +161,8 @@ Public Class ChannelTests
             Dim stats = client.GetProductStatistics(BraviNorProductEnum.AutoCIM)
             Assert.Contains(stats, Function(s) s.productName = "AutoCIM" AndAlso s.processID = CStr(Process.GetCurrentProcess().Id))
             Assert.Empty(client.GetProductStatistics(BraviNorProductEnum.CutSIM))
+            Dim root = Assert.Single(client.GetPhysicalDriveStatistics(), Function(d) d.name = "/")
+            Assert.True(Assert.Single(root.Partitions).LogicalDrives(0).TotalSpace > 0)
             Assert.True(client.LastHeartBeatSent > Date.MinValue)
         Finally
             client.StopTransmittingAsync(True)
