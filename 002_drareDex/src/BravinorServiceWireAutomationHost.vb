@@ -324,7 +324,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
             Try
 
-                Return Diagnostics.Process.GetCurrentProcess.Id
+                Return System.Diagnostics.Process.GetCurrentProcess.Id
 
             Catch ex As Exception
 
@@ -376,7 +376,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
         End Function
 
-        Protected Function ExecuteCustomActionPostContractTerminationAppStillActive() As rcCimHealth_Public_Interface.CustomReturnTypes Implements braviNorwcfRemoteCommAPI.IWCFBase.ExecuteCustomActionPostContractTerminationAppStillActive
+        Protected Function ExecuteCustomActionPostContractTerminationAppStillActive() As CustomReturnTypes Implements braviNorwcfRemoteCommAPI.IWCFBase.ExecuteCustomActionPostContractTerminationAppStillActive
 
             Return Nothing
 

@@ -2,6 +2,7 @@ Imports System.Data.Common
 Imports System.Net.Sockets
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.ApplicationServices.Core
+Imports Application = Autodesk.AutoCAD.ApplicationServices.Application
 Imports Autodesk.AutoCAD.Runtime
 Imports Microsoft.VisualBasic.ApplicationServices
 Imports scWCFCommonIntf
@@ -123,6 +124,7 @@ Module bsWCFPublicFunctions
     Public Sub LogEntry(psProcName As String)
 
         Try
+            bsWCF.objEventLogHandler.LogDiagnosticData("Entering " & psProcName)
 
         Catch ex As Exception
 
@@ -134,6 +136,7 @@ Module bsWCFPublicFunctions
     Public Sub LogExit(psProcName As String)
 
         Try
+            bsWCF.objEventLogHandler.LogDiagnosticData("Exiting " & psProcName)
 
         Catch ex As Exception
 
@@ -190,6 +193,7 @@ Module bsWCFPublicFunctions
     Public Sub LogDiagnosticData(psDiagData As String)
 
         Try
+            bsWCF.objEventLogHandler.LogDiagnosticData(psDiagData)
 
         Catch ex As Exception
 
