@@ -102,7 +102,7 @@ Public Class BuilderTests
     <Fact>
     Public Sub ShapeDoneStatusComesFromTheMarkerFilesOfEachPart()
         Dim code = Db.RunTag & "-SD"
-        Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "shape done " & code})
+        Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "shape done " & code, .Thickness = "0.75"})
         Dim materialId = Db.Data.Material_Function_Return_MaterialID_from_MatCode(code)
         Dim drawings = Path.Combine(Db.Folder, "drawings")
         Dim markers = Path.Combine(Db.Folder, "shapedone", "kitchen", code)
@@ -149,7 +149,7 @@ Public Class BuilderTests
         Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " results"}
         Db.Data.Job_Function_InsertNewJobRecord(job)
         For Each code In codes
-            Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "results " & code})
+            Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "results " & code, .Thickness = "0.75"})
             Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID, .PartName = code,
                 .MaterialID = Db.Data.Material_Function_Return_MaterialID_from_MatCode(code)})
         Next
