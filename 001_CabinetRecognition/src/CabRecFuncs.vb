@@ -77,7 +77,7 @@ Public Class CabRecFuncs
     Public Property CurrentTable As Table
     Public Property FeaturesOn As Boolean = False
     Public Property HatchesOn As Boolean = True
-    Public Property FeatureLayerNames As Collection
+    Public Property FeatureLayerNames As New Collection
     Private _IsInScimConnect As Boolean = False
     Private Property ScimConnectDwgName As String
     Public Property PICKADD As Integer

@@ -232,6 +232,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             Return _commands.ContainsKey(StripPrefixes(name))
         End Function
         Private Shared Function StripPrefixes(name As String) As String
+            If _commands.ContainsKey(name) Then Return name   ' a command registered with its prefix (_SCIMRESTOREASSEMBLYVIEW)
             Dim n = name
             While n.Length > 0 AndAlso (n(0) = "_"c OrElse n(0) = "."c OrElse n(0) = "-"c OrElse n(0) = "'"c)
                 n = n.Substring(1)

@@ -724,6 +724,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function SetAt(key As String, value As DBObject) As ObjectId
             If value.Database Is Nothing AndAlso _db IsNot Nothing Then _db.AddObject(value)
             value._owner = ObjectId
+            ' a material filed with no name of its own is known by its key, as in the drawing's material list
+            If TypeOf value Is Material AndAlso DirectCast(value, Material).Name = "" Then DirectCast(value, Material).Name = key
             Remove(key)
             Entries.Add(New DBDictionaryEntry(key, value.ObjectId))
             Return value.ObjectId

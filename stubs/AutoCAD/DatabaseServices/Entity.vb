@@ -89,6 +89,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
         Public Property MaterialId As ObjectId
             Get
+                ' in a drawing, an entity given no material has the drawing's ByLayer material, as in AutoCAD
+                If _materialId.IsNull AndAlso _db IsNot Nothing AndAlso DirectCast(_db.MaterialDictionaryId.Obj, DBDictionary).Contains(_materialName) Then Return DirectCast(_db.MaterialDictionaryId.Obj, DBDictionary).GetAt(_materialName)
                 Return _materialId
             End Get
             Set(value As ObjectId)
