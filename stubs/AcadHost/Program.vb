@@ -49,6 +49,7 @@ Public Module Program
         CommandLine.KeepRunningAfterInput = script IsNot Nothing
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf Resolve
         HostCommands.Register()
+        MessageBoxes.Install()
 
         Dim dm = Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager
         Try
