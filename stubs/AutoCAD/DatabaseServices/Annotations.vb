@@ -679,6 +679,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private _rows As New RowsCollection()
         Private _cols As New ColumnsCollection()
         Private _merged As New List(Of CellRange)
+        ''' <summary>A new table has one row and one column, as AutoCAD's does.</summary>
+        Public Sub New()
+            SetSize(1, 1)
+        End Sub
         Public Property TableStyle As ObjectId
         Public Property Direction As Vector3d = Vector3d.XAxis
         Public Property FlowDirection As FlowDirection
