@@ -50,6 +50,7 @@ Public Module Program
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf Resolve
         HostCommands.Register()
         MessageBoxes.Install()
+        FileDialogs.Install()
 
         Dim dm = Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager
         Try
