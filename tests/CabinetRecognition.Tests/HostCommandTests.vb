@@ -1,0 +1,210 @@
+Imports System.IO
+Imports Autodesk.AutoCAD.ApplicationServices
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports CabinetRecognition
+Imports Xunit
+
+' The plug-in's commands (other than SCIM's options) as typed in the host on drawings made there with BOX, PLINE,
+' CIRCLE, EXTRUDE and SUBTRACT. The licence stand-ins refuse, so every SCIM run ends at "SCIM Lock not found".
+Public Class HostCommandTests
+
+    Private Const TwoPanels As String = "BOX 0,0,0 24,30,0.75" & vbLf & "PLINE 30,0,0 54,0,0 54,12,0 30,12,0 C" & vbLf & "EXTRUDE L" & vbLf & vbLf & "0.75"
+    Private Const LockRefused As String = "[Solid-CIM 3D] SCIM Lock not found. Exiting Solid-CIM 3D."
+
+    ''' <summary>A connection file as the CAD add-ins write it: header, STEP file, time, then per part its name,
+    ''' stock, grain, material and (multi-body files) eight labels.</summary>
+    Private Shared Function WriteIscc(folder As String, name As String, header As String) As String
+        Dim lines As New List(Of String) From {header, Path.Combine(folder, name & ".step"), "202612142300"}
+        lines.AddRange({"Side", "Maple", "1", "Maple 3/4"}) : lines.AddRange(Enumerable.Range(1, 8).Select(Function(i) "S" & i))
+        lines.AddRange({"Bottom", "Birch", "0", "Birch Ply"}) : lines.AddRange(Enumerable.Range(1, 8).Select(Function(i) "B" & i))
+        Dim file = Path.Combine(folder, name & ".iscc")
+        IO.File.WriteAllLines(file, lines)
+        IO.File.WriteAllText(Path.Combine(folder, name & ".step"), "ISO-10303-21;")
+        Return file
+    End Function
+
+    ''' <summary>The solids of a saved drawing, in drawing order, with the name and first label of their XData.</summary>
+    Private Shared Function SavedParts(file As String) As List(Of String)
+        Dim db As New Database(False, True)
+        db.ReadDwgFile(file, FileOpenMode.OpenForReadAndAllShare, False, "")
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+            Return ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of Solid3d).
+                Select(Function(s) XValue(s, "CREC_NAME") & "/" & XValue(s, "CREC_LABEL1") & "/" & s.Material).ToList()
+        End Using
+    End Function
+
+    Private Shared Function XValue(s As Solid3d, app As String) As String
+        Dim rb = s.GetXDataForApplication(app)
+        Return If(rb Is Nothing, "", CStr(rb.AsArray()(1).Value))
+    End Function
+
+    <Fact>
+    Public Sub ScimConnectNamesTheSolidsFromTheConnectionFileAndRunsScimInOneButtonMode()
+        Dim dir = HostRun.NewFolder()
+        Dim iscc = WriteIscc(dir, "cab", "SolidWorks-Solid-CIM 3D Connection file")
+        Dim out = HostRun.Run(dir, TwoPanels, "USERS5 " & iscc, "SCIMCONNECT", "(getvar ""USERI3"")", "(getvar ""USERS5"")")
+
+        Assert.Contains(LockRefused, out)
+        Assert.Contains("(getvar ""USERI3"")" & vbLf & "1" & vbLf, out.Replace(vbCr, ""))
+        Assert.Contains("(getvar ""USERS5"")" & vbLf & """""" & vbLf, out.Replace(vbCr, ""))
+        ' the names go on from the last line of the file to the first solid; the drawing is saved under the STEP name
+        Assert.Equal({"Bottom/B1/BIRCH PLY", "Side/S1/MAPLE 34"}, SavedParts(HostRun.InZalrelioWork(dir, "cab.dwg")))
+    End Sub
+
+    <Fact>
+    Public Sub ScimExTakesAFusionFilesPartsInDrawingOrder()
+        Dim dir = HostRun.NewFolder()
+        Dim iscc = WriteIscc(dir, "fus", "Fusion-Solid-CIM 3D Connection file#IN")
+        Dim out = HostRun.Run(dir, TwoPanels, "USERS5 " & iscc, "SCIMEX")
+
+        Assert.Contains(LockRefused, out)
+        Assert.Equal({"Side//MAPLE 34", "Bottom//BIRCH PLY"}, SavedParts(HostRun.InZalrelioWork(dir, "fus.dwg")))   ' labels only from SolidWorks and Solid Edge
+    End Sub
+
+    ''' <summary>Behind the lock SCIM goes on with the connected drawing: the parts take their names and stock.</summary>
+    <Fact>
+    Public Sub BehindTheLockScimNamesThePartsOfTheConnectedDrawing()
+        Dim dir = HostRun.NewFolder()
+        Dim iscc = WriteIscc(dir, "cab", "SolidWorks-Solid-CIM 3D Connection file")
+        HostRun.Run(dir, TwoPanels, "USERS5 " & iscc, "SCIMCONNECT")
+
+        CommandLine.Input = New StringReader("")
+        Settings.Decs = 4
+        Dim doc = Core.Application.DocumentManager.Open(HostRun.InZalrelioWork(dir, "cab.dwg"))
+        Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
+            Dim lt As LayerTable = tr.GetObject(doc.Database.LayerTableId, OpenMode.ForWrite)
+            For Each n In {"_CabzIgnoredParts", "_CabzzHatch", "_CabzzzTable", "_CabzzzReverseSide"}
+                Dim l As New LayerTableRecord With {.Name = n}
+                lt.Add(l)
+                tr.AddNewlyCreatedDBObject(l, True)
+            Next
+            tr.Commit()
+        End Using
+        doc.Editor.SetImpliedSelection(doc.Editor.SelectAll().Value)
+        Dim rec As New CabRec With {.CabAsmbly = New CabAssembly, .CabMats = New CabMaterials}
+        rec.SCIMConnectPersist()
+        Dim asm = rec.ProcessSolids(False)
+
+        Assert.Equal(2, asm.Count)
+        Dim parts = Enumerable.Range(0, asm.Count).Select(Function(i) asm(i).Name.ToUpper & "/" & asm(i).StockName).OrderBy(Function(s) s).ToList()
+        Assert.Equal({"BOTTOM/Birch", "SIDE/Maple"}, parts)
+    End Sub
+
+    <Fact>
+    Public Sub Scim360SetsTheUnitsOfTheFileRunsTheImportScriptAndConnects()
+        Dim dir = HostRun.NewFolder()
+        WriteIscc(dir, "f360", "Fusion-Solid-CIM 3D Connection file#MM")
+        Dim stepFile = Path.Combine(dir, "f360.step")
+        Dim out = HostRun.Run(dir, TwoPanels, "SCIM360", stepFile, "(getvar ""MEASUREMENT"")", "(getvar ""INSUNITS"")")
+
+        Assert.Contains("Drawing units: 1=Inches 2=Feet 3=Millimeters 4=Centimeters 5=Meters <1>: 3", out)
+        Assert.Contains("Import of """ & stepFile & """", out)
+        Assert.Contains("Specify a view point: 1,-1,1", out)
+        Assert.Contains(LockRefused, out)
+        Assert.Contains("(getvar ""MEASUREMENT"")" & vbLf & "1" & vbLf, out.Replace(vbCr, ""))
+        Assert.False(File.Exists(Path.Combine(dir, "f360.scr")))
+        Assert.Equal(2, SavedParts(HostRun.InZalrelioWork(dir, "f360.dwg")).Count)
+    End Sub
+
+    <Fact>
+    Public Sub ScswAsksForTheConnectionFileWhenNoneIsBesideTheStepFile()
+        Dim dir = HostRun.NewFolder()
+        Dim iscc = WriteIscc(dir, "cab", "SolidWorks-Solid-CIM 3D Connection file")
+        Directory.CreateDirectory(Path.Combine(dir, "step"))
+        Dim stepFile = Path.Combine(dir, "step", "cab.step")
+        File.Move(Path.Combine(dir, "cab.step"), stepFile)
+        Dim out = HostRun.Run(dir, TwoPanels, "SCSW", stepFile, iscc)
+
+        Assert.Contains("[Import ISCC File from SolidWorks] File name: " & iscc, out)
+        Assert.Contains("Import of """ & stepFile & """", out)
+        Assert.Contains(LockRefused, out)
+        Assert.Equal({"Bottom/B1/BIRCH PLY", "Side/S1/MAPLE 34"}, SavedParts(HostRun.InZalrelioWork(dir, "cab.dwg")))
+    End Sub
+
+    <Fact>
+    Public Sub ObRunsScimOnAllPartsForExport()
+        Dim out = HostRun.Run(HostRun.NewFolder(), TwoPanels, "OB")
+        Assert.Contains("Command: OB" & vbLf & "Command: scim" & vbLf, out.Replace(vbCr, ""))
+        Assert.Contains(LockRefused, out)
+    End Sub
+
+    <Fact>
+    Public Sub ScfcWritesTheFacesAndLoopsOfEachSolid()
+        Dim dir = HostRun.NewFolder()
+        HostRun.Run(dir, TwoPanels, "CIRCLE 6,6,0 0.25", "EXTRUDE L", "", "0.75", "SUBTRACT", "1,1,0.3", "", "L", "", "SCFC ALL", "")
+
+        Dim csv = Directory.GetFiles(HostRun.InZalrelioWork(dir, Path.Combine("SCIM", "FeatureCheck")), "Drawing1_*.csv").OrderBy(Function(f) f).Select(Function(f) File.ReadAllLines(f)).ToList()
+        Assert.Equal(2, csv.Count)
+        Dim holed = csv.Single(Function(c) c.Contains("7,Cylinder,2"))  ' the hole's wall, and its circle in top and bottom
+        Assert.Equal(2, holed.Where(Function(l) l = ",,,2,Interior,1,0,1,0").Count())
+        Assert.Equal(1 + 6 * 2, csv.Single(Function(c) c IsNot holed).Length)
+    End Sub
+
+    <Fact>
+    Public Sub ScpLeavesOnlyTheSolidsOnLayerZero()
+        Dim dir = HostRun.NewFolder()
+        Dim iscc = WriteIscc(dir, "cab", "SolidWorks-Solid-CIM 3D Connection file")
+        Dim saved = Path.Combine(dir, "clean.dwg")
+        HostRun.Run(dir, TwoPanels, "USERS5 " & iscc, "SCIMCONNECT", "CIRCLE 100,100,0 1", "SCP", "SAVEAS " & saved)
+
+        Dim db As New Database(False, True)
+        db.ReadDwgFile(saved, FileOpenMode.OpenForReadAndAllShare, False, "")
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+            Dim ents = ms.Cast(Of ObjectId).Select(Function(id) CType(tr.GetObject(id, OpenMode.ForRead), Entity)).ToList()
+            Assert.Equal(2, ents.Count)
+            Assert.All(ents, Sub(e) Assert.True(TypeOf e Is Solid3d AndAlso e.Layer = "0" AndAlso e.Material = "ByLayer"))
+            Dim lt As LayerTable = tr.GetObject(db.LayerTableId, OpenMode.ForRead)
+            Assert.False(lt.Has("zzSCIMConnectData"))
+            Dim mats As DBDictionary = tr.GetObject(db.MaterialDictionaryId, OpenMode.ForRead)
+            Assert.False(mats.Contains("MAPLE 34"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SvAndFvToggleTheLayersAndSvThePickVariables()
+        Dim out = HostRun.Run(HostRun.NewFolder(), TwoPanels, "SV", "(getvar ""PICKADD"")", "SV", "(getvar ""PICKADD"")", "FV", "_SCIMRESTOREASSEMBLYVIEW").Replace(vbCr, "")
+        Assert.Contains("(getvar ""PICKADD"")" & vbLf & "0" & vbLf & "Command: SV" & vbLf & "Command: (getvar ""PICKADD"")" & vbLf & "2" & vbLf, out)
+        Assert.DoesNotContain("Unhandled", out)
+        Assert.DoesNotContain("Unknown command", out)
+    End Sub
+
+    <Fact>
+    Public Sub CrecWaitForFileWaitsUntilTheFileIsThere()
+        Dim dir = HostRun.NewFolder()
+        Dim file = Path.Combine(dir, "late.txt")
+        Dim watch = Diagnostics.Stopwatch.StartNew()
+        Dim writer = Threading.Tasks.Task.Run(Sub()
+                                                  Threading.Thread.Sleep(1500)
+                                                  IO.File.WriteAllText(file, "here")
+                                              End Sub)
+        HostRun.Run(dir, "CRECWAITFORFILE", file)
+        writer.Wait()
+        Assert.InRange(watch.Elapsed.TotalSeconds, 1.5, 4.5)
+    End Sub
+
+    <Fact>
+    Public Sub LispFunctionsCheckLocksPassArgumentsAndListFolders()
+        Dim dir = HostRun.NewFolder()
+        Directory.CreateDirectory(Path.Combine(dir, "jobs", "A"))
+        Directory.CreateDirectory(Path.Combine(dir, "jobs", "B"))
+        Dim out = HostRun.Run(dir, "(s_CheckLocks)", "(Pass_ScimArgs ""HMI"" ""CASE"")", "(Pass_ScimArgs 1)", "(GetDirectoryInfo)", Path.Combine(dir, "jobs")).Replace(vbCr, "")
+        Assert.Contains("(s_CheckLocks)" & vbLf & "[Solid-CIM 3D] A Router-CIM Hardware Lock was not found on this computer." & vbLf & "OK" & vbLf & "T" & vbLf, out)
+        Assert.Contains("(Pass_ScimArgs ""HMI"" ""CASE"")" & vbLf & "T" & vbLf, out)
+        Assert.Contains("(Pass_ScimArgs 1)" & vbLf & "nil" & vbLf, out)
+        Assert.Contains("[Browse For Folder] Folder: " & Path.Combine(dir, "jobs") & vbLf & "(""", out)
+        Assert.Contains("""" & Path.Combine(dir, "jobs", "A") & """", out)
+        Assert.Contains("""" & Path.Combine(dir, "jobs", "B") & """", out)
+    End Sub
+
+    <Fact>
+    Public Sub ScimSetKeepsTheMeasurementAndLoadsTheSettings()
+        Dim dir = HostRun.NewFolder()
+        Dim out = HostRun.Run(dir, "MEASUREMENT 1", "SCIMSET")
+        Assert.Equal("1", GetSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD"))
+        Assert.Contains("<CubeLimit>", File.ReadAllText(Path.Combine(dir, Settings.AppSettingsFolder & "Settings.xml")))
+        Assert.Contains("[Solid-CIM Settings] Solid-CIM Settings.exe was not found", out)
+    End Sub
+
+End Class
