@@ -124,8 +124,9 @@ Public Class HostCommandTests
 
     <Fact>
     Public Sub ObRunsScimOnAllPartsForExport()
-        Dim out = HostRun.Run(HostRun.NewFolder(), TwoPanels, "OB")
-        Assert.Contains("Command: OB" & vbLf & "Command: scim" & vbLf, out.Replace(vbCr, ""))
+        Dim out = HostRun.Run(HostRun.NewFolder(), TwoPanels, "SCIMPDF", "OB")
+        ' with no PDF export of SCIM's waiting, SCIMPDF sends nothing
+        Assert.Contains("Command: SCIMPDF" & vbLf & "Command: OB" & vbLf & "Command: scim" & vbLf, out.Replace(vbCr, ""))
         Assert.Contains(LockRefused, out)
     End Sub
 
@@ -205,6 +206,42 @@ Public Class HostCommandTests
         Assert.Equal("1", GetSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD"))
         Assert.Contains("<CubeLimit>", File.ReadAllText(Path.Combine(dir, Settings.AppSettingsFolder & "Settings.xml")))
         Assert.Contains("[Solid-CIM Settings] Solid-CIM Settings.exe was not found", out)
+    End Sub
+
+    ''' <summary>With the programs in the AppFolder setting, SCIMSET starts the settings program and SCIMHELP opens the
+    ''' help file (here both are scripts that leave a mark: Mono starts a file only when it can run it). The plug-in is
+    ''' loaded in this process as the host loads it, since only here can the setting point at the folder.</summary>
+    <Fact>
+    Public Sub ScimSetAndScimHelpStartTheirProgramsFromTheAppFolder()
+        Dim dir = HostRun.NewFolder()
+        Dim app = Path.Combine(dir, "app") & "/"
+        Directory.CreateDirectory(app)
+        For Each f In {"Solid-Cim Settings.exe", "Solid-CIM3D.chm"}
+            File.WriteAllText(app & f, "#!/bin/sh" & vbLf & "touch """ & app & f & ".started""" & vbLf)
+            Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("chmod", "+x """ & app & f & """") With {.UseShellExecute = False})
+                p.WaitForExit()
+            End Using
+        Next
+        Dim keepDir = Environment.CurrentDirectory, keepApp = Settings.AppFolder
+        Try
+            Environment.CurrentDirectory = dir
+            Settings.AppFolder = app
+            CommandLine.Input = New StringReader("")
+            CommandLine.RegisterAssembly(GetType(CabRecFuncs).Assembly)
+            Core.Application.DocumentManager.Add("")
+            Core.Application.SetSystemVariable("MEASUREMENT", 0)
+            CommandLine.Execute("SCIMSET")
+            CommandLine.Execute("SCIMHELP")
+        Finally
+            Environment.CurrentDirectory = keepDir
+            Settings.AppFolder = keepApp
+        End Try
+        Dim waited = Diagnostics.Stopwatch.StartNew()
+        Do Until (File.Exists(app & "Solid-Cim Settings.exe.started") AndAlso File.Exists(app & "Solid-CIM3D.chm.started")) OrElse waited.ElapsedMilliseconds > 10000
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.True(File.Exists(app & "Solid-Cim Settings.exe.started"))
+        Assert.True(File.Exists(app & "Solid-CIM3D.chm.started"))
     End Sub
 
 End Class
