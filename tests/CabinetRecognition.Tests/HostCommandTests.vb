@@ -164,8 +164,8 @@ Public Class HostCommandTests
     End Sub
 
     <Fact>
-    Public Sub SvAndFvToggleTheLayersAndSvThePickVariables()
-        Dim out = HostRun.Run(HostRun.NewFolder(), TwoPanels, "SV", "(getvar ""PICKADD"")", "SV", "(getvar ""PICKADD"")", "FV", "_SCIMRESTOREASSEMBLYVIEW").Replace(vbCr, "")
+    Public Sub SvSwapsThePickVariablesAndTheAssemblyViewIsRestored()
+        Dim out = HostRun.Run(HostRun.NewFolder(), TwoPanels, "SV", "(getvar ""PICKADD"")", "SV", "(getvar ""PICKADD"")", "_SCIMRESTOREASSEMBLYVIEW").Replace(vbCr, "")
         Assert.Contains("(getvar ""PICKADD"")" & vbLf & "0" & vbLf & "Command: SV" & vbLf & "Command: (getvar ""PICKADD"")" & vbLf & "2" & vbLf, out)
         Assert.DoesNotContain("Unhandled", out)
         Assert.DoesNotContain("Unknown command", out)
@@ -206,6 +206,39 @@ Public Class HostCommandTests
         Assert.Equal("1", GetSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD"))
         Assert.Contains("<CubeLimit>", File.ReadAllText(Path.Combine(dir, Settings.AppSettingsFolder & "Settings.xml")))
         Assert.Contains("[Solid-CIM Settings] Solid-CIM Settings.exe was not found", out)
+    End Sub
+
+    ''' <summary>FV turns the material layers (not the current one) off and on, SV the hatch and feature layers; in this
+    ''' process, with the layers SCIM makes behind the lock.</summary>
+    <Fact>
+    Public Sub FvTogglesTheMaterialLayersAndSvTheHatchAndFeatureLayers()
+        CommandLine.Input = New StringReader("")
+        CommandLine.RegisterAssembly(GetType(CabRecFuncs).Assembly)
+        Dim doc = Core.Application.DocumentManager.Add("")
+        Dim names = {"_CabMat_MAPLE", "_CabMat_BIRCH", "_CabzzHatch", "Hole_0.25", "DadoRec_1", "Notes"}
+        Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
+            Dim lt As LayerTable = tr.GetObject(doc.Database.LayerTableId, OpenMode.ForWrite)
+            For Each n In names
+                Dim l As New LayerTableRecord With {.Name = n}
+                lt.Add(l)
+                tr.AddNewlyCreatedDBObject(l, True)
+            Next
+            doc.Database.Clayer = lt("_CabMat_BIRCH")
+            tr.Commit()
+        End Using
+        Dim offNow = Function() As String
+                         Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
+                             Return String.Join(",", names.Where(Function(n) CType(tr.GetObject(CType(tr.GetObject(doc.Database.LayerTableId, OpenMode.ForRead), LayerTable)(n), OpenMode.ForRead), LayerTableRecord).IsOff))
+                         End Using
+                     End Function
+
+        CommandLine.Execute("FV")
+        Assert.Equal("_CabMat_MAPLE", offNow())
+        CommandLine.Execute("FV")
+        CommandLine.Execute("SV")
+        Assert.Equal("_CabzzHatch,Hole_0.25,DadoRec_1", offNow())
+        CommandLine.Execute("SV")
+        Assert.Equal("", offNow())
     End Sub
 
     ''' <summary>With the programs in the AppFolder setting, SCIMSET starts the settings program and SCIMHELP opens the
