@@ -5,7 +5,9 @@ set -uo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 if [ -z "${DISPLAY:-}" ]; then
-  (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &) ; export DISPLAY=:99
+  [ -e /tmp/.X11-unix/X99 ] || (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &)
+  for _ in $(seq 1 50); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.2; done
+  export DISPLAY=:99
 fi
 for s in */db/start-db.sh; do [ -f "$s" ] && bash "$s"; done
 dotnet build SCIM.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
