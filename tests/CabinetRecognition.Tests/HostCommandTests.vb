@@ -62,7 +62,8 @@ Public Class HostCommandTests
         Assert.Equal({"Side//MAPLE 34", "Bottom//BIRCH PLY"}, SavedParts(HostRun.InZalrelioWork(dir, "fus.dwg")))   ' labels only from SolidWorks and Solid Edge
     End Sub
 
-    ''' <summary>Behind the lock SCIM goes on with the connected drawing: the parts take their names and stock.</summary>
+    ''' <summary>Behind the lock SCIM goes on with the connected drawing: read back from its data layer as SCIM does,
+    ''' the parts take their names (the XData) and stock (the connection file).</summary>
     <Fact>
     Public Sub BehindTheLockScimNamesThePartsOfTheConnectedDrawing()
         Dim dir = HostRun.NewFolder()
