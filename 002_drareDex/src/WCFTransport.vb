@@ -32,7 +32,8 @@ End Module
 
 ''' <summary>
 ''' The binding behind every "New NetNamedPipeBinding(...)" of this library: TCP without security
-''' (see WCFTransport).
+''' (see WCFTransport) and without the transaction-flow element, whose Mono channel leaves a completed
+''' ambient TransactionScope on the thread that opened it (no contract here flows transactions).
 ''' </summary>
 Public Class NetNamedPipeBinding
     Inherits NetTcpBinding
@@ -44,5 +45,13 @@ Public Class NetNamedPipeBinding
     Public Sub New(ByVal securityMode As NetNamedPipeSecurityMode)
         MyBase.New(System.ServiceModel.SecurityMode.None)
     End Sub
+
+    Public Overrides Function CreateBindingElements() As Channels.BindingElementCollection
+        Dim elements As New Channels.BindingElementCollection
+        For Each element As Channels.BindingElement In MyBase.CreateBindingElements()
+            If Not TypeOf element Is Channels.TransactionFlowBindingElement Then elements.Add(element)
+        Next
+        Return elements
+    End Function
 
 End Class
