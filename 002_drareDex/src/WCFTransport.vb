@@ -5,8 +5,9 @@ Imports System.ServiceModel
 ''' clients name net.pipe addresses and a NetNamedPipeBinding; a duplex channel over named pipes
 ''' does not work under Mono, so here each net.pipe://localhost/... address is carried over TCP on
 ''' 127.0.0.1, on a port taken from the pipe path (TcpBasePort + 0..9999), and the binding the
-''' files name is a NetTcpBinding without security. To go back to named pipes on Windows, remove
-''' this file: the files then use System.ServiceModel.NetNamedPipeBinding and their own addresses.
+''' files name is a NetTcpBinding without security. The addresses pass through ChannelAddress where
+''' BravinorWCFHost and BravinorWCFClient store them (hostServiceChannel, clientServiceChannel). To go
+''' back to named pipes on Windows, remove this file and those two calls.
 ''' </summary>
 Public Module WCFTransport
 
