@@ -14,6 +14,8 @@ Public Class DatabaseFixture
     Public ReadOnly Data As telnoRia.clsInterface
     Public ReadOnly Folder As String
     Public ReadOnly Errors As New ReportedErrors()
+    ''' <summary>The errors reported while the database was opened.</summary>
+    Public ReadOnly OpenErrors As String
     ''' <summary>A prefix no earlier run used, so records made by the tests never meet old ones.</summary>
     Public ReadOnly RunTag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
 
@@ -27,7 +29,22 @@ Public Class DatabaseFixture
         Registry.SetValue(key, "ZALRELIOWorkLoc", Path.Combine(Folder, "work"))
         Trace.Listeners.Add(Errors)
         Data = New telnoRia.clsInterface(False, False, ConnectionName, True)
+        OpenErrors = Errors.TakeAll()
     End Sub
+
+    ''' <summary>Runs a statement on the database straight, past the code under test, with its values as parameters.</summary>
+    Public Function Execute(sql As String, ParamArray values() As Object) As Object
+        Dim connection = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", ConnectionName, ""))
+        Using conn As New MySqlConnector.MySqlConnection(connection)
+            conn.Open()
+            Using cmd As New MySqlConnector.MySqlCommand(sql, conn)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Trace.Listeners.Remove(Errors)
