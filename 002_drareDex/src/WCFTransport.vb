@@ -5,8 +5,9 @@ Imports System.ServiceModel
 ''' clients name net.pipe addresses and a NetNamedPipeBinding; a duplex channel over named pipes
 ''' does not work under Mono, so here each net.pipe://localhost/... address is carried over TCP on
 ''' 127.0.0.1, on a port taken from the pipe path (TcpBasePort + 0..9999), and the binding the
-''' files name is a NetTcpBinding without security. To go back to named pipes on Windows, remove
-''' this file: the files then use System.ServiceModel.NetNamedPipeBinding and their own addresses.
+''' files name is a NetTcpBinding without security. The addresses pass through ChannelAddress where
+''' BravinorWCFHost and BravinorWCFClient store them (hostServiceChannel, clientServiceChannel). To go
+''' back to named pipes on Windows, remove this file and those two calls.
 ''' </summary>
 Public Module WCFTransport
 
@@ -32,7 +33,8 @@ End Module
 
 ''' <summary>
 ''' The binding behind every "New NetNamedPipeBinding(...)" of this library: TCP without security
-''' (see WCFTransport).
+''' (see WCFTransport) and without the transaction-flow element, whose Mono channel leaves a completed
+''' ambient TransactionScope on the thread that opened it (no contract here flows transactions).
 ''' </summary>
 Public Class NetNamedPipeBinding
     Inherits NetTcpBinding
@@ -44,5 +46,13 @@ Public Class NetNamedPipeBinding
     Public Sub New(ByVal securityMode As NetNamedPipeSecurityMode)
         MyBase.New(System.ServiceModel.SecurityMode.None)
     End Sub
+
+    Public Overrides Function CreateBindingElements() As Channels.BindingElementCollection
+        Dim elements As New Channels.BindingElementCollection
+        For Each element As Channels.BindingElement In MyBase.CreateBindingElements()
+            If Not TypeOf element Is Channels.TransactionFlowBindingElement Then elements.Add(element)
+        Next
+        Return elements
+    End Function
 
 End Class
