@@ -22,6 +22,8 @@ Public Module HostRun
     Public Function NewFolder() As String
         Dim dir = Path.Combine(Path.GetTempPath(), "cabrec-host-" & Guid.NewGuid().ToString("N").Substring(0, 8))
         Directory.CreateDirectory(Path.Combine(dir, "C:", "zalrelio_work", "SCIM", "FeatureCheck"))
+        ' Mono's file dialogs open on the desktop folder and refuse a choice while it is missing
+        Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Desktop"))
         Dim settingsDir = Path.Combine(dir, "C:", "Users", "Public", "Documents", "BraviNor.Com", "Solid-CIM3D")
         Directory.CreateDirectory(settingsDir)
         Dim literal = Path.Combine(dir, Settings.AppSettingsFolder & "Settings.xml")
