@@ -494,7 +494,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
 
         ''' <summary>Lumps of other in this lump's frame: same axis, with their Z range; Nothing if the axes differ.</summary>
         Friend Shared Function InFrameOf(target As Lump, other As Lump) As Lump
-            If Not target.Axis.IsParallelTo(other.Axis, New Tolerance(0.000001, 0.000001)) Then Return Nothing
+            If Not target.Axis.IsParallelTo(other.Axis, New Tolerance(0.000001, 0.000001)) Then Return BoxInFrame(other, target.Frame)
             Dim toLocal = target.Frame.Inverse() * other.Frame
             Dim r = other.Clone()
             r.Frame = target.Frame
@@ -509,6 +509,30 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 h.Transform2d(f, mirror)
             Next
             r.Z0 = Math.Min(zA, zB) : r.Z1 = Math.Max(zA, zB)
+            r.Normalize()
+            Return r
+        End Function
+        ''' <summary>A box-shaped lump (rectangle, no holes) whose edges lie along the frame's axes, as a prism in that
+        ''' frame (a box is a prism along each of its edges); Nothing for any other lump.</summary>
+        Private Shared Function BoxInFrame(b As Lump, frame As Matrix3d) As Lump
+            If b.Outer.IsCircle OrElse b.Holes.Count > 0 OrElse b.Outer.Pts.Count <> 4 OrElse b.Outer.Bulges.Any(Function(x) Math.Abs(x) > 0.000000001) Then Return Nothing
+            Dim toLocal = frame.Inverse()
+            Dim cs As New List(Of Point3d)
+            For Each z In {b.Z0, b.Z1}
+                For Each p In b.Outer.Pts
+                    cs.Add(b.ToWorld(p, z).TransformBy(toLocal))
+                Next
+            Next
+            Dim mn = New Point3d(cs.Min(Function(q) q.X), cs.Min(Function(q) q.Y), cs.Min(Function(q) q.Z))
+            Dim mx = New Point3d(cs.Max(Function(q) q.X), cs.Max(Function(q) q.Y), cs.Max(Function(q) q.Z))
+            Dim tol = 0.000001 * (1 + mn.DistanceTo(mx))
+            For Each q In cs
+                If Math.Min(Math.Abs(q.X - mn.X), Math.Abs(q.X - mx.X)) > tol OrElse Math.Min(Math.Abs(q.Y - mn.Y), Math.Abs(q.Y - mx.Y)) > tol OrElse
+                   Math.Min(Math.Abs(q.Z - mn.Z), Math.Abs(q.Z - mx.Z)) > tol Then Return Nothing
+            Next
+            Dim r = New Lump With {.Frame = frame, .Z0 = mn.Z, .Z1 = mx.Z,
+                                   .Outer = New ProfileLoop With {.Pts = New List(Of Point2d) From {New Point2d(mn.X, mn.Y), New Point2d(mx.X, mn.Y), New Point2d(mx.X, mx.Y), New Point2d(mn.X, mx.Y)},
+                                                                  .Bulges = New List(Of Double) From {0, 0, 0, 0}}}
             r.Normalize()
             Return r
         End Function
@@ -596,7 +620,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Private Shared Function CombineLump(l As Lump, o As Lump, op As ProfileOp) As List(Of Lump)
             If Disjoint(l, o) Then Return If(op = ProfileOp.Difference, New List(Of Lump) From {l}, New List(Of Lump))
             Dim ol = InFrameOf(l, o)
-            If ol Is Nothing Then Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Booleans of solids on different axes are not supported by this stand-in.")
+            If ol Is Nothing Then
+                ' l a box: taken as a prism on o's axis
+                Dim lb = BoxInFrame(l, o.Frame)
+                If lb Is Nothing Then Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Booleans of solids on different axes are not supported by this stand-in.")
+                l = lb : ol = InFrameOf(l, o)
+            End If
             Dim tz = Math.Max(1.0E-09, (l.Z1 - l.Z0) * 0.000000001)
             Dim zc0 = Math.Max(l.Z0, ol.Z0), zc1 = Math.Min(l.Z1, ol.Z1)
             If zc1 <= zc0 + tz Then Return If(op = ProfileOp.Difference, New List(Of Lump) From {l}, New List(Of Lump))
