@@ -1,0 +1,54 @@
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports Autodesk.AutoCAD.Geometry
+Imports CabinetRecognition
+Imports Xunit
+
+' The rules recognition rests on: which face is the top, which cuts are which features, which parts are the same.
+Public Class RecognitionRulesTests
+
+    <Fact>
+    Public Sub FeaturesAreFoundOnTheFaceTheyAreCutFrom()
+        Dim grooveBelow = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(24, 0.75, 0.25, 0, 10, 0))
+        Dim standingSide = Cut(Box(0.75, 24, 30, 40, 0, 0), Box(0.25, 24, 0.75, 40.5, 0, 10))
+        Dim cutOut = Cut(Box(24, 30, 0.75, 60, 0, 0), Box(6, 8, 0.75, 69, 11, 0))
+        Dim rabbet = Cut(Box(24, 30, 0.75, 90, 0, 0), Box(0.5, 30, 0.375, 113.5, 0, 0.375))
+        Dim notched = Extruded(0.75, 120, 0, 144, 0, 144, 30, 124, 30, 124, 26, 120, 26)
+
+        Dim rec = Recognize(grooveBelow, standingSide, cutOut, rabbet, notched)
+
+        Assert.Equal(5, rec.CabAsmbly.Count)
+        Dim partOf = Function(s As Solid3d) rec.CabAsmbly.Cast(Of CabPart)().Single(Function(p) p.HCabAsmSolid = s.Handle.ToString())
+        ' a part is turned so that its machined face is the top
+        Assert.Equal(1, partOf(grooveBelow).TopFeatureCount)
+        Assert.False(partOf(grooveBelow).HasBackSide)
+        Assert.Equal(1, partOf(standingSide).TopFeatureCount)
+        Dim grooves = ModelSpace(Of Polyline)("DadoRec_0.7500_0.2500")
+        Assert.Equal(2, grooves.Count)
+        ' the standing side's groove lies on its grooved face, x = 40.75
+        Assert.Contains(grooves, Function(g) Math.Abs(g.GeometricExtents.MinPoint.X - 40.75) < 0.0001 AndAlso Math.Abs(g.GeometricExtents.MaxPoint.X - 40.75) < 0.0001)
+        Dim hole = ModelSpace(Of Polyline)("CutOut_").Single()
+        Assert.Equal(48, hole.Area, 4)
+        Assert.Single(ModelSpace(Of Polyline)("RabbetRec_0.5000_0.3750"))
+        ' the notch is in the outline, not a feature of its own
+        Dim outline = ModelSpace(Of Polyline)("OutSide_").Single(Function(p) p.GeometricExtents.MinPoint.X > 119)
+        Assert.Equal(6, outline.NumberOfVertices)
+        Assert.Equal(720 - 16, outline.Area, 4)
+    End Sub
+
+    <Fact>
+    Public Sub DuplicatesAreTheSamePanelTurnedOrStoodUpButNotWithOtherFeatures()
+        Dim shelf = Box(22, 12, 0.75, 0, 0, 0)
+        Dim turned = Box(22, 12, 0.75, 30, 0, 0)
+        turned.TransformBy(Matrix3d.Rotation(Math.PI / 2, Vector3d.ZAxis, New Point3d(30, 0, 0)))
+        Dim stoodUp = Box(22, 0.75, 12, 60, 0, 0)
+        Dim drilled = Cut(Box(22, 12, 0.75, 90, 0, 0), Box(0.5, 0.5, 0.75, 95, 5, 0))
+
+        Dim rec = Recognize(shelf, turned, stoodUp, drilled)
+
+        Dim names = {shelf, turned, stoodUp, drilled}.Select(Function(s) rec.CabAsmbly.Cast(Of CabPart)().Single(Function(p) p.HCabAsmSolid = s.Handle.ToString()).Name).ToList()
+        Assert.Equal(names(0), names(1))
+        Assert.Equal(names(0), names(2))
+        Assert.NotEqual(names(0), names(3))
+    End Sub
+
+End Class
