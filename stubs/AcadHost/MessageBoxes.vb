@@ -19,6 +19,10 @@ Public Module MessageBoxes
         End Try
     End Sub
 
+    Public Sub Uninstall()
+        RemoveHandler System.Windows.Forms.Application.Idle, AddressOf OnIdle
+    End Sub
+
     Private Sub OnIdle(sender As Object, e As EventArgs)
         For Each f In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
             If Not f.Visible OrElse Not f.GetType().Name.Contains("MessageBox") OrElse Answered.Contains(f) Then Continue For
