@@ -43,10 +43,10 @@ Public Module ScimDrawing
 
     ''' <summary>The settings as SCIM loads them first, from a settings folder of the test's own: under MONO_IOMAP the
     ''' fixed C:\ folder's Settings.xml is written (FileStream maps the path) but never found (File.Exists doesn't).</summary>
+    Private ReadOnly SettingsDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "scim-settings-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
     Public Sub LoadSettings()
-        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "scim-settings") & IO.Path.DirectorySeparatorChar
-        IO.Directory.CreateDirectory(dir)
-        Settings.AppSettingsFolder = dir
+        IO.Directory.CreateDirectory(SettingsDir)
+        Settings.AppSettingsFolder = SettingsDir
         SCIMSET_StandAlone.GetSolidCIMSettings()
     End Sub
 
