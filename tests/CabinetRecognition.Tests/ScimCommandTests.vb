@@ -8,7 +8,6 @@ Public Class ScimCommandTests
     ' SCIM as the host runs it: the licence stand-ins refuse, so it ends with its own message before recognising anything.
     <Fact>
     Public Sub ScimStopsAtTheLicenceLock()
-        LoadSettings()   ' SCIM's settings folder
         Dim db = Core.Application.DocumentManager.Add("").Database
         Using tr = db.TransactionManager.StartTransaction()
             Dim ms As BlockTableRecord = tr.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(db), OpenMode.ForWrite)
@@ -22,7 +21,7 @@ Public Class ScimCommandTests
 
         AcadHost.MessageBoxes.Install()
         Try
-            CommandLine.Execute("SCIM")
+            InSettingsDir(Sub() CommandLine.Execute("SCIM"))
         Finally
             AcadHost.MessageBoxes.Uninstall()
         End Try

@@ -45,9 +45,17 @@ Public Module ScimDrawing
     ''' fixed C:\ folder's Settings.xml is written (FileStream maps the path) but never found (File.Exists doesn't).</summary>
     Private ReadOnly SettingsDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "scim-settings-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
     Public Sub LoadSettings()
+        InSettingsDir(AddressOf SCIMSET_StandAlone.GetSolidCIMSettings)
+    End Sub
+    Public Sub InSettingsDir(run As Action)
+        Dim fixedDir = Settings.AppSettingsFolder
         IO.Directory.CreateDirectory(SettingsDir)
         Settings.AppSettingsFolder = SettingsDir
-        SCIMSET_StandAlone.GetSolidCIMSettings()
+        Try
+            run()
+        Finally
+            Settings.AppSettingsFolder = fixedDir
+        End Try
     End Sub
 
     ''' <summary>What the next calls write on the command line.</summary>
