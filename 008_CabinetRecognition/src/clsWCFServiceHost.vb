@@ -20,11 +20,17 @@ Public Class clsWCFServiceHost
 
     Public NphostName As NpHost
     Public Sub Initialize() Implements IExtensionApplication.Initialize
-
+        ' The channel of this run is the one the client wrote into the flag file before starting AutoCAD.
+        Dim WCFSettings As New clsCommonSettings
+        If IO.File.Exists(WCFSettings.WCFFlagFileName) Then WCFSettings.SCIMTempPipeChannel = IO.File.ReadAllText(WCFSettings.WCFFlagFileName).Trim()
+        NphostName = New NpHost(WCFSettings.SCIMPipeURL)
+        NphostName.AddService(Of interSCIM__AutoCad_WCF_API)(New clsSCIM_WCF_Implementation)
+        NphostName.Open()
     End Sub
 
     Public Sub Terminate() Implements IExtensionApplication.Terminate
         Try
+            NphostName.Close()
         Catch ex As Exception
         End Try
     End Sub

@@ -45,7 +45,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Public Shared Sub Enqueue(text As String, Optional atFront As Boolean = False)
             If text Is Nothing Then Return
             ' ESC cancels a running command; at the command prompt it does nothing
-            text = text.Replace(ChrW(27), "")
+            text = text.Replace(ChrW(27), ChrW(27) & vbLf)
             Dim lines = text.Replace(vbCrLf, vbLf).Replace(vbCr, vbLf).Split({vbLf(0)})
             ' a trailing newline ends the last line, it does not add an empty one
             Dim n = lines.Length
@@ -165,7 +165,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                 End If
             End If
             _buffer = rest
-            If EchoInput OrElse Not _bufferFromInput Then WriteLine(tok) Else Output.Flush()
+            If EchoInput OrElse Not _bufferFromInput Then WriteLine(If(tok = ChrW(27), "*Cancel*", tok)) Else Output.Flush()
             Return tok
         End Function
         ''' <summary>Queues the lines of a script file before anything else still to be read.</summary>
@@ -244,8 +244,11 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Function
 
         ' ---------------- running ----------------
+        ''' <summary>The thread that reads and runs the commands (RunLoop's); Nothing before it starts.</summary>
+        Public Shared Property LoopThread As Threading.Thread
         ''' <summary>Reads and runs commands until the input ends (or QUIT).</summary>
         Public Shared Sub RunLoop()
+            LoopThread = Threading.Thread.CurrentThread
             Do
                 If QuitRequested Then Exit Do
                 Application.RaiseIdle()
@@ -256,7 +259,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                     WriteLine("")
                     Exit Do
                 End If
-                If tok = "" Then Continue Do
+                If tok = "" OrElse tok = ChrW(27) Then Continue Do
                 Execute(tok)
             Loop
         End Sub
@@ -265,7 +268,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             While HasQueuedInput
                 Dim tok = ReadToken(False)
                 If tok Is Nothing Then Exit While
-                If tok = "" Then Continue While
+                If tok = "" OrElse tok = ChrW(27) Then Continue While
                 Execute(tok)
             End While
         End Sub

@@ -546,6 +546,11 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Sub Command(ParamArray parameter As Object())
             If parameter Is Nothing OrElse parameter.Length = 0 Then Return
             Dim parts = parameter.Select(Function(p) ToInput(p)).ToList()
+            ' called from another thread (a remote-control server's), the command waits its turn on the command line
+            If CommandLine.LoopThread IsNot Nothing AndAlso CommandLine.LoopThread IsNot Threading.Thread.CurrentThread Then
+                CommandLine.Enqueue(String.Join(vbLf, parts) & vbLf)
+                Return
+            End If
             CommandLine.Enqueue(String.Join(vbLf, parts) & vbLf, True)
             CommandLine.DrainQueue()
         End Sub
@@ -571,7 +576,9 @@ Namespace Autodesk.AutoCAD.EditorInput
         ' ---------------- prompts ----------------
         Private Shared Function Ask(prompt As String, allowSpaces As Boolean) As String
             CommandLine.Write(prompt)
-            Return CommandLine.ReadToken(allowSpaces)
+            Dim t = CommandLine.ReadToken(allowSpaces)
+            ' ESC at a prompt cancels the command
+            Return If(t = ChrW(27), Nothing, t)
         End Function
         Public Function GetString(message As String) As PromptResult
             Return GetString(New PromptStringOptions(message))
