@@ -302,7 +302,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             End If
             Write("Enter new value for " & name.ToUpperInvariant() & " <" & Convert.ToString(cur, Globalization.CultureInfo.InvariantCulture) & ">: ")
             Dim v = ReadToken(TypeOf cur Is String)
-            If String.IsNullOrEmpty(v) Then Return
+            If String.IsNullOrEmpty(v) OrElse v = ChrW(27) Then Return
             Try
                 Dim value As Object = v
                 If TypeOf cur Is Short Then

@@ -44,7 +44,7 @@ Namespace Autodesk.AutoCAD.Windows
         Public Function ShowDialog() As System.Windows.Forms.DialogResult
             CommandLine.Write(Title & ": ")
             Dim s = CommandLine.ReadToken(True)
-            If String.IsNullOrEmpty(s) Then Return System.Windows.Forms.DialogResult.Cancel
+            If String.IsNullOrEmpty(s) OrElse s = ChrW(27) Then Return System.Windows.Forms.DialogResult.Cancel
             Filename = s
             Return System.Windows.Forms.DialogResult.OK
         End Function
@@ -71,7 +71,7 @@ Namespace Autodesk.AutoCAD.Windows
         Public Function ShowDialog() As System.Windows.Forms.DialogResult
             CommandLine.Write(Title & ": ")
             Dim s = CommandLine.ReadToken(True)
-            If String.IsNullOrEmpty(s) Then Return System.Windows.Forms.DialogResult.Cancel
+            If String.IsNullOrEmpty(s) OrElse s = ChrW(27) Then Return System.Windows.Forms.DialogResult.Cancel
             Filename = s
             Return System.Windows.Forms.DialogResult.OK
         End Function
