@@ -135,20 +135,54 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Return Vector3d.ZAxis.TransformBy(Frame)
             End Get
         End Property
+        ''' <summary>Points whose box is the lump's world extents: vertices plus the extreme points of arcs and circles.</summary>
         Public Function WorldPoints() As List(Of Point3d)
             Dim r As New List(Of Point3d)
             For Each lp In {Outer}.Concat(Holes)
-                For Each p In lp.Sample()
-                    r.Add(ToWorld(p, Z0)) : r.Add(ToWorld(p, Z1))
+                For Each z In {Z0, Z1}
+                    If lp.IsCircle Then
+                        AddArcExtremes(r, lp.Center, New Point2d(lp.Center.X + lp.Radius, lp.Center.Y), 2 * Math.PI, z)
+                        Continue For
+                    End If
+                    Dim n = lp.Pts.Count
+                    For i = 0 To n - 1
+                        r.Add(ToWorld(lp.Pts(i), z))
+                        If lp.Bulges(i) <> 0 Then
+                            Dim s = New Seg2(lp.Pts(i), lp.Pts((i + 1) Mod n), lp.Bulges(i))
+                            AddArcExtremes(r, s.Center, lp.Pts(i), s.Sweep, z)
+                        End If
+                    Next
                 Next
             Next
             Return r
         End Function
+        Private Sub AddArcExtremes(r As List(Of Point3d), c2 As Point2d, start2 As Point2d, sweep As Double, z As Double)
+            Dim c = ToWorld(c2, z)
+            Dim u = c.GetVectorTo(ToWorld(start2, z))
+            Dim rad = New Vector2d(start2.X - c2.X, start2.Y - c2.Y)
+            Dim v = c.GetVectorTo(ToWorld(c2 + New Vector2d(-rad.Y, rad.X), z))
+            If sweep < 0 Then v = v.Negate()
+            Dim total = Math.Abs(sweep)
+            r.Add(c + u * Math.Cos(total) + v * Math.Sin(total))
+            For k = 0 To 2
+                Dim th = Math.Atan2(v(k), u(k))
+                For Each t In {th, th + Math.PI}
+                    Dim a = t
+                    While a < 0
+                        a += 2 * Math.PI
+                    End While
+                    While a >= 2 * Math.PI
+                        a -= 2 * Math.PI
+                    End While
+                    If a <= total + 0.000000001 Then r.Add(c + u * Math.Cos(a) + v * Math.Sin(a))
+                Next
+            Next
+        End Sub
         ''' <summary>Area moments about the 2D centroid: A, cx, cy, Sxx=∫x², Syy=∫y², Sxy=∫xy (holes subtracted).</summary>
         Public Function AreaMoments() As Double()
             Dim A = 0.0, Mx = 0.0, My = 0.0, Ixx = 0.0, Iyy = 0.0, Ixy = 0.0
             For Each lp In {Outer}.Concat(Holes)
-                Dim poly = lp.Sample(48)
+                Dim poly = lp.Sample(180)
                 If lp.IsCircle AndAlso lp IsNot Outer Then poly.Reverse()
                 Dim n = poly.Count
                 For i = 0 To n - 1
@@ -173,23 +207,44 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         BoolSubtract = 2
     End Enum
 
-    Public Class Solid3dMassProperties
+    Public Class MassProperties
         Public Property Volume As Double
         Public Property Centroid As Point3d
-        Public Property MomentsOfInertia As Double()
-        Public Property ProductsOfInertia As Double()
-        Public Property PrincipalMoments As Double()
+        Public Property MomentsOfInertia As Vector3d
+        Public Property ProductsOfInertia As Vector3d
+        Public Property PrincipalMoments As Vector3d
         Public Property PrincipalAxes As Vector3d()
-        Public Property RadiiOfGyration As Double()
+        Public Property RadiiOfGyration As Vector3d
         Public Property Extents As Extents3d
-        Public ReadOnly Property MomentsOfIntertia As Double()
+        Public ReadOnly Property MomentsOfIntertia As Vector3d
             Get
                 Return MomentsOfInertia
             End Get
         End Property
     End Class
+    Public Class Solid3dMassProperties
+        Inherits MassProperties
+    End Class
 
     Public Class SweepOptions
+        ''' <summary>Checks that the entity is a closed planar curve or region (what can be extruded).</summary>
+        Public Function CheckSweepCurve(sweepEntity As Entity, displayErrorMessages As Boolean) As Boolean
+            Try
+                Region.FromEntity(sweepEntity)
+                Return True
+            Catch ex As Runtime.Exception
+                Return False
+            End Try
+        End Function
+        Public Function CheckSweepCurve(sweepEntity As Entity, ByRef planarity As Integer, ByRef pnt As Point3d, ByRef vec As Vector3d, ByRef closed As Boolean, ByRef approxArcLen As Double, displayErrorMessages As Boolean) As Boolean
+            Dim ok = CheckSweepCurve(sweepEntity, displayErrorMessages)
+            closed = ok : planarity = If(ok, 1, 0)
+            If ok Then
+                Dim r = Region.FromEntity(sweepEntity)
+                vec = r.Normal : pnt = Point3d.Origin.TransformBy(r.Frame)
+            End If
+            Return ok
+        End Function
         Public Property TaperAngle As Double
         Public Property DraftAngle As Double
         Public Property Align As SweepOptionsAlignOption
@@ -343,7 +398,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Dim T(2, 2) As Double  ' second moments ∫ r_i r_j dV about the world origin
                 For Each l In Lumps
                     Dim am = l.AreaMoments()
-                    Dim Ar = am(0), H = l.Z1 - l.Z0
+                    Dim Ar = l.Area2d, H = l.Z1 - l.Z0
                     If Ar = 0 OrElse H = 0 Then Continue For
                     Dim det = Math.Abs(l.Frame.Determinant)
                     Dim v = Ar * H * det
@@ -373,9 +428,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 mp.Volume = vol
                 If vol > 0 Then cen = cen / vol
                 mp.Centroid = Point3d.Origin + cen
-                mp.MomentsOfInertia = {T(1, 1) + T(2, 2), T(0, 0) + T(2, 2), T(0, 0) + T(1, 1)}
-                mp.ProductsOfInertia = {T(0, 1), T(1, 2), T(0, 2)}
-                mp.RadiiOfGyration = mp.MomentsOfInertia.Select(Function(x) If(vol > 0, Math.Sqrt(Math.Abs(x) / vol), 0)).ToArray()
+                mp.MomentsOfInertia = New Vector3d(T(1, 1) + T(2, 2), T(0, 0) + T(2, 2), T(0, 0) + T(1, 1))
+                mp.ProductsOfInertia = New Vector3d(T(0, 1), T(1, 2), T(0, 2))
+                Dim mi = mp.MomentsOfInertia
+                mp.RadiiOfGyration = If(vol > 0, New Vector3d(Math.Sqrt(Math.Abs(mi.X) / vol), Math.Sqrt(Math.Abs(mi.Y) / vol), Math.Sqrt(Math.Abs(mi.Z) / vol)), New Vector3d(0, 0, 0))
                 ' principal moments and axes about the centroid
                 Dim C(2, 2) As Double
                 For i = 0 To 2
@@ -392,7 +448,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 Next
                 Dim vals(2) As Double, vecs(2) As Vector3d
                 Jacobi(Inert, vals, vecs)
-                mp.PrincipalMoments = vals : mp.PrincipalAxes = vecs
+                mp.PrincipalMoments = New Vector3d(vals) : mp.PrincipalAxes = vecs
                 If Lumps.Count > 0 Then mp.Extents = GeometricExtents
                 Return mp
             End Get
@@ -437,7 +493,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         ' ---------------- booleans and slices ----------------
 
         ''' <summary>Lumps of other in this lump's frame: same axis, with their Z range; Nothing if the axes differ.</summary>
-        Private Shared Function InFrameOf(target As Lump, other As Lump) As Lump
+        Friend Shared Function InFrameOf(target As Lump, other As Lump) As Lump
             If Not target.Axis.IsParallelTo(other.Axis, New Tolerance(0.000001, 0.000001)) Then Return Nothing
             Dim toLocal = target.Frame.Inverse() * other.Frame
             Dim r = other.Clone()
@@ -469,6 +525,19 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                    ea.MaxPoint.Y <= eb.MinPoint.Y + tol OrElse eb.MaxPoint.Y <= ea.MinPoint.Y + tol OrElse
                    ea.MaxPoint.Z <= eb.MinPoint.Z + tol OrElse eb.MaxPoint.Z <= ea.MinPoint.Z + tol
         End Function
+        Private Shared Function Touching(a As Lump, b As Lump) As Boolean
+            Dim ea As New Extents3d(), eb As New Extents3d()
+            For Each p In a.WorldPoints()
+                ea.AddPoint(p)
+            Next
+            For Each p In b.WorldPoints()
+                eb.AddPoint(p)
+            Next
+            Dim tol = 0.000001
+            Return Not (ea.MaxPoint.X < eb.MinPoint.X - tol OrElse eb.MaxPoint.X < ea.MinPoint.X - tol OrElse
+                        ea.MaxPoint.Y < eb.MinPoint.Y - tol OrElse eb.MaxPoint.Y < ea.MinPoint.Y - tol OrElse
+                        ea.MaxPoint.Z < eb.MinPoint.Z - tol OrElse eb.MaxPoint.Z < ea.MinPoint.Z - tol)
+        End Function
         Private Shared Function LoopInside(inner As ProfileLoop, outer As ProfileLoop) As Boolean
             Return inner.Sample(8).All(Function(p) outer.Contains(p))
         End Function
@@ -477,7 +546,22 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If solid Is Nothing Then Throw New Runtime.Exception(ErrorStatus.InvalidInput)
             Select Case operation
                 Case BooleanOperationType.BoolUnite
-                    Lumps.AddRange(solid.Lumps.Select(Function(l) l.Clone()))
+                    For Each o In solid.Lumps
+                        Dim merged = False
+                        For i = 0 To Lumps.Count - 1
+                            Dim l = Lumps(i)
+                            If Disjoint(l, o) AndAlso Not Touching(l, o) Then Continue For
+                            Dim ol = InFrameOf(l, o)
+                            If ol Is Nothing OrElse Math.Abs(ol.Z0 - l.Z0) > 0.000001 OrElse Math.Abs(ol.Z1 - l.Z1) > 0.000001 Then Continue For
+                            Dim pcs = ProfileBoolean.Combine(l.Outer, l.Holes, ol.Outer, ol.Holes, ProfileOp.Union)
+                            If pcs.Count <> 1 Then Continue For
+                            Dim m = New Lump With {.Frame = l.Frame, .Outer = pcs(0).Item1, .Holes = pcs(0).Item2, .Z0 = l.Z0, .Z1 = l.Z1}
+                            m.Normalize()
+                            Lumps(i) = m : merged = True
+                            Exit For
+                        Next
+                        If Not merged Then Lumps.Add(o.Clone())
+                    Next
                 Case BooleanOperationType.BoolSubtract
                     Dim result As New List(Of Lump)
                     For Each l In Lumps
@@ -496,59 +580,39 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     Dim result As New List(Of Lump)
                     For Each l In Lumps
                         For Each o In solid.Lumps
-                            If Disjoint(l, o) Then Continue For
-                            Dim ol = InFrameOf(l, o)
-                            If ol IsNot Nothing AndAlso LoopInside(l.Outer, ol.Outer) AndAlso ol.Holes.Count = 0 Then
-                                Dim c = l.Clone() : c.Z0 = Math.Max(l.Z0, ol.Z0) : c.Z1 = Math.Min(l.Z1, ol.Z1)
-                                If c.Z1 > c.Z0 Then result.Add(c)
-                            ElseIf ol IsNot Nothing AndAlso LoopInside(ol.Outer, l.Outer) AndAlso l.Holes.Count = 0 Then
-                                Dim c = ol.Clone() : c.Z0 = Math.Max(l.Z0, ol.Z0) : c.Z1 = Math.Min(l.Z1, ol.Z1)
-                                If c.Z1 > c.Z0 Then result.Add(c)
-                            Else
-                                Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Intersection not supported by this stand-in.")
-                            End If
+                            result.AddRange(CombineLump(l, o, ProfileOp.Intersection))
                         Next
                     Next
                     Lumps = result
             End Select
+            Coalesce()
             solid.Lumps.Clear()
         End Sub
         Private Shared Function SubtractLump(l As Lump, o As Lump) As List(Of Lump)
-            If Disjoint(l, o) Then Return New List(Of Lump) From {l}
+            Return CombineLump(l, o, ProfileOp.Difference)
+        End Function
+        ''' <summary>l minus / and o for prisms on the same axis: the profile boolean over the common heights,
+        ''' l unchanged above and below (difference) or nothing there (intersection).</summary>
+        Private Shared Function CombineLump(l As Lump, o As Lump, op As ProfileOp) As List(Of Lump)
+            If Disjoint(l, o) Then Return If(op = ProfileOp.Difference, New List(Of Lump) From {l}, New List(Of Lump))
             Dim ol = InFrameOf(l, o)
-            If ol Is Nothing Then Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Subtraction not supported by this stand-in.")
-            Dim through = ol.Z0 <= l.Z0 + 0.000001 AndAlso ol.Z1 >= l.Z1 - 0.000001
-            If Not (ol.Z0 < l.Z1 - 0.000001 AndAlso ol.Z1 > l.Z0 + 0.000001) Then Return New List(Of Lump) From {l}
-            ' whole lump inside the tool
-            If LoopInside(l.Outer, ol.Outer) AndAlso ol.Holes.Count = 0 Then
-                Dim r As New List(Of Lump)
-                If ol.Z0 > l.Z0 + 0.000001 Then
-                    Dim a = l.Clone() : a.Z1 = ol.Z0 : r.Add(a)
-                End If
-                If ol.Z1 < l.Z1 - 0.000001 Then
-                    Dim b = l.Clone() : b.Z0 = ol.Z1 : r.Add(b)
-                End If
-                Return r
+            If ol Is Nothing Then Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Booleans of solids on different axes are not supported by this stand-in.")
+            Dim tz = Math.Max(1.0E-09, (l.Z1 - l.Z0) * 0.000000001)
+            Dim zc0 = Math.Max(l.Z0, ol.Z0), zc1 = Math.Min(l.Z1, ol.Z1)
+            If zc1 <= zc0 + tz Then Return If(op = ProfileOp.Difference, New List(Of Lump) From {l}, New List(Of Lump))
+            Dim r As New List(Of Lump)
+            If op = ProfileOp.Difference AndAlso zc0 > l.Z0 + tz Then
+                Dim a = l.Clone() : a.Z1 = zc0 : r.Add(a)
             End If
-            ' tool inside the profile: a hole (through) or a pocket (from one face: kept as two stacked lumps)
-            If LoopInside(ol.Outer, l.Outer) AndAlso Not l.Holes.Any(Function(h) LoopInside(h, ol.Outer) OrElse LoopInside(ol.Outer, h)) Then
-                Dim hole = ol.Outer.Clone()
-                If Not hole.IsCircle Then hole.Reverse()
-                If through Then
-                    Dim c = l.Clone() : c.Holes.Add(hole) : Return New List(Of Lump) From {c}
-                End If
-                Dim r As New List(Of Lump)
-                Dim zc0 = Math.Max(l.Z0, ol.Z0), zc1 = Math.Min(l.Z1, ol.Z1)
-                If zc0 > l.Z0 + 0.000001 Then
-                    Dim a = l.Clone() : a.Z1 = zc0 : r.Add(a)
-                End If
-                Dim m = l.Clone() : m.Z0 = zc0 : m.Z1 = zc1 : m.Holes.Add(hole) : r.Add(m)
-                If zc1 < l.Z1 - 0.000001 Then
-                    Dim b = l.Clone() : b.Z0 = zc1 : r.Add(b)
-                End If
-                Return r
+            For Each pc In ProfileBoolean.Combine(l.Outer, l.Holes, ol.Outer, ol.Holes, op)
+                Dim m = New Lump With {.Frame = l.Frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = zc0, .Z1 = zc1}
+                m.Normalize()
+                r.Add(m)
+            Next
+            If op = ProfileOp.Difference AndAlso zc1 < l.Z1 - tz Then
+                Dim b = l.Clone() : b.Z0 = zc1 : r.Add(b)
             End If
-            Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Subtraction not supported by this stand-in.")
+            Return r
         End Function
 
         ''' <summary>Keeps the part on the side the plane normal points to; cuts across the extrusion axis are exact.</summary>
@@ -572,12 +636,41 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                     End If
                     Continue For
                 End If
+                If l.Axis.IsPerpendicularTo(pl.Normal, New Tolerance(0.000001, 0.000001)) Then
+                    ' a cut along the extrusion: the profile is split by the plane's trace line
+                    Dim toLocal = l.Frame.Inverse()
+                    Dim cs = pl.GetCoordinateSystem()
+                    Dim p0 = pl.PointOnPlane.TransformBy(toLocal)
+                    Dim pu = (pl.PointOnPlane + cs.Xaxis).TransformBy(toLocal), pv = (pl.PointOnPlane + cs.Yaxis).TransformBy(toLocal)
+                    Dim nl = p0.GetVectorTo(pu).CrossProduct(p0.GetVectorTo(pv))
+                    Dim n2 = New Vector2d(nl.X, nl.Y)
+                    Dim pos = (pl.PointOnPlane + pl.Normal).TransformBy(toLocal)
+                    If n2.DotProduct(New Vector2d(pos.X - p0.X, pos.Y - p0.Y)) < 0 Then n2 = n2.Negate()
+                    n2 = n2.GetNormal()
+                    Dim along = New Vector2d(-n2.Y, n2.X)
+                    Dim sample = l.Outer.Sample(8)
+                    Dim big = 4 * (sample.Max(Function(q) Math.Abs(q.X - p0.X) + Math.Abs(q.Y - p0.Y)) + 1)
+                    Dim o2 = New Point2d(p0.X, p0.Y)
+                    Dim half = New ProfileLoop With {.Pts = New List(Of Point2d) From {o2 - along * big, o2 + along * big, o2 + along * big + n2 * big, o2 - along * big + n2 * big}, .Bulges = New List(Of Double) From {0, 0, 0, 0}}
+                    If half.SignedArea < 0 Then half.Reverse()
+                    For Each pc In ProfileBoolean.Combine(l.Outer, l.Holes, half, New List(Of ProfileLoop), ProfileOp.Intersection)
+                        Dim m = New Lump With {.Frame = l.Frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = l.Z0, .Z1 = l.Z1}
+                        m.Normalize() : keep.Add(m)
+                    Next
+                    For Each pc In ProfileBoolean.Combine(l.Outer, l.Holes, half, New List(Of ProfileLoop), ProfileOp.Difference)
+                        Dim m = New Lump With {.Frame = l.Frame, .Outer = pc.Item1, .Holes = pc.Item2, .Z0 = l.Z0, .Z1 = l.Z1}
+                        m.Normalize() : neg.Add(m)
+                    Next
+                    Continue For
+                End If
                 Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Slice not supported by this stand-in.")
             Next
             Lumps = keep
+            Coalesce()
             If Not getNegHalfToo Then Return Nothing
             Dim r = New Solid3d() With {.LayerId = LayerId, .Color = Color}
             r.Lumps = neg
+            r.Coalesce()
             Return r
         End Function
         Public Sub Slice(pl As Plane)
@@ -586,11 +679,59 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Function Slice(surface As Entity, getNegHalfToo As Boolean) As Solid3d
             Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Slice by a surface is not supported by this stand-in.")
         End Function
-        ''' <summary>Each lump becomes its own solid.</summary>
+        ''' <summary>Stacked lumps (one on the other, profiles overlapping) belong to one body.</summary>
+        Friend Shared Function Connected(a As Lump, b As Lump) As Boolean
+            Dim ob = InFrameOf(a, b)
+            If ob Is Nothing Then Return Not Disjoint(a, b)
+            Dim tz = Math.Max(0.000000001, Math.Max(a.Z1 - a.Z0, ob.Z1 - ob.Z0) * 0.000000001)
+            If Math.Abs(a.Z1 - ob.Z0) < tz OrElse Math.Abs(ob.Z1 - a.Z0) < tz Then
+                Return ProfileBoolean.Combine(a.Outer, a.Holes, ob.Outer, ob.Holes, ProfileOp.Intersection).Count > 0
+            End If
+            If a.Z1 <= ob.Z0 + tz OrElse ob.Z1 <= a.Z0 + tz Then Return False
+            Return ProfileBoolean.Combine(a.Outer, a.Holes, ob.Outer, ob.Holes, ProfileOp.Intersection).Count > 0
+        End Function
+        Friend Shared Function Bodies(lumps As List(Of Lump)) As List(Of List(Of Lump))
+            Dim comp = Enumerable.Range(0, lumps.Count).ToArray()
+            Dim find As Func(Of Integer, Integer) = Nothing
+            find = Function(i) If(comp(i) = i, i, find(comp(i)))
+            For i = 0 To lumps.Count - 1
+                For j = i + 1 To lumps.Count - 1
+                    If find(i) <> find(j) AndAlso Connected(lumps(i), lumps(j)) Then comp(find(i)) = find(j)
+                Next
+            Next
+            Return Enumerable.Range(0, lumps.Count).GroupBy(Function(i) find(i)).Select(Function(grp) grp.Select(Function(i) lumps(i)).ToList()).ToList()
+        End Function
+        ''' <summary>Joins stacked lumps that have the same profile into one.</summary>
+        Private Sub Coalesce()
+            Dim changed = True
+            While changed
+                changed = False
+                For i = 0 To Lumps.Count - 1
+                    For j = 0 To Lumps.Count - 1
+                        If i = j Then Continue For
+                        Dim a = Lumps(i)
+                        Dim b = InFrameOf(a, Lumps(j))
+                        If b Is Nothing Then Continue For
+                        Dim tz = Math.Max(0.000000001, (a.Z1 - a.Z0) * 0.000000001)
+                        If Math.Abs(a.Z1 - b.Z0) >= tz Then Continue For
+                        If ProfileBoolean.Combine(a.Outer, a.Holes, b.Outer, b.Holes, ProfileOp.Difference).Count > 0 Then Continue For
+                        If ProfileBoolean.Combine(b.Outer, b.Holes, a.Outer, a.Holes, ProfileOp.Difference).Count > 0 Then Continue For
+                        Dim m = a.Clone() : m.Z1 = b.Z1
+                        Lumps(i) = m
+                        Lumps.RemoveAt(j)
+                        changed = True
+                        Exit For
+                    Next
+                    If changed Then Exit For
+                Next
+            End While
+        End Sub
+        ''' <summary>Each separate body becomes its own solid.</summary>
         Public Function SeparateBody() As Solid3d()
-            If Lumps.Count <= 1 Then Return New Solid3d() {}
-            Dim rest = Lumps.Skip(1).Select(Function(l) New Solid3d() With {.Lumps = New List(Of Lump) From {l}, .LayerId = LayerId, .Color = Color}).ToArray()
-            Lumps = New List(Of Lump) From {Lumps(0)}
+            Dim bodies = Solid3d.Bodies(Lumps)
+            If bodies.Count <= 1 Then Return New Solid3d() {}
+            Dim rest = bodies.Skip(1).Select(Function(b) New Solid3d() With {.Lumps = b, .LayerId = LayerId, .Color = Color}).ToArray()
+            Lumps = bodies(0)
             Return rest
         End Function
         Public Sub CleanBody()
@@ -603,6 +744,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Dim s As Solid3d = Nothing
             Return CheckInterference(other, False, s)
         End Function
+        Public Sub RemoveFaces(faceSubentIds As SubentityId())
+            Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Removing faces is not supported by this stand-in.")
+        End Sub
         Public Sub ExtrudeFaces(faceSubentIds As SubentityId(), height As Double, taper As Double)
             Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Face extrusion is not supported by this stand-in.")
         End Sub
@@ -820,19 +964,24 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                           End Function, toLocal.Determinant < 0)
             If o.SignedArea < 0 Then o.Reverse()
             Select Case operation
-                Case BooleanOperationType.BoolSubtract
-                    If o.Sample(8).All(Function(p) Outer.Contains(p)) Then
-                        If Not o.IsCircle Then o.Reverse()
-                        Holes.Add(o)
-                    ElseIf Outer.Sample(8).All(Function(p) o.Contains(p)) Then
+                Case BooleanOperationType.BoolSubtract, BooleanOperationType.BoolIntersect, BooleanOperationType.BoolUnite
+                    Dim op = If(operation = BooleanOperationType.BoolSubtract, ProfileOp.Difference, If(operation = BooleanOperationType.BoolIntersect, ProfileOp.Intersection, ProfileOp.Union))
+                    Dim oh = otherRegion.Holes.Select(Function(h)
+                                                          Dim c = h.Clone()
+                                                          c.Transform2d(Function(p)
+                                                                            Dim q = New Point3d(p.X, p.Y, 0).TransformBy(toLocal)
+                                                                            Return New Point2d(q.X, q.Y)
+                                                                        End Function, toLocal.Determinant < 0)
+                                                          Return c
+                                                      End Function).ToList()
+                    Dim pcs = ProfileBoolean.Combine(Outer, Holes, o, oh, op)
+                    ' a region here holds one piece: the largest
+                    Dim best = pcs.OrderByDescending(Function(pc) Math.Abs(pc.Item1.SignedArea)).FirstOrDefault()
+                    If best Is Nothing Then
                         Outer = Nothing : Holes.Clear()
-                    ElseIf Outer.Sample(8).Any(Function(p) o.Contains(p)) OrElse o.Sample(8).Any(Function(p) Outer.Contains(p)) Then
-                        Throw New Runtime.Exception(ErrorStatus.GeneralModelingFailure, "Region subtraction not supported by this stand-in.")
+                    Else
+                        Outer = best.Item1 : Holes = best.Item2
                     End If
-                Case BooleanOperationType.BoolUnite
-                    If Outer.Sample(8).All(Function(p) o.Contains(p)) Then Outer = o : Holes.Clear()
-                Case BooleanOperationType.BoolIntersect
-                    If o.Sample(8).All(Function(p) Outer.Contains(p)) Then Outer = o : Holes.Clear()
             End Select
             otherRegion.Outer = Nothing
         End Sub
@@ -869,6 +1018,43 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 .MomentsOfInertia = {am(4), am(3)}, .ProductOfInertia = am(5), .PrincipalMoments = {am(3), am(4)},
                 .PrincipalAxes = {Vector2d.XAxis, Vector2d.YAxis}, .RadiiOfGyration = {0, 0},
                 .MinPoint = e.MinPoint.Convert2d(pl), .MaxPoint = e.MaxPoint.Convert2d(pl)}
+        End Function
+    End Class
+
+    ''' <summary>Surface entities: an extruded surface keeps its profile and direction.</summary>
+    Public Class Surface
+        Inherits Entity
+        Public Property UIsolineDensity As Short
+        Public Property VIsolineDensity As Short
+        Public Overridable Function GetArea() As Double
+            Return 0
+        End Function
+    End Class
+    Public Class ExtrudedSurface
+        Inherits Surface
+        Friend Profile As Entity
+        Public Property SweepVector As Vector3d
+        Public Sub CreateExtrudedSurface(sweepEntity As Entity, directionVec As Vector3d, sweepOptions As SweepOptions)
+            Profile = DirectCast(sweepEntity.Clone(), Entity) : SweepVector = directionVec
+        End Sub
+        Public ReadOnly Property Height As Double
+            Get
+                Return SweepVector.Length
+            End Get
+        End Property
+        Public Overrides Sub TransformBy(m As Matrix3d)
+            If Profile IsNot Nothing Then Profile.TransformBy(m)
+            SweepVector = SweepVector.TransformBy(m)
+        End Sub
+        Friend Overrides Function ExtentPoints() As List(Of Point3d)
+            If Profile Is Nothing Then Return New List(Of Point3d)
+            Dim p = Profile.ExtentPoints()
+            Return p.Concat(p.Select(Function(q) q + SweepVector)).ToList()
+        End Function
+        Public Overrides Function GetArea() As Double
+            Dim c = TryCast(Profile, Curve)
+            If c Is Nothing Then Return 0
+            Return c.GetDistanceAtParameter(c.EndParam) * SweepVector.Length
         End Function
     End Class
 
