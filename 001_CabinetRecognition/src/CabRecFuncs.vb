@@ -2603,6 +2603,12 @@ Public Class CabRecFuncs
                             For iLabelIdx As Integer = 0 To 7
                                 label(iLabelIdx) = ConnectionFile.ReadLine.Trim
                             Next
+                            ' SolidWorks writes 16 label lines a part; labels 9 to 16 have no XData name here
+                            If IsSolidWorksMultiBodyConnect = True Then
+                                For iLabelIdx As Integer = 8 To 15
+                                    ConnectionFile.ReadLine()
+                                Next
+                            End If
                             If Not collLabels.Contains(sStockName) Then
                                 collLabels.Add(label, sStockName)
                                 ReDim label(7)
