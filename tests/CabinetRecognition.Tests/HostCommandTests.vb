@@ -15,8 +15,10 @@ Public Class HostCommandTests
     ''' stock, grain, material and (multi-body files) eight labels.</summary>
     Private Shared Function WriteIscc(folder As String, name As String, header As String) As String
         Dim lines As New List(Of String) From {header, Path.Combine(folder, name & ".step"), "202612142300"}
-        lines.AddRange({"Side", "Maple", "1", "Maple 3/4"}) : lines.AddRange(Enumerable.Range(1, 8).Select(Function(i) "S" & i))
-        lines.AddRange({"Bottom", "Birch", "0", "Birch Ply"}) : lines.AddRange(Enumerable.Range(1, 8).Select(Function(i) "B" & i))
+        ' SolidWorks writes 16 labels a part (004's SwModelTranslator), the others 8
+        Dim labels = If(header.StartsWith("SolidWorks"), 16, 8)
+        lines.AddRange({"Side", "Maple", "1", "Maple 3/4"}) : lines.AddRange(Enumerable.Range(1, labels).Select(Function(i) "S" & i))
+        lines.AddRange({"Bottom", "Birch", "0", "Birch Ply"}) : lines.AddRange(Enumerable.Range(1, labels).Select(Function(i) "B" & i))
         Dim file = Path.Combine(folder, name & ".iscc")
         IO.File.WriteAllLines(file, lines)
         IO.File.WriteAllText(Path.Combine(folder, name & ".step"), "ISO-10303-21;")

@@ -19,7 +19,6 @@ Public Class AcadConnectTests
     Public Sub ConnectDrivesTheAutoCADHostToSCIMCONNECTOnTheTranslatedPart()
         Dim names = {"SCIMNamedPipeGateWay", "WCFFlagFileName", "CurrentAcadPath"}
         Dim kept = names.ToDictionary(Function(n) n, Function(n) Registry.GetValue(SCIM_KEY, n, Nothing))
-        Dim host As Process = Nothing
         Using fx As New Fixture
             Try
                 fx.Settings(True, {}, {})
@@ -45,18 +44,14 @@ Public Class AcadConnectTests
                 Registry.SetValue(SCIM_KEY, "CurrentAcadPath", Path.Combine(fx.Folder, "acad.sh"))
                 Registry.SetValue(SCIM_KEY, "SWExportOnly", "0")
                 Flush() ' Mono writes registry changes to disk later; the host reads them at once
-                Dim closer = Task.Run(Sub()
-                                          Dim sw = Stopwatch.StartNew()
-                                          While sw.Elapsed.TotalSeconds < 120 AndAlso Not (File.Exists(log) AndAlso File.ReadAllText(log).Contains("SCIM Lock not found"))
-                                              Threading.Thread.Sleep(500)
-                                          End While
-                                          host = Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(fx.Folder, "acad.pid"))))
-                                          host.Kill()
-                                      End Sub)
 
                 ' The ACIM path: TranslateAsync returns when the connector has finished.
-                Assert.True(Task.Run(Sub() Call New SwModelTranslator().TranslateAsync(fx.App, p, True)).Wait(180000))
-                closer.Wait()
+                Dim connect = Task.Run(Sub() Call New SwModelTranslator().TranslateAsync(fx.App, p, True))
+                ' SCIM stops at the licence check with USERI3 still 1: the connector waits until AutoCAD is closed, as a user would.
+                Threading.SpinWait.SpinUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("SCIM Lock not found"), 120000)
+                Assert.False(connect.IsCompleted)
+                KillHost(fx.Folder)
+                Assert.True(connect.Wait(30000), "The connector still waits for AutoCAD.")
 
                 Dim printed = File.ReadAllText(log)
                 Assert.Contains("Command: SCIMCONNECT", printed)
@@ -66,11 +61,7 @@ Public Class AcadConnectTests
                 Assert.Equal({"Cabinet-Back", "Cabinet-Side", "Cabinet-Top"}, solids.Select(Function(x) x(x.IndexOf("CREC_NAME") + 1)).OrderBy(Function(n) n))
                 Assert.Equal(3, solids.Where(Function(x) x(x.IndexOf("CREC_LABEL1") + 1) = "Shelf A").Count)
             Finally
-                Try
-                    If host Is Nothing Then host = Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(fx.Folder, "acad.pid"))))
-                    If Not host.HasExited Then host.Kill()
-                Catch ex As Exception
-                End Try
+                KillHost(fx.Folder)
                 Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)
                     For Each n In names
                         If kept(n) IsNot Nothing Then k.SetValue(n, kept(n)) Else k.DeleteValue(n, False)
@@ -79,6 +70,14 @@ Public Class AcadConnectTests
                 Flush()
             End Try
         End Using
+    End Sub
+
+    ''' <summary>Ends the host the script started, by the process id it wrote.</summary>
+    Private Shared Sub KillHost(ByVal folder As String)
+        Try
+            Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(folder, "acad.pid")))).Kill()
+        Catch ex As Exception
+        End Try
     End Sub
 
     Private Shared Sub Flush()
