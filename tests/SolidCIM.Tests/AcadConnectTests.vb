@@ -36,7 +36,7 @@ Public Class AcadConnectTests
                 Dim settings = Directory.CreateDirectory(Path.Combine(fx.Folder, "C:/Users/Public/Documents/BraviNor.Com/Solid-CIM3D")).FullName
                 Process.Start("ln", "-s '" & fx.Folder & "/C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\Settings.xml' '" & settings & "/Settings.xml'").WaitForExit()
                 File.Copy(Process.GetCurrentProcess().MainModule.FileName, Path.Combine(fx.Folder, "acad"))
-                File.WriteAllText(Path.Combine(fx.Folder, "acad.sh"), "#!/bin/sh" & vbLf & "echo $$ > acad.pid" & vbLf &
+                File.WriteAllText(Path.Combine(fx.Folder, "acad.sh"), "#!/bin/sh" & vbLf & "cd '" & fx.Folder & "'" & vbLf & "echo $$ > acad.pid" & vbLf &
                                   "exec ./acad '" & Path.Combine(bin, "acad.exe") & "' ""$@"" parts.dwg < /dev/null > acad.log 2>&1" & vbLf)
                 Process.Start("chmod", "+x """ & fx.Folder & "/acad"" """ & fx.Folder & "/acad.sh""").WaitForExit()
                 Registry.SetValue(SCIM_KEY, "SCIMNamedPipeGateWay", fx.Folder)
