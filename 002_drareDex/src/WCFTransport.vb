@@ -14,13 +14,14 @@ Public Module WCFTransport
     Public Const TcpBasePort As Integer = 40000
 
     ''' <summary>
-    ''' net.pipe://localhost/A/B becomes net.tcp://127.0.0.1:port/A/B; any other address is
+    ''' net.pipe://localhost/A/B becomes net.tcp://127.0.0.1:port/A/B, and so does a pipe named by an
+    ''' absolute path /A/B (the gateway under Mono, see clsCommonSettings); any other address is
     ''' returned as it is.
     ''' </summary>
     Public Function ChannelAddress(ByVal psChannel As String) As String
         If String.IsNullOrEmpty(psChannel) Then Return psChannel
         Dim uri As Uri = Nothing
-        If Not Uri.TryCreate(psChannel, UriKind.Absolute, uri) OrElse uri.Scheme <> "net.pipe" Then Return psChannel
+        If Not Uri.TryCreate(psChannel, UriKind.Absolute, uri) OrElse (uri.Scheme <> "net.pipe" AndAlso Not uri.IsFile) Then Return psChannel
         Dim path As String = uri.AbsolutePath
         Dim hash As Integer = 0
         For Each c As Char In path.ToLowerInvariant()

@@ -1,6 +1,7 @@
 Imports System.Reflection
 
 Imports System.ServiceModel
+Imports NetNamedPipeBinding = drareDex.NetNamedPipeBinding ' 002's transport (WCFTransport.vb)
 Imports System.ServiceModel.Description
 Imports scWCFCommonIntf
 Imports System.ServiceModel.Channels
@@ -24,7 +25,7 @@ Public Class clsWCFCommunicationLibrary
 
     Dim WithEvents pipeFactory As ChannelFactory(Of interSCIM__AutoCad_WCF_API) = New ChannelFactory(Of interSCIM__AutoCad_WCF_API)(
       New NetNamedPipeBinding(),
-      New EndpointAddress(WCFSettings.SCIMPipeURL)
+      New EndpointAddress(drareDex.WCFTransport.ChannelAddress(WCFSettings.SCIMPipeURL))
     )
 
     Dim objAutoCADWCFInterface As interSCIM__AutoCad_WCF_API
@@ -248,7 +249,7 @@ Public Class clsWCFCommunicationLibrary
             ' Closed, Closing, Faulted, Opened and Opening handlers onto it.
             pipeFactory = New ChannelFactory(Of interSCIM__AutoCad_WCF_API)(
                      New NetNamedPipeBinding(),
-                         New EndpointAddress(WCFSettings.SCIMPipeURL))
+                         New EndpointAddress(drareDex.WCFTransport.ChannelAddress(WCFSettings.SCIMPipeURL)))
             pipeFactory.Endpoint.Binding.CloseTimeout = myInterval
             pipeFactory.Endpoint.Binding.OpenTimeout = myInterval
             pipeFactory.Endpoint.Binding.ReceiveTimeout = myInterval

@@ -19,6 +19,7 @@ Public Class clsWCFServiceHost
     Private WithEvents tmStartHostTimer As System.Windows.Forms.Timer
 
     Public NphostName As NpHost
+    Public WCFHost As ServiceHost ' the same contract for a WCF ChannelFactory client (006)
     Public Sub Initialize() Implements IExtensionApplication.Initialize
         ' The channel of this run is the one the client wrote into the flag file before starting AutoCAD.
         Dim WCFSettings As New clsCommonSettings
@@ -26,11 +27,15 @@ Public Class clsWCFServiceHost
         NphostName = New NpHost(WCFSettings.SCIMPipeURL)
         NphostName.AddService(Of interSCIM__AutoCad_WCF_API)(New clsSCIM_WCF_Implementation)
         NphostName.Open()
+        WCFHost = New ServiceHost(GetType(clsSCIM_WCF_Implementation))
+        WCFHost.AddServiceEndpoint(GetType(interSCIM__AutoCad_WCF_API), New drareDex.NetNamedPipeBinding(), WCFTransport.ChannelAddress(WCFSettings.SCIMPipeURL))
+        WCFHost.Open()
     End Sub
 
     Public Sub Terminate() Implements IExtensionApplication.Terminate
         Try
             NphostName.Close()
+            WCFHost.Close()
         Catch ex As Exception
         End Try
     End Sub

@@ -1,8 +1,11 @@
 ' Stand-in for the Inventor API: part and assembly documents made by code. A part holds box-shaped solid bodies
 ' and sketches; an assembly holds occurrences of parts and sub-assemblies. Every document carries the iProperty
 ' sets Inventor gives it, has units of measure, saves to a plain text file (SaveAs) and, for assemblies, exports
-' its bill of materials through Excel's automation object (CreateObject("Excel.Application")).
+' its bill of materials through Excel's automation object (CreateObject("Excel.Application")); a .dwg copy is the
+' AutoCAD stand-in's drawing file.
 Imports System.IO
+Imports Autodesk.AutoCAD.Geometry
+Imports Acad = Autodesk.AutoCAD.DatabaseServices
 
 Namespace Inventor
 
@@ -110,6 +113,10 @@ Namespace Inventor
         ''' range box in centimetres), parts of an assembly included. A plain save also names the document.
         ''' </summary>
         Public Sub SaveAs(fileName As String, saveCopyAs As Boolean)
+            If fileName.EndsWith(".dwg", StringComparison.OrdinalIgnoreCase) Then
+                SaveAsDrawing(fileName)
+                Return
+            End If
             Using writer As New StreamWriter(fileName)
                 writer.WriteLine("Inventor stand-in document " & Path.GetFileName(If(FullFileName = "", fileName, FullFileName)))
                 For Each line In SolidLines()
@@ -117,6 +124,30 @@ Namespace Inventor
                 Next
             End Using
             If Not saveCopyAs Then FullFileName = fileName
+        End Sub
+
+        ''' <summary>
+        ''' Writes a .dwg copy as the drawing file the AutoCAD stand-in opens: each visible body a box solid in
+        ''' model space, in the document's length units, in the order of the SOLID lines.
+        ''' </summary>
+        Private Sub SaveAsDrawing(fileName As String)
+            Dim db As New Acad.Database(True, True)
+            Using tr = db.TransactionManager.StartTransaction()
+                Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
+                Dim ms = CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForWrite), Acad.BlockTableRecord)
+                For Each line In SolidLines()
+                    ' SOLID name minX minY minZ maxX maxY maxZ, in centimetres
+                    Dim v = line.Split(" "c).Reverse().Take(6).Reverse().Select(Function(t) UnitsOfMeasure.ConvertUnits(Double.Parse(t, Globalization.CultureInfo.InvariantCulture), UnitsTypeEnum.kCentimeterLengthUnits, UnitsTypeEnum.kDefaultDisplayLengthUnits)).ToArray()
+                    Dim s As New Acad.Solid3d
+                    s.SetDatabaseDefaults(db)
+                    s.CreateBox(v(3) - v(0), v(4) - v(1), v(5) - v(2))
+                    s.TransformBy(Matrix3d.Displacement(New Vector3d((v(0) + v(3)) / 2, (v(1) + v(4)) / 2, (v(2) + v(5)) / 2)))
+                    ms.AppendEntity(s)
+                    tr.AddNewlyCreatedDBObject(s, True)
+                Next
+                tr.Commit()
+            End Using
+            db.SaveAs(fileName, Acad.DwgVersion.Current)
         End Sub
 
         Friend MustOverride Function SolidLines() As List(Of String)

@@ -7,7 +7,7 @@ Imports Xunit
 ''' </summary>
 Public Class ConnectTests
 
-    Private Shared Sub RunConnectStepsAfterTheGate(w As Workbench)
+    Friend Shared Sub RunConnectStepsAfterTheGate(w As Workbench)
         Dim cmd = w.Command("m_ValnoTiaCmd")
         Workbench.CallOn(cmd, "ActiveDoc", w.App.ActiveDocument)
         Workbench.CallOn(cmd, "SaveCopyAsDWG3D")
@@ -34,8 +34,8 @@ Public Class ConnectTests
             ' A part with no iProperties set: empty stock and labels.
             Assert.Equal({"Plain", "", "0", "Generic", "", "", "", "", "", "", "", ""}, parts(3))
 
-            Dim dwg = File.ReadAllLines(Path.Combine("c:", "zalrelio_work", "Cabinet.dwg"))
-            Assert.Equal(6, dwg.Count(Function(l) l.StartsWith("SOLID ")))
+            ' The 3D DWG: the AutoCAD stand-in's drawing file, a solid for each part.
+            Assert.Equal(6, Xml.Linq.XDocument.Load(Path.Combine("c:", "zalrelio_work", "Cabinet.dwg")).Descendants("solid").Count())
             Dim bom = File.ReadAllLines(Path.Combine("c:", "zalrelio_work", "Cabinet_BOM.xls")).Select(Function(l) l.Split(CChar(vbTab))).ToList()
             Assert.Equal({"1", "Side", "2", "MAP-075", ""}, bom(1))
             Assert.Equal(6, bom.Count)
