@@ -49,6 +49,13 @@ Public Class NetNamedPipeBinding
     End Sub
 
     Public Overrides Function CreateBindingElements() As Channels.BindingElementCollection
+        ' Mono's TCP channel takes each timeout as Int32 milliseconds: a longer one (TimeSpan.MaxValue, WCF's
+        ' "no timeout", which 006 sets) is carried as the longest it can take.
+        Dim longest As TimeSpan = TimeSpan.FromMilliseconds(Integer.MaxValue)
+        If OpenTimeout > longest Then OpenTimeout = longest
+        If CloseTimeout > longest Then CloseTimeout = longest
+        If SendTimeout > longest Then SendTimeout = longest
+        If ReceiveTimeout > longest Then ReceiveTimeout = longest
         Dim elements As New Channels.BindingElementCollection
         For Each element As Channels.BindingElement In MyBase.CreateBindingElements()
             If Not TypeOf element Is Channels.TransactionFlowBindingElement Then elements.Add(element)

@@ -28,6 +28,7 @@ Public Class clsWCFServiceHost
         NphostName.AddService(Of interSCIM__AutoCad_WCF_API)(New clsSCIM_WCF_Implementation)
         NphostName.Open()
         WCFHost = New ServiceHost(GetType(clsSCIM_WCF_Implementation))
+        WCFHost.Description.Behaviors.Find(Of ServiceBehaviorAttribute)().UseSynchronizationContext = False ' on WCF's threads, as ServiceWire's calls
         WCFHost.AddServiceEndpoint(GetType(interSCIM__AutoCad_WCF_API), New drareDex.NetNamedPipeBinding(), WCFTransport.ChannelAddress(WCFSettings.SCIMPipeURL))
         WCFHost.Open()
     End Sub

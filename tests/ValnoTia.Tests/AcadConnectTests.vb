@@ -21,30 +21,51 @@ Public Class AcadConnectTests
             Dim bin = Path.GetDirectoryName(GetType(AcadConnectTests).Assembly.Location)
             Dim log = Path.Combine(w.Folder, "acad.log")
             File.Copy(Process.GetCurrentProcess().MainModule.FileName, Path.Combine(w.Folder, "acad"))
-            File.WriteAllText(Path.Combine(w.Folder, "acad.sh"), "#!/bin/sh" & vbLf & "exec '" & Path.Combine(w.Folder, "acad") & "' '" & Path.Combine(bin, "acad.exe") & "' ""$@"" < /dev/null > '" & log & "' 2>&1" & vbLf)
+            File.WriteAllText(Path.Combine(w.Folder, "acad.sh"), "#!/bin/sh" & vbLf & "echo $$ > acad.pid" & vbLf & "exec '" & Path.Combine(w.Folder, "acad") & "' '" & Path.Combine(bin, "acad.exe") & "' ""$@"" < /dev/null > '" & log & "' 2>&1" & vbLf)
             Process.Start("chmod", "+x acad acad.sh").WaitForExit()
             Registry.SetValue(SCIM_KEY, "SCIMNamedPipeGateWay", w.Folder)
             Registry.SetValue(SCIM_KEY, "WCFFlagFileName", Path.Combine(w.Folder, "StartWCFServer.txt"))
             Registry.SetValue(SCIM_KEY, "CurrentAcadPath", Path.Combine(w.Folder, "acad.sh"))
+            Flush() ' Mono writes registry changes to disk later; the host reads them at once
             Try
                 ConnectTests.RunConnectStepsAfterTheGate(w)
-                ' Under MONO_IOMAP the add-in's C:\ files were written to C:/...; the plug-in checks the literal names.
-                For Each f In {"C:\zalrelio_work\temp.iscc", "c:\zalrelio_work\Cabinet.dwg"}
-                    Process.Start("ln", "-s '" & f.Replace("\", "/") & "' '" & f & "'").WaitForExit()
+                ' Under MONO_IOMAP the add-in wrote its C:\ files into one C:/ folder, while the plug-in's File.Exists takes
+                ' the literal names: linked as tests/CabinetRecognition.Tests/HostRun.vb links them (the settings file too).
+                Dim dwg = Directory.GetFiles(w.Folder, "Cabinet.dwg", SearchOption.AllDirectories).Single()
+                Dim iscc = Directory.GetFiles(w.Folder, "temp.iscc", SearchOption.AllDirectories).Single()
+                Dim settings = Directory.CreateDirectory(Path.Combine(w.Folder, "C:/Users/Public/Documents/BraviNor.Com/Solid-CIM3D")).FullName
+                For Each link In {(iscc, "C:\zalrelio_work\temp.iscc"), (dwg, "c:\zalrelio_work\Cabinet.dwg"), (dwg, "c:/zalrelio_work/Cabinet.dwg"),
+                                  (w.Folder & "/C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\Settings.xml", settings & "/Settings.xml")}
+                    If Not File.Exists(link.Item2) Then Process.Start("ln", "-s '" & link.Item1 & "' '" & link.Item2 & "'").WaitForExit()
                 Next
                 Dim cmd = w.Command("m_ValnoTiaCmd")
                 cmd.GetType().GetField("frmProgressBar1", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(cmd, Activator.CreateInstance(cmd.GetType().Assembly.GetType("ValnoTia.frmProgressBar")))
-                Workbench.CallOn(cmd, "RunSCIMinACAD", False)
+                Dim connect = Task.Run(Sub() Workbench.CallOn(cmd, "RunSCIMinACAD", False))
+                ' SCIM stops at the licence check with USERI3 still 1: Connect waits until AutoCAD is closed, as a user would.
+                Threading.SpinWait.SpinUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("SCIM Lock not found"), 90000)
+                Process.GetProcessById(CInt(File.ReadAllText(Path.Combine(w.Folder, "acad.pid")))).Kill()
+                Assert.True(connect.Wait(30000), "Connect still waits for AutoCAD.")
 
                 Dim printed = File.ReadAllText(log)
+                Assert.Contains("Command: SCIMCONNECT", printed)
                 Assert.Contains("SCIM Lock not found", printed)
+                ' The drawing inserted from the 3D DWG, saved with each part's name in the XData of its solid.
+                Dim parts = Xml.Linq.XDocument.Load(dwg).Descendants("solid").Select(Function(x) x.Elements("xdata").Where(Function(d) d.@code = "1000").Select(Function(d) d.@value).FirstOrDefault())
+                Assert.Equal({"Bottom", "Front", "Plain", "Side", "Side", "Top"}, parts.OrderBy(Function(n) n))
             Finally
                 Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)
                     For Each n In names
                         If kept(n) IsNot Nothing Then k.SetValue(n, kept(n)) Else k.DeleteValue(n, False)
                     Next
                 End Using
+                Flush()
             End Try
+        End Using
+    End Sub
+
+    Private Shared Sub Flush()
+        Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)
+            k.Flush()
         End Using
     End Sub
 
