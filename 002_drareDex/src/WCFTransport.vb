@@ -14,13 +14,14 @@ Public Module WCFTransport
     Public Const TcpBasePort As Integer = 40000
 
     ''' <summary>
-    ''' net.pipe://localhost/A/B becomes net.tcp://127.0.0.1:port/A/B; any other address is
+    ''' net.pipe://localhost/A/B becomes net.tcp://127.0.0.1:port/A/B, and so does a pipe named by an
+    ''' absolute path /A/B (the gateway under Mono, see clsCommonSettings); any other address is
     ''' returned as it is.
     ''' </summary>
     Public Function ChannelAddress(ByVal psChannel As String) As String
         If String.IsNullOrEmpty(psChannel) Then Return psChannel
         Dim uri As Uri = Nothing
-        If Not Uri.TryCreate(psChannel, UriKind.Absolute, uri) OrElse uri.Scheme <> "net.pipe" Then Return psChannel
+        If Not Uri.TryCreate(psChannel, UriKind.Absolute, uri) OrElse (uri.Scheme <> "net.pipe" AndAlso Not uri.IsFile) Then Return psChannel
         Dim path As String = uri.AbsolutePath
         Dim hash As Integer = 0
         For Each c As Char In path.ToLowerInvariant()
@@ -48,6 +49,13 @@ Public Class NetNamedPipeBinding
     End Sub
 
     Public Overrides Function CreateBindingElements() As Channels.BindingElementCollection
+        ' Mono's TCP channel takes each timeout as Int32 milliseconds: a longer one (TimeSpan.MaxValue, WCF's
+        ' "no timeout", which 006 sets) is carried as the longest it can take.
+        Dim longest As TimeSpan = TimeSpan.FromMilliseconds(Integer.MaxValue)
+        If OpenTimeout > longest Then OpenTimeout = longest
+        If CloseTimeout > longest Then CloseTimeout = longest
+        If SendTimeout > longest Then SendTimeout = longest
+        If ReceiveTimeout > longest Then ReceiveTimeout = longest
         Dim elements As New Channels.BindingElementCollection
         For Each element As Channels.BindingElement In MyBase.CreateBindingElements()
             If Not TypeOf element Is Channels.TransactionFlowBindingElement Then elements.Add(element)
