@@ -6,7 +6,7 @@ Imports System.ServiceModel.Description
 Imports scWCFCommonIntf
 Imports System.ServiceModel.Channels
 Imports System.Net
-' valtaVan holds twins of the log enums below; the add-in logs with scWCFCommonIntf's (SCIM members).
+Imports valtaVan
 Imports System.Threading
 Imports Microsoft.Win32
 
