@@ -2,6 +2,7 @@ Imports System.IO
 Imports Xunit
 Imports Autodesk.Revit.DB
 Imports Autodesk.Revit.UI
+Imports Acad = Autodesk.AutoCAD.DatabaseServices
 
 Public Class CommandTests
 
@@ -65,6 +66,52 @@ Public Class CommandTests
         Assert.Equal(3, lines.Length)
         Assert.Equal("C:\zalrelio_work\Empty Model.dwg", lines(1))
         Assert.Empty(Directory.GetFiles(work, "*.dwg"))
+    End Sub
+
+    ''' <summary>
+    ''' Connect on a cabinet: the parts go into the connection file and the drawing, the AutoCAD host
+    ''' (started by the settings' path) inserts that drawing, and SCIMCONNECT names its solids from the
+    ''' file and saves it before SCIM stops at the licence check.
+    ''' </summary>
+    <Fact>
+    Public Sub ConnectExportsThePartsAndDrivesAutoCADToSCIMConnectOnTheDrawing()
+        Dim dir = TempDir()
+        Dim work = Path.Combine(dir, "C:", "zalrelio_work")
+        Dim doc As New Document("Cabinet")
+        Dim maple = doc.Add(New Material With {.Name = "Maple 3/4"})
+        Dim air = doc.Add(New Material With {.Name = "Air"})
+        doc.Add(New Part With {.Name = "Part", .MaterialId = maple.Id, .DX = 0.0625, .DY = 1.9375, .DZ = 2.5}).SetParameter("Mark", "Left Side")
+        doc.Add(New Part With {.Name = "Part", .MaterialId = maple.Id, .X = 2.9375, .DX = 0.0625, .DY = 1.9375, .DZ = 2.5}).SetParameter("Mark", "Right Side")
+        doc.Add(New Part With {.Name = "Part", .MaterialId = maple.Id, .X = 0.0625, .Z = 2.4375, .DX = 2.875, .DY = 1.9375, .DZ = 0.0625})
+        doc.Add(New Part With {.Name = "Part", .MaterialId = air.Id, .X = 0.0625, .DX = 2.875, .DY = 1.8, .DZ = 0.01})
+        Dim keep = Environment.CurrentDirectory
+        Using acad As New AcadHost(dir)
+            acad.LinkLiteral("C:\zalrelio_work\temp.iscc")
+            acad.LinkLiteral("C:\zalrelio_work\Cabinet.dwg")
+            acad.FinishAfterLicenceCheck()
+            Environment.CurrentDirectory = dir
+            Try
+                Assert.Equal(Result.Succeeded, Run(New Global.SCIMConnect.SCIMConnectCommand, doc))
+            Finally
+                Environment.CurrentDirectory = keep
+            End Try
+            Assert.Contains("SCIM Lock not found", acad.Output)
+        End Using
+        Dim lines = File.ReadAllLines(Path.Combine(work, "temp.iscc"))
+        Assert.Equal({"Left Side", "Right Side", "Part_1"}, {lines(3), lines(15), lines(27)})
+        ' The drawing SCIMCONNECT saved: the three solids, each named from the file.
+        Dim db As New Acad.Database(False, True)
+        db.ReadDwgFile(Path.Combine(work, "Cabinet.dwg"), Acad.FileOpenMode.OpenForReadAndAllShare, False, "")
+        Dim names As New List(Of String)
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
+            For Each id As Acad.ObjectId In CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForRead), Acad.BlockTableRecord)
+                Dim xd = tr.GetObject(id, Acad.OpenMode.ForRead).GetXDataForApplication("CREC_NAME")
+                If xd IsNot Nothing Then names.Add(CStr(xd.AsArray()(1).Value))
+            Next
+        End Using
+        names.Sort()
+        Assert.Equal({"Left Side", "Part_1", "Right Side"}, names.ToArray)
     End Sub
 
 End Class
