@@ -2,7 +2,6 @@ Imports System.IO
 Imports Xunit
 Imports Autodesk.Revit.DB
 Imports Autodesk.Revit.UI
-Imports Acad = Autodesk.AutoCAD.DatabaseServices
 
 Public Class CommandTests
 
@@ -100,16 +99,7 @@ Public Class CommandTests
         Dim lines = File.ReadAllLines(Path.Combine(work, "temp.iscc"))
         Assert.Equal({"Left Side", "Right Side", "Part_1"}, {lines(3), lines(15), lines(27)})
         ' The drawing SCIMCONNECT saved: the three solids, each named from the file.
-        Dim db As New Acad.Database(False, True)
-        db.ReadDwgFile(Path.Combine(work, "Cabinet.dwg"), Acad.FileOpenMode.OpenForReadAndAllShare, False, "")
-        Dim names As New List(Of String)
-        Using tr = db.TransactionManager.StartTransaction()
-            Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
-            For Each id As Acad.ObjectId In CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForRead), Acad.BlockTableRecord)
-                Dim xd = tr.GetObject(id, Acad.OpenMode.ForRead).GetXDataForApplication("CREC_NAME")
-                If xd IsNot Nothing Then names.Add(CStr(xd.AsArray()(1).Value))
-            Next
-        End Using
+        Dim names = AcadHost.XDataOfSolids(Path.Combine(work, "Cabinet.dwg"), "CREC_NAME")
         names.Sort()
         Assert.Equal({"Left Side", "Part_1", "Right Side"}, names.ToArray)
     End Sub

@@ -3,6 +3,7 @@ Imports System.Threading
 Imports Microsoft.Win32
 Imports ServiceWire.NamedPipes
 Imports scWCFCommonIntf
+Imports Acad = Autodesk.AutoCAD.DatabaseServices
 
 ''' <summary>
 ''' Points the add-ins' AutoCAD settings at the AutoCAD stand-in host for one test: CurrentAcadPath names
@@ -49,6 +50,21 @@ Friend Class AcadHost
         Directory.CreateDirectory(Path.GetDirectoryName(mapped))
         Process.Start("ln", "-s """ & If(literalIsTheFile, literal & """ """ & mapped, mapped & """ """ & literal) & """").WaitForExit()
     End Sub
+
+    ''' <summary>The XData string the solids of a saved drawing carry for an application, in drawing order.</summary>
+    Public Shared Function XDataOfSolids(drawing As String, application As String) As List(Of String)
+        Dim db As New Acad.Database(False, True)
+        db.ReadDwgFile(drawing, Acad.FileOpenMode.OpenForReadAndAllShare, False, "")
+        Dim values As New List(Of String)
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
+            For Each id As Acad.ObjectId In CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForRead), Acad.BlockTableRecord)
+                Dim xd = tr.GetObject(id, Acad.OpenMode.ForRead).GetXDataForApplication(application)
+                If xd IsNot Nothing Then values.Add(CStr(xd.AsArray()(1).Value))
+            Next
+        End Using
+        Return values
+    End Function
 
     Public ReadOnly Property Output As String
         Get

@@ -158,4 +158,46 @@ Public Class AddInTests
         Assert.True(part.PropertiesEdited)
     End Sub
 
+    ''' <summary>
+    ''' Behind the gate: ACADConnector starts the AutoCAD host by the settings' path and drives it over the
+    ''' pipe. The host can't read the STEP file, so it starts with the cabinet's bodies as boxes, as the
+    ''' import would give them; SCIMCONNECT names them from the .iscc the export wrote, then SCIM stops at
+    ''' the licence check.
+    ''' </summary>
+    <Fact>
+    Public Sub ACADConnectorStartsAutoCADWhoseSCIMConnectReadsTheIscc()
+        Dim dir = TempDir()
+        Dim controller As RibbonController = Nothing
+        Dim app = Load(dir, controller)
+        Dim ribbon = controller.Ribbons.Single
+        Dim settings As New SCIMSettings With {.PartFilters = New ObjectModel.ObservableCollection(Of PartFiltering)}
+        settings.PropertyMapping = New ObjectModel.ObservableCollection(Of PartPropertyMapping) From {New PartPropertyMapping With {.BraviNorProperty = "Label 1", .PartProperty = "Label1"}}
+        Call New SECIMAddIn.SettingsSerializer().SerializeConfiguration(Path.Combine(dir, "Settings.xml"), settings)
+        SetField(ribbon, "AppSettingsFolder", dir & "/")
+        SetField(ribbon, "objApp", app)
+        Invoke(ribbon, "ReadSCIMSettings")
+        Dim asm = CType(app.ActiveDocument, AssemblyDocument)
+        Dim stp = Path.Combine(dir, "Cabinet.stp")
+        ' The header Connect writes before GetPartInfo adds the parts.
+        File.WriteAllLines(Path.Combine(dir, "Cabinet.iscc"), {"Solid Edge-Solid-CIM 3D Connection file", stp, "0"})
+        Invoke(ribbon, "GetPartInfo", asm, Path.Combine(dir, "Cabinet.iscc"), False)
+        asm.SaveAs(stp)
+        Dim keep = Environment.CurrentDirectory
+        Using acad As New AcadHost(dir, "BOX 0,0,0 0.75,23.25,30", "BOX 35.25,0,0 36,23.25,30", "BOX 0.75,0,29.25 35.25,23.25,30", "BOX 0.75,23.25,0 35.25,23.5,30")
+            acad.FinishAfterLicenceCheck()
+            Environment.CurrentDirectory = dir
+            Try
+                Assert.True(New SECIMAddIn.ACADConnector().RunSCIMinACAD(stp, "", SECIMAddIn.ACADConnector.UnitType_e.Imperial))
+            Finally
+                Environment.CurrentDirectory = keep
+            End Try
+            Assert.Contains("SCIM Lock not found", acad.Output)
+        End Using
+        ' The drawing SCIMCONNECT saved under the .iscc's name: each box named, with its label.
+        Dim dwg = Path.Combine(dir, "C:", "zalrelio_work", "Cabinet.dwg")
+        Dim named = AcadHost.XDataOfSolids(dwg, "CREC_NAME").Zip(AcadHost.XDataOfSolids(dwg, "CREC_LABEL1"), Function(n, l) n & "|" & l).ToList
+        named.Sort()
+        Assert.Equal({"Back|", "Side|Left/Right", "Side|Left/Right", "Top|"}, named.ToArray)
+    End Sub
+
 End Class
