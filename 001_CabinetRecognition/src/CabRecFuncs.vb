@@ -2603,8 +2603,8 @@ Public Class CabRecFuncs
                             For iLabelIdx As Integer = 0 To 7
                                 label(iLabelIdx) = ConnectionFile.ReadLine.Trim
                             Next
-                            ' SolidWorks writes 16 label lines a part; labels 9 to 16 have no XData name here
-                            If IsSolidWorksMultiBodyConnect = True Then
+                            ' SolidWorks and Solid Edge write 16 label lines a part; labels 9 to 16 have no XData name here
+                            If IsSolidWorksMultiBodyConnect = True Or IsSolidEdgeMultiBodyConnect Then
                                 For iLabelIdx As Integer = 8 To 15
                                     ConnectionFile.ReadLine()
                                 Next
@@ -2618,12 +2618,16 @@ Public Class CabRecFuncs
 
                     If IsSolidEdgeMultiBodyConnect = True Or IsFusionMultiBodyConnect = True Then
                         Dim collPartNamesReversed As New Collection
+                        Dim dictSequenceReversed As New Dictionary(Of Integer, String)
 
                         For Count As Integer = collPartNames.Count To 1 Step -1
                             collPartNamesReversed.Add(collPartNames(Count))
+                            ' the stock name, which keys the labels, stays with its part name
+                            dictSequenceReversed.Add(collPartNamesReversed.Count, dictSequence(Count))
                         Next
 
                         collPartNames = collPartNamesReversed
+                        dictSequence = dictSequenceReversed
                     End If
                 End If
             Else

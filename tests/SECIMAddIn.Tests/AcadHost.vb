@@ -29,6 +29,7 @@ Friend Class AcadHost
         ' The plug-in's fixed C:\ paths under MONO_IOMAP: FileStream maps them into this folder while
         ' File.Exists does not, so each file it checks is its literal name, linked to the mapped one.
         LinkLiteral("C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\Settings.xml", True)
+        Directory.CreateDirectory(Path.Combine(dir, "C:", "zalrelio_work"))
         File.WriteAllLines(Path.Combine(dir, "acad.in"), startInput)
         Dim script = Path.Combine(dir, "acad.sh")
         File.WriteAllText(script, "#!/bin/sh" & vbLf & "cd '" & dir & "'" & vbLf & "echo $$ > acad.pid" & vbLf &
@@ -84,7 +85,7 @@ Friend Class AcadHost
         _finisher = New Thread(
             Sub()
                 Dim sw = Stopwatch.StartNew()
-                While sw.ElapsedMilliseconds < 120000 AndAlso Not Output.Contains("SCIM Lock not found")
+                While sw.ElapsedMilliseconds < 120000 AndAlso Not (Output.Contains("SCIM Lock not found") OrElse Output.Contains("Exception. SCIMCONNECT"))
                     Thread.Sleep(200)
                 End While
                 Try
