@@ -88,6 +88,8 @@ Public Class CommandTests
             acad.LinkLiteral("C:\zalrelio_work\temp.iscc")
             acad.LinkLiteral("C:\zalrelio_work\Cabinet.dwg")
             acad.FinishAfterLicenceCheck()
+            ' SCIMCONNECT takes the file only if its unpadded minute stamp is within 1 of its own: not across a minute :09 or :59
+            If Date.Now.Second > 50 Then Threading.Thread.Sleep((61 - Date.Now.Second) * 1000)
             Environment.CurrentDirectory = dir
             Try
                 Assert.Equal(Result.Succeeded, Run(New Global.SCIMConnect.SCIMConnectCommand, doc))
