@@ -67,4 +67,43 @@ Public Class CommandTests
         Assert.Empty(Directory.GetFiles(work, "*.dwg"))
     End Sub
 
+    ''' <summary>
+    ''' Connect on a cabinet: the parts go into the connection file and the drawing, the AutoCAD host
+    ''' (started by the settings' path) inserts that drawing, and SCIMCONNECT names its solids from the
+    ''' file and saves it before SCIM stops at the licence check.
+    ''' </summary>
+    <Fact>
+    Public Sub ConnectExportsThePartsAndDrivesAutoCADToSCIMConnectOnTheDrawing()
+        Dim dir = TempDir()
+        Dim work = Path.Combine(dir, "C:", "zalrelio_work")
+        Dim doc As New Document("Cabinet")
+        Dim maple = doc.Add(New Material With {.Name = "Maple 3/4"})
+        Dim air = doc.Add(New Material With {.Name = "Air"})
+        doc.Add(New Part With {.Name = "Part", .MaterialId = maple.Id, .DX = 0.0625, .DY = 1.9375, .DZ = 2.5}).SetParameter("Mark", "Left Side")
+        doc.Add(New Part With {.Name = "Part", .MaterialId = maple.Id, .X = 2.9375, .DX = 0.0625, .DY = 1.9375, .DZ = 2.5}).SetParameter("Mark", "Right Side")
+        doc.Add(New Part With {.Name = "Part", .MaterialId = maple.Id, .X = 0.0625, .Z = 2.4375, .DX = 2.875, .DY = 1.9375, .DZ = 0.0625})
+        doc.Add(New Part With {.Name = "Part", .MaterialId = air.Id, .X = 0.0625, .DX = 2.875, .DY = 1.8, .DZ = 0.01})
+        Dim keep = Environment.CurrentDirectory
+        Using acad As New AcadHost(dir)
+            acad.LinkLiteral("C:\zalrelio_work\temp.iscc")
+            acad.LinkLiteral("C:\zalrelio_work\Cabinet.dwg")
+            acad.FinishAfterLicenceCheck()
+            ' SCIMCONNECT takes the file only if its unpadded minute stamp is within 1 of its own: not across a minute :09 or :59
+            If Date.Now.Second > 50 Then Threading.Thread.Sleep((61 - Date.Now.Second) * 1000)
+            Environment.CurrentDirectory = dir
+            Try
+                Assert.Equal(Result.Succeeded, Run(New Global.SCIMConnect.SCIMConnectCommand, doc))
+            Finally
+                Environment.CurrentDirectory = keep
+            End Try
+            Assert.Contains("SCIM Lock not found", acad.Output)
+        End Using
+        Dim lines = File.ReadAllLines(Path.Combine(work, "temp.iscc"))
+        Assert.Equal({"Left Side", "Right Side", "Part_1"}, {lines(3), lines(15), lines(27)})
+        ' The drawing SCIMCONNECT saved: the three solids, each named from the file.
+        Dim names = AcadHost.XDataOfSolids(Path.Combine(work, "Cabinet.dwg"), "CREC_NAME")
+        names.Sort()
+        Assert.Equal({"Left Side", "Part_1", "Right Side"}, names.ToArray)
+    End Sub
+
 End Class
