@@ -16,28 +16,7 @@ Public Class ProcessSolidsTests
     End Function
 
     Private Shared Function RecognizeInNewDrawing(ParamArray solids() As Solid3d) As CabRec
-        CommandLine.Input = New IO.StringReader("")
-        Settings.Decs = 4   ' as SCIM sets it for an imperial drawing
-        Dim doc As Document = Core.Application.DocumentManager.Add("")
-        Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
-            Dim bt As BlockTable = tr.GetObject(doc.Database.BlockTableId, OpenMode.ForRead)
-            Dim ms As BlockTableRecord = tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
-            For Each s In solids
-                ms.AppendEntity(s)
-                tr.AddNewlyCreatedDBObject(s, True)
-            Next
-            Dim lt As LayerTable = tr.GetObject(doc.Database.LayerTableId, OpenMode.ForWrite)
-            For Each n In {"_CabzIgnoredParts", "_CabzzHatch", "_CabzzzTable", "_CabzzzReverseSide"}
-                Dim l As New LayerTableRecord With {.Name = n}
-                lt.Add(l)
-                tr.AddNewlyCreatedDBObject(l, True)
-            Next
-            tr.Commit()
-        End Using
-        doc.Editor.SetImpliedSelection(doc.Editor.SelectAll().Value)
-        Dim rec As New CabRec With {.CabAsmbly = New CabAssembly, .CabMats = New CabMaterials}
-        rec.CabAsmbly = rec.ProcessSolids(False)
-        Return rec
+        Return ScimDrawing.Recognize(solids)
     End Function
 
     <Fact>
