@@ -212,6 +212,9 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                         Continue For
                     End Try
                     For Each cm As CommandMethodAttribute In cms
+                        ' as AutoCAD, a name another method already holds is refused and the first registration stays
+                        Dim had As CommandEntry = Nothing
+                        If _commands.TryGetValue(cm.GlobalName, had) AndAlso had.Method IsNot m Then WriteLine("; command " & cm.GlobalName.ToUpperInvariant() & " already defined, " & t.Name & "." & m.Name & " not registered") : Continue For
                         _commands(cm.GlobalName) = New CommandEntry() With {.Name = cm.GlobalName, .Method = m, .Flags = cm.Flags}
                         count += 1
                     Next
@@ -327,8 +330,12 @@ Namespace Autodesk.AutoCAD.ApplicationServices
 
         Public Shared Sub RunCommand(entry As CommandEntry)
             Dim doc = Application.DocumentManager.MdiActiveDocument
+            ' a document command leaves the document's quiescent state, back at the Command: prompt it enters it again;
+            ' a Session command runs in the application context and leaves it as it is
+            Dim quiescence = _depth = 0 AndAlso doc IsNot Nothing AndAlso (entry.Flags And CommandFlags.Session) = 0
             _depth += 1
             Try
+                If quiescence Then doc.Editor.RaiseQuiescentState(False)
                 If doc IsNot Nothing Then doc.RaiseCommandWillStart(entry.Name)
                 If entry.Builtin IsNot Nothing Then
                     entry.Builtin.Invoke()
@@ -346,6 +353,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
                 If doc IsNot Nothing Then doc.RaiseCommandCancelled(entry.Name)
             Finally
                 _depth -= 1
+                If quiescence Then doc.Editor.RaiseQuiescentState(True)
             End Try
         End Sub
         Private Shared Sub Report(name As String, ex As System.Exception)

@@ -922,6 +922,9 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Event PointMonitor As EventHandler
         Public Event EnteringQuiescentState As EventHandler
         Public Event LeavingQuiescentState As EventHandler
+        Friend Sub RaiseQuiescentState(entering As Boolean)
+            If entering Then RaiseEvent EnteringQuiescentState(Me, EventArgs.Empty) Else RaiseEvent LeavingQuiescentState(Me, EventArgs.Empty)
+        End Sub
     End Class
 
     Public Class CommandResult
