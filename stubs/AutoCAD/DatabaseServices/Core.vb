@@ -883,44 +883,25 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     End Class
 
     Public Class DbDictionaryEnumerator
-        Implements IEnumerator(Of DBDictionaryEntry)
-        Private ReadOnly _e As IEnumerator(Of DBDictionaryEntry)
+        Inherits ListEnumerator(Of DBDictionaryEntry)
         Friend Sub New(e As IEnumerator(Of DBDictionaryEntry))
-            _e = e
+            MyBase.New(e)
         End Sub
-        Public ReadOnly Property Current As DBDictionaryEntry Implements IEnumerator(Of DBDictionaryEntry).Current
-            Get
-                Return _e.Current
-            End Get
-        End Property
-        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
-            Get
-                Return _e.Current
-            End Get
-        End Property
         Public ReadOnly Property Key As String
             Get
-                Return _e.Current.Key
+                Return Current.Key
             End Get
         End Property
         Public ReadOnly Property Value As ObjectId
             Get
-                Return _e.Current.Value
+                Return Current.Value
             End Get
         End Property
         Public ReadOnly Property Entry As DBDictionaryEntry
             Get
-                Return _e.Current
+                Return Current
             End Get
         End Property
-        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
-            Return _e.MoveNext()
-        End Function
-        Public Sub Reset() Implements IEnumerator.Reset
-            _e.Reset()
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-        End Sub
     End Class
 
 End Namespace

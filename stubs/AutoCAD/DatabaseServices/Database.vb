@@ -663,13 +663,14 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             f.SetValue(Me, New List(Of SymbolTableRecord)())
         End Sub
     End Class
-    Public Class SymbolTableEnumerator
-        Implements IEnumerator(Of ObjectId)
-        Private ReadOnly _e As IEnumerator(Of ObjectId)
-        Friend Sub New(e As IEnumerator(Of ObjectId))
+    ''' <summary>An enumerator over a list the stand-in keeps; the named AutoCAD enumerators are this.</summary>
+    Public MustInherit Class ListEnumerator(Of T)
+        Implements IEnumerator(Of T)
+        Private ReadOnly _e As IEnumerator(Of T)
+        Friend Sub New(e As IEnumerator(Of T))
             _e = e
         End Sub
-        Public ReadOnly Property Current As ObjectId Implements IEnumerator(Of ObjectId).Current
+        Public ReadOnly Property Current As T Implements IEnumerator(Of T).Current
             Get
                 Return _e.Current
             End Get
@@ -686,6 +687,12 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             _e.Reset()
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+    Public Class SymbolTableEnumerator
+        Inherits ListEnumerator(Of ObjectId)
+        Friend Sub New(e As IEnumerator(Of ObjectId))
+            MyBase.New(e)
         End Sub
     End Class
 
@@ -835,28 +842,9 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Sub
     End Class
     Public Class BlockTableRecordEnumerator
-        Implements IEnumerator(Of ObjectId)
-        Private ReadOnly _e As IEnumerator(Of ObjectId)
+        Inherits ListEnumerator(Of ObjectId)
         Friend Sub New(e As IEnumerator(Of ObjectId))
-            _e = e
-        End Sub
-        Public ReadOnly Property Current As ObjectId Implements IEnumerator(Of ObjectId).Current
-            Get
-                Return _e.Current
-            End Get
-        End Property
-        Private ReadOnly Property Current1 As Object Implements IEnumerator.Current
-            Get
-                Return _e.Current
-            End Get
-        End Property
-        Public Function MoveNext() As Boolean Implements IEnumerator.MoveNext
-            Return _e.MoveNext()
-        End Function
-        Public Sub Reset() Implements IEnumerator.Reset
-            _e.Reset()
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
+            MyBase.New(e)
         End Sub
     End Class
 
