@@ -14,9 +14,6 @@ Partial Public Class MainWindow
 
 #Region "Variables and Global Declaration"
 
-   Friend WithEvents HWHCustomCanvas As Canvas
-   Friend WithEvents HMICustomCanvas As Canvas
-   Friend WithEvents SBCustomCanvas As Canvas
 
 #End Region
 
