@@ -60,7 +60,7 @@ Public Class ScrapInventoryAdder
                 If bScrapDiffMat Then
                     ' Axes swap only for redirected scrap; cost was computed before this and
                     ' is unchanged, since the area product is the same.
-                    If tempMat.InventoryToDiffMat_SwapAxis Then
+                    If oScrapMat.InventoryToDiffMat_SwapAxis Then
                         Dim swapDim As Double = XAlreadyset
                         XAlreadyset = YAlreadyset
                         YAlreadyset = swapDim

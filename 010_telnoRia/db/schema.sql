@@ -1000,7 +1000,938 @@ END//
 DROP PROCEDURE IF EXISTS `f_spCreateTables`//
 CREATE PROCEDURE `f_spCreateTables`()
 BEGIN
-  SELECT COUNT(*) FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE();
+  CREATE TABLE IF NOT EXISTS `AuditTrail` (
+  `AuditTrailID` INT NOT NULL AUTO_INCREMENT,
+  `AuditText` LONGTEXT NULL,
+  `AuditDate` DATETIME(3) NULL,
+  PRIMARY KEY (`AuditTrailID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `BatchedJob` (
+  `BatchGUID` VARCHAR(64) NOT NULL,
+  `BatchName` LONGTEXT NULL,
+  PRIMARY KEY (`BatchGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `BatchList` (
+  `BatchID` BIGINT NOT NULL AUTO_INCREMENT,
+  `BatchGUID` LONGTEXT NULL,
+  `JobGUID` LONGTEXT NULL,
+  PRIMARY KEY (`BatchID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `DefaultDynVar` (
+  `ID` BIGINT NOT NULL AUTO_INCREMENT,
+  `DynGUID` LONGTEXT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `DynVarName` LONGTEXT NULL,
+  `VarValue` LONGTEXT NULL,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `DynVar` (
+  `DynGUID` VARCHAR(64) NOT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `DynVarName` LONGTEXT NULL,
+  `VarValue` LONGTEXT NULL,
+  `SortID` BIGINT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`DynGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `ExcLayer` (
+  `ExcLayerGUID` VARCHAR(64) NOT NULL,
+  `LayerName` LONGTEXT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  PRIMARY KEY (`ExcLayerGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `FolderStructure` (
+  `FolderGUID` VARCHAR(64) NOT NULL,
+  `FolderName` LONGTEXT NULL,
+  `FolderDesc` LONGTEXT NULL,
+  `CreateDate` DATETIME(3) NULL,
+  `SubordinateTo` LONGTEXT NULL,
+  `Level` BIGINT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  PRIMARY KEY (`FolderGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `IncLayer` (
+  `IncLayerGUID` VARCHAR(64) NOT NULL,
+  `LayerName` LONGTEXT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  PRIMARY KEY (`IncLayerGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `JobDefault` (
+  `JobID` BIGINT NOT NULL AUTO_INCREMENT,
+  `JobName` LONGTEXT NULL,
+  `PrimaryDrawing` LONGTEXT NULL,
+  `PrimaryPost` LONGTEXT NULL,
+  `SecondaryDrawing` LONGTEXT NULL,
+  `SecondaryPost` LONGTEXT NULL,
+  `DOITFile` LONGTEXT NULL,
+  `PrintNest` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintSingleParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `PartNameRecNum` TINYINT(1) NOT NULL DEFAULT 0,
+  `MeasurementSystem` INT NULL,
+  `NCCodeExtension` LONGTEXT NULL,
+  `PrimaryDrawingScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `SecondaryDrawingScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultMaterial` LONGTEXT NULL,
+  `DefaultQty` BIGINT NULL,
+  `NameSpace1` BIGINT NULL,
+  `NameSpace2` BIGINT NULL,
+  `NameSpace3` BIGINT NULL,
+  `NameSpace4` BIGINT NULL,
+  `NameSpace5` BIGINT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `DXFLaser` TINYINT(1) NOT NULL DEFAULT 0,
+  `DontInventoryScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `SaveNest` TINYINT(1) NOT NULL DEFAULT 0,
+  `SaveAnestParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `Delimiter2` LONGTEXT NULL,
+  `Delimiter3` LONGTEXT NULL,
+  `Delimiter4` LONGTEXT NULL,
+  `Delimiter5` LONGTEXT NULL,
+  `LabelInfo1` LONGTEXT NULL,
+  `LabelInfo2` LONGTEXT NULL,
+  `LabelInfo3` LONGTEXT NULL,
+  `LabelInfo4` LONGTEXT NULL,
+  `CNCNameSpace1` BIGINT NULL,
+  `CNCNameSpace2` BIGINT NULL,
+  `CNCNameSpace3` BIGINT NULL,
+  `CNCNameSpace4` BIGINT NULL,
+  `CNCNameSpace5` BIGINT NULL,
+  `JobDescription` LONGTEXT NULL,
+  `SPCNCNameSpace1` BIGINT NULL,
+  `SPCNCNameSpace2` BIGINT NULL,
+  `SPCNCNameSpace3` BIGINT NULL,
+  `SPCNCNameSpace4` BIGINT NULL,
+  `SPCNCNameSpace5` BIGINT NULL,
+  `UsePrimaryKnowDrawing` TINYINT(1) NOT NULL DEFAULT 0,
+  `UsePrimaryPost` TINYINT(1) NOT NULL DEFAULT 0,
+  `Template` TINYINT(1) NOT NULL DEFAULT 0,
+  `SaveGeometry` TINYINT(1) NOT NULL DEFAULT 0,
+  `RepeatedLayout` TINYINT(1) NOT NULL DEFAULT 0,
+  `QtyPrintLabel` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintSingleBarCode` TINYINT(1) NOT NULL DEFAULT 0,
+  `UseAnestDefaults` TINYINT(1) NOT NULL DEFAULT 0,
+  `SecondShiftName` LONGTEXT NULL,
+  `PackingDirection` BIGINT NULL,
+  `NestingStart` LONGTEXT NULL,
+  `LabelParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelRepParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelTextSize` LONGTEXT NULL,
+  `SummaryReport` TINYINT(1) NOT NULL DEFAULT 0,
+  `SummaryTextSize` LONGTEXT NULL,
+  `Accuracy` BIGINT NULL,
+  `FileFormat` LONGTEXT NULL,
+  `ShapeDone` TINYINT(1) NOT NULL DEFAULT 0,
+  `SheetOrgin` BIGINT NULL,
+  `PartShapeDone` TINYINT(1) NOT NULL DEFAULT 0,
+  `SheetNumberPersist` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintJobReports` TINYINT(1) NOT NULL DEFAULT 0,
+  `StartPointLong` TINYINT(1) NOT NULL DEFAULT 0,
+  `Bridge` TINYINT(1) NOT NULL DEFAULT 0,
+  `BridgeWidth` DECIMAL(18,4) NULL,
+  `MinCornerOffset` DECIMAL(18,4) NULL,
+  `MinAngle` DECIMAL(18,4) NULL,
+  `MinBridgePerPart` BIGINT NULL,
+  `CodeAsSinglePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `NestPart` TINYINT(1) NOT NULL DEFAULT 0,
+  `CommonLine` TINYINT(1) NOT NULL DEFAULT 0,
+  `NestAndCodeSinglePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `RenameLayers` TINYINT(1) NOT NULL DEFAULT 0,
+  `SmallArea` DECIMAL(18,4) NULL,
+  `SequenceSort` BIGINT NULL,
+  `CreateSummaryReport` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultFillerQty` BIGINT NULL,
+  `IsIrregularPart` TINYINT(1) NOT NULL DEFAULT 0,
+  `HasBacksidePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelInfo5` LONGTEXT NULL,
+  `LabelInfo6` LONGTEXT NULL,
+  `LabelInfo7` LONGTEXT NULL,
+  `LabelInfo8` LONGTEXT NULL,
+  `AssemblyUseMasterSettings` TINYINT(1) NOT NULL DEFAULT 0,
+  `NestHorzSpacing` LONGTEXT NULL,
+  `NestVertSpacing` LONGTEXT NULL,
+  `NestLayoutsPerRow` LONGTEXT NULL,
+  `NestSummaryLocation` LONGTEXT NULL,
+  `NestSummaryLength` LONGTEXT NULL,
+  `OpenCartControlCBOKey` LONGTEXT NULL,
+  `BacksideNesting` TINYINT(1) NOT NULL DEFAULT 0,
+  `AssemblyLabelsInheritSetting` BIGINT NULL,
+  `DisplayPoint` INT NULL,
+  `IsTextDisplayLongEdge` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsTextDisplayPartRotation` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsTextDisplayReduceScale` TINYINT(1) NOT NULL DEFAULT 0,
+  `ToleranceAngle` DECIMAL(18,4) NULL,
+  `LengthScaleFactor` DECIMAL(18,4) NULL,
+  `WidthScaleFactor` DECIMAL(18,4) NULL,
+  `AutoScaleFactor` DECIMAL(18,4) NULL,
+  `HorizontalOnly` TINYINT(1) NOT NULL DEFAULT 0,
+  `ClusterName` LONGTEXT NULL,
+  `ClusterLocationPoint` LONGTEXT NULL,
+  `ClusterNormalVector` LONGTEXT NULL,
+  `ClusterRotation` LONGTEXT NULL,
+  `ClusterExpansion1` LONGTEXT NULL,
+  `ClusterExpansion2` LONGTEXT NULL,
+  `ClusterParts` BIGINT NOT NULL DEFAULT 0,
+  `TNPOutputConfig` LONGTEXT NULL,
+  `PartMultiplier` INT NULL,
+  `IsPartMultiplierEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `SPCSmallPartZone` BIGINT NULL,
+  `SPCPercentExtension` DECIMAL(18,4) NULL,
+  `AccNDec` INT NULL,
+  `BridgeOverride` LONGTEXT NULL,
+  `ClusterBridge` DECIMAL(18,4) NULL,
+  `ForceSquare` INT NULL,
+  `FlattenSpline` INT NULL,
+  `NestHeaderTextHeight` DECIMAL(18,4) NULL,
+  `PrintNestPDF` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintSinglePDF` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintMaterialUsagePDF` TINYINT(1) NOT NULL DEFAULT 0,
+  `CombinePDFs` INT NULL,
+  `PinTrimAmount` LONGTEXT NULL,
+  `PIPEnabled` INT NULL,
+  `PIPArea` DECIMAL(18,4) NULL,
+  `PIPLayer` LONGTEXT NULL,
+  `PIPXMin` DECIMAL(18,4) NULL,
+  `PIPYMin` DECIMAL(18,4) NULL,
+  `PlotDirection` INT NULL,
+  `GeometryScale` DECIMAL(18,4) NULL,
+  `SinglePrefix` LONGTEXT NULL,
+  `SingleSuffix` LONGTEXT NULL,
+  `SmallDimension` DECIMAL(18,4) NULL,
+  `StartPointOverride` LONGTEXT NULL,
+  `SingleEdgeAllowance` INT NULL,
+  `SingleSummaryReport` TINYINT(1) NOT NULL DEFAULT 0,
+  `PIPNoCutLayer` LONGTEXT NULL,
+  `EnableCutterBridge` TINYINT(1) NOT NULL DEFAULT 0,
+  `SmallPartEdgeOffset` DECIMAL(18,4) NULL,
+  `StaydownPIPBridging` INT NULL,
+  `SMXArea` DECIMAL(18,4) NULL,
+  `SMXDimension` DECIMAL(18,4) NULL,
+  `FillerPackingControl` TINYINT(1) NOT NULL DEFAULT 0,
+  `SKMinimumX` DECIMAL(18,4) NULL,
+  `SKMinimumY` DECIMAL(18,4) NULL,
+  `SKCutoffControl` TINYINT(1) NOT NULL DEFAULT 0,
+  `PinTrimAmountX` LONGTEXT NULL,
+  `EnableMaterialTypeStacking` TINYINT(1) NOT NULL DEFAULT 0,
+  `BridgeRadius` DECIMAL(18,4) NULL,
+  `ISMLArea` DECIMAL(18,4) NULL,
+  `ISMLDimension` DECIMAL(18,4) NULL,
+  `ISMXArea` DECIMAL(18,4) NULL,
+  `ISMXDimension` DECIMAL(18,4) NULL,
+  `RenameInsideLayers` TINYINT(1) NULL,
+  `LabelInfo9` LONGTEXT NULL,
+  `LabelInfo10` LONGTEXT NULL,
+  `LabelInfo11` LONGTEXT NULL,
+  `LabelInfo12` LONGTEXT NULL,
+  `LabelInfo13` LONGTEXT NULL,
+  `LabelInfo14` LONGTEXT NULL,
+  `LabelInfo15` LONGTEXT NULL,
+  `LabelInfo16` LONGTEXT NULL,
+  `CreateFMAFile` TINYINT(1) NULL,
+  `NestMode` INT NULL,
+  `StockDisplayFilter` INT NULL,
+  `EnableNestingTaskSummary` TINYINT(1) NULL,
+  PRIMARY KEY (`JobID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `JobRecord` (
+  `CNCNameSpace3` BIGINT NULL,
+  `CNCNameSpace4` BIGINT NULL,
+  `CNCNameSpace5` BIGINT NULL,
+  `JobDescription` LONGTEXT NULL,
+  `SPCNCNameSpace1` BIGINT NULL,
+  `SPCNCNameSpace2` BIGINT NULL,
+  `SPCNCNameSpace3` BIGINT NULL,
+  `SPCNCNameSpace4` BIGINT NULL,
+  `SPCNCNameSpace5` BIGINT NULL,
+  `UsePrimaryKnowDrawing` TINYINT(1) NOT NULL DEFAULT 0,
+  `UsePrimaryPost` TINYINT(1) NOT NULL DEFAULT 0,
+  `Template` TINYINT(1) NOT NULL DEFAULT 0,
+  `SaveGeometry` TINYINT(1) NOT NULL DEFAULT 0,
+  `RepeatedLayout` TINYINT(1) NOT NULL DEFAULT 0,
+  `QtyPrintLabel` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintSingleBarCode` TINYINT(1) NOT NULL DEFAULT 0,
+  `UseAnestDefaults` TINYINT(1) NOT NULL DEFAULT 0,
+  `SecondShiftName` LONGTEXT NULL,
+  `PackingDirection` BIGINT NULL,
+  `NestingStart` LONGTEXT NULL,
+  `LabelParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelRepParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelTextSize` LONGTEXT NULL,
+  `SummaryReport` TINYINT(1) NOT NULL DEFAULT 0,
+  `SummaryTextSize` LONGTEXT NULL,
+  `Accuracy` BIGINT NULL,
+  `FileFormat` LONGTEXT NULL,
+  `ShapeDone` TINYINT(1) NOT NULL DEFAULT 0,
+  `SheetOrgin` BIGINT NULL,
+  `PartShapeDone` TINYINT(1) NOT NULL DEFAULT 0,
+  `SheetNumberPersist` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintJobReports` TINYINT(1) NOT NULL DEFAULT 0,
+  `StartPointLong` TINYINT(1) NOT NULL DEFAULT 0,
+  `Bridge` TINYINT(1) NOT NULL DEFAULT 0,
+  `BridgeWidth` DECIMAL(18,4) NULL,
+  `MinCornerOffset` DECIMAL(18,4) NULL,
+  `MinAngle` DECIMAL(18,4) NULL,
+  `MinBridgePerPart` BIGINT NULL,
+  `CodeAsSinglePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `NestPart` TINYINT(1) NOT NULL DEFAULT 0,
+  `CommonLine` TINYINT(1) NOT NULL DEFAULT 0,
+  `NestAndCodeSinglePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `RenameLayers` TINYINT(1) NOT NULL DEFAULT 0,
+  `SmallArea` DECIMAL(18,4) NULL,
+  `SequenceSort` BIGINT NULL,
+  `CreateSummaryReport` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultFillerQty` BIGINT NULL,
+  `IsIrregularPart` TINYINT(1) NOT NULL DEFAULT 0,
+  `HasBacksidePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelInfo5` LONGTEXT NULL,
+  `LabelInfo6` LONGTEXT NULL,
+  `LabelInfo7` LONGTEXT NULL,
+  `LabelInfo8` LONGTEXT NULL,
+  `AssemblyUseMasterSettings` TINYINT(1) NOT NULL DEFAULT 0,
+  `NestHorzSpacing` LONGTEXT NULL,
+  `NestVertSpacing` LONGTEXT NULL,
+  `NestLayoutsPerRow` LONGTEXT NULL,
+  `NestSummaryLocation` LONGTEXT NULL,
+  `NestSummaryLength` LONGTEXT NULL,
+  `OpenCartControlCBOKey` LONGTEXT NULL,
+  `BacksideNesting` TINYINT(1) NOT NULL DEFAULT 0,
+  `AssemblyLabelsInheritSetting` BIGINT NULL,
+  `IsPartMultiplierEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `PartMultiplier` INT NULL,
+  `DisplayPoint` INT NULL,
+  `IsTextDisplayLongEdge` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsTextDisplayPartRotation` TINYINT(1) NOT NULL DEFAULT 0,
+  `IsTextDisplayReduceScale` TINYINT(1) NOT NULL DEFAULT 0,
+  `ToleranceAngle` DECIMAL(18,4) NULL,
+  `LengthScaleFactor` DECIMAL(18,4) NULL,
+  `WidthScaleFactor` DECIMAL(18,4) NULL,
+  `AutoScaleFactor` DECIMAL(18,4) NULL,
+  `HorizontalOnly` TINYINT(1) NOT NULL DEFAULT 0,
+  `ClusterName` LONGTEXT NULL,
+  `ClusterLocationPoint` LONGTEXT NULL,
+  `ClusterNormalVector` LONGTEXT NULL,
+  `ClusterRotation` LONGTEXT NULL,
+  `ClusterExpansion1` LONGTEXT NULL,
+  `ClusterExpansion2` LONGTEXT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  `ClusterParts` BIGINT NULL,
+  `TNPOutputConfig` LONGTEXT NULL,
+  `SPCSmallPartZone` BIGINT NULL,
+  `SPCPercentExtension` DECIMAL(18,4) NULL,
+  `AccNDec` INT NULL,
+  `BridgeOverride` LONGTEXT NULL,
+  `ClusterBridge` DECIMAL(18,4) NULL,
+  `ForceSquare` INT NULL,
+  `FlattenSpline` INT NULL,
+  `NestHeaderTextHeight` DECIMAL(18,4) NULL,
+  `PrintNestPDF` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintSinglePDF` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintMaterialUsagePDF` TINYINT(1) NOT NULL DEFAULT 0,
+  `CombinePDFs` INT NULL,
+  `PinTrimAmount` LONGTEXT NULL,
+  `PIPEnabled` INT NULL,
+  `PIPArea` DECIMAL(18,4) NULL,
+  `PIPLayer` LONGTEXT NULL,
+  `PIPXMin` DECIMAL(18,4) NULL,
+  `PIPYMin` DECIMAL(18,4) NULL,
+  `PlotDirection` INT NULL,
+  `GeometryScale` DECIMAL(18,4) NULL,
+  `SinglePrefix` LONGTEXT NULL,
+  `SingleSuffix` LONGTEXT NULL,
+  `SmallDimension` DECIMAL(18,4) NULL,
+  `StartPointOverride` LONGTEXT NULL,
+  `SingleEdgeAllowance` INT NULL,
+  `SingleSummaryReport` TINYINT(1) NOT NULL DEFAULT 0,
+  `PIPNoCutLayer` LONGTEXT NULL,
+  `EnableCutterBridge` TINYINT(1) NOT NULL DEFAULT 0,
+  `SmallPartEdgeOffset` DECIMAL(18,4) NULL,
+  `StaydownPIPBridging` INT NULL,
+  `SMXArea` DECIMAL(18,4) NULL,
+  `SMXDimension` DECIMAL(18,4) NULL,
+  `FillerPackingControl` TINYINT(1) NOT NULL DEFAULT 0,
+  `SKMinimumX` DECIMAL(18,4) NULL,
+  `SKMinimumY` DECIMAL(18,4) NULL,
+  `SKCutoffControl` TINYINT(1) NOT NULL DEFAULT 0,
+  `PinTrimAmountX` LONGTEXT NULL,
+  `EnableMaterialTypeStacking` TINYINT(1) NOT NULL DEFAULT 0,
+  `BridgeRadius` DECIMAL(18,4) NULL,
+  `ISMLArea` DECIMAL(18,4) NULL,
+  `ISMLDimension` DECIMAL(18,4) NULL,
+  `ISMXArea` DECIMAL(18,4) NULL,
+  `ISMXDimension` DECIMAL(18,4) NULL,
+  `RenameInsideLayers` TINYINT(1) NULL,
+  `LabelInfo9` LONGTEXT NULL,
+  `LabelInfo10` LONGTEXT NULL,
+  `LabelInfo11` LONGTEXT NULL,
+  `LabelInfo12` LONGTEXT NULL,
+  `LabelInfo13` LONGTEXT NULL,
+  `LabelInfo14` LONGTEXT NULL,
+  `LabelInfo15` LONGTEXT NULL,
+  `LabelInfo16` LONGTEXT NULL,
+  `CreateFMAFile` TINYINT(1) NULL,
+  `NestMode` INT NULL,
+  `StockDisplayFilter` INT NULL,
+  `EnableNestingTaskSummary` TINYINT(1) NULL,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `AbandonChanges` TINYINT(1) NOT NULL DEFAULT 0,
+  `JobGUID` VARCHAR(64) NOT NULL,
+  `FolderGUID` LONGTEXT NULL,
+  `JobName` LONGTEXT NULL,
+  `RowHeader` LONGTEXT NULL,
+  `Mac2CodeVersion` LONGTEXT NULL,
+  `NumOfDynamicVars` BIGINT NULL,
+  `PrimaryDrawing` LONGTEXT NULL,
+  `PrimaryPost` LONGTEXT NULL,
+  `SecondaryDrawing` LONGTEXT NULL,
+  `SecondaryPost` LONGTEXT NULL,
+  `DOITFile` LONGTEXT NULL,
+  `empty` LONGTEXT NULL,
+  `PrintNest` TINYINT(1) NOT NULL DEFAULT 0,
+  `PrintSingleParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `PartNameRecNum` TINYINT(1) NOT NULL DEFAULT 0,
+  `MeasurementSystem` INT NULL,
+  `NCCodeExtension` LONGTEXT NULL,
+  `PrimaryDrawingScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `SecondaryDrawingScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultACADPrinter` LONGTEXT NULL,
+  `DefaultMaterial` LONGTEXT NULL,
+  `DateCreated` DATETIME(3) NULL,
+  `DateUpdated` DATETIME(3) NULL,
+  `DefaultQty` BIGINT NULL,
+  `NameSpace1` BIGINT NULL,
+  `NameSpace2` BIGINT NULL,
+  `NameSpace3` BIGINT NULL,
+  `NameSpace4` BIGINT NULL,
+  `NameSpace5` BIGINT NULL,
+  `Imported` TINYINT(1) NOT NULL DEFAULT 0,
+  `DXFLaser` TINYINT(1) NOT NULL DEFAULT 0,
+  `DontInventoryScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `SaveNest` TINYINT(1) NOT NULL DEFAULT 0,
+  `SaveAnestParts` TINYINT(1) NOT NULL DEFAULT 0,
+  `Delimiter2` LONGTEXT NULL,
+  `Delimiter3` LONGTEXT NULL,
+  `Delimiter4` LONGTEXT NULL,
+  `Delimiter5` LONGTEXT NULL,
+  `LabelInfo1` LONGTEXT NULL,
+  `LabelInfo2` LONGTEXT NULL,
+  `LabelInfo3` LONGTEXT NULL,
+  `LabelInfo4` LONGTEXT NULL,
+  `CNCNameSpace1` BIGINT NULL,
+  `CNCNameSpace2` BIGINT NULL,
+  PRIMARY KEY (`JobGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `LabelCaption` (
+  `id` BIGINT NOT NULL AUTO_INCREMENT,
+  `PartName` LONGTEXT NULL,
+  `PartMaterial` LONGTEXT NULL,
+  `Quantity` LONGTEXT NULL,
+  `XDIM` LONGTEXT NULL,
+  `YDIM` LONGTEXT NULL,
+  `ZDIM` LONGTEXT NULL,
+  `PartDesc` LONGTEXT NULL,
+  `JobInfo1` LONGTEXT NULL,
+  `JobInfo2` LONGTEXT NULL,
+  `JobInfo3` LONGTEXT NULL,
+  `JobInfo4` LONGTEXT NULL,
+  `JobInfo5` LONGTEXT NULL,
+  `JobInfo6` LONGTEXT NULL,
+  `JobInfo7` LONGTEXT NULL,
+  `JobInfo8` LONGTEXT NULL,
+  `JobInfo9` LONGTEXT NULL,
+  `JobInfo10` LONGTEXT NULL,
+  `JobInfo11` LONGTEXT NULL,
+  `JobInfo12` LONGTEXT NULL,
+  `JobInfo13` LONGTEXT NULL,
+  `JobInfo14` LONGTEXT NULL,
+  `JobInfo15` LONGTEXT NULL,
+  `JobInfo16` LONGTEXT NULL,
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `Label` (
+  `LabelGUID` VARCHAR(64) NOT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `LabelField1` LONGTEXT NULL,
+  `LabelField2` LONGTEXT NULL,
+  `LabelField3` LONGTEXT NULL,
+  `LabelField4` LONGTEXT NULL,
+  `LabelField5` LONGTEXT NULL,
+  `LabelField6` LONGTEXT NULL,
+  `LabelField7` LONGTEXT NULL,
+  `LabelField8` LONGTEXT NULL,
+  `LabelField9` LONGTEXT NULL,
+  `LabelField10` LONGTEXT NULL,
+  PRIMARY KEY (`LabelGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `LimitCheckerResult` (
+  `LimitGUID` VARCHAR(64) NOT NULL,
+  `CodeFile` LONGTEXT NULL,
+  `LineNum` LONGTEXT NULL,
+  `Axis` LONGTEXT NULL,
+  `EffectiveValue` LONGTEXT NULL,
+  `LowerLimit` LONGTEXT NULL,
+  `UpperLimit` LONGTEXT NULL,
+  PRIMARY KEY (`LimitGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `LogEntry` (
+  `LogGUID` VARCHAR(64) NOT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `LogType` INT NULL,
+  `LogDate` DATETIME(3) NULL,
+  `LogText` LONGTEXT NULL,
+  PRIMARY KEY (`LogGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `MatCrossRef` (
+  `CrossRefID` BIGINT NOT NULL AUTO_INCREMENT,
+  `MaterialID` BIGINT NULL,
+  `PostFile` LONGTEXT NULL,
+  `KnowDrawing` LONGTEXT NULL,
+  `MatDesc` LONGTEXT NULL,
+  PRIMARY KEY (`CrossRefID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `Material` (
+  `MaterialID` BIGINT NOT NULL AUTO_INCREMENT,
+  `MatDesc` LONGTEXT NULL,
+  `MatCode` LONGTEXT NULL,
+  `Thickness` LONGTEXT NULL,
+  `MinDropOff` LONGTEXT NULL,
+  `YDim` LONGTEXT NULL,
+  `XDim` LONGTEXT NULL,
+  `BridgeWidth` LONGTEXT NULL,
+  `EdgeAllowance` LONGTEXT NULL,
+  `Rotation` LONGTEXT NULL,
+  `Attribute1` LONGTEXT NULL,
+  `Attribute2` LONGTEXT NULL,
+  `Attribute3` LONGTEXT NULL,
+  `Attribute4` LONGTEXT NULL,
+  `Attribute5` LONGTEXT NULL,
+  `DisableScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `MaterialHandlingCode` LONGTEXT NULL,
+  `Deleted` TINYINT(1) NOT NULL DEFAULT 0,
+  `LEdgeAllowance` LONGTEXT NULL,
+  `REdgeAllowance` LONGTEXT NULL,
+  `TEdgeAllowance` LONGTEXT NULL,
+  `BEdgeAllowance` LONGTEXT NULL,
+  `CutScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `UseScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `InventoryScrap` TINYINT(1) NOT NULL DEFAULT 0,
+  `ScrapCutDistFromPart` LONGTEXT NULL,
+  `Z0IsTop` TINYINT(1) NOT NULL DEFAULT 0,
+  `Cost` LONGTEXT NULL,
+  `NestType` LONGTEXT NULL,
+  `IrEdgeAllowance` LONGTEXT NULL,
+  `JobsPerCart` LONGTEXT NULL,
+  `OpenCartThreshold` LONGTEXT NULL,
+  `Qty` LONGTEXT NULL,
+  `Priority` LONGTEXT NULL,
+  `AltMatDecreaseQty` TINYINT(1) NOT NULL DEFAULT 0,
+  `ScrapCutDistFromPartY` LONGTEXT NULL,
+  `ScrapCutDefinition` INT NULL,
+  `MinDropOffY` LONGTEXT NULL,
+  `SKOffsetDistance` LONGTEXT NULL,
+  `SKXSpacingReal` LONGTEXT NULL,
+  `SKYSpacingReal` LONGTEXT NULL,
+  `SKEqualSpacing` TINYINT(1) NOT NULL DEFAULT 0,
+  `SKXSpacingEQ` LONGTEXT NULL,
+  `SKYSpacingEQ` LONGTEXT NULL,
+  `SKEnable` TINYINT(1) NOT NULL DEFAULT 0,
+  `scrap_overcut` LONGTEXT NULL,
+  `InventoryToDiffMat` TINYINT(1) NOT NULL DEFAULT 0,
+  `InventoryScrapDiffMat` LONGTEXT NULL,
+  `MaterialGUID` LONGTEXT NULL,
+  `InventoryToDiffMat_SwapAxis` TINYINT(1) NOT NULL DEFAULT 0,
+  `TwoSidedMaterial` TINYINT(1) NOT NULL DEFAULT 0,
+  `SecondSideMaterial` LONGTEXT NULL,
+  `VeneerMatch` TINYINT(1) NOT NULL DEFAULT 0,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  `Attribute6` LONGTEXT NULL,
+  `Attribute7` LONGTEXT NULL,
+  `Attribute8` LONGTEXT NULL,
+  `Attribute9` LONGTEXT NULL,
+  `Attribute10` LONGTEXT NULL,
+  `YieldThreshold` LONGTEXT NULL,
+  `MaterialType` LONGTEXT NULL,
+  `OverSizeScrapSplit` TINYINT(1) NOT NULL DEFAULT 0,
+  `MaxX` LONGTEXT NULL,
+  `MaxY` LONGTEXT NULL,
+  `MinXSplit` LONGTEXT NULL,
+  `MinYSplit` LONGTEXT NULL,
+  PRIMARY KEY (`MaterialID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `MergedJob` (
+  `MergeGUID` VARCHAR(64) NOT NULL,
+  `Mergename` LONGTEXT NULL,
+  PRIMARY KEY (`MergeGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `MergeList` (
+  `ListID` BIGINT NOT NULL AUTO_INCREMENT,
+  `MergeGUID` LONGTEXT NULL,
+  `JobGUID` LONGTEXT NULL,
+  PRIMARY KEY (`ListID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `OutsideLayer` (
+  `OutsideLayerGUID` VARCHAR(64) NOT NULL,
+  `LayerName` LONGTEXT NULL,
+  `Priority` BIGINT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  PRIMARY KEY (`OutsideLayerGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `PartRecord` (
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  `PartGUID` VARCHAR(64) NOT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `PartName` LONGTEXT NULL,
+  `PartMaterial` LONGTEXT NULL,
+  `XDim` LONGTEXT NULL,
+  `YDim` LONGTEXT NULL,
+  `ZDim` LONGTEXT NULL,
+  `Qty` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `IgnorePanel` TINYINT(1) NOT NULL DEFAULT 0,
+  `Backside` LONGTEXT NULL,
+  `LabelInfo1` LONGTEXT NULL,
+  `LabelInfo2` LONGTEXT NULL,
+  `LabelInfo3` LONGTEXT NULL,
+  `LabelInfo4` LONGTEXT NULL,
+  `CabVisOrCbware` LONGTEXT NULL,
+  `ManualOrgin` LONGTEXT NULL,
+  `Expansion3` LONGTEXT NULL,
+  `Expansion4` LONGTEXT NULL,
+  `Expansion5` LONGTEXT NULL,
+  `Expansion6` LONGTEXT NULL,
+  `Expansion7` LONGTEXT NULL,
+  `Expansion8` LONGTEXT NULL,
+  `Expansion9` LONGTEXT NULL,
+  `Expansion10` LONGTEXT NULL,
+  `NumberOfVars` BIGINT NULL,
+  `PartType` LONGTEXT NULL,
+  `IsAssembly` TINYINT(1) NOT NULL DEFAULT 0,
+  `AssemblyGUID` LONGTEXT NULL,
+  `DOITFilePrimary` LONGTEXT NULL,
+  `DOITFileSEcondary` LONGTEXT NULL,
+  `KnowDrawPrim` LONGTEXT NULL,
+  `KnowDrawSec` LONGTEXT NULL,
+  `PostPrim` LONGTEXT NULL,
+  `PostSec` LONGTEXT NULL,
+  `RotatePart` TINYINT(1) NOT NULL DEFAULT 0,
+  `RotateAngle` INT NULL,
+  `PassedPartName` LONGTEXT NULL,
+  `PartNum` BIGINT NOT NULL DEFAULT 0,
+  `OrginX` LONGTEXT NULL,
+  `OrginY` LONGTEXT NULL,
+  `OrginZ` LONGTEXT NULL,
+  `UseSecKnow` TINYINT(1) NOT NULL DEFAULT 0,
+  `UseSecPost` TINYINT(1) NOT NULL DEFAULT 0,
+  `UseSecDOIT` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritJobKnw` TINYINT(1) NOT NULL DEFAULT 0,
+  `StartPointLong` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritLabelData` TINYINT(1) NOT NULL DEFAULT 0,
+  `CNCFileNameComponent` LONGTEXT NULL,
+  `InheritPrimDOIT` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritPrimKnow` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritPrimPost` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritSecDOIT` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritSecKnow` TINYINT(1) NOT NULL DEFAULT 0,
+  `InheritSecPost` TINYINT(1) NOT NULL DEFAULT 0,
+  `times` DATETIME(3) NULL,
+  `ShapeDone` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelInfo5` LONGTEXT NULL,
+  `LabelInfo6` LONGTEXT NULL,
+  `LabelInfo7` LONGTEXT NULL,
+  `LabelInfo8` LONGTEXT NULL,
+  `MaterialID` BIGINT NULL,
+  `NestPartRotation` LONGTEXT NULL,
+  `FillerQty` BIGINT NULL,
+  `OpenCartControlKey` LONGTEXT NULL,
+  `Mirror` TINYINT(1) NOT NULL DEFAULT 0,
+  `MirrorType` LONGTEXT NULL,
+  `ClusterName` LONGTEXT NULL,
+  `ClusterLocationPoint` LONGTEXT NULL,
+  `ClusterNormalVector` LONGTEXT NULL,
+  `ClusterRotation` LONGTEXT NULL,
+  `ClusterExpansion1` LONGTEXT NULL,
+  `ClusterExpansion2` LONGTEXT NULL,
+  `OutputToSaw` TINYINT(1) NULL,
+  `LabelInfo9` LONGTEXT NULL,
+  `LabelInfo10` LONGTEXT NULL,
+  `LabelInfo11` LONGTEXT NULL,
+  `LabelInfo12` LONGTEXT NULL,
+  `LabelInfo13` LONGTEXT NULL,
+  `LabelInfo14` LONGTEXT NULL,
+  `LabelInfo15` LONGTEXT NULL,
+  `LabelInfo16` LONGTEXT NULL,
+  PRIMARY KEY (`PartGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `ReservedWord` (
+  `ID` BIGINT NOT NULL AUTO_INCREMENT,
+  `Word` LONGTEXT NULL,
+  PRIMARY KEY (`ID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `Scrap` (
+  `ScrapID` BIGINT NOT NULL AUTO_INCREMENT,
+  `MaterialID` BIGINT NULL,
+  `YDim` LONGTEXT NULL,
+  `XDim` LONGTEXT NULL,
+  `Qty` INT NULL,
+  `Priority` INT NULL,
+  `Description` LONGTEXT NULL,
+  `MaterialCode` LONGTEXT NULL,
+  `StockType` LONGTEXT NULL,
+  `Cost` LONGTEXT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  `Bin` LONGTEXT NULL,
+  `CustomID` LONGTEXT NULL,
+  PRIMARY KEY (`ScrapID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `SystemDefault` (
+  `SysPrefID` BIGINT NOT NULL AUTO_INCREMENT,
+  `AcadLoc` LONGTEXT NULL,
+  `ZalrelioLoc` LONGTEXT NULL,
+  `KnwDwgDir` LONGTEXT NULL,
+  `DOITFileDir` LONGTEXT NULL,
+  `GCodeFileDir` LONGTEXT NULL,
+  `DefaultSCNDir` LONGTEXT NULL,
+  `DefaultDWGDir` LONGTEXT NULL,
+  `DefaultDXFDir` LONGTEXT NULL,
+  `OutsideNestLayers` LONGTEXT NULL,
+  `DOITLayers` LONGTEXT NULL,
+  `StartPointShiftLayers` LONGTEXT NULL,
+  `M2CPath` LONGTEXT NULL,
+  `M2CVersion` LONGTEXT NULL,
+  `M2CFullVersion` LONGTEXT NULL,
+  `DataBasePath` LONGTEXT NULL,
+  `LabelFile` LONGTEXT NULL,
+  `SmallArea` LONGTEXT NULL,
+  `GCodeExt` LONGTEXT NULL,
+  `IsOldFormat` TINYINT(1) NOT NULL DEFAULT 0,
+  `ScrapManagement` TINYINT(1) NOT NULL DEFAULT 0,
+  `WmfFile` TINYINT(1) NOT NULL DEFAULT 0,
+  `RenameLayers` TINYINT(1) NOT NULL DEFAULT 0,
+  `MeasurementSystem` INT NULL,
+  `DefaultMaterial` LONGTEXT NULL,
+  `DefaultInQueue` LONGTEXT NULL,
+  `DefaultOutQueue` LONGTEXT NULL,
+  `DefaultStaticQueue` LONGTEXT NULL,
+  `DefaultQty` INT NULL,
+  `NameSpace1` INT NULL,
+  `NameSpace2` INT NULL,
+  `NameSpace3` INT NULL,
+  `NameSpace4` INT NULL,
+  `NameSpace5` INT NULL,
+  `AxesIdentifier` TINYINT(1) NULL,
+  `UseDelimiter` TINYINT(1) NULL,
+  `DelimiterStandard` INT NULL,
+  `DelimiterOther` LONGTEXT NULL,
+  `MatAttrib1` LONGTEXT NULL,
+  `MatAttrib2` LONGTEXT NULL,
+  `MatAttrib3` LONGTEXT NULL,
+  `MatAttrib4` LONGTEXT NULL,
+  `MatAttrib5` LONGTEXT NULL,
+  `MatAttrib6` LONGTEXT NULL,
+  `MatAttrib7` LONGTEXT NULL,
+  `MatAttrib8` LONGTEXT NULL,
+  `MatAttrib9` LONGTEXT NULL,
+  `MatAttrib10` LONGTEXT NULL,
+  `TurnOffThoughtBubbleHelp` TINYINT(1) NOT NULL DEFAULT 0,
+  `ShapeDoneFolder` LONGTEXT NULL,
+  `ShapeDone` TINYINT(1) NOT NULL DEFAULT 0,
+  `AutoNestPartsPath` LONGTEXT NULL,
+  `OutsideLayerPrefix` TINYINT(1) NOT NULL DEFAULT 0,
+  `EnableTiaraSS` TINYINT(1) NOT NULL DEFAULT 0,
+  `EnableMaterialHandling` TINYINT(1) NOT NULL DEFAULT 0,
+  `EnableGCodeScanning` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultPrinter` LONGTEXT NULL,
+  `AutoPrintLimitCheckRpt` TINYINT(1) NOT NULL DEFAULT 0,
+  `IncludeDynVars` TINYINT(1) NOT NULL DEFAULT 0,
+  `EnablePartPreview` TINYINT(1) NOT NULL DEFAULT 0,
+  `MatDescCode` BIGINT NULL,
+  `WindowWidth` BIGINT NULL,
+  `WindowHeight` BIGINT NULL,
+  `lvJobsHeight` BIGINT NULL,
+  `dgPartsHeight` BIGINT NULL,
+  `SplitContainerDistance` BIGINT NULL,
+  `PAGMaterials` BIGINT NULL,
+  `ContinuousJobId` TINYINT(1) NOT NULL DEFAULT 0,
+  `SubfolderCodeSingleDWGs` TINYINT(1) NOT NULL DEFAULT 0,
+  `SubfolderLabels` TINYINT(1) NOT NULL DEFAULT 0,
+  `SubfolderNestedDWGS` TINYINT(1) NOT NULL DEFAULT 0,
+  `SubfolderReports` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultImpWizard` LONGTEXT NULL,
+  `ShowPartProperties` TINYINT(1) NOT NULL DEFAULT 0,
+  `TouchNPrintLabel` LONGTEXT NULL,
+  `DefMatNewMaterials` LONGTEXT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  `ManagedRecordLocking` TINYINT(1) NOT NULL DEFAULT 0,
+  `ShowLimitCheckDialog` TINYINT(1) NOT NULL DEFAULT 0,
+  `DefaultMultiPostDir` LONGTEXT NULL,
+  `CodeSingleOutput` INT NOT NULL DEFAULT 0,
+  `AcadPrinter` LONGTEXT NULL,
+  `AcadVersion` INT NOT NULL DEFAULT 0,
+  `AddPart_LastPath` LONGTEXT NULL,
+  `AddPart_LastType` TINYINT UNSIGNED NOT NULL DEFAULT 0,
+  `BatchJobFolderGUID` LONGTEXT NULL,
+  `DeletedMaterialId` BIGINT NOT NULL DEFAULT 0,
+  `LanguageId` INT NOT NULL DEFAULT 0,
+  `FileDia` INT NOT NULL DEFAULT 0,
+  `CmdDia` INT NOT NULL DEFAULT 0,
+  PRIMARY KEY (`SysPrefID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `SysVarChangedEntry` (
+  `id` BIGINT NOT NULL AUTO_INCREMENT,
+  `JobGUID` LONGTEXT NULL,
+  `Description` LONGTEXT NULL,
+  `Entry_Date_Time` DATETIME(3) NULL,
+  `Status` DECIMAL(18,4) NULL,
+  `Color` LONGTEXT NULL,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `TagVar` (
+  `TaggedVarGUID` VARCHAR(64) NOT NULL,
+  `PartGUId` LONGTEXT NULL,
+  `VarName` LONGTEXT NULL,
+  `VarValue` LONGTEXT NULL,
+  `VarFormula` LONGTEXT NULL,
+  `SortID` BIGINT NOT NULL DEFAULT 0,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TaggedVarGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `TagVarsTemp` (
+  `TaggedVarGUID` VARCHAR(64) NOT NULL,
+  `PartGUId` LONGTEXT NULL,
+  `VarName` LONGTEXT NULL,
+  `VarValue` LONGTEXT NULL,
+  `VarFormula` LONGTEXT NULL,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`TaggedVarGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `UserButton` (
+  `ButtonsID` BIGINT NOT NULL AUTO_INCREMENT,
+  `description` LONGTEXT NULL,
+  `path` LONGTEXT NULL,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`ButtonsID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `WizFormat` (
+  `FormatID` BIGINT NOT NULL AUTO_INCREMENT,
+  `FormatName` LONGTEXT NULL,
+  `FormatSpec` LONGTEXT NULL,
+  `MaterialFormat` TINYINT(1) NULL,
+  `FormatType` BIGINT NULL,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`FormatID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `LabelConfiguration` (
+  `PrimGUID` VARCHAR(64) NOT NULL,
+  `SingleLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `SheetLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `PartLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `ScrapLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `MaterialLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `JobLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `NcCodeLabelEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `BorderEnabled` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelImage` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelImageDPI` INT NOT NULL DEFAULT 0,
+  `LabelPrint` TINYINT(1) NOT NULL DEFAULT 0,
+  `LabelPrinter` LONGTEXT NULL,
+  `LabelPrinterResolution` LONGTEXT NULL,
+  `SheetLabelTemplate` LONGTEXT NULL,
+  `NCCodeLabelTemplate` LONGTEXT NULL,
+  `MaterialLabelTemplate` LONGTEXT NULL,
+  `JobLabelTemplate` LONGTEXT NULL,
+  `ScrapLabelTemplate` LONGTEXT NULL,
+  `PartLabelTemplate` LONGTEXT NULL,
+  `PartLabelNamingScheme` LONGTEXT NULL,
+  `ImageFormat` LONGTEXT NULL,
+  `Name` LONGTEXT NULL,
+  PRIMARY KEY (`PrimGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `XREF_JobRecord_LabelConfiguration` (
+  `PrimGUID` VARCHAR(64) NOT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `ConfigGUID` LONGTEXT NULL,
+  `Active` TINYINT(1) NULL,
+  `OutputTNP` TINYINT(1) NULL,
+  `OutputSaw` TINYINT(1) NULL,
+  PRIMARY KEY (`PrimGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `VersionRegistration` (
+  `id` INT NOT NULL AUTO_INCREMENT,
+  `ProductYear` INT NULL,
+  `MajorRevision` INT NULL,
+  `Minor` INT NULL,
+  `MinorRevision` INT NULL,
+  `DateChanged` DATETIME(3) NULL,
+  `InitialPopulation` TINYINT(1) NOT NULL DEFAULT 0,
+  `Dirty` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`id`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `MultiPostTemplate` (
+  `PrimGUID` VARCHAR(64) NOT NULL,
+  `JobSettings` TINYINT(1) NOT NULL DEFAULT 0,
+  `SystemSettings` TINYINT(1) NOT NULL DEFAULT 0,
+  `MaterialSettings` TINYINT(1) NOT NULL DEFAULT 0,
+  `PostProcessor` TINYINT(1) NOT NULL DEFAULT 0,
+  `NCVarFile` TINYINT(1) NOT NULL DEFAULT 0,
+  `Name` LONGTEXT NULL,
+  `TemplateFilename` LONGTEXT NULL,
+  `JobGUID` LONGTEXT NULL,
+  `Active` TINYINT(1) NOT NULL DEFAULT 0,
+  PRIMARY KEY (`PrimGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `InsideLayer` (
+  `InsideLayerGUID` VARCHAR(64) NOT NULL,
+  `LayerName` LONGTEXT NULL,
+  `Priority` BIGINT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  PRIMARY KEY (`InsideLayerGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `MaterialType` (
+  `MaterialTypeGUID` VARCHAR(64) NOT NULL,
+  `MaterialTypeName` LONGTEXT NULL,
+  PRIMARY KEY (`MaterialTypeGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
+  CREATE TABLE IF NOT EXISTS `InterferenceCheckLayers` (
+  `LayerGUID` VARCHAR(64) NOT NULL,
+  `LayerName` LONGTEXT NULL,
+  `RecordLocked` TINYINT(1) NOT NULL DEFAULT 0,
+  `LockedBy` LONGTEXT NULL,
+  `LockedAtTimeStamp` DATETIME(3) NULL,
+  `RowRevision` LONGBLOB NULL,
+  PRIMARY KEY (`LayerGUID`)
+) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;
 END//
 DROP PROCEDURE IF EXISTS `f_spCreateStoredProcedures`//
 CREATE PROCEDURE `f_spCreateStoredProcedures`()
@@ -1030,7 +1961,7 @@ END//
 DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllOrderByMatCode_Short`//
 CREATE PROCEDURE `sp_Materials_SelectAllOrderByMatCode_Short`()
 BEGIN
-  SELECT `MaterialID` AS `MaterialID`, `MatDesc` AS `MatDesc`, `MatCode` AS `MatCode`, `Thickness` AS `Thickness` FROM `Material` ORDER BY `MatCode`;
+  SELECT `MatCode` AS `MatCode`, `MatDesc` AS `MatDesc`, `MaterialID` AS `MaterialID`, `Thickness` AS `Thickness` FROM `Material` ORDER BY `MatCode`;
 END//
 DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllOrderByMatID_Short`//
 CREATE PROCEDURE `sp_Materials_SelectAllOrderByMatID_Short`()
@@ -1070,7 +2001,7 @@ END//
 DROP PROCEDURE IF EXISTS `sp_Materials_DoesMatExistFromDesc`//
 CREATE PROCEDURE `sp_Materials_DoesMatExistFromDesc`(IN p_MatDesc LONGTEXT)
 BEGIN
-  SELECT COUNT(*) FROM `Material` WHERE `MatDesc` = p_MatDesc;
+  SELECT `MaterialID` FROM `Material` WHERE `MatDesc` = p_MatDesc;
 END//
 DROP PROCEDURE IF EXISTS `sp_Materials_Insert`//
 CREATE PROCEDURE `sp_Materials_Insert`(IN p_MatDesc LONGTEXT, IN p_MatCode LONGTEXT, IN p_Thickness LONGTEXT, IN p_MinDropOff LONGTEXT, IN p_YDim LONGTEXT, IN p_XDim LONGTEXT, IN p_BridgeWidth LONGTEXT, IN p_EdgeAllowance LONGTEXT, IN p_Rotation LONGTEXT, IN p_Attribute1 LONGTEXT, IN p_Attribute2 LONGTEXT, IN p_Attribute3 LONGTEXT, IN p_Attribute4 LONGTEXT, IN p_Attribute5 LONGTEXT, IN p_DisableScrap TINYINT(1), IN p_MaterialHandlingCode LONGTEXT, IN p_Deleted TINYINT(1), IN p_LEdgeAllowance LONGTEXT, IN p_REdgeAllowance LONGTEXT, IN p_TEdgeAllowance LONGTEXT, IN p_BEdgeAllowance LONGTEXT, IN p_CutScrap TINYINT(1), IN p_UseScrap TINYINT(1), IN p_InventoryScrap TINYINT(1), IN p_ScrapCutDistFromPart LONGTEXT, IN p_Z0IsTop TINYINT(1), IN p_Cost LONGTEXT, IN p_NestType LONGTEXT, IN p_IrEdgeAllowance LONGTEXT, IN p_JobsPerCart LONGTEXT, IN p_OpenCartThreshold LONGTEXT, IN p_Qty LONGTEXT, IN p_Priority LONGTEXT, IN p_AltMatDecreaseQty TINYINT(1), IN p_ScrapCutDistFromPartY LONGTEXT, IN p_ScrapCutDefinition INT, IN p_MinDropOffY LONGTEXT, IN p_SKOffsetDistance LONGTEXT, IN p_SKXSpacingReal LONGTEXT, IN p_SKYSpacingReal LONGTEXT, IN p_SKEqualSpacing TINYINT(1), IN p_SKXSpacingEQ LONGTEXT, IN p_SKYSpacingEQ LONGTEXT, IN p_SKEnable TINYINT(1), IN p_scrap_overcut LONGTEXT, IN p_InventoryToDiffMat TINYINT(1), IN p_InventoryScrapDiffMat LONGTEXT, IN p_MaterialGUID LONGTEXT, IN p_InventoryToDiffMat_SwapAxis TINYINT(1), IN p_TwoSidedMaterial TINYINT(1), IN p_SecondSideMaterial LONGTEXT, IN p_VeneerMatch TINYINT(1), IN p_RecordLocked TINYINT(1), IN p_Attribute6 LONGTEXT, IN p_Attribute7 LONGTEXT, IN p_Attribute8 LONGTEXT, IN p_Attribute9 LONGTEXT, IN p_Attribute10 LONGTEXT, IN p_YieldThreshold LONGTEXT, IN p_MaterialType LONGTEXT, IN p_OverSizeScrapSplit TINYINT(1), IN p_MaxX LONGTEXT, IN p_MaxY LONGTEXT, IN p_MinXSplit LONGTEXT, IN p_MinYSplit LONGTEXT)
@@ -1266,5 +2197,540 @@ DROP PROCEDURE IF EXISTS `spDeleteXREF_JobRecord_LabelConfiguration`//
 CREATE PROCEDURE `spDeleteXREF_JobRecord_LabelConfiguration`(IN p_primGUID LONGTEXT)
 BEGIN
   DELETE FROM `XREF_JobRecord_LabelConfiguration` WHERE `PrimGUID` = p_primGUID;
+END//
+DROP PROCEDURE IF EXISTS `spUpdateXREF_JobRecord_LabelConfiguration`//
+CREATE PROCEDURE `spUpdateXREF_JobRecord_LabelConfiguration`(IN p_PrimGUID LONGTEXT, IN p_JobGUID LONGTEXT, IN p_ConfigGUID LONGTEXT, IN p_Active TINYINT(1), IN p_OutputTNP TINYINT(1), IN p_OutputSaw TINYINT(1))
+BEGIN
+  UPDATE `XREF_JobRecord_LabelConfiguration` SET `JobGUID` = p_JobGUID, `ConfigGUID` = p_ConfigGUID, `Active` = p_Active, `OutputTNP` = p_OutputTNP, `OutputSaw` = p_OutputSaw WHERE `PrimGUID` = p_PrimGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_XREF_DeleteAllAssocByConfigGUID`//
+CREATE PROCEDURE `sp_XREF_DeleteAllAssocByConfigGUID`(IN p_ConfigGUID LONGTEXT)
+BEGIN
+  DELETE FROM `XREF_JobRecord_LabelConfiguration` WHERE `ConfigGUID` = p_ConfigGUID;
+END//
+DROP PROCEDURE IF EXISTS `spGetMultiPostTemplate`//
+CREATE PROCEDURE `spGetMultiPostTemplate`()
+BEGIN
+  SELECT * FROM `MultiPostTemplate` ORDER BY `Name`;
+END//
+DROP PROCEDURE IF EXISTS `sp_MultiPostTemplate_SelectAll_By_Job`//
+CREATE PROCEDURE `sp_MultiPostTemplate_SelectAll_By_Job`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `MultiPostTemplate` WHERE `JobGUID` = p_JobGUID ORDER BY `Name`;
+END//
+DROP PROCEDURE IF EXISTS `spInsertMultiPostTemplate`//
+CREATE PROCEDURE `spInsertMultiPostTemplate`(IN p_PrimGUID LONGTEXT, IN p_JobSettings TINYINT(1), IN p_SystemSettings TINYINT(1), IN p_MaterialSettings TINYINT(1), IN p_PostProcessor TINYINT(1), IN p_NCVarFile TINYINT(1), IN p_TemplateFilename LONGTEXT, IN p_JobGUID LONGTEXT, IN p_Active TINYINT(1), IN p_Name LONGTEXT)
+BEGIN
+  INSERT INTO `MultiPostTemplate` (`PrimGUID`, `JobSettings`, `SystemSettings`, `MaterialSettings`, `PostProcessor`, `NCVarFile`, `TemplateFilename`, `JobGUID`, `Active`, `Name`) VALUES (p_PrimGUID, COALESCE(p_JobSettings, 0), COALESCE(p_SystemSettings, 0), COALESCE(p_MaterialSettings, 0), COALESCE(p_PostProcessor, 0), COALESCE(p_NCVarFile, 0), p_TemplateFilename, p_JobGUID, COALESCE(p_Active, 0), p_Name);
+END//
+DROP PROCEDURE IF EXISTS `spUpdateMultiPostTemplate`//
+CREATE PROCEDURE `spUpdateMultiPostTemplate`(IN p_PrimGUID LONGTEXT, IN p_JobSettings TINYINT(1), IN p_SystemSettings TINYINT(1), IN p_MaterialSettings TINYINT(1), IN p_PostProcessor TINYINT(1), IN p_NCVarFile TINYINT(1), IN p_TemplateFilename LONGTEXT, IN p_JobGUID LONGTEXT, IN p_Active TINYINT(1), IN p_Name LONGTEXT)
+BEGIN
+  UPDATE `MultiPostTemplate` SET `JobSettings` = COALESCE(p_JobSettings, 0), `SystemSettings` = COALESCE(p_SystemSettings, 0), `MaterialSettings` = COALESCE(p_MaterialSettings, 0), `PostProcessor` = COALESCE(p_PostProcessor, 0), `NCVarFile` = COALESCE(p_NCVarFile, 0), `TemplateFilename` = p_TemplateFilename, `JobGUID` = p_JobGUID, `Active` = COALESCE(p_Active, 0), `Name` = p_Name WHERE `PrimGUID` = p_PrimGUID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteMultiPostTemplate`//
+CREATE PROCEDURE `spDeleteMultiPostTemplate`(IN p_PrimGUID LONGTEXT)
+BEGIN
+  DELETE FROM `MultiPostTemplate` WHERE `PrimGUID` = p_PrimGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_Update`//
+CREATE PROCEDURE `sp_Materials_Update`(IN p_MaterialID BIGINT, IN p_MatDesc LONGTEXT, IN p_MatCode LONGTEXT, IN p_Thickness LONGTEXT, IN p_MinDropOff LONGTEXT, IN p_YDim LONGTEXT, IN p_XDim LONGTEXT, IN p_BridgeWidth LONGTEXT, IN p_EdgeAllowance LONGTEXT, IN p_Rotation LONGTEXT, IN p_Attribute1 LONGTEXT, IN p_Attribute2 LONGTEXT, IN p_Attribute3 LONGTEXT, IN p_Attribute4 LONGTEXT, IN p_Attribute5 LONGTEXT, IN p_DisableScrap TINYINT(1), IN p_MaterialHandlingCode LONGTEXT, IN p_Deleted TINYINT(1), IN p_LEdgeAllowance LONGTEXT, IN p_REdgeAllowance LONGTEXT, IN p_TEdgeAllowance LONGTEXT, IN p_BEdgeAllowance LONGTEXT, IN p_CutScrap TINYINT(1), IN p_UseScrap TINYINT(1), IN p_InventoryScrap TINYINT(1), IN p_ScrapCutDistFromPart LONGTEXT, IN p_Z0IsTop TINYINT(1), IN p_Cost LONGTEXT, IN p_NestType LONGTEXT, IN p_IrEdgeAllowance LONGTEXT, IN p_JobsPerCart LONGTEXT, IN p_OpenCartThreshold LONGTEXT, IN p_Qty LONGTEXT, IN p_Priority LONGTEXT, IN p_AltMatDecreaseQty TINYINT(1), IN p_ScrapCutDistFromPartY LONGTEXT, IN p_ScrapCutDefinition INT, IN p_MinDropOffY LONGTEXT, IN p_SKOffsetDistance LONGTEXT, IN p_SKXSpacingReal LONGTEXT, IN p_SKYSpacingReal LONGTEXT, IN p_SKEqualSpacing TINYINT(1), IN p_SKXSpacingEQ LONGTEXT, IN p_SKYSpacingEQ LONGTEXT, IN p_SKEnable TINYINT(1), IN p_scrap_overcut LONGTEXT, IN p_InventoryToDiffMat TINYINT(1), IN p_InventoryScrapDiffMat LONGTEXT, IN p_MaterialGUID LONGTEXT, IN p_InventoryToDiffMat_SwapAxis TINYINT(1), IN p_TwoSidedMaterial TINYINT(1), IN p_SecondSideMaterial LONGTEXT, IN p_VeneerMatch TINYINT(1), IN p_Attribute6 LONGTEXT, IN p_Attribute7 LONGTEXT, IN p_Attribute8 LONGTEXT, IN p_Attribute9 LONGTEXT, IN p_Attribute10 LONGTEXT, IN p_YieldThreshold LONGTEXT, IN p_MaterialType LONGTEXT, IN p_OverSizeScrapSplit TINYINT(1), IN p_MaxX LONGTEXT, IN p_MaxY LONGTEXT, IN p_MinXSplit LONGTEXT, IN p_MinYSplit LONGTEXT)
+BEGIN
+  UPDATE `Material` SET `MatDesc` = p_MatDesc, `MatCode` = p_MatCode, `Thickness` = p_Thickness, `MinDropOff` = p_MinDropOff, `YDim` = p_YDim, `XDim` = p_XDim, `BridgeWidth` = p_BridgeWidth, `EdgeAllowance` = p_EdgeAllowance, `Rotation` = p_Rotation, `Attribute1` = p_Attribute1, `Attribute2` = p_Attribute2, `Attribute3` = p_Attribute3, `Attribute4` = p_Attribute4, `Attribute5` = p_Attribute5, `DisableScrap` = COALESCE(p_DisableScrap, 0), `MaterialHandlingCode` = p_MaterialHandlingCode, `Deleted` = COALESCE(p_Deleted, 0), `LEdgeAllowance` = p_LEdgeAllowance, `REdgeAllowance` = p_REdgeAllowance, `TEdgeAllowance` = p_TEdgeAllowance, `BEdgeAllowance` = p_BEdgeAllowance, `CutScrap` = COALESCE(p_CutScrap, 0), `UseScrap` = COALESCE(p_UseScrap, 0), `InventoryScrap` = COALESCE(p_InventoryScrap, 0), `ScrapCutDistFromPart` = p_ScrapCutDistFromPart, `Z0IsTop` = COALESCE(p_Z0IsTop, 0), `Cost` = p_Cost, `NestType` = p_NestType, `IrEdgeAllowance` = p_IrEdgeAllowance, `JobsPerCart` = p_JobsPerCart, `OpenCartThreshold` = p_OpenCartThreshold, `Qty` = p_Qty, `Priority` = p_Priority, `AltMatDecreaseQty` = COALESCE(p_AltMatDecreaseQty, 0), `ScrapCutDistFromPartY` = p_ScrapCutDistFromPartY, `ScrapCutDefinition` = p_ScrapCutDefinition, `MinDropOffY` = p_MinDropOffY, `SKOffsetDistance` = p_SKOffsetDistance, `SKXSpacingReal` = p_SKXSpacingReal, `SKYSpacingReal` = p_SKYSpacingReal, `SKEqualSpacing` = COALESCE(p_SKEqualSpacing, 0), `SKXSpacingEQ` = p_SKXSpacingEQ, `SKYSpacingEQ` = p_SKYSpacingEQ, `SKEnable` = COALESCE(p_SKEnable, 0), `scrap_overcut` = p_scrap_overcut, `InventoryToDiffMat` = COALESCE(p_InventoryToDiffMat, 0), `InventoryScrapDiffMat` = p_InventoryScrapDiffMat, `MaterialGUID` = p_MaterialGUID, `InventoryToDiffMat_SwapAxis` = COALESCE(p_InventoryToDiffMat_SwapAxis, 0), `TwoSidedMaterial` = COALESCE(p_TwoSidedMaterial, 0), `SecondSideMaterial` = p_SecondSideMaterial, `VeneerMatch` = COALESCE(p_VeneerMatch, 0), `Attribute6` = p_Attribute6, `Attribute7` = p_Attribute7, `Attribute8` = p_Attribute8, `Attribute9` = p_Attribute9, `Attribute10` = p_Attribute10, `YieldThreshold` = p_YieldThreshold, `MaterialType` = p_MaterialType, `OverSizeScrapSplit` = COALESCE(p_OverSizeScrapSplit, 0), `MaxX` = p_MaxX, `MaxY` = p_MaxY, `MinXSplit` = p_MinXSplit, `MinYSplit` = p_MinYSplit WHERE `MaterialID` = p_MaterialID; SELECT `MaterialID` FROM `Material` WHERE `MaterialID` = p_MaterialID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_UpdateGUID`//
+CREATE PROCEDURE `sp_Materials_UpdateGUID`(IN p_MaterialID BIGINT, IN p_MaterialGUID LONGTEXT)
+BEGIN
+  UPDATE `Material` SET `MaterialGUID` = p_MaterialGUID WHERE `MaterialID` = p_MaterialID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_DeleteRow`//
+CREATE PROCEDURE `sp_Materials_DeleteRow`(IN p_MaterialID BIGINT)
+BEGIN
+  DELETE FROM `Material` WHERE `MaterialID` = p_MaterialID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_DoesMatExistFromCode`//
+CREATE PROCEDURE `sp_Materials_DoesMatExistFromCode`(IN p_MatCode LONGTEXT)
+BEGIN
+  SELECT `MaterialID` FROM `Material` WHERE `MatCode` = p_MatCode;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_GetCodeFromDesc`//
+CREATE PROCEDURE `sp_Materials_GetCodeFromDesc`(IN p_MatDesc LONGTEXT)
+BEGIN
+  SELECT `MatCode` FROM `Material` WHERE `MatDesc` = p_MatDesc;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_GetCodeFromMatID`//
+CREATE PROCEDURE `sp_Materials_GetCodeFromMatID`(IN p_MatID BIGINT)
+BEGIN
+  SELECT `MatCode` FROM `Material` WHERE `MaterialID` = p_MatID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_GetDescFromCode`//
+CREATE PROCEDURE `sp_Materials_GetDescFromCode`(IN p_MatCode LONGTEXT)
+BEGIN
+  SELECT `MatDesc` FROM `Material` WHERE `MatCode` = p_MatCode;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_GetDataFromGUID`//
+CREATE PROCEDURE `sp_Materials_GetDataFromGUID`(IN p_MaterialGUID LONGTEXT)
+BEGIN
+  SELECT `MaterialID` AS `MaterialID`, `MatCode` AS `MatCode`, `InventoryToDiffMat_SwapAxis` AS `InventoryToDiffMat_SwapAxis` FROM `Material` WHERE `MaterialGUID` = p_MaterialGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectRowByMatDesc`//
+CREATE PROCEDURE `sp_Materials_SelectRowByMatDesc`(IN p_MatDesc LONGTEXT)
+BEGIN
+  SELECT * FROM `Material` WHERE `MatDesc` = p_MatDesc;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectRowByMatCode_Short`//
+CREATE PROCEDURE `sp_Materials_SelectRowByMatCode_Short`(IN p_MatCode LONGTEXT)
+BEGIN
+  SELECT `MatCode` AS `MatCode`, `MatDesc` AS `MatDesc`, `MaterialID` AS `MaterialID`, `Thickness` AS `Thickness` FROM `Material` WHERE `MatCode` = p_MatCode;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectRowByMatDesc_Short`//
+CREATE PROCEDURE `sp_Materials_SelectRowByMatDesc_Short`(IN p_MatDesc LONGTEXT)
+BEGIN
+  SELECT `MatCode` AS `MatCode`, `MatDesc` AS `MatDesc`, `MaterialID` AS `MaterialID`, `Thickness` AS `Thickness` FROM `Material` WHERE `MatDesc` = p_MatDesc;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllNoGUID`//
+CREATE PROCEDURE `sp_Materials_SelectAllNoGUID`()
+BEGIN
+  SELECT * FROM `Material` WHERE (`MaterialGUID` IS NULL OR `MaterialGUID` = '') ORDER BY `MaterialID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllUnUsed`//
+CREATE PROCEDURE `sp_Materials_SelectAllUnUsed`()
+BEGIN
+  SELECT m.* FROM `Material` m WHERE NOT EXISTS (SELECT 1 FROM `PartRecord` p WHERE p.`PartMaterial` = m.`MatCode` OR p.`MaterialID` = m.`MaterialID`) ORDER BY m.`MatCode`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllWithScrap`//
+CREATE PROCEDURE `sp_Materials_SelectAllWithScrap`()
+BEGIN
+  SELECT m.* FROM `Material` m WHERE EXISTS (SELECT 1 FROM `Scrap` s WHERE s.`MaterialID` = m.`MaterialID`) ORDER BY m.`MatCode`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllWithAlternate`//
+CREATE PROCEDURE `sp_Materials_SelectAllWithAlternate`()
+BEGIN
+  SELECT m.* FROM `Material` m WHERE EXISTS (SELECT 1 FROM `Scrap` s WHERE s.`MaterialID` = m.`MaterialID` AND s.`StockType` = '1') ORDER BY m.`MatCode`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Materials_Ardis_Export`//
+CREATE PROCEDURE `sp_Materials_Ardis_Export`()
+BEGIN
+  SELECT `MatCode` AS `SheetMat`, `MatCode` AS `SheetRef`, `Thickness` AS `SheetThick`, `MinDropOff` AS `SheetrestmL`, `YDim` AS `SheetW`, `XDim` AS `SheetL`, CAST(`MaterialID` AS CHAR) AS `SheetRef1`, `MatDesc` AS `SheetRemark`, `LEdgeAllowance` AS `SheetTrimMinLeft`, `REdgeAllowance` AS `SheetTrimMinRight`, `TEdgeAllowance` AS `SheetTrimMinUpper`, `BEdgeAllowance` AS `SheettrimMinBottom`, `Cost` AS `SheetPrice`, `Qty` AS `SheetQty`, `Priority` AS `SheetPri`, `MinDropOffY` AS `SheetrestmW` FROM `Material` ORDER BY `MatCode`;
+END//
+DROP PROCEDURE IF EXISTS `sp_MaterialType_Insert`//
+CREATE PROCEDURE `sp_MaterialType_Insert`(IN p_MaterialTypeGUID LONGTEXT, IN p_MaterialTypeName LONGTEXT)
+BEGIN
+  INSERT INTO `MaterialType` (`MaterialTypeGUID`, `MaterialTypeName`) VALUES (p_MaterialTypeGUID, p_MaterialTypeName);
+END//
+DROP PROCEDURE IF EXISTS `sp_MaterialType_DeleteRow`//
+CREATE PROCEDURE `sp_MaterialType_DeleteRow`(IN p_MaterialTypeGUID LONGTEXT)
+BEGIN
+  DELETE FROM `MaterialType` WHERE `MaterialTypeGUID` = p_MaterialTypeGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectAll`//
+CREATE PROCEDURE `sp_Scrap_SelectAll`()
+BEGIN
+  SELECT * FROM `Scrap` ORDER BY `ScrapID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectRow`//
+CREATE PROCEDURE `sp_Scrap_SelectRow`(IN p_ScrapID BIGINT)
+BEGIN
+  SELECT * FROM `Scrap` WHERE `ScrapID` = p_ScrapID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_Update`//
+CREATE PROCEDURE `sp_Scrap_Update`(IN p_ScrapID BIGINT, IN p_MaterialID BIGINT, IN p_YDim LONGTEXT, IN p_XDim LONGTEXT, IN p_Qty INT, IN p_Priority INT, IN p_Description LONGTEXT, IN p_MaterialCode LONGTEXT, IN p_StockType LONGTEXT, IN p_Cost LONGTEXT, IN p_Bin LONGTEXT, IN p_CustomID LONGTEXT)
+BEGIN
+  UPDATE `Scrap` SET `MaterialID` = p_MaterialID, `YDim` = p_YDim, `XDim` = p_XDim, `Qty` = p_Qty, `Priority` = p_Priority, `Description` = p_Description, `MaterialCode` = p_MaterialCode, `StockType` = p_StockType, `Cost` = p_Cost, `Bin` = p_Bin, `CustomID` = p_CustomID WHERE `ScrapID` = p_ScrapID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_DeleteRow`//
+CREATE PROCEDURE `sp_Scrap_DeleteRow`(IN p_ScrapID BIGINT)
+BEGIN
+  DELETE FROM `Scrap` WHERE `ScrapID` = p_ScrapID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_DeleteRowByMatCode`//
+CREATE PROCEDURE `sp_Scrap_DeleteRowByMatCode`(IN p_MaterialCode LONGTEXT, IN p_StockType LONGTEXT)
+BEGIN
+  DELETE FROM `Scrap` WHERE `MaterialCode` = p_MaterialCode AND `StockType` = p_StockType;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_DeleteRowByMatID`//
+CREATE PROCEDURE `sp_Scrap_DeleteRowByMatID`(IN p_MaterialID BIGINT, IN p_StockType LONGTEXT)
+BEGIN
+  DELETE FROM `Scrap` WHERE `MaterialID` = p_MaterialID AND `StockType` = p_StockType;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectAllByMaterialCodeAlternate`//
+CREATE PROCEDURE `sp_Scrap_SelectAllByMaterialCodeAlternate`(IN p_MaterialCode LONGTEXT)
+BEGIN
+  SELECT * FROM `Scrap` WHERE `MaterialCode` = p_MaterialCode AND `StockType` = '1' ORDER BY `ScrapID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectAllByMaterialIDAlternate`//
+CREATE PROCEDURE `sp_Scrap_SelectAllByMaterialIDAlternate`(IN p_MaterialID BIGINT)
+BEGIN
+  SELECT * FROM `Scrap` WHERE `MaterialID` = p_MaterialID AND `StockType` = '1' ORDER BY `ScrapID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectAllByMaterialID_ForJobRun`//
+CREATE PROCEDURE `sp_Scrap_SelectAllByMaterialID_ForJobRun`(IN p_MaterialID BIGINT)
+BEGIN
+  SELECT * FROM `Scrap` WHERE `MaterialID` = p_MaterialID AND `RecordLocked` = 0 AND COALESCE(`StockType`, '0') != '3' ORDER BY `Priority`, `ScrapID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectAllByMaterialIDCount`//
+CREATE PROCEDURE `sp_Scrap_SelectAllByMaterialIDCount`(IN p_MaterialID BIGINT, IN p_StockType LONGTEXT)
+BEGIN
+  SELECT COUNT(*) FROM `Scrap` WHERE `MaterialID` = p_MaterialID AND `StockType` = p_StockType;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectAllCustomIDByXandYDimandMatCode`//
+CREATE PROCEDURE `sp_Scrap_SelectAllCustomIDByXandYDimandMatCode`(IN p_MaterialCode LONGTEXT, IN p_XDim DECIMAL(18,4), IN p_YDim DECIMAL(18,4), IN p_StockType INT)
+BEGIN
+  SELECT `CustomID` FROM `Scrap` WHERE `MaterialCode` = p_MaterialCode AND CAST(`XDim` AS DECIMAL(18,4)) = p_XDim AND CAST(`YDim` AS DECIMAL(18,4)) = p_YDim AND `StockType` = p_StockType ORDER BY `ScrapID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_SelectScrapByIDWithWinstoreData`//
+CREATE PROCEDURE `sp_Scrap_SelectScrapByIDWithWinstoreData`(IN p_ScrapID BIGINT)
+BEGIN
+  SELECT m.`Attribute4` AS `Attribute4`, s.`Bin` AS `Bin`, s.`ScrapID` AS `ScrapID`, m.`Thickness` AS `Thickness`, s.`XDim` AS `XDim`, s.`YDim` AS `YDim`, m.`MatCode` AS `MatCode`, m.`MatDesc` AS `MatDesc` FROM `Scrap` s JOIN `Material` m ON m.`MaterialID` = s.`MaterialID` WHERE s.`ScrapID` = p_ScrapID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_Set_On_Hold`//
+CREATE PROCEDURE `sp_Scrap_Set_On_Hold`(IN p_ScrapID BIGINT)
+BEGIN
+  UPDATE `Scrap` SET `RecordLocked` = 1, `LockedAtTimeStamp` = NOW() WHERE `ScrapID` = p_ScrapID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_Make_Available`//
+CREATE PROCEDURE `sp_Scrap_Make_Available`(IN p_ScrapID BIGINT)
+BEGIN
+  UPDATE `Scrap` SET `RecordLocked` = 0, `LockedBy` = NULL, `LockedAtTimeStamp` = NULL WHERE `ScrapID` = p_ScrapID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_LockByMaterialID`//
+CREATE PROCEDURE `sp_Scrap_LockByMaterialID`(IN p_MaterialID BIGINT, IN p_LockedBy LONGTEXT)
+BEGIN
+  UPDATE `Scrap` SET `RecordLocked` = 1, `LockedBy` = p_LockedBy, `LockedAtTimeStamp` = NOW() WHERE `MaterialID` = p_MaterialID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Scrap_UpdateToNewMat`//
+CREATE PROCEDURE `sp_Scrap_UpdateToNewMat`(IN p_OldMaterialID BIGINT, IN p_MaterialID BIGINT, IN p_MaterialCode LONGTEXT)
+BEGIN
+  UPDATE `Scrap` SET `MaterialID` = p_MaterialID, `MaterialCode` = p_MaterialCode WHERE `MaterialID` = p_OldMaterialID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteJobRecord`//
+CREATE PROCEDURE `spDeleteJobRecord`(IN p_JobGUID LONGTEXT)
+BEGIN
+  DELETE FROM `JobRecord` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecord_SelectRow_By_Name`//
+CREATE PROCEDURE `sp_JobRecord_SelectRow_By_Name`(IN p_JobName LONGTEXT)
+BEGIN
+  SELECT * FROM `JobRecord` WHERE `JobName` = p_JobName;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecord_GetJobName`//
+CREATE PROCEDURE `sp_JobRecord_GetJobName`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT `JobName` FROM `JobRecord` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecords_ReturnNCCodeExtension`//
+CREATE PROCEDURE `sp_JobRecords_ReturnNCCodeExtension`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT `NCCodeExtension` FROM `JobRecord` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecord_SelectRowsByFolderGUID`//
+CREATE PROCEDURE `sp_JobRecord_SelectRowsByFolderGUID`(IN p_FolderGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `JobRecord` WHERE `FolderGUID` = p_FolderGUID ORDER BY `JobName`;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecord_SelectRowsByFolderGUIDAndJobName`//
+CREATE PROCEDURE `sp_JobRecord_SelectRowsByFolderGUIDAndJobName`(IN p_FolderGUID LONGTEXT, IN p_JobName LONGTEXT)
+BEGIN
+  SELECT `JobGUID` FROM `JobRecord` WHERE `FolderGUID` = p_FolderGUID AND `JobName` = p_JobName;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecord_SelectRowsByFolderGUIDAndJobNameAndJobGUID`//
+CREATE PROCEDURE `sp_JobRecord_SelectRowsByFolderGUIDAndJobNameAndJobGUID`(IN p_FolderGUID LONGTEXT, IN p_JobName LONGTEXT, IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `JobRecord` WHERE `FolderGUID` = p_FolderGUID AND `JobName` = p_JobName AND `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_JobRecord_DoesJobHaveAssembly`//
+CREATE PROCEDURE `sp_JobRecord_DoesJobHaveAssembly`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT `PartGUID` AS `PartGUID`, `JobGUID` AS `JobGUID`, `PartName` AS `PartName`, `PartMaterial` AS `PartMaterial`, `XDim` AS `XDim`, `YDim` AS `YDim`, `ZDim` AS `ZDim`, `Qty` AS `Qty`, `Description` AS `Description`, `IgnorePanel` AS `IgnorePanel`, `Backside` AS `Backside`, `LabelInfo1` AS `LabelInfo1`, `LabelInfo2` AS `LabelInfo2`, `LabelInfo3` AS `LabelInfo3`, `LabelInfo4` AS `LabelInfo4`, `CabVisOrCbware` AS `CabVisOrCbware`, `ManualOrgin` AS `ManualOrgin`, `Expansion3` AS `Expansion3`, `Expansion4` AS `Expansion4`, `Expansion5` AS `Expansion5`, `Expansion6` AS `Expansion6`, `Expansion7` AS `Expansion7`, `Expansion8` AS `Expansion8`, `Expansion9` AS `Expansion9`, `Expansion10` AS `Expansion10`, `NumberOfVars` AS `NumberOfVars`, `PartType` AS `PartType`, `IsAssembly` AS `IsAssembly`, `AssemblyGUID` AS `AssemblyGUID`, `DOITFilePrimary` AS `DOITFilePrimary`, `DOITFileSEcondary` AS `DOITFileSEcondary`, `KnowDrawPrim` AS `KnowDrawPrim`, `KnowDrawSec` AS `KnowDrawSec`, `PostPrim` AS `PostPrim`, `PostSec` AS `PostSec`, `RotatePart` AS `RotatePart`, `RotateAngle` AS `RotateAngle`, `PassedPartName` AS `PassedPartName`, `PartNum` AS `PartNum`, `OrginX` AS `OrginX`, `OrginY` AS `OrginY`, `OrginZ` AS `OrginZ`, `UseSecKnow` AS `UseSecKnow`, `UseSecPost` AS `UseSecPost`, `UseSecDOIT` AS `UseSecDOIT`, `InheritJobKnw` AS `InheritJobKnw`, `StartPointLong` AS `StartPointLong`, `InheritLabelData` AS `InheritLabelData`, `CNCFileNameComponent` AS `CNCFileNameComponent`, `InheritPrimDOIT` AS `InheritPrimDOIT`, `InheritPrimKnow` AS `InheritPrimKnow`, `InheritPrimPost` AS `InheritPrimPost`, `InheritSecDOIT` AS `InheritSecDOIT`, `InheritSecKnow` AS `InheritSecKnow`, `InheritSecPost` AS `InheritSecPost`, `times` AS `times`, `ShapeDone` AS `ShapeDone`, `LabelInfo5` AS `LabelInfo5`, `LabelInfo6` AS `LabelInfo6`, `LabelInfo7` AS `LabelInfo7`, `LabelInfo8` AS `LabelInfo8`, `MaterialID` AS `MaterialID`, `NestPartRotation` AS `NestPartRotation`, `FillerQty` AS `FillerQty`, `OpenCartControlKey` AS `OpenCartControlKey`, `Mirror` AS `Mirror`, `MirrorType` AS `MirrorType`, `ClusterName` AS `ClusterName`, `ClusterLocationPoint` AS `ClusterLocationPoint`, `ClusterNormalVector` AS `ClusterNormalVector`, `ClusterRotation` AS `ClusterRotation`, `ClusterExpansion1` AS `ClusterExpansion1`, `ClusterExpansion2` AS `ClusterExpansion2` FROM `PartRecord` WHERE `JobGUID` = p_JobGUID AND `IsAssembly` = 1 ORDER BY `PartNum`;
+END//
+DROP PROCEDURE IF EXISTS `spGetPartRecords`//
+CREATE PROCEDURE `spGetPartRecords`()
+BEGIN
+  SELECT * FROM `PartRecord` ORDER BY `JobGUID`, `PartNum`;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_SelectRow`//
+CREATE PROCEDURE `sp_PartRecord_SelectRow`(IN p_PartGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `PartRecord` WHERE `PartGUID` = p_PartGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_Update`//
+CREATE PROCEDURE `sp_PartRecord_Update`(IN p_PartGUID LONGTEXT, IN p_JobGUID LONGTEXT, IN p_PartName LONGTEXT, IN p_PartMaterial LONGTEXT, IN p_XDim LONGTEXT, IN p_YDim LONGTEXT, IN p_ZDim LONGTEXT, IN p_Qty LONGTEXT, IN p_Description LONGTEXT, IN p_IgnorePanel TINYINT(1), IN p_Backside LONGTEXT, IN p_LabelInfo1 LONGTEXT, IN p_LabelInfo2 LONGTEXT, IN p_LabelInfo3 LONGTEXT, IN p_LabelInfo4 LONGTEXT, IN p_CabVisOrCbware LONGTEXT, IN p_ManualOrgin LONGTEXT, IN p_Expansion3 LONGTEXT, IN p_Expansion4 LONGTEXT, IN p_Expansion5 LONGTEXT, IN p_Expansion6 LONGTEXT, IN p_Expansion7 LONGTEXT, IN p_Expansion8 LONGTEXT, IN p_Expansion9 LONGTEXT, IN p_Expansion10 LONGTEXT, IN p_NumberOfVars BIGINT, IN p_PartType LONGTEXT, IN p_IsAssembly TINYINT(1), IN p_AssemblyGUID LONGTEXT, IN p_DOITFilePrimary LONGTEXT, IN p_DOITFileSEcondary LONGTEXT, IN p_KnowDrawPrim LONGTEXT, IN p_KnowDrawSec LONGTEXT, IN p_PostPrim LONGTEXT, IN p_PostSec LONGTEXT, IN p_RotatePart TINYINT(1), IN p_RotateAngle INT, IN p_PassedPartName LONGTEXT, IN p_PartNum BIGINT, IN p_OrginX LONGTEXT, IN p_OrginY LONGTEXT, IN p_OrginZ LONGTEXT, IN p_UseSecKnow TINYINT(1), IN p_UseSecPost TINYINT(1), IN p_UseSecDOIT TINYINT(1), IN p_InheritJobKnw TINYINT(1), IN p_StartPointLong TINYINT(1), IN p_InheritLabelData TINYINT(1), IN p_CNCFileNameComponent LONGTEXT, IN p_InheritPrimDOIT TINYINT(1), IN p_InheritPrimKnow TINYINT(1), IN p_InheritPrimPost TINYINT(1), IN p_InheritSecDOIT TINYINT(1), IN p_InheritSecKnow TINYINT(1), IN p_InheritSecPost TINYINT(1), IN p_times DATETIME(3), IN p_ShapeDone TINYINT(1), IN p_LabelInfo5 LONGTEXT, IN p_LabelInfo6 LONGTEXT, IN p_LabelInfo7 LONGTEXT, IN p_LabelInfo8 LONGTEXT, IN p_MaterialID BIGINT, IN p_NestPartRotation LONGTEXT, IN p_FillerQty BIGINT, IN p_OpenCartControlKey LONGTEXT, IN p_Mirror TINYINT(1), IN p_MirrorType LONGTEXT, IN p_ClusterName LONGTEXT, IN p_ClusterLocationPoint LONGTEXT, IN p_ClusterNormalVector LONGTEXT, IN p_ClusterRotation LONGTEXT, IN p_ClusterExpansion1 LONGTEXT, IN p_ClusterExpansion2 LONGTEXT, IN p_OutputToSaw TINYINT(1), IN p_LabelInfo9 LONGTEXT, IN p_LabelInfo10 LONGTEXT, IN p_LabelInfo11 LONGTEXT, IN p_LabelInfo12 LONGTEXT, IN p_LabelInfo13 LONGTEXT, IN p_LabelInfo14 LONGTEXT, IN p_LabelInfo15 LONGTEXT, IN p_LabelInfo16 LONGTEXT)
+BEGIN
+  UPDATE `PartRecord` SET `JobGUID` = p_JobGUID, `PartName` = p_PartName, `PartMaterial` = p_PartMaterial, `XDim` = p_XDim, `YDim` = p_YDim, `ZDim` = p_ZDim, `Qty` = p_Qty, `Description` = p_Description, `IgnorePanel` = COALESCE(p_IgnorePanel, 0), `Backside` = p_Backside, `LabelInfo1` = p_LabelInfo1, `LabelInfo2` = p_LabelInfo2, `LabelInfo3` = p_LabelInfo3, `LabelInfo4` = p_LabelInfo4, `CabVisOrCbware` = p_CabVisOrCbware, `ManualOrgin` = p_ManualOrgin, `Expansion3` = p_Expansion3, `Expansion4` = p_Expansion4, `Expansion5` = p_Expansion5, `Expansion6` = p_Expansion6, `Expansion7` = p_Expansion7, `Expansion8` = p_Expansion8, `Expansion9` = p_Expansion9, `Expansion10` = p_Expansion10, `NumberOfVars` = p_NumberOfVars, `PartType` = p_PartType, `IsAssembly` = COALESCE(p_IsAssembly, 0), `AssemblyGUID` = p_AssemblyGUID, `DOITFilePrimary` = p_DOITFilePrimary, `DOITFileSEcondary` = p_DOITFileSEcondary, `KnowDrawPrim` = p_KnowDrawPrim, `KnowDrawSec` = p_KnowDrawSec, `PostPrim` = p_PostPrim, `PostSec` = p_PostSec, `RotatePart` = COALESCE(p_RotatePart, 0), `RotateAngle` = p_RotateAngle, `PassedPartName` = p_PassedPartName, `PartNum` = COALESCE(p_PartNum, 0), `OrginX` = p_OrginX, `OrginY` = p_OrginY, `OrginZ` = p_OrginZ, `UseSecKnow` = COALESCE(p_UseSecKnow, 0), `UseSecPost` = COALESCE(p_UseSecPost, 0), `UseSecDOIT` = COALESCE(p_UseSecDOIT, 0), `InheritJobKnw` = COALESCE(p_InheritJobKnw, 0), `StartPointLong` = COALESCE(p_StartPointLong, 0), `InheritLabelData` = COALESCE(p_InheritLabelData, 0), `CNCFileNameComponent` = p_CNCFileNameComponent, `InheritPrimDOIT` = COALESCE(p_InheritPrimDOIT, 0), `InheritPrimKnow` = COALESCE(p_InheritPrimKnow, 0), `InheritPrimPost` = COALESCE(p_InheritPrimPost, 0), `InheritSecDOIT` = COALESCE(p_InheritSecDOIT, 0), `InheritSecKnow` = COALESCE(p_InheritSecKnow, 0), `InheritSecPost` = COALESCE(p_InheritSecPost, 0), `times` = p_times, `ShapeDone` = COALESCE(p_ShapeDone, 0), `LabelInfo5` = p_LabelInfo5, `LabelInfo6` = p_LabelInfo6, `LabelInfo7` = p_LabelInfo7, `LabelInfo8` = p_LabelInfo8, `MaterialID` = p_MaterialID, `NestPartRotation` = p_NestPartRotation, `FillerQty` = p_FillerQty, `OpenCartControlKey` = p_OpenCartControlKey, `Mirror` = COALESCE(p_Mirror, 0), `MirrorType` = p_MirrorType, `ClusterName` = p_ClusterName, `ClusterLocationPoint` = p_ClusterLocationPoint, `ClusterNormalVector` = p_ClusterNormalVector, `ClusterRotation` = p_ClusterRotation, `ClusterExpansion1` = p_ClusterExpansion1, `ClusterExpansion2` = p_ClusterExpansion2, `OutputToSaw` = p_OutputToSaw, `LabelInfo9` = p_LabelInfo9, `LabelInfo10` = p_LabelInfo10, `LabelInfo11` = p_LabelInfo11, `LabelInfo12` = p_LabelInfo12, `LabelInfo13` = p_LabelInfo13, `LabelInfo14` = p_LabelInfo14, `LabelInfo15` = p_LabelInfo15, `LabelInfo16` = p_LabelInfo16 WHERE `PartGUID` = p_PartGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_DeleteRow`//
+CREATE PROCEDURE `sp_PartRecord_DeleteRow`(IN p_PartGUID LONGTEXT)
+BEGIN
+  DELETE FROM `PartRecord` WHERE `PartGUID` = p_PartGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_DeleteAllByJob`//
+CREATE PROCEDURE `sp_PartRecord_DeleteAllByJob`(IN p_JobGUID LONGTEXT)
+BEGIN
+  DELETE FROM `PartRecord` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_SelectAllPartsByMaterialID`//
+CREATE PROCEDURE `sp_PartRecord_SelectAllPartsByMaterialID`(IN p_PartMaterial LONGTEXT)
+BEGIN
+  SELECT * FROM `PartRecord` WHERE `PartMaterial` = p_PartMaterial ORDER BY `JobGUID`, `PartNum`;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_SelectAll_By_Assembly`//
+CREATE PROCEDURE `sp_PartRecord_SelectAll_By_Assembly`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `PartRecord` WHERE `AssemblyGUID` = p_JobGUID ORDER BY `PartNum`;
+END//
+DROP PROCEDURE IF EXISTS `sp_PartRecord_SelectAll_By_Job_ByGroupingKey`//
+CREATE PROCEDURE `sp_PartRecord_SelectAll_By_Job_ByGroupingKey`(IN p_JobGUID LONGTEXT, IN p_GroupingKey LONGTEXT)
+BEGIN
+  SET @p_order = IF(EXISTS (SELECT 1 FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'PartRecord' AND COLUMN_NAME = p_GroupingKey), CONCAT('`', p_GroupingKey, '`, '), ''); SET @p_sql = CONCAT('SELECT * FROM `PartRecord` WHERE `JobGUID` = ? ORDER BY ', @p_order, '`PartNum`'); SET @p_job = p_JobGUID; PREPARE p_stmt FROM @p_sql; EXECUTE p_stmt USING @p_job; DEALLOCATE PREPARE p_stmt;
+END//
+DROP PROCEDURE IF EXISTS `spUpdateDynVars`//
+CREATE PROCEDURE `spUpdateDynVars`(IN p_DynGUID LONGTEXT, IN p_JobGUID LONGTEXT, IN p_DynVarName LONGTEXT, IN p_VarValue LONGTEXT)
+BEGIN
+  UPDATE `DynVar` SET `JobGUID` = p_JobGUID, `DynVarName` = p_DynVarName, `VarValue` = p_VarValue WHERE `DynGUID` = p_DynGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_DynVars_DeleteAllByJob`//
+CREATE PROCEDURE `sp_DynVars_DeleteAllByJob`(IN p_JobGUID LONGTEXT)
+BEGIN
+  DELETE FROM `DynVar` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteDefaultDynVars`//
+CREATE PROCEDURE `spDeleteDefaultDynVars`(IN p_ID BIGINT)
+BEGIN
+  DELETE FROM `DefaultDynVar` WHERE `ID` = p_ID;
+END//
+DROP PROCEDURE IF EXISTS `sp_Insert_DynVars_NewJob`//
+CREATE PROCEDURE `sp_Insert_DynVars_NewJob`(IN p_JobGUID LONGTEXT)
+BEGIN
+  INSERT INTO `DynVar` (`DynGUID`, `JobGUID`, `DynVarName`, `VarValue`, `SortID`) SELECT CONCAT('{', UUID(), '}'), p_JobGUID, `DynVarName`, `VarValue`, `ID` FROM `DefaultDynVar` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `spUpdateTagVars`//
+CREATE PROCEDURE `spUpdateTagVars`(IN p_TaggedVarGUID LONGTEXT, IN p_PartGUId LONGTEXT, IN p_VarName LONGTEXT, IN p_VarValue LONGTEXT, IN p_VarFormula LONGTEXT)
+BEGIN
+  UPDATE `TagVar` SET `PartGUId` = p_PartGUId, `VarName` = p_VarName, `VarValue` = p_VarValue, `VarFormula` = p_VarFormula WHERE `TaggedVarGUID` = p_TaggedVarGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_TagVars_DeleteByPartGUID`//
+CREATE PROCEDURE `sp_TagVars_DeleteByPartGUID`(IN p_PartGUID LONGTEXT)
+BEGIN
+  DELETE FROM `TagVar` WHERE `PartGUId` = p_PartGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_TagVars_Delete_All_With_No_Value`//
+CREATE PROCEDURE `sp_TagVars_Delete_All_With_No_Value`()
+BEGIN
+  DELETE FROM `TagVar` WHERE `VarValue` IS NULL OR `VarValue` = '';
+END//
+DROP PROCEDURE IF EXISTS `spBulkInsertTaggedVars`//
+CREATE PROCEDURE `spBulkInsertTaggedVars`()
+BEGIN
+  INSERT INTO `TagVar` (`TaggedVarGUID`, `PartGUId`, `VarName`, `VarValue`, `VarFormula`) SELECT `TaggedVarGUID`, `PartGUId`, `VarName`, `VarValue`, `VarFormula` FROM `TagVarsTemp`; DELETE FROM `TagVarsTemp`;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteOutsideLayers`//
+CREATE PROCEDURE `spDeleteOutsideLayers`(IN p_OutsideLayerGUID LONGTEXT)
+BEGIN
+  DELETE FROM `OutsideLayer` WHERE `OutsideLayerGUID` = p_OutsideLayerGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_OutsideLayers_DeleteAll`//
+CREATE PROCEDURE `sp_OutsideLayers_DeleteAll`()
+BEGIN
+  DELETE FROM `OutsideLayer`;
+END//
+DROP PROCEDURE IF EXISTS `sp_InsideLayers_DeleteAll`//
+CREATE PROCEDURE `sp_InsideLayers_DeleteAll`()
+BEGIN
+  DELETE FROM `InsideLayer`;
+END//
+DROP PROCEDURE IF EXISTS `sp_ExcLayer_DeleteAll`//
+CREATE PROCEDURE `sp_ExcLayer_DeleteAll`()
+BEGIN
+  DELETE FROM `ExcLayer`;
+END//
+DROP PROCEDURE IF EXISTS `spUpdateExcLayer`//
+CREATE PROCEDURE `spUpdateExcLayer`(IN p_ExcLayerGUID LONGTEXT, IN p_LayerName LONGTEXT)
+BEGIN
+  UPDATE `ExcLayer` SET `LayerName` = p_LayerName WHERE `ExcLayerGUID` = p_ExcLayerGUID;
+END//
+DROP PROCEDURE IF EXISTS `spInsertIncLayer`//
+CREATE PROCEDURE `spInsertIncLayer`(IN p_IncLayerGUID LONGTEXT, IN p_LayerName LONGTEXT, IN p_RecordLocked TINYINT(1))
+BEGIN
+  INSERT INTO `IncLayer` (`IncLayerGUID`, `LayerName`, `RecordLocked`) VALUES (p_IncLayerGUID, p_LayerName, COALESCE(p_RecordLocked, 0));
+END//
+DROP PROCEDURE IF EXISTS `spUpdateIncLayer`//
+CREATE PROCEDURE `spUpdateIncLayer`(IN p_IncLayerGUID LONGTEXT, IN p_LayerName LONGTEXT)
+BEGIN
+  UPDATE `IncLayer` SET `LayerName` = p_LayerName WHERE `IncLayerGUID` = p_IncLayerGUID;
+END//
+DROP PROCEDURE IF EXISTS `spInsertWizFormat`//
+CREATE PROCEDURE `spInsertWizFormat`(IN p_FormatName LONGTEXT, IN p_FormatSpec LONGTEXT, IN p_MaterialFormat TINYINT(1), IN p_FormatType BIGINT)
+BEGIN
+  INSERT INTO `WizFormat` (`FormatName`, `FormatSpec`, `MaterialFormat`, `FormatType`) VALUES (p_FormatName, p_FormatSpec, p_MaterialFormat, p_FormatType);
+END//
+DROP PROCEDURE IF EXISTS `spUpdateWizFormat`//
+CREATE PROCEDURE `spUpdateWizFormat`(IN p_FormatID BIGINT, IN p_FormatName LONGTEXT, IN p_FormatSpec LONGTEXT, IN p_MaterialFormat TINYINT(1), IN p_FormatType BIGINT)
+BEGIN
+  UPDATE `WizFormat` SET `FormatName` = p_FormatName, `FormatSpec` = p_FormatSpec, `MaterialFormat` = p_MaterialFormat, `FormatType` = p_FormatType WHERE `FormatID` = p_FormatID;
+END//
+DROP PROCEDURE IF EXISTS `spInsertFolderStructure`//
+CREATE PROCEDURE `spInsertFolderStructure`(IN p_FolderGUID LONGTEXT, IN p_FolderName LONGTEXT, IN p_FolderDesc LONGTEXT, IN p_CreateDate DATETIME(3), IN p_SubordinateTo LONGTEXT, IN p_Level BIGINT, IN p_RecordLocked TINYINT(1))
+BEGIN
+  INSERT INTO `FolderStructure` (`FolderGUID`, `FolderName`, `FolderDesc`, `CreateDate`, `SubordinateTo`, `Level`, `RecordLocked`) VALUES (p_FolderGUID, p_FolderName, p_FolderDesc, p_CreateDate, p_SubordinateTo, p_Level, COALESCE(p_RecordLocked, 0));
+END//
+DROP PROCEDURE IF EXISTS `spUpdateFolderStructure`//
+CREATE PROCEDURE `spUpdateFolderStructure`(IN p_FolderGUID LONGTEXT, IN p_FolderName LONGTEXT, IN p_FolderDesc LONGTEXT, IN p_CreateDate DATETIME(3), IN p_SubordinateTo LONGTEXT, IN p_Level BIGINT)
+BEGIN
+  UPDATE `FolderStructure` SET `FolderName` = p_FolderName, `FolderDesc` = p_FolderDesc, `CreateDate` = p_CreateDate, `SubordinateTo` = p_SubordinateTo, `Level` = p_Level WHERE `FolderGUID` = p_FolderGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_FolderStructure_GetRow`//
+CREATE PROCEDURE `sp_FolderStructure_GetRow`(IN p_FolderGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `FolderStructure` WHERE `FolderGUID` = p_FolderGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_FolderStructures_GetAllSubordinate`//
+CREATE PROCEDURE `sp_FolderStructures_GetAllSubordinate`(IN p_SubordinateTo LONGTEXT)
+BEGIN
+  SELECT * FROM `FolderStructure` WHERE `SubordinateTo` = p_SubordinateTo ORDER BY `FolderName`;
+END//
+DROP PROCEDURE IF EXISTS `sp_FolderStructures_GetAllGUIDOnly`//
+CREATE PROCEDURE `sp_FolderStructures_GetAllGUIDOnly`()
+BEGIN
+  SELECT `FolderGUID` FROM `FolderStructure` ORDER BY `Level`, `FolderName`;
+END//
+DROP PROCEDURE IF EXISTS `sp_Get_Folder_Navigation`//
+CREATE PROCEDURE `sp_Get_Folder_Navigation`()
+BEGIN
+  SELECT * FROM `FolderStructure` ORDER BY `Level`, `FolderName`;
+END//
+DROP PROCEDURE IF EXISTS `sp_FolderStructure_DeleteExistingBatchJobsFolder`//
+CREATE PROCEDURE `sp_FolderStructure_DeleteExistingBatchJobsFolder`()
+BEGIN
+  DELETE FROM `FolderStructure` WHERE `FolderName` = 'Batch Jobs';
+END//
+DROP PROCEDURE IF EXISTS `sp_UpdateNullValueColumns`//
+CREATE PROCEDURE `sp_UpdateNullValueColumns`()
+BEGIN
+  UPDATE `Scrap` SET `StockType` = '0' WHERE `StockType` IS NULL; UPDATE `Scrap` SET `CustomID` = '' WHERE `CustomID` IS NULL;
+END//
+DROP PROCEDURE IF EXISTS `spInsertBatchedJobs`//
+CREATE PROCEDURE `spInsertBatchedJobs`(IN p_BatchGUID LONGTEXT, IN p_BatchName LONGTEXT)
+BEGIN
+  INSERT INTO `BatchedJob` (`BatchGUID`, `BatchName`) VALUES (p_BatchGUID, p_BatchName);
+END//
+DROP PROCEDURE IF EXISTS `spUpdateBatchedJobs`//
+CREATE PROCEDURE `spUpdateBatchedJobs`(IN p_BatchGUID LONGTEXT, IN p_BatchName LONGTEXT)
+BEGIN
+  UPDATE `BatchedJob` SET `BatchName` = p_BatchName WHERE `BatchGUID` = p_BatchGUID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteBatchedJobs`//
+CREATE PROCEDURE `spDeleteBatchedJobs`(IN p_BatchGUID LONGTEXT)
+BEGIN
+  DELETE FROM `BatchedJob` WHERE `BatchGUID` = p_BatchGUID;
+END//
+DROP PROCEDURE IF EXISTS `spGetBatchedJobs`//
+CREATE PROCEDURE `spGetBatchedJobs`()
+BEGIN
+  SELECT * FROM `BatchedJob` ORDER BY `BatchName`;
+END//
+DROP PROCEDURE IF EXISTS `sp_BatchedJobs_By_BatchName`//
+CREATE PROCEDURE `sp_BatchedJobs_By_BatchName`(IN p_BatchName LONGTEXT)
+BEGIN
+  SELECT * FROM `BatchedJob` WHERE `BatchName` = p_BatchName;
+END//
+DROP PROCEDURE IF EXISTS `spInsertBatchList`//
+CREATE PROCEDURE `spInsertBatchList`(IN p_BatchGUID LONGTEXT, IN p_JobGUID LONGTEXT)
+BEGIN
+  INSERT INTO `BatchList` (`BatchGUID`, `JobGUID`) VALUES (p_BatchGUID, p_JobGUID);
+END//
+DROP PROCEDURE IF EXISTS `spUpdateBatchList`//
+CREATE PROCEDURE `spUpdateBatchList`(IN p_BatchID BIGINT, IN p_BatchGUID LONGTEXT, IN p_JobGUID LONGTEXT)
+BEGIN
+  UPDATE `BatchList` SET `BatchGUID` = p_BatchGUID, `JobGUID` = p_JobGUID WHERE `BatchID` = p_BatchID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteBatchList`//
+CREATE PROCEDURE `spDeleteBatchList`(IN p_BatchID BIGINT)
+BEGIN
+  DELETE FROM `BatchList` WHERE `BatchID` = p_BatchID;
+END//
+DROP PROCEDURE IF EXISTS `spDeleteBatchListJobsByBatchGUID`//
+CREATE PROCEDURE `spDeleteBatchListJobsByBatchGUID`(IN p_BatchGUID LONGTEXT)
+BEGIN
+  DELETE FROM `BatchList` WHERE `BatchGUID` = p_BatchGUID;
+END//
+DROP PROCEDURE IF EXISTS `spGetBatchLists`//
+CREATE PROCEDURE `spGetBatchLists`()
+BEGIN
+  SELECT `BatchID` AS `BatchID`, `BatchGUID` AS `BatchGUID`, `JobGUID` AS `JobGUID` FROM `BatchList` ORDER BY `BatchID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_BatchLists_GetListByBatchJobGUID`//
+CREATE PROCEDURE `sp_BatchLists_GetListByBatchJobGUID`(IN p_BatchGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `BatchList` WHERE `BatchGUID` = p_BatchGUID ORDER BY `BatchID`;
+END//
+DROP PROCEDURE IF EXISTS `sp_LogEntry_Insert`//
+CREATE PROCEDURE `sp_LogEntry_Insert`(IN p_LogGUID LONGTEXT, IN p_JobGUID LONGTEXT, IN p_LogType INT, IN p_LogDate DATETIME(3), IN p_LogText LONGTEXT)
+BEGIN
+  INSERT INTO `LogEntry` (`LogGUID`, `JobGUID`, `LogType`, `LogDate`, `LogText`) VALUES (p_LogGUID, p_JobGUID, p_LogType, p_LogDate, p_LogText);
+END//
+DROP PROCEDURE IF EXISTS `sp_LogEntry_Update`//
+CREATE PROCEDURE `sp_LogEntry_Update`(IN p_LogGUID LONGTEXT, IN p_JobGUID LONGTEXT, IN p_LogType INT, IN p_LogDate DATETIME(3), IN p_LogText LONGTEXT)
+BEGIN
+  UPDATE `LogEntry` SET `JobGUID` = p_JobGUID, `LogType` = p_LogType, `LogDate` = p_LogDate, `LogText` = p_LogText WHERE `LogGUID` = p_LogGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_LogEntry_DeleteRow`//
+CREATE PROCEDURE `sp_LogEntry_DeleteRow`(IN p_LogGUID LONGTEXT)
+BEGIN
+  DELETE FROM `LogEntry` WHERE `LogGUID` = p_LogGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_LogEntries_SelectByJob`//
+CREATE PROCEDURE `sp_LogEntries_SelectByJob`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT `LogGUID` AS `LogGUID`, `JobGUID` AS `JobGUID`, `LogType` AS `LogType`, `LogDate` AS `LogDate`, `LogText` AS `LogText` FROM `LogEntry` WHERE `JobGUID` = p_JobGUID ORDER BY `LogDate`;
+END//
+DROP PROCEDURE IF EXISTS `sp_LimitCheckerResults_DeleteAll`//
+CREATE PROCEDURE `sp_LimitCheckerResults_DeleteAll`()
+BEGIN
+  DELETE FROM `LimitCheckerResult`;
+END//
+DROP PROCEDURE IF EXISTS `sp_MergedJobs_DeleteAll`//
+CREATE PROCEDURE `sp_MergedJobs_DeleteAll`()
+BEGIN
+  DELETE FROM `MergedJob`;
+END//
+DROP PROCEDURE IF EXISTS `sp_ReservedWords_GetRow`//
+CREATE PROCEDURE `sp_ReservedWords_GetRow`(IN p_Word LONGTEXT)
+BEGIN
+  SELECT `Word` FROM `ReservedWord` WHERE `Word` = p_Word;
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_Insert`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_Insert`(IN p_JobGUID LONGTEXT, IN p_Description LONGTEXT, IN p_Entry_Date_Time DATETIME(3), IN p_Status DECIMAL(18,4), IN p_Color LONGTEXT)
+BEGIN
+  INSERT INTO `SysVarChangedEntry` (`JobGUID`, `Description`, `Entry_Date_Time`, `Status`, `Color`) VALUES (p_JobGUID, p_Description, p_Entry_Date_Time, p_Status, p_Color);
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_ClearTable`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_ClearTable`()
+BEGIN
+  DELETE FROM `SysVarChangedEntry`;
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_DeleteAll`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_DeleteAll`(IN p_JobGUID LONGTEXT)
+BEGIN
+  DELETE FROM `SysVarChangedEntry` WHERE `JobGUID` = p_JobGUID;
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_UpdateStatus`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_UpdateStatus`(IN p_JobGUID LONGTEXT)
+BEGIN
+  UPDATE `SysVarChangedEntry` SET `Status` = 1 WHERE `JobGUID` = p_JobGUID AND `Status` = 0;
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_UpdateStatusFromOneToTwo`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_UpdateStatusFromOneToTwo`(IN p_JobGUID LONGTEXT)
+BEGIN
+  UPDATE `SysVarChangedEntry` SET `Status` = 2 WHERE `JobGUID` = p_JobGUID AND `Status` = 1;
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_SelectAllStatusOne`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_SelectAllStatusOne`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `SysVarChangedEntry` WHERE `JobGUID` = p_JobGUID AND `Status` = 1 ORDER BY `id`;
+END//
+DROP PROCEDURE IF EXISTS `sp_SysVarChangedEntries_SelectDoneRecord`//
+CREATE PROCEDURE `sp_SysVarChangedEntries_SelectDoneRecord`(IN p_JobGUID LONGTEXT)
+BEGIN
+  SELECT * FROM `SysVarChangedEntry` WHERE `JobGUID` = p_JobGUID AND `Status` = 2 ORDER BY `id`;
 END//
 DELIMITER ;

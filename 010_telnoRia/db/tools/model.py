@@ -216,7 +216,9 @@ P={
  'sp_VersionRegistration_GetRow': sel('VersionRegistration', extra='LIMIT 1'),
  'spUpdateJobRecordRootFolder': raw("UPDATE `JobRecord` SET `FolderGUID` = (SELECT `FolderGUID` FROM `FolderStructure` WHERE `SubordinateTo` IS NULL OR `SubordinateTo` = '' ORDER BY `Level` LIMIT 1) WHERE `FolderGUID` IS NULL OR `FolderGUID` = '';"),
  'spUpdateFolderStructureRootFolder': raw("UPDATE `FolderStructure` SET `Level` = 0 WHERE `SubordinateTo` IS NULL OR `SubordinateTo` = '';"),
- 'f_spCreateTables': raw("SELECT COUNT(*) FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE();"),
+ # clsSchemaModifications: f_spCreateTables creates each table of the schema that is missing; MariaDB can't create a
+ # procedure from within a routine, so f_spCreateStoredProcedures only counts them (start-db.sh loads them)
+ 'f_spCreateTables': lambda fn: '\n  '.join(DDL),
  'f_spCreateStoredProcedures': raw("SELECT COUNT(*) FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA = DATABASE();"),
  # materials
  'sp_Materials_SelectAll': sel('Material', order='`MatDesc`'),
@@ -231,7 +233,7 @@ P={
  'sp_Materials_SelectFirstMaterial': sel('Material', order='`MaterialID`', extra=''),
  'sp_Materials_GetIDFromCode': raw("SELECT `MaterialID` FROM `Material` WHERE `MatCode` = p_MatCode;"),
  'sp_Materials_GetIDFromDesc': raw("SELECT `MaterialID` FROM `Material` WHERE `MatDesc` = p_MatDesc;"),
- 'sp_Materials_DoesMatExistFromDesc': raw("SELECT COUNT(*) FROM `Material` WHERE `MatDesc` = p_MatDesc;"),
+ 'sp_Materials_DoesMatExistFromDesc': raw("SELECT `MaterialID` FROM `Material` WHERE `MatDesc` = p_MatDesc;"),
  'sp_Materials_Insert': ins('Material'),
  # scrap
  'sp_Scrap_Insert': ins('Scrap'),
@@ -275,11 +277,130 @@ P={
  'spDeleteLabelConfiguration': raw("DELETE FROM `LabelConfiguration` WHERE `PrimGUID` = p_primGUID;"),
  'sp_LabelConfiguration_GetConfigByConfigGUID': sel('LabelConfiguration', ['PrimGUID']),
  'spDeleteXREF_JobRecord_LabelConfiguration': raw("DELETE FROM `XREF_JobRecord_LabelConfiguration` WHERE `PrimGUID` = p_primGUID;"),
+ 'spUpdateXREF_JobRecord_LabelConfiguration': upd('XREF_JobRecord_LabelConfiguration'),
+ 'sp_XREF_DeleteAllAssocByConfigGUID': raw("DELETE FROM `XREF_JobRecord_LabelConfiguration` WHERE `ConfigGUID` = p_ConfigGUID;"),
+ 'spGetMultiPostTemplate': sel('MultiPostTemplate', order='`Name`'),
+ 'sp_MultiPostTemplate_SelectAll_By_Job': sel('MultiPostTemplate', ['JobGUID'], order='`Name`'),
+ 'spInsertMultiPostTemplate': ins('MultiPostTemplate'),
+ 'spUpdateMultiPostTemplate': upd('MultiPostTemplate'),
+ 'spDeleteMultiPostTemplate': raw("DELETE FROM `MultiPostTemplate` WHERE `PrimGUID` = p_PrimGUID;"),
+ # materials (the rest): a material counts as used when a part names its code or id; "alternate" stock is stock type 1
+ 'sp_Materials_Update': lambda fn: upd('Material')(fn)+" SELECT `MaterialID` FROM `Material` WHERE `MaterialID` = p_MaterialID;",
+ 'sp_Materials_UpdateGUID': raw("UPDATE `Material` SET `MaterialGUID` = p_MaterialGUID WHERE `MaterialID` = p_MaterialID;"),
+ 'sp_Materials_DeleteRow': raw("DELETE FROM `Material` WHERE `MaterialID` = p_MaterialID;"),
+ 'sp_Materials_DoesMatExistFromCode': raw("SELECT `MaterialID` FROM `Material` WHERE `MatCode` = p_MatCode;"),
+ 'sp_Materials_GetCodeFromDesc': raw("SELECT `MatCode` FROM `Material` WHERE `MatDesc` = p_MatDesc;"),
+ 'sp_Materials_GetCodeFromMatID': raw("SELECT `MatCode` FROM `Material` WHERE `MaterialID` = p_MatID;"),
+ 'sp_Materials_GetDescFromCode': raw("SELECT `MatDesc` FROM `Material` WHERE `MatCode` = p_MatCode;"),
+ 'sp_Materials_GetDataFromGUID': sel('Material', ['MaterialGUID']),
+ 'sp_Materials_SelectRowByMatDesc': sel('Material', ['MatDesc']),
+ 'sp_Materials_SelectRowByMatCode_Short': sel('Material', ['MatCode']),
+ 'sp_Materials_SelectRowByMatDesc_Short': sel('Material', ['MatDesc']),
+ 'sp_Materials_SelectAllNoGUID': sel('Material', ["(`MaterialGUID` IS NULL OR `MaterialGUID` = '')"], order='`MaterialID`'),
+ 'sp_Materials_SelectAllUnUsed': raw("SELECT m.* FROM `Material` m WHERE NOT EXISTS (SELECT 1 FROM `PartRecord` p WHERE p.`PartMaterial` = m.`MatCode` OR p.`MaterialID` = m.`MaterialID`) ORDER BY m.`MatCode`;"),
+ 'sp_Materials_SelectAllWithScrap': raw("SELECT m.* FROM `Material` m WHERE EXISTS (SELECT 1 FROM `Scrap` s WHERE s.`MaterialID` = m.`MaterialID`) ORDER BY m.`MatCode`;"),
+ 'sp_Materials_SelectAllWithAlternate': raw("SELECT m.* FROM `Material` m WHERE EXISTS (SELECT 1 FROM `Scrap` s WHERE s.`MaterialID` = m.`MaterialID` AND s.`StockType` = '1') ORDER BY m.`MatCode`;"),
+ 'sp_Materials_Ardis_Export': raw("SELECT `MatCode` AS `SheetMat`, `MatCode` AS `SheetRef`, `Thickness` AS `SheetThick`, `MinDropOff` AS `SheetrestmL`, `YDim` AS `SheetW`, `XDim` AS `SheetL`, CAST(`MaterialID` AS CHAR) AS `SheetRef1`, `MatDesc` AS `SheetRemark`, `LEdgeAllowance` AS `SheetTrimMinLeft`, `REdgeAllowance` AS `SheetTrimMinRight`, `TEdgeAllowance` AS `SheetTrimMinUpper`, `BEdgeAllowance` AS `SheettrimMinBottom`, `Cost` AS `SheetPrice`, `Qty` AS `SheetQty`, `Priority` AS `SheetPri`, `MinDropOffY` AS `SheetrestmW` FROM `Material` ORDER BY `MatCode`;"),
+ 'sp_MaterialType_Insert': ins('MaterialType'),
+ 'sp_MaterialType_DeleteRow': raw("DELETE FROM `MaterialType` WHERE `MaterialTypeGUID` = p_MaterialTypeGUID;"),
+ # scrap (the rest): stock type 0 scrap, 1 alternate size, 3 awaiting approval; a piece on hold or locked is not offered to a job run
+ 'sp_Scrap_SelectAll': sel('Scrap', order='`ScrapID`'),
+ 'sp_Scrap_SelectRow': sel('Scrap', ['ScrapID']),
+ 'sp_Scrap_Update': upd('Scrap'),
+ 'sp_Scrap_DeleteRow': raw("DELETE FROM `Scrap` WHERE `ScrapID` = p_ScrapID;"),
+ 'sp_Scrap_DeleteRowByMatCode': raw("DELETE FROM `Scrap` WHERE `MaterialCode` = p_MaterialCode AND `StockType` = p_StockType;"),
+ 'sp_Scrap_DeleteRowByMatID': raw("DELETE FROM `Scrap` WHERE `MaterialID` = p_MaterialID AND `StockType` = p_StockType;"),
+ 'sp_Scrap_SelectAllByMaterialCodeAlternate': sel('Scrap', ['MaterialCode', "`StockType` = '1'"], order='`ScrapID`'),
+ 'sp_Scrap_SelectAllByMaterialIDAlternate': sel('Scrap', ['MaterialID', "`StockType` = '1'"], order='`ScrapID`'),
+ 'sp_Scrap_SelectAllByMaterialID_ForJobRun': sel('Scrap', ['MaterialID', '`RecordLocked` = 0', "COALESCE(`StockType`, '0') != '3'"], order='`Priority`, `ScrapID`'),
+ 'sp_Scrap_SelectAllByMaterialIDCount': raw("SELECT COUNT(*) FROM `Scrap` WHERE `MaterialID` = p_MaterialID AND `StockType` = p_StockType;"),
+ 'sp_Scrap_SelectAllCustomIDByXandYDimandMatCode': raw("SELECT `CustomID` FROM `Scrap` WHERE `MaterialCode` = p_MaterialCode AND CAST(`XDim` AS DECIMAL(18,4)) = p_XDim AND CAST(`YDim` AS DECIMAL(18,4)) = p_YDim AND `StockType` = p_StockType ORDER BY `ScrapID`;"),
+ 'sp_Scrap_SelectScrapByIDWithWinstoreData': raw("SELECT m.`Attribute4` AS `Attribute4`, s.`Bin` AS `Bin`, s.`ScrapID` AS `ScrapID`, m.`Thickness` AS `Thickness`, s.`XDim` AS `XDim`, s.`YDim` AS `YDim`, m.`MatCode` AS `MatCode`, m.`MatDesc` AS `MatDesc` FROM `Scrap` s JOIN `Material` m ON m.`MaterialID` = s.`MaterialID` WHERE s.`ScrapID` = p_ScrapID;"),
+ 'sp_Scrap_Set_On_Hold': raw("UPDATE `Scrap` SET `RecordLocked` = 1, `LockedAtTimeStamp` = NOW() WHERE `ScrapID` = p_ScrapID;"),
+ 'sp_Scrap_Make_Available': raw("UPDATE `Scrap` SET `RecordLocked` = 0, `LockedBy` = NULL, `LockedAtTimeStamp` = NULL WHERE `ScrapID` = p_ScrapID;"),
+ 'sp_Scrap_LockByMaterialID': raw("UPDATE `Scrap` SET `RecordLocked` = 1, `LockedBy` = p_LockedBy, `LockedAtTimeStamp` = NOW() WHERE `MaterialID` = p_MaterialID;"),
+ 'sp_Scrap_UpdateToNewMat': raw("UPDATE `Scrap` SET `MaterialID` = p_MaterialID, `MaterialCode` = p_MaterialCode WHERE `MaterialID` = p_OldMaterialID;"),
+ # jobs and parts (the rest)
+ 'spDeleteJobRecord': raw("DELETE FROM `JobRecord` WHERE `JobGUID` = p_JobGUID;"),
+ 'sp_JobRecord_SelectRow_By_Name': sel('JobRecord', ['JobName']),
+ 'sp_JobRecord_GetJobName': raw("SELECT `JobName` FROM `JobRecord` WHERE `JobGUID` = p_JobGUID;"),
+ 'sp_JobRecords_ReturnNCCodeExtension': raw("SELECT `NCCodeExtension` FROM `JobRecord` WHERE `JobGUID` = p_JobGUID;"),
+ 'sp_JobRecord_SelectRowsByFolderGUID': sel('JobRecord', ['FolderGUID'], order='`JobName`'),
+ 'sp_JobRecord_SelectRowsByFolderGUIDAndJobName': raw("SELECT `JobGUID` FROM `JobRecord` WHERE `FolderGUID` = p_FolderGUID AND `JobName` = p_JobName;"),
+ 'sp_JobRecord_SelectRowsByFolderGUIDAndJobNameAndJobGUID': sel('JobRecord', ['FolderGUID', 'JobName', 'JobGUID']),
+ 'sp_JobRecord_DoesJobHaveAssembly': sel('PartRecord', ['JobGUID', '`IsAssembly` = 1'], order='`PartNum`'),
+ 'spGetPartRecords': sel('PartRecord', order='`JobGUID`, `PartNum`'),
+ 'sp_PartRecord_SelectRow': sel('PartRecord', ['PartGUID']),
+ 'sp_PartRecord_Update': upd('PartRecord'),
+ 'sp_PartRecord_DeleteRow': raw("DELETE FROM `PartRecord` WHERE `PartGUID` = p_PartGUID;"),
+ 'sp_PartRecord_DeleteAllByJob': raw("DELETE FROM `PartRecord` WHERE `JobGUID` = p_JobGUID;"),
+ 'sp_PartRecord_SelectAllPartsByMaterialID': sel('PartRecord', ['PartMaterial'], order='`JobGUID`, `PartNum`'),
+ 'sp_PartRecord_SelectAll_By_Assembly': sel('PartRecord', ['`AssemblyGUID` = p_JobGUID'], order='`PartNum`'),
+ # the grouping key names the column to sort by (JobDataBuilder's sort field); only a column of PartRecord is taken, the job stays a placeholder
+ 'sp_PartRecord_SelectAll_By_Job_ByGroupingKey': raw("SET @p_order = IF(EXISTS (SELECT 1 FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'PartRecord' AND COLUMN_NAME = p_GroupingKey), CONCAT('`', p_GroupingKey, '`, '), ''); SET @p_sql = CONCAT('SELECT * FROM `PartRecord` WHERE `JobGUID` = ? ORDER BY ', @p_order, '`PartNum`'); SET @p_job = p_JobGUID; PREPARE p_stmt FROM @p_sql; EXECUTE p_stmt USING @p_job; DEALLOCATE PREPARE p_stmt;"),
+ # dynamic and tagged variables
+ 'spUpdateDynVars': upd('DynVar'),
+ 'sp_DynVars_DeleteAllByJob': raw("DELETE FROM `DynVar` WHERE `JobGUID` = p_JobGUID;"),
+ 'spDeleteDefaultDynVars': raw("DELETE FROM `DefaultDynVar` WHERE `ID` = p_ID;"),
+ 'sp_Insert_DynVars_NewJob': raw("INSERT INTO `DynVar` (`DynGUID`, `JobGUID`, `DynVarName`, `VarValue`, `SortID`) SELECT CONCAT('{', UUID(), '}'), p_JobGUID, `DynVarName`, `VarValue`, `ID` FROM `DefaultDynVar` WHERE `JobGUID` = p_JobGUID;"),
+ 'spUpdateTagVars': upd('TagVar'),
+ 'sp_TagVars_DeleteByPartGUID': raw("DELETE FROM `TagVar` WHERE `PartGUId` = p_PartGUID;"),
+ 'sp_TagVars_Delete_All_With_No_Value': raw("DELETE FROM `TagVar` WHERE `VarValue` IS NULL OR `VarValue` = '';"),
+ 'spBulkInsertTaggedVars': raw("INSERT INTO `TagVar` (`TaggedVarGUID`, `PartGUId`, `VarName`, `VarValue`, `VarFormula`) SELECT `TaggedVarGUID`, `PartGUId`, `VarName`, `VarValue`, `VarFormula` FROM `TagVarsTemp`; DELETE FROM `TagVarsTemp`;"),
+ # layers and formats (the rest)
+ 'spDeleteOutsideLayers': raw("DELETE FROM `OutsideLayer` WHERE `OutsideLayerGUID` = p_OutsideLayerGUID;"),
+ 'sp_OutsideLayers_DeleteAll': raw("DELETE FROM `OutsideLayer`;"),
+ 'sp_InsideLayers_DeleteAll': raw("DELETE FROM `InsideLayer`;"),
+ 'sp_ExcLayer_DeleteAll': raw("DELETE FROM `ExcLayer`;"),
+ 'spUpdateExcLayer': upd('ExcLayer'),
+ 'spInsertIncLayer': ins('IncLayer'),
+ 'spUpdateIncLayer': upd('IncLayer'),
+ 'spInsertWizFormat': ins('WizFormat'),
+ 'spUpdateWizFormat': upd('WizFormat'),
+ # folders
+ 'spInsertFolderStructure': ins('FolderStructure'),
+ 'spUpdateFolderStructure': upd('FolderStructure'),
+ 'sp_FolderStructure_GetRow': sel('FolderStructure', ['FolderGUID']),
+ 'sp_FolderStructures_GetAllSubordinate': sel('FolderStructure', ['SubordinateTo'], order='`FolderName`'),
+ 'sp_FolderStructures_GetAllGUIDOnly': raw("SELECT `FolderGUID` FROM `FolderStructure` ORDER BY `Level`, `FolderName`;"),
+ 'sp_Get_Folder_Navigation': sel('FolderStructure', order='`Level`, `FolderName`'),
+ 'sp_FolderStructure_DeleteExistingBatchJobsFolder': raw("DELETE FROM `FolderStructure` WHERE `FolderName` = 'Batch Jobs';"),
+ # null stock types and custom ids as JobDataBuilder stores them back ("0", "")
+ 'sp_UpdateNullValueColumns': raw("UPDATE `Scrap` SET `StockType` = '0' WHERE `StockType` IS NULL; UPDATE `Scrap` SET `CustomID` = '' WHERE `CustomID` IS NULL;"),
+ # batches
+ 'spInsertBatchedJobs': ins('BatchedJob'),
+ 'spUpdateBatchedJobs': upd('BatchedJob'),
+ 'spDeleteBatchedJobs': raw("DELETE FROM `BatchedJob` WHERE `BatchGUID` = p_BatchGUID;"),
+ 'spGetBatchedJobs': sel('BatchedJob', order='`BatchName`'),
+ 'sp_BatchedJobs_By_BatchName': sel('BatchedJob', ['BatchName']),
+ 'spInsertBatchList': ins('BatchList'),
+ 'spUpdateBatchList': upd('BatchList'),
+ 'spDeleteBatchList': raw("DELETE FROM `BatchList` WHERE `BatchID` = p_BatchID;"),
+ 'spDeleteBatchListJobsByBatchGUID': raw("DELETE FROM `BatchList` WHERE `BatchGUID` = p_BatchGUID;"),
+ 'spGetBatchLists': sel('BatchList', order='`BatchID`'),
+ 'sp_BatchLists_GetListByBatchJobGUID': sel('BatchList', ['BatchGUID'], order='`BatchID`'),
+ # logs, limit checks, merges, reserved words
+ 'sp_LogEntry_Insert': ins('LogEntry'),
+ 'sp_LogEntry_Update': upd('LogEntry'),
+ 'sp_LogEntry_DeleteRow': raw("DELETE FROM `LogEntry` WHERE `LogGUID` = p_LogGUID;"),
+ 'sp_LogEntries_SelectByJob': sel('LogEntry', ['JobGUID'], order='`LogDate`'),
+ 'sp_LimitCheckerResults_DeleteAll': raw("DELETE FROM `LimitCheckerResult`;"),
+ 'sp_MergedJobs_DeleteAll': raw("DELETE FROM `MergedJob`;"),
+ 'sp_ReservedWords_GetRow': raw("SELECT `Word` FROM `ReservedWord` WHERE `Word` = p_Word;"),
+ # changed system variables: status 1 when marked, 2 when done
+ 'sp_SysVarChangedEntries_Insert': ins('SysVarChangedEntry'),
+ 'sp_SysVarChangedEntries_ClearTable': raw("DELETE FROM `SysVarChangedEntry`;"),
+ 'sp_SysVarChangedEntries_DeleteAll': raw("DELETE FROM `SysVarChangedEntry` WHERE `JobGUID` = p_JobGUID;"),
+ 'sp_SysVarChangedEntries_UpdateStatus': raw("UPDATE `SysVarChangedEntry` SET `Status` = 1 WHERE `JobGUID` = p_JobGUID AND `Status` = 0;"),
+ 'sp_SysVarChangedEntries_UpdateStatusFromOneToTwo': raw("UPDATE `SysVarChangedEntry` SET `Status` = 2 WHERE `JobGUID` = p_JobGUID AND `Status` = 1;"),
+ 'sp_SysVarChangedEntries_SelectAllStatusOne': sel('SysVarChangedEntry', ['JobGUID', '`Status` = 1'], order='`id`'),
+ 'sp_SysVarChangedEntries_SelectDoneRecord': sel('SysVarChangedEntry', ['JobGUID', '`Status` = 2'], order='`id`'),
 }
 out=['-- Schema of the telnoRia database (CurrentDatabase) on MariaDB: the tables of the model and the',
      '-- procedures the jobs call, in their plainest working form. Loaded by db/start-db.sh.',
      '-- Every value comes in as a procedure parameter (p_<Name>); procedures are called positionally',
      '-- in the order of the model (src/Data Model/Model1.ssdl).','']
+DDL=[]
 for s,t in sets:
     k=KEY[t]; lines=[]
     for n,ty,nul in cols(t):
@@ -288,7 +409,8 @@ for s,t in sets:
         else:
             lines.append(f'  `{n}` {SQLT[ty]}'+(' NULL' if nul else f" NOT NULL DEFAULT {DEFAULT.get(ty,'0')}"))
     lines.append(f'  PRIMARY KEY (`{k}`)')
-    out.append(f'CREATE TABLE IF NOT EXISTS `{t}` (\n'+',\n'.join(lines)+'\n) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;')
+    DDL.append(f'CREATE TABLE IF NOT EXISTS `{t}` (\n'+',\n'.join(lines)+'\n) ENGINE=InnoDB ROW_FORMAT=DYNAMIC DEFAULT CHARSET=utf8mb4;')
+    out.append(DDL[-1])
 out.append('')
 out.append('-- The single rows a new installation has: system defaults, job defaults and label captions.')
 for t in ('SystemDefault','JobDefault','LabelCaption'):
