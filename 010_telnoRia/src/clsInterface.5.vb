@@ -374,7 +374,7 @@ Partial Public Class clsInterface
         Try
             ' Non-numeric IDs make CLng throw. The error is logged and ReturnInteger keeps its
             ' default.
-            ReturnValue.ReturnInteger = AutomationDB.sp_Scrap_UpdateToNewMat(CLng(psMaterialID), CLng(psOldMaterialID), psMaterialCode)
+            ReturnValue.ReturnInteger = AutomationDB.sp_Scrap_UpdateToNewMat(CLng(psOldMaterialID), CLng(psMaterialID), psMaterialCode)
         Catch ex As Exception
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", MethodBase.GetCurrentMethod.DeclaringType.FullName, MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
