@@ -83,4 +83,26 @@ Public Class JobTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub UpdatesAndDeletesAPart()
+        Dim guid = NewJob(Db.RunTag & " parts")
+        Dim partGuid = CStr(Db.Execute("SELECT PartGUID FROM PartRecord WHERE JobGUID = @p0 AND PartName = 'Top'", guid))
+        Dim part = Db.Data.PartRecord_Function_ReturnPartRecord(partGuid)
+        part.XDim = "31"
+        Assert.Equal(1, Db.Data.PartRecord_Function_UpdateRecord(part).ReturnInteger)
+        Assert.Equal("31", Db.Execute("SELECT XDim FROM PartRecord WHERE PartGUID = @p0", partGuid))
+        Db.Data.PartRecord_Function_DeletePartRecord(CStr(Db.Execute("SELECT PartGUID FROM PartRecord WHERE JobGUID = @p0 AND PartName = 'Back'", guid)))
+        Assert.Equal(2L, Db.Execute("SELECT COUNT(*) FROM PartRecord WHERE JobGUID = @p0", guid))
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub DeletesAJob()
+        Dim guid = NewJob(Db.RunTag & " gone")
+        Assert.Equal(1, Db.Data.Job_Function_DeleteJob(guid).ReturnInteger)
+        Assert.Equal("", Db.Data.GetJobName(guid))
+        Assert.Equal(0, Db.Data.Job_Function_DeleteJob(guid).ReturnInteger)
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class

@@ -86,4 +86,19 @@ Public Class LayerAndVariableTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub UpdatesDynamicAndTaggedVariables()
+        Dim dynVar As New DynVar With {.DynGUID = NewGuid(), .JobGUID = NewGuid(), .DynVarName = "WIDTH", .VarValue = "30"}
+        Dim tagVar As New TagVar With {.TaggedVarGUID = NewGuid(), .PartGUId = NewGuid(), .VarName = "EDGE", .VarValue = "1"}
+        Db.Data.DynVar_Functions_Insert_New_DynVar(dynVar)
+        Db.Data.TagVar_Functions_InsertNewTaggedVar(tagVar)
+        dynVar.VarValue = "36"
+        tagVar.VarValue = "2"
+        Assert.Equal(1, Db.Data.DynVar_Functions_Update_DynVar(dynVar).ReturnInteger)
+        Assert.Equal(1, Db.Data.TagVar_Functions_UpdateTaggedVars(tagVar).ReturnInteger)
+        Assert.Equal("36", Db.Execute("SELECT VarValue FROM DynVar WHERE DynGUID = @p0", dynVar.DynGUID))
+        Assert.Equal("2", Db.Execute("SELECT VarValue FROM TagVar WHERE TaggedVarGUID = @p0", tagVar.TaggedVarGUID))
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class

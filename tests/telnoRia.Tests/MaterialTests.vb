@@ -71,4 +71,22 @@ Public Class MaterialTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub UpdatesAndDeletesAMaterial()
+        Dim code = Db.RunTag & "-UPD"
+        Assert.True(Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "m " & Db.RunTag & " upd", .Thickness = "0.75"}).ReturnStatus)
+        Dim mat = Db.Data.Material_Function_GetEntity_Using_MatCode(code)
+        mat.Thickness = "0.5"
+        Assert.True(Db.Data.Material_Function_Update_Material_Record(mat).ReturnStatus)
+        Assert.Equal("0.5", Db.Execute("SELECT Thickness FROM Material WHERE MaterialID = @p0", mat.MaterialID))
+        ' An id no row has is not updated.
+        Assert.False(Db.Data.Material_Function_Update_Material_Record(New Material With {.MaterialID = -5, .MatCode = code}).ReturnStatus)
+        Assert.True(Db.Data.Material_Function_DoesExist_By_Code(code))
+
+        Assert.Equal(1, Db.Data.Material_Function_Delete_Material(mat.MaterialID).ReturnValueInteger)
+        Assert.False(Db.Data.Material_Function_DoesExist_By_Code(code))
+        Assert.Equal(0, Db.Data.Material_Function_Delete_Material(mat.MaterialID).ReturnValueInteger)
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class

@@ -46,4 +46,26 @@ Public Class ScrapTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub ReadsUpdatesCountsAndHoldsScrap()
+        Dim mat = NewMaterial(Db.RunTag & "-HOLD")
+        Dim id = Db.Data.InsertScrapReturnID(New Scrap With {.MaterialID = mat.MaterialID, .MaterialCode = mat.MatCode, .XDim = "40", .YDim = "20", .Qty = 1, .StockType = "0"})
+        Db.Data.InsertScrapReturnID(New Scrap With {.MaterialID = mat.MaterialID, .MaterialCode = mat.MatCode, .XDim = "96", .YDim = "24", .Qty = 1, .StockType = "1"})
+        Assert.Equal("40", Db.Data.GetScrapData(CInt(id)).XDim)
+        Assert.False(Db.Data.GetScrapData(-1).ReturnStatus)
+
+        ' UpdateScrap writes the piece it is given through its procedure.
+        Dim edit As New Scrap With {.ScrapID = id, .MaterialID = mat.MaterialID, .MaterialCode = mat.MatCode, .XDim = "40", .YDim = "18", .Qty = 4, .StockType = "0"}
+        Assert.Equal(1, Db.Data.UpdateScrap(edit).ReturnInteger)
+        Assert.Equal("18", Db.Execute("SELECT YDim FROM Scrap WHERE ScrapID = @p0", id))
+        Assert.Equal(1, Db.Data.CountScrapByMaterialID(mat.MaterialID, False, "0").ReturnValueInteger)
+
+        ' A piece on hold is not offered to a job run until it is made available again.
+        Assert.True(Db.Data.Scrap_Function_Set_On_Hold(id).ReturnStatus)
+        Assert.Single(Db.Data.GetAllScrapByMaterialID_ForJobRun(mat.MaterialID))
+        Assert.True(Db.Data.Scrap_Function_Make_Available(id).ReturnStatus)
+        Assert.Equal(2, Db.Data.GetAllScrapByMaterialID_ForJobRun(mat.MaterialID).Count)
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class
