@@ -1961,7 +1961,7 @@ END//
 DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllOrderByMatCode_Short`//
 CREATE PROCEDURE `sp_Materials_SelectAllOrderByMatCode_Short`()
 BEGIN
-  SELECT `MatCode` AS `MatCode`, `MatDesc` AS `MatDesc`, `MaterialID` AS `MaterialID`, `Thickness` AS `Thickness` FROM `Material` ORDER BY `MatCode`;
+  SELECT `MaterialID` AS `MaterialID`, `MatDesc` AS `MatDesc`, `MatCode` AS `MatCode`, `Thickness` AS `Thickness` FROM `Material` ORDER BY `MatCode`;
 END//
 DROP PROCEDURE IF EXISTS `sp_Materials_SelectAllOrderByMatID_Short`//
 CREATE PROCEDURE `sp_Materials_SelectAllOrderByMatID_Short`()

@@ -13,8 +13,8 @@ Public Class ScrapRedirectTests
         Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "1")
         Dim data As New telnoRia.clsInterface(False, False, "telnoRia", True)
         Dim tag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
-        data.Material_Function_Insert_Material(New telnoRia.Material With {.MatCode = "TO-" & tag, .MatDesc = "to " & tag, .XDim = "100", .YDim = "50", .Cost = "80"})
-        data.Material_Function_Insert_Material(New telnoRia.Material With {.MatCode = "FROM-" & tag, .MatDesc = "from " & tag, .XDim = "100", .YDim = "50", .Cost = "80",
+        data.Material_Function_Insert_Material(New telnoRia.Material With {.MatCode = "TO-" & tag, .MatDesc = "to " & tag, .Thickness = "0.75", .XDim = "100", .YDim = "50", .Cost = "80"})
+        data.Material_Function_Insert_Material(New telnoRia.Material With {.MatCode = "FROM-" & tag, .MatDesc = "from " & tag, .Thickness = "0.75", .XDim = "100", .YDim = "50", .Cost = "80",
             .InventoryToDiffMat = True, .InventoryScrapDiffMat = "TO-" & tag, .InventoryToDiffMat_SwapAxis = True})
 
         Call New ScrapInventoryAdder(data).AddScrapToInventory(

@@ -225,7 +225,8 @@ P={
  'sp_Materials_SelectAllOrderByMatCode': sel('Material', order='`MatCode`'),
  'sp_Materials_SelectAllOrderByMatID': sel('Material', order='`MaterialID`'),
  'sp_Materials_SelectAll_Short': sel('Material', order='`MatDesc`'),
- 'sp_Materials_SelectAllOrderByMatCode_Short': sel('Material', order='`MatCode`'),
+ # the column order 006's material grid reads by position (MatCode third)
+ 'sp_Materials_SelectAllOrderByMatCode_Short': raw("SELECT `MaterialID` AS `MaterialID`, `MatDesc` AS `MatDesc`, `MatCode` AS `MatCode`, `Thickness` AS `Thickness` FROM `Material` ORDER BY `MatCode`;"),
  'sp_Materials_SelectAllOrderByMatID_Short': sel('Material', order='`MaterialID`'),
  'sp_Materials_SelectRowByMatCode': sel('Material', ['MatCode']),
  'sp_Materials_SelectRow': sel('Material', ['MaterialID']),
