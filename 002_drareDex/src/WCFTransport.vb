@@ -64,3 +64,29 @@ Public Class NetNamedPipeBinding
     End Function
 
 End Class
+
+''' <summary>
+''' The factory behind every "New DuplexChannelFactory(...)" of this library. Mono's Close on a
+''' factory already closed closes it again and raises Closed again (the framework's returns at once),
+''' so a Closed handler that closes the factory, as AutoCIMServiceClient's does through
+''' RecreateChannel, called itself without end. The clients' "Handles channelFactory.Closed" take
+''' this class's Closed, raised once, when the factory first closes.
+''' </summary>
+Public Class DuplexChannelFactory(Of TChannel)
+    Inherits System.ServiceModel.DuplexChannelFactory(Of TChannel)
+
+    Public Shadows Event Closed As EventHandler
+    Private closedOnce As Boolean = False
+
+    Public Sub New(ByVal callbackObject As Object, ByVal binding As Channels.Binding, ByVal remoteAddress As EndpointAddress)
+        MyBase.New(callbackObject, binding, remoteAddress)
+    End Sub
+
+    Protected Overrides Sub OnClosed()
+        MyBase.OnClosed()
+        If closedOnce Then Return
+        closedOnce = True
+        RaiseEvent Closed(Me, EventArgs.Empty)
+    End Sub
+
+End Class
