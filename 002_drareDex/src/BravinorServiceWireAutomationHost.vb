@@ -5,7 +5,7 @@ Imports System.ServiceModel
 Imports System.IO.Path
 Imports telnoRia.rcstandardLibary
 Imports drareDex.cimSystemInterface
-Imports braviNorwcfRemoteCommAPI
+Imports braviNorwcfRemoteCommAPI = drareDex ' the base contract is this library's IWCFBase, the one IWCFAutomation inherits
 
 ''' <summary>
 ''' Base for the host end of a link between automation programs. It keeps the connected flag, times
@@ -382,7 +382,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
         End Function
 
-        Public Sub ClientInitiatedHostShutdown()
+        Public Sub ClientInitiatedHostShutdown() Implements braviNorwcfRemoteCommAPI.IWCFBase.ClientInitiatedHostShutdown
 
             ' Runs first, so HostShutdownEvent handlers already see Connected and Transmitting as
             ' False.
