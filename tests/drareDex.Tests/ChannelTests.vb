@@ -58,8 +58,6 @@ Public Class ChannelTests
 
     <Fact>
     Public Sub AutoCIM_ConfigurationReachesHostAndStatusReachesClient()
-        ' Request-reply callbacks (host asking the client, e.g. AddConfigToDatabase) do not work on
-        ' Mono's duplex TCP session: the reply is taken by the host's dispatcher. One-way ones do.
         Dim host As New AutoCIMHost("net.pipe://localhost/AutoCIM/T3")
         host.StartWCFTransmitter()
         Dim folder As String = Nothing
@@ -73,6 +71,50 @@ Public Class ChannelTests
             Assert.True(Wait.Until(Function() folder = "C:\Queue\J7", 5000))
             host.AutoCIMStatus("Running J7")
             Assert.True(Wait.Until(Function() status = "Running J7", 5000))
+        Finally
+            client.StopTransmittingAsync(True)
+            host.StopWCFTransmitter()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AutoCIM_HostAsksClientAndGetsItsAnswers()
+        ' Request-reply callbacks: the client's reply must reach the waiting host call, not the host's
+        ' dispatcher (WCFTransport's CallbackReplyBindingElement).
+        Dim host As New AutoCIMHost("net.pipe://localhost/AutoCIM/T12")
+        host.StartWCFTransmitter()
+        Dim client As New AutoCIMClient("net.pipe://localhost/AutoCIM/T12")
+        AddHandler client.AddConfigToDatabase_Forwarder, Sub(cfg As DC_Configuration, ByRef guid As String) guid = "GUID-" & cfg.DatabaseName
+        Try
+            Connect(host, client)
+            Assert.True(Task.Run(Sub() host.IsMaster()).Wait(5000), "IsMaster did not return")
+            Dim added = Task.Run(Function() host.AddConfigToDatabase(New DC_Configuration With {.DatabaseName = "Plant3"}))
+            Assert.True(added.Wait(5000), "AddConfigToDatabase did not return")
+            Assert.Equal("GUID-Plant3", added.Result)
+        Finally
+            client.StopTransmittingAsync(True)
+            host.StopWCFTransmitter()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AutoCIMServer_CallBeforeConnecting_ClientReconnects()
+        ' As a caller: events subscribed and a call made before the client is connected. The call
+        ' closes the channel and the client's Closed handler rebuilds it (automatic restart). The
+        ' pause lets the pool thread build the first proxy (see README, 002).
+        Dim host As New AutoCIMServiceHost(ConcurrencyModeEnum.Concurrency_Mode_Default, "net.pipe://localhost/AutoCIM/T13")
+        host.StartWCFTransmitter()
+        AddHandler host.AddConfigToDatabase_Forwarder, Sub(cfg As DC_Configuration, ByRef guid As String) guid = "GUID-" & cfg.DatabaseName
+        Dim client As New AutoCIMServiceClient("net.pipe://localhost/AutoCIM/T13")
+        Dim inactive As Integer = 0
+        AddHandler client.ConnectionInactive, Sub() inactive += 1
+        Try
+            client.StartTransmittingAsync()
+            Threading.Thread.Sleep(500)
+            client.AutoCIMStatus("starting")
+            Assert.True(inactive > 0)
+            Assert.True(Wait.Until(Function() client.Connected AndAlso host.Connected), "client did not connect")
+            Assert.Equal("GUID-Plant4", client.AddConfigToDatabase(New DC_Configuration With {.DatabaseName = "Plant4"}))
         Finally
             client.StopTransmittingAsync(True)
             host.StopWCFTransmitter()
