@@ -1,6 +1,6 @@
 ' Stand-in for AutoCAD itself: the host's own commands, made with the stand-in's API as a user would make things at
 ' AutoCAD's command line: BOX, PLINE, CIRCLE, EXTRUDE, SUBTRACT, UNION, MOVE, ROTATE, SCALE, ERASE, LIST, SAVEAS, SAVE,
-' OPEN, NEW, NETLOAD, SCRIPT, SETVAR, -DWGUNITS, -INSERT, VPOINT, ZOOM, IMPORT and QUIT.
+' OPEN, NEW, NETLOAD, SCRIPT, SETVAR, -DWGUNITS, -INSERT, VPOINT, ZOOM, IMPORT and QUIT (-PLOT and -EXPORT: PlotCommands).
 Imports System.Globalization
 Imports System.IO
 Imports Autodesk.AutoCAD.Colors
@@ -23,7 +23,7 @@ Public Module HostCommands
         CommandLine.RegisterBuiltin("ERASE", AddressOf EraseCmd)
         CommandLine.RegisterBuiltin("LIST", AddressOf ListCmd)
         CommandLine.RegisterBuiltin("SAVEAS", AddressOf SaveAs)
-        CommandLine.RegisterBuiltin("SAVE", AddressOf SaveAs)
+        CommandLine.RegisterBuiltin("SAVE", Sub() SaveName(".dwg"))
         CommandLine.RegisterBuiltin("QSAVE", AddressOf QSave)
         CommandLine.RegisterBuiltin("OPEN", AddressOf OpenCmd)
         CommandLine.RegisterBuiltin("NEW", AddressOf NewCmd)
@@ -42,6 +42,7 @@ Public Module HostCommands
         CommandLine.RegisterBuiltin("-IMPORT", AddressOf ImportCmd)
         CommandLine.RegisterBuiltin("QUIT", AddressOf Quit)
         CommandLine.RegisterBuiltin("EXIT", AddressOf Quit)
+        PlotCommands.Register()
     End Sub
 
     Private ReadOnly Property Doc As Document
@@ -320,13 +321,26 @@ Public Module HostCommands
 
     ' ---------------- files ----------------
 
+    ''' <summary>SAVEAS at the command line: the file format first (it gives the name's default extension), then the name.</summary>
     Private Sub SaveAs()
+        CommandLine.WriteLine("Current file format: AutoCAD 2018 Drawing")
+        Dim o = New PromptKeywordOptions(vbLf & "Enter file format [R14(LT98&LT97)/2000(LT2000)/2004(LT2004)/2007(LT2007)/2010(LT2010)/2013(LT2013)/2018(LT2018)/Standards/DXF/Template] <2018>: ")
+        For Each k In {"R14", "2000", "2004", "2007", "2010", "2013", "2018", "Standards", "DXF", "Template"}
+            o.Keywords.Add(k)
+        Next
+        o.Keywords.Default = "2018"
+        Dim f = Ed.GetKeywords(o)
+        If f.Status <> PromptStatus.OK Then Return
+        SaveName(If(f.StringResult = "DXF", ".dxf", If(f.StringResult = "Standards", ".dws", If(f.StringResult = "Template", ".dwt", ".dwg"))))
+    End Sub
+
+    Private Sub SaveName(ext As String)
         Dim db = Doc.Database
         Dim r = Ed.GetString(New PromptStringOptions(vbLf & "Save drawing as <" & db.Filename & ">: "))
         If r.Status <> PromptStatus.OK Then Return
         Dim name = If(r.StringResult = "", db.Filename, r.StringResult)
         If name = "" Then name = Path.Combine(Directory.GetCurrentDirectory(), Path.GetFileName(Doc.Name))
-        If Path.GetExtension(name) = "" Then name &= ".dwg"
+        If Path.GetExtension(name) = "" Then name &= ext
         Try
             Dim dir = Path.GetDirectoryName(Path.GetFullPath(name))
             If Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
@@ -340,7 +354,7 @@ Public Module HostCommands
     Private Sub QSave()
         Dim db = Doc.Database
         If db.Filename = "" Then
-            SaveAs()
+            SaveName(".dwg")
         Else
             db.Save()
         End If

@@ -150,7 +150,7 @@ Public Class HostCommandTests
         Dim dir = HostRun.NewFolder()
         Dim iscc = WriteIscc(dir, "cab", "SolidWorks-Solid-CIM 3D Connection file")
         Dim saved = Path.Combine(dir, "clean.dwg")
-        HostRun.Run(dir, TwoPanels, "USERS5 " & iscc, "SCIMCONNECT", "CIRCLE 100,100,0 1", "SCP", "SAVEAS " & saved)
+        HostRun.Run(dir, TwoPanels, "USERS5 " & iscc, "SCIMCONNECT", "CIRCLE 100,100,0 1", "SCP", "SAVEAS  " & saved)
 
         Dim db As New Database(False, True)
         db.ReadDwgFile(saved, FileOpenMode.OpenForReadAndAllShare, False, "")

@@ -27,7 +27,7 @@ Public Class AcadConnectTests
                 Dim log = Path.Combine(fx.Folder, "acad.log")
                 Dim make = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(bin, "acad.exe") & """") With {
                     .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = fx.Folder})
-                make.StandardInput.Write("BOX 0,0,0 50,600,18" & vbLf & "BOX 100,0,0 150,600,18" & vbLf & "BOX 200,0,0 250,600,18" & vbLf & "SAVEAS parts.dwg" & vbLf & "QUIT" & vbLf)
+                make.StandardInput.Write("BOX 0,0,0 50,600,18" & vbLf & "BOX 100,0,0 150,600,18" & vbLf & "BOX 200,0,0 250,600,18" & vbLf & "SAVEAS  parts.dwg" & vbLf & "QUIT" & vbLf)
                 make.StandardInput.Close()
                 make.StandardOutput.ReadToEnd()
                 make.WaitForExit()

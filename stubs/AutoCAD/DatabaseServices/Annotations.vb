@@ -588,7 +588,17 @@ Namespace Autodesk.AutoCAD.DatabaseServices
     Public Class Cell
         Friend Sub New()
         End Sub
-        Public Property TextString As String = ""
+        Private _text As String = ""
+        Private _value As Object
+        ' a text cell's Value is its text (Nothing while empty); setting Value sets the text shown
+        Public Property TextString As String
+            Get
+                Return _text
+            End Get
+            Set(v As String)
+                _text = v : _value = If(String.IsNullOrEmpty(v), Nothing, v)
+            End Set
+        End Property
         Public Property TextHeight As Double? = 0.18
         Public Property Alignment As CellAlignment? = CellAlignment.TopLeft
         Public Property State As CellStates = CellStates.None
@@ -598,6 +608,13 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property BackgroundColor As Color
         Public Property IsMergeAllEnabled As Boolean?
         Public Property Value As Object
+            Get
+                Return _value
+            End Get
+            Set(v As Object)
+                _value = v : _text = Convert.ToString(v)
+            End Set
+        End Property
         Public Property ToolTip As String = ""
         Public Property Rotation As Double?
         Public ReadOnly Property Contents As List(Of Object)
@@ -609,7 +626,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             Return TextString
         End Function
         Public Sub SetValue(v As Object, parse As Integer)
-            Value = v : TextString = Convert.ToString(v)
+            Value = v
         End Sub
         Public Property Borders As Object
     End Class
