@@ -35,6 +35,28 @@ Public Class RecognitionRulesTests
         Assert.Equal(720 - 16, outline.Area, 4)
     End Sub
 
+    ''' <summary>A hole as the host's CIRCLE and EXTRUDE make it: a circle at z extruded by h.</summary>
+    Private Shared Function Drill(x As Double, y As Double, z As Double, h As Double) As Solid3d
+        Dim reg = CType(Region.CreateFromCurves(New DBObjectCollection From {New Circle(New Point3d(x, y, z), Vector3d.ZAxis, 0.125)})(0), Region)
+        Dim s As New Solid3d()
+        s.Extrude(reg, h, 0)
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub BlindHolesCountOnTheFaceTheyAreDrilledFrom()
+        ' two holes and a groove from the top face, one hole from the back
+        Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Drill(2, 5, 0.25, 0.5), Drill(2, 10, 0.25, 0.5), Box(0.25, 30, 0.375, 22, 0, 0.375), Drill(12, 15, 0, 0.5))
+
+        Dim part As CabPart = Recognize(panel).CabAsmbly(0)
+
+        Assert.Equal(3, part.TopFeatureCount)
+        Assert.Equal(1, part.BotFeatureCount)
+        ' each hole's circle extrudes into the panel, down to the hole's floor
+        Dim floors = ModelSpace(Of Circle)("Hole_").Select(Function(c) Math.Round(c.Center.Z + c.Normal.Z * c.Thickness, 4)).OrderBy(Function(z) z)
+        Assert.Equal({0.25, 0.25, 0.5}, floors)
+    End Sub
+
     <Fact>
     Public Sub DuplicatesAreTheSamePanelTurnedOrStoodUpButNotWithOtherFeatures()
         Dim shelf = Box(22, 12, 0.75, 0, 0, 0)

@@ -27,6 +27,24 @@ Public Class ScimOptionsTests
     End Sub
 
     <Fact>
+    Public Sub LeavingTheCutListTakesItsEditedPartName()
+        Dim rec = Recognize(Box(24, 30, 0.75, 0, 0, 0), Box(22, 12, 0.75, 30, 0, 0))
+        rec.CreateBlocksForAsmbly()
+        rec.BeforeTableShow()
+        rec.CreateCutListTable(New Collection, New Collection, Nothing)
+        Dim t As Table = rec.CurrentTable
+        Dim partRows = Enumerable.Range(rec.CabMats.Count + 4, t.NumRows - rec.CabMats.Count - 5).ToList()
+        Dim old = t.Cells(partRows(0), 1).TextString
+
+        t.Cells(partRows(0), 1).TextString = "Top Shelf"   ' typed into the table
+        Assert.True(rec.ValidateCutListTable())
+        rec.UpdateAsmbyFromCutList()
+        Assert.Contains(rec.CabAsmbly.Cast(Of CabPart)(), Function(p) p.Name = "Top Shelf")
+        Assert.DoesNotContain(rec.CabAsmbly.Cast(Of CabPart)(), Function(p) p.Name = old)
+
+    End Sub
+
+    <Fact>
     Public Sub FeatureListNamesThePickedPartsFeatures()
         Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(24, 0.75, 0.25, 0, 10, 0.5))
         Dim rec = Recognize(panel, Box(22, 12, 0.75, 30, 0, 0))

@@ -298,7 +298,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         End Property
         Public Overrides Sub TransformBy(m As Matrix3d)
             Dim g = Ge() : g.TransformBy(m)
-            Center = g.Center : Normal = g.Normal : Radius = g.Radius
+            ' the normal moves as a vector (a mirror keeps it), so the thickness still extrudes the same solid
+            Center = g.Center : Normal = Normal.TransformBy(m).GetNormal() : Radius = g.Radius
         End Sub
         Friend Overrides Function GeSegments() As List(Of Curve3d)
             Return New List(Of Curve3d) From {Ge()}
