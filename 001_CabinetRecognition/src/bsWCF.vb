@@ -207,7 +207,7 @@ Module bsWCF
             Else
                 _scim_CommandCenterMonitoringActive = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_CommandCenterMonitoringActive", _scim_CommandCenterMonitoringActive)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_CommandCenterMonitoringActive", _scim_CommandCenterMonitoringActive)
         End Set
     End Property
 

@@ -18,8 +18,10 @@ Public Class clsSCIM_WCF_Implementation
         bsWCFPublicFunctions.ACADVisible(val)
     End Sub
     Public Sub MinimizeWindow() Implements interSCIM__AutoCad_WCF_API.MinimizeWindow
+        Call New AcadWCFController().MinimizeWindow()
     End Sub
     Public Sub MaximizeWindow() Implements interSCIM__AutoCad_WCF_API.MaximizeWindow
+        Call New AcadWCFController().MaximizeWindow()
     End Sub
     Public Sub TerminateACAD() Implements interSCIM__AutoCad_WCF_API.TerminateACAD
 
