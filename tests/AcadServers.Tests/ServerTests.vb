@@ -1,3 +1,4 @@
+Imports System.IO
 Imports drareDex
 Imports ServiceWire.NamedPipes
 Imports scWCFCommonIntf
@@ -58,6 +59,20 @@ Public Class ServerTests
             Assert.True(acad.Exited(10000))
             scim.StopTransmittingAsync(True)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SolidCIM_StartSCIM_SavesTheDrawingUnderTheGivenNameAndRunsScim()
+        Dim saved = Path.Combine(Path.GetTempPath(), "AcadServers.Tests", "job-" & Guid.NewGuid().ToString("N") & ".dwg")
+        Using acad As New AcadProcess("BOX 0,0,0 24,30,0.75", "PRELOADSCIM")
+            Dim scim = ConnectSolidCIM(acad)
+            Assert.True(scim.StartSCIM(saved))
+            Assert.True(Wait.Until(Function() acad.Output.Contains("Command: scim"), 20000), acad.Output)
+            Assert.True(File.Exists(saved), acad.Output)
+            Assert.DoesNotContain("Unknown command """ & saved.ToUpperInvariant(), acad.Output)
+            scim.StopTransmittingAsync(True)
+        End Using
+        File.Delete(saved)
     End Sub
 
     <Fact>
