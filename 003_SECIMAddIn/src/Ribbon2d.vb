@@ -175,19 +175,18 @@ Class Ribbon2d
             For i = 0 To UBound(viarray)
                 stepfilename = stepfilename.Replace(viarray(i), "")
             Next
-            ' The job folder is deleted and recreated, so each run starts empty. "Bracket." and
-            ' "Bracket" both appear in job folder paths. Windows path handling drops the trailing
-            ' dot, so they name the same folder.
-            If Not Directory.Exists(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\") Then
-                Directory.CreateDirectory(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\")
+            ' The job folder is deleted and recreated, so each run starts empty. Every job folder path
+            ' is the STEP name without ".stp" ("Bracket"), so all files of the job go to one folder.
+            If Not Directory.Exists(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\") Then
+                Directory.CreateDirectory(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\")
             Else
-                Dim di As New IO.DirectoryInfo(DefaultDirectory & "\" & stepfilename1.Replace("stp", ""))
+                Dim di As New IO.DirectoryInfo(DefaultDirectory & "\" & stepfilename1.Replace(".stp", ""))
                 di.Delete(True)
-                Directory.CreateDirectory(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\")
+                Directory.CreateDirectory(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\")
             End If
             Try
-                If My.Computer.FileSystem.FileExists(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1.Replace("stp", "iscc")) Then
-                    My.Computer.FileSystem.DeleteFile(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1.Replace("stp", "iscc"))
+                If My.Computer.FileSystem.FileExists(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace("stp", "iscc")) Then
+                    My.Computer.FileSystem.DeleteFile(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace("stp", "iscc"))
                 End If
             Catch exx As Exception
 
@@ -282,10 +281,10 @@ Class Ribbon2d
                                     System.IO.File.Delete(StepFileName2)
                                 End If
                                 modelsIndex.SaveAsFlatDXFEx(StepFileName2, lateralFaceIndex, lateralEdgeIndex, lateralVertexIndex, True)
-                                If System.IO.File.Exists(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1) Then
-                                    System.IO.File.Delete(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1)
+                                If System.IO.File.Exists(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1) Then
+                                    System.IO.File.Delete(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
                                 End If
-                                ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1)
+                                ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
                                 modelIndex = modelsIndex.Item(1)
                             End If
                             modelIndex = modelsIndex.Item(1)
@@ -318,9 +317,9 @@ Class Ribbon2d
             Try
                 If Not DalvoRixSS Then
                     If (ObjSEDocument.type = 1 Or 4) Then
-                        ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1)
+                        ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
                     Else
-                        objAsm.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace("stp", "") & "\" & stepfilename1)
+                        objAsm.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
                     End If
                 End If
             Catch ex As Exception

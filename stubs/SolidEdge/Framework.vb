@@ -30,6 +30,11 @@ Namespace SolidEdgeFramework
     ''' <summary>The running Solid Edge: its version, its open documents and the active one.</summary>
     Public Class Application
         Public Property Version As String = "226.00.00.00"
+        ''' <summary>An install holds the STEP translator's settings (as installed) under its program folder, at the path the add-in reads.</summary>
+        Public Sub New()
+            Dim ini = "C:\Program Files\Siemens\Solid Edge 20" & Version.Substring(1, 2) & "\Preferences\Translators\STEP.ini"
+            If Not File.Exists(ini) Then File.WriteAllText(ini, String.Join(vbCrLf, {"[STEP]", "Export Displayed Parts=Off", "Export Application Protocol=ap214", "Export Units=Millimeters", "Enable Logging=On", ""}))
+        End Sub
         Public Property DisplayAlerts As Boolean = True
         Public ReadOnly Property Documents As New Documents(Me)
         Public Property MRUSuspended As Boolean
@@ -55,11 +60,48 @@ Namespace SolidEdgeFramework
             _app.ActiveDocument = doc
             Return doc
         End Function
+        ''' <summary>Makes the open document of that path active, else reads the document file (see SolidEdgeDocument.Save) and adds it.</summary>
         Public Function Open(path As String) As Object
             For Each d In _docs
                 If String.Equals(d.FullName, path, StringComparison.OrdinalIgnoreCase) Then _app.ActiveDocument = d : Return d
             Next
-            Throw New FileNotFoundException("No such document is open in this session", path)
+            If Not File.Exists(path) Then Throw New FileNotFoundException("No such document", path)
+            Return Add(Read(path))
+        End Function
+
+        ''' <summary>
+        ''' A document file: TYPE n, then PROPERTY set|name|value, BODY name x y z dx dy dz and, in an assembly,
+        ''' OCCURRENCE file ox oy oz lines (the part's file beside the assembly or a full path).
+        ''' </summary>
+        Private Function Read(fileName As String) As SolidEdgeDocument
+            Dim doc As SolidEdgeDocument = Nothing
+            For Each line In File.ReadAllLines(fileName)
+                Dim key = line.Split(" "c)(0)
+                Dim rest = line.Substring(Math.Min(line.Length, key.Length + 1))
+                Dim f = rest.Split(" "c)
+                Select Case key
+                    Case "TYPE"
+                        Select Case CInt(rest)
+                            Case 3 : doc = New SolidEdgeAssembly.AssemblyDocument(fileName)
+                            Case 4 : doc = New SolidEdgePart.SheetMetalDocument(fileName, "")
+                            Case Else : doc = New SolidEdgePart.PartDocument(fileName, "")
+                        End Select
+                    Case "PROPERTY"
+                        Dim p = rest.Split("|"c)
+                        Dim ps = doc.Properties(p(0))
+                        Dim known = ps.Cast(Of [Property]).FirstOrDefault(Function(x) String.Equals(x.Name, p(1), StringComparison.OrdinalIgnoreCase))
+                        If known IsNot Nothing Then known.Value = p(2) Else ps.Add(p(1), p(2))
+                    Case "BODY"
+                        Dim v = f.Skip(f.Length - 6).Select(Function(t) Double.Parse(t, Globalization.CultureInfo.InvariantCulture)).ToArray
+                        doc.AddBody(String.Join(" ", f.Take(f.Length - 6)), v(0), v(1), v(2), v(3), v(4), v(5))
+                    Case "OCCURRENCE"
+                        Dim v = f.Skip(f.Length - 3).Select(Function(t) Double.Parse(t, Globalization.CultureInfo.InvariantCulture)).ToArray
+                        Dim partFile = Path.Combine(Path.GetDirectoryName(fileName), String.Join(" ", f.Take(f.Length - 3)))
+                        Dim part = If(_docs.FirstOrDefault(Function(d) String.Equals(d.FullName, partFile, StringComparison.OrdinalIgnoreCase)), Read(partFile))
+                        CType(doc, SolidEdgeAssembly.AssemblyDocument).AddOccurrence(part, v(0), v(1), v(2))
+                End Select
+            Next
+            Return doc
         End Function
         Public ReadOnly Property Count As Integer
             Get
@@ -140,6 +182,9 @@ Namespace SolidEdgeFramework
             For Each b In Bodies
                 sb.AppendLine("BODY " & b.ToString)
             Next
+            For Each o As SolidEdgeAssembly.Occurrence In If(TryCast(Me, SolidEdgeAssembly.AssemblyDocument)?.Occurrences, New SolidEdgeAssembly.Occurrences)
+                sb.AppendLine("OCCURRENCE " & String.Join(" ", {CType(o.OccurrenceDocument, SolidEdgeDocument).FullName, Body.F(o.OX), Body.F(o.OY), Body.F(o.OZ)}))
+            Next
             Dim dir = Path.GetDirectoryName(FullName)
             If dir <> "" AndAlso Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
             File.WriteAllText(FullName, sb.ToString)
@@ -180,35 +225,12 @@ Namespace SolidEdgeFramework
         End Function
     End Class
 
-    ''' <summary>
-    ''' Writes a plain ISO-10303-21 file: each displayed body becomes an axis placement and a BLOCK of
-    ''' its size, named by a MANIFOLD_SOLID_BREP entity in the order of the bodies.
-    ''' </summary>
+    ''' <summary>The STEP translator: each displayed body a BLOCK at its placement, in inches, in the stand-ins' plain form (stubs/PlainStep).</summary>
     Public Module StepTranslator
         Public Sub Write(fileName As String, doc As SolidEdgeDocument)
-            Dim sb As New StringBuilder
-            sb.AppendLine("ISO-10303-21;")
-            sb.AppendLine("HEADER;")
-            sb.AppendLine("FILE_DESCRIPTION(('STEP AP203'),'2;1');")
-            sb.AppendLine("FILE_NAME('" & Path.GetFileName(fileName.Replace("\", "/")) & "','" & Date.Now.ToString("yyyy-MM-ddTHH:mm:ss") & "',(''),(''),'','','');")
-            sb.AppendLine("FILE_SCHEMA(('CONFIG_CONTROL_DESIGN'));")
-            sb.AppendLine("ENDSEC;")
-            sb.AppendLine("DATA;")
-            Dim n = 1
-            For Each b In doc.DisplayedBodies()
-                sb.AppendLine(String.Format("#{0}=CARTESIAN_POINT('',({1},{2},{3}));", n, Body.F(b.X), Body.F(b.Y), Body.F(b.Z)))
-                sb.AppendLine(String.Format("#{0}=DIRECTION('',(0.,0.,1.));", n + 1))
-                sb.AppendLine(String.Format("#{0}=DIRECTION('',(1.,0.,0.));", n + 2))
-                sb.AppendLine(String.Format("#{0}=AXIS2_PLACEMENT_3D('',#{1},#{2},#{3});", n + 3, n, n + 1, n + 2))
-                sb.AppendLine(String.Format("#{0}=BLOCK('{1}',#{2},{3},{4},{5});", n + 4, b.Name, n + 3, Body.F(b.DX), Body.F(b.DY), Body.F(b.DZ)))
-                sb.AppendLine(String.Format("#{0}=MANIFOLD_SOLID_BREP('{1}',#{2});", n + 5, b.Name, n + 4))
-                n += 6
-            Next
-            sb.AppendLine("ENDSEC;")
-            sb.AppendLine("END-ISO-10303-21;")
             Dim dir = Path.GetDirectoryName(fileName)
             If dir <> "" AndAlso Not Directory.Exists(dir) Then Directory.CreateDirectory(dir)
-            File.WriteAllText(fileName, sb.ToString)
+            PlainStep.Write(fileName, True, doc.DisplayedBodies().Select(Function(b) New PlainStep.Block With {.Name = b.Name, .X = b.X, .Y = b.Y, .Z = b.Z, .DX = b.DX, .DY = b.DY, .DZ = b.DZ}))
         End Sub
     End Module
 

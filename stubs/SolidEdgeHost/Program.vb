@@ -1,6 +1,8 @@
-' Start example for the Solid Edge stand-in: opens a small cabinet assembly made by code, loads the
-' add-in named on the command line through its entry class, and presses the button given.
-' Usage: SolidEdgeHost.exe <button label or command id> [add-in dll]
+' Start example for the Solid Edge stand-in: opens the model named on the command line (the stand-in's own
+' document file, see Documents.Open) or else a small cabinet assembly made by code, loads the add-in through its entry
+' class and presses the button given. Message boxes and file dialogs are put on the console and answered from its
+' input, as acad.exe does; the UI thread runs until the add-in's windows (its progress dialog) are closed.
+' Usage: SolidEdgeHost.exe <button label or command id> [model.asm|.par|.psm] [add-in dll]
 Imports System.Reflection
 Imports SolidEdgeCommunity.AddIn
 Imports SolidEdgeFramework
@@ -11,12 +13,21 @@ Module Program
 
     Function Main(args As String()) As Integer
         If args.Length < 1 Then
-            Console.WriteLine("Usage: SolidEdgeHost.exe <button label or command id> [add-in dll]")
+            Console.WriteLine("Usage: SolidEdgeHost.exe <button label or command id> [model.asm|.par|.psm] [add-in dll]")
             Return 2
         End If
-        Dim addInPath = If(args.Length > 1, args(1), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SECIMAddIn.dll"))
+        Dim addInPath = If(args.Skip(1).FirstOrDefault(Function(a) a.EndsWith(".dll", StringComparison.OrdinalIgnoreCase)), IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SECIMAddIn.dll"))
+        Dim model = args.Skip(1).FirstOrDefault(Function(a) Not a.EndsWith(".dll", StringComparison.OrdinalIgnoreCase))
+        CommandLine.EchoInput = Console.IsInputRedirected
+        MessageBoxes.Install()
+        FileDialogs.Install()
         Dim app As New SolidEdgeFramework.Application
-        app.Documents.Add(SampleCabinet(IO.Path.Combine(Environment.CurrentDirectory, "Cabinet.asm")))
+        If model IsNot Nothing Then
+            app.Documents.Open(IO.Path.GetFullPath(model))
+        Else
+            app.Documents.Add(SampleCabinet(IO.Path.Combine(Environment.CurrentDirectory, "Cabinet.asm")))
+        End If
+        Console.WriteLine("active document: " & CType(app.ActiveDocument, SolidEdgeDocument).FullName)
 
         Dim entry = Assembly.LoadFrom(addInPath).GetTypes().First(Function(t) GetType(SolidEdgeAddIn).IsAssignableFrom(t) AndAlso Not t.IsAbstract)
         Dim controller As New RibbonController
@@ -31,6 +42,11 @@ Module Program
             Console.WriteLine("no such button: " & args(0))
             Return 1
         End If
+        ' the add-in's work goes on (a BackgroundWorker invoking onto this thread) while its windows are open
+        Do While System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Any(Function(f) f.Visible)
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
         Return 0
     End Function
 
