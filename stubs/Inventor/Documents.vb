@@ -109,8 +109,9 @@ Namespace Inventor
         End Sub
 
         ''' <summary>
-        ''' Writes the document as plain text: a header line, then one SOLID line per visible body (name and
-        ''' range box in centimetres), parts of an assembly included. A plain save also names the document.
+        ''' Writes the document as plain text: a header line, its units, material, iProperties and occurrences (their
+        ''' files), then one SOLID line per visible body (name and range box in centimetres), parts of an assembly
+        ''' included. A plain save also names the document. The start example (stubs/InventorHost) reads it back.
         ''' </summary>
         Public Sub SaveAs(fileName As String, saveCopyAs As Boolean)
             If fileName.EndsWith(".dwg", StringComparison.OrdinalIgnoreCase) Then
@@ -119,6 +120,16 @@ Namespace Inventor
             End If
             Using writer As New StreamWriter(fileName)
                 writer.WriteLine("Inventor stand-in document " & Path.GetFileName(If(FullFileName = "", fileName, FullFileName)))
+                writer.WriteLine("UNITS " & UnitsOfMeasure.LengthUnits.ToString())
+                If TypeOf Me Is PartDocument Then writer.WriteLine("MATERIAL " & CType(Me, PartDocument).ComponentDefinition.Material.Name)
+                For Each ps As PropertySet In PropertySets
+                    For Each p As [Property] In ps
+                        If CStr(p.Value) <> "" Then writer.WriteLine("PROPERTY " & ps.Name & "|" & p.Name & "|" & CStr(p.Value))
+                    Next
+                Next
+                For Each occ As ComponentOccurrence In If(TryCast(Me, AssemblyDocument)?.ComponentDefinition.Occurrences, New ComponentOccurrences)
+                    writer.WriteLine("OCCURRENCE " & occ.ReferencedDocumentDescriptor.ReferencedDocument.FullFileName)
+                Next
                 For Each line In SolidLines()
                     writer.WriteLine(line)
                 Next

@@ -1,22 +1,33 @@
-' Start example for the SolidWorks stand-in: makes a small cabinet (saved parts and assembly under ./SolidWorksSample),
-' loads the add-in with ConnectToSW and presses the toolbar command given.
-' Usage: sldworks.exe <command name> [assembly|part|unsaved]
+' Start example for the SolidWorks stand-in: opens the part named on the command line (the stand-in's own part file,
+' see PartDocClass.WriteFile) or else makes a small cabinet (saved parts and assembly under ./SolidWorksSample), loads
+' the add-in with ConnectToSW and presses the toolbar command given. Message boxes and file dialogs are put on the
+' console and answered from its input, as acad.exe does; the UI thread runs until the add-in's windows are closed.
+' Usage: sldworks.exe <command name> [assembly|part|unsaved|model.sldprt]
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
 
 Module Program
 
     Function Main(args As String()) As Integer
         If args.Length < 1 Then
-            Console.WriteLine("Usage: sldworks.exe <command name> [assembly|part|unsaved]")
+            Console.WriteLine("Usage: sldworks.exe <command name> [assembly|part|unsaved|model.sldprt]")
             Return 2
         End If
+        CommandLine.EchoInput = Console.IsInputRedirected
+        MessageBoxes.Install()
+        FileDialogs.Install()
         Dim app As New SldWorks()
         Dim dir = IO.Path.Combine(Environment.CurrentDirectory, "SolidWorksSample")
-        IO.Directory.CreateDirectory(dir)
+        Dim e As Integer, w As Integer
         Select Case If(args.Length > 1, args(1).ToLowerInvariant(), "assembly")
-            Case "part" : SamplePart(app, IO.Path.Combine(dir, "Side.sldprt"), "Maple 3/4", {"Side"})
+            Case "part" : IO.Directory.CreateDirectory(dir) : SamplePart(app, IO.Path.Combine(dir, "Side.sldprt"), "Maple 3/4", {"Side"})
             Case "unsaved" : app.NewPart()
-            Case Else : SampleCabinet(app, dir)
+            Case "assembly" : IO.Directory.CreateDirectory(dir) : SampleCabinet(app, dir)
+            Case Else
+                If app.OpenDoc6(IO.Path.GetFullPath(args(1)), swDocumentTypes_e.swDocPART, 0, "", e, w) Is Nothing Then
+                    Console.WriteLine("cannot open " & args(1) & " (error " & e & ")")
+                    Return 1
+                End If
         End Select
         Console.WriteLine("active document: " & app.IActiveDoc2.GetTitle() & " (" & app.IActiveDoc2.GetPathName() & ")")
 
@@ -30,6 +41,11 @@ Module Program
             Console.WriteLine("no such command, or not enabled: " & args(0))
             Return 1
         End If
+        ' the add-in's work goes on while its windows (a progress dialog) are open
+        Do While System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Any(Function(f) f.Visible)
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
         Return 0
     End Function
 
