@@ -1,7 +1,8 @@
 ' Shared by the stand-ins (not part of any vendor's API): the one plain form of STEP file they exchange. The Solid Edge
 ' and SolidWorks stand-ins export their bodies in it and the AutoCAD stand-in's IMPORT reads it (the file is compiled
-' into each). An ISO-10303-21 file whose DATA section holds one length unit (inch or millimetre) and, per body in
-' order, a placement (its lower corner, z and x axes) and a BLOCK solid of its size named after the body.
+' into each). An ISO-10303-21 file, one entity a line, whose DATA section holds one length unit (inch or millimetre);
+' per body in order, a placement (its lower corner, z and x axes), a BLOCK solid of its size and a MANIFOLD_SOLID_BREP
+' naming it after the body; and last one ADVANCED_BREP_SHAPE_REPRESENTATION listing those solids in order.
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
@@ -30,14 +31,18 @@ Friend Module PlainStep
         sb.AppendLine("DATA;")
         sb.AppendLine(If(inches, "#1=(CONVERSION_BASED_UNIT('INCH',$)LENGTH_UNIT()NAMED_UNIT(*));", "#1=(LENGTH_UNIT()NAMED_UNIT(*)SI_UNIT(.MILLI.,.METRE.));"))
         Dim n = 2
+        Dim solids As New List(Of String)
         For Each b In blocks
             sb.AppendLine(String.Format("#{0}=CARTESIAN_POINT('',({1},{2},{3}));", n, F(b.X), F(b.Y), F(b.Z)))
             sb.AppendLine(String.Format("#{0}=DIRECTION('',(0.,0.,1.));", n + 1))
             sb.AppendLine(String.Format("#{0}=DIRECTION('',(1.,0.,0.));", n + 2))
             sb.AppendLine(String.Format("#{0}=AXIS2_PLACEMENT_3D('',#{1},#{2},#{3});", n + 3, n, n + 1, n + 2))
             sb.AppendLine(String.Format("#{0}=BLOCK('{1}',#{2},{3},{4},{5});", n + 4, b.Name.Replace("'", "''"), n + 3, F(b.DX), F(b.DY), F(b.DZ)))
-            n += 5
+            sb.AppendLine(String.Format("#{0}=MANIFOLD_SOLID_BREP('{1}',#{2});", n + 5, b.Name.Replace("'", "''"), n + 4))
+            solids.Add("#" & (n + 5))
+            n += 6
         Next
+        sb.AppendLine(String.Format("#{0}=ADVANCED_BREP_SHAPE_REPRESENTATION('',({1}),#1);", n, String.Join(",", solids)))
         sb.AppendLine("ENDSEC;")
         sb.AppendLine("END-ISO-10303-21;")
         File.WriteAllText(fileName, sb.ToString)
@@ -73,7 +78,7 @@ Friend Module PlainStep
                 Dim v = Function(g As Group) Double.Parse(g.Value, CultureInfo.InvariantCulture)
                 blocks.Add(New Block With {.Name = m.Groups(1).Value.Replace("''", "'"), .X = v(p.Groups(1)), .Y = v(p.Groups(2)), .Z = v(p.Groups(3)),
                                            .DX = v(m.Groups(3)), .DY = v(m.Groups(4)), .DZ = v(m.Groups(5))})
-            ElseIf Not {"CARTESIAN_POINT", "DIRECTION", "AXIS2_PLACEMENT_3D"}.Contains(name) AndAlso Not e.Contains("LENGTH_UNIT(") Then
+            ElseIf Not {"CARTESIAN_POINT", "DIRECTION", "AXIS2_PLACEMENT_3D", "MANIFOLD_SOLID_BREP", "ADVANCED_BREP_SHAPE_REPRESENTATION"}.Contains(name) AndAlso Not e.Contains("LENGTH_UNIT(") Then
                 Return Nothing
             End If
         Next

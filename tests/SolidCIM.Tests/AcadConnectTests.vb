@@ -1,75 +1,108 @@
+Imports System.Windows.Forms
 Imports Microsoft.Win32
 
 ''' <summary>
 ''' Connect past the export: ACADConnector starts AutoCAD by the path the settings name (CurrentAcadPath) and drives it
-''' over the ServiceWire pipe to SCIMCONNECT. Here that path is a script starting the AutoCAD stand-in host through a
-''' copy of mono named acad (so the add-in finds and closes the process "acad"), with the plug-in listed in
-''' acad.autoload beside acad.exe and the drawing of the parts, made at the host's command line first (the host reads
-''' no STEP); the pipe gateway and the flag file are in the work folder.
+''' over the ServiceWire pipe to SCIMCONNECT. Here that path is a script starting the AutoCAD stand-in host, in the work
+''' folder, through a copy of mono named acad (so the add-in finds and closes the process "acad"), with the plug-in
+''' listed in acad.autoload beside acad.exe; the host imports the STEP file the export wrote. The pipe gateway and the
+''' flag file are in the work folder.
 ''' </summary>
 Public Class AcadConnectTests
 
     Private Const SCIM_KEY As String = "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D"
+    Private Shared ReadOnly Names As String() = {"SCIMNamedPipeGateWay", "WCFFlagFileName", "CurrentAcadPath"}
 
     ''' <summary>
-    ''' SCIMCONNECT names each solid after the .iscc's records, saves the drawing and goes into SCIM, which stops at
-    ''' the licence check with USERI3 still 1; the connector waits until AutoCAD is closed, as a user would close it.
+    ''' The ACIM path: SCIMCONNECT names each imported solid after the .iscc's records, saves the drawing and goes into
+    ''' SCIM, which stops at the licence check with USERI3 still 1; TranslateAsync returns once AutoCAD is closed, as a
+    ''' user would close it.
     ''' </summary>
     <Fact>
-    Public Sub ConnectDrivesTheAutoCADHostToSCIMCONNECTOnTheTranslatedPart()
-        Dim names = {"SCIMNamedPipeGateWay", "WCFFlagFileName", "CurrentAcadPath"}
-        Dim kept = names.ToDictionary(Function(n) n, Function(n) Registry.GetValue(SCIM_KEY, n, Nothing))
+    Public Sub AcimConnectDrivesTheAutoCADHostToSCIMCONNECTOnTheTranslatedPart()
         Using fx As New Fixture
+            Dim kept As Dictionary(Of String, Object) = Nothing
+            Dim p = StartAcadSettings(fx, kept)
             Try
-                fx.Settings(True, {}, {})
-                Dim p = fx.Part("Cabinet", "Maple", {"Side", "Top", "Back"}, "Label1=Shelf A")
-                Dim bin = Path.GetDirectoryName(GetType(AcadConnectTests).Assembly.Location)
-                Dim log = Path.Combine(fx.Folder, "acad.log")
-                Dim make = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(bin, "acad.exe") & """") With {
-                    .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True, .WorkingDirectory = fx.Folder})
-                make.StandardInput.Write("BOX 0,0,0 50,600,18" & vbLf & "BOX 100,0,0 150,600,18" & vbLf & "BOX 200,0,0 250,600,18" & vbLf & "SAVEAS parts.dwg" & vbLf & "QUIT" & vbLf)
-                make.StandardInput.Close()
-                make.StandardOutput.ReadToEnd()
-                make.WaitForExit()
-                ' Mono's File.Exists does not map the plug-in's C:\ settings path while its FileStream does: the settings
-                ' folder is made and its Settings.xml is the literal "C:\Users\...\Settings.xml" in the work folder.
-                Dim settings = Directory.CreateDirectory(Path.Combine(fx.Folder, "C:/Users/Public/Documents/BraviNor.Com/Solid-CIM3D")).FullName
-                Process.Start("ln", "-s '" & fx.Folder & "/C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\Settings.xml' '" & settings & "/Settings.xml'").WaitForExit()
-                File.Copy(Process.GetCurrentProcess().MainModule.FileName, Path.Combine(fx.Folder, "acad"))
-                File.WriteAllText(Path.Combine(fx.Folder, "acad.sh"), "#!/bin/sh" & vbLf & "cd '" & fx.Folder & "'" & vbLf & "echo $$ > acad.pid" & vbLf &
-                                  "exec ./acad '" & Path.Combine(bin, "acad.exe") & "' ""$@"" parts.dwg < /dev/null > acad.log 2>&1" & vbLf)
-                Process.Start("chmod", "+x """ & fx.Folder & "/acad"" """ & fx.Folder & "/acad.sh""").WaitForExit()
-                Registry.SetValue(SCIM_KEY, "SCIMNamedPipeGateWay", fx.Folder)
-                Registry.SetValue(SCIM_KEY, "WCFFlagFileName", Path.Combine(fx.Folder, "StartWCFServer.txt"))
-                Registry.SetValue(SCIM_KEY, "CurrentAcadPath", Path.Combine(fx.Folder, "acad.sh"))
-                Registry.SetValue(SCIM_KEY, "SWExportOnly", "0")
-                Flush() ' Mono writes registry changes to disk later; the host reads them at once
-
-                ' The ACIM path: TranslateAsync returns when the connector has finished.
                 Dim connect = Task.Run(Sub() Call New SwModelTranslator().TranslateAsync(fx.App, p, True))
-                ' SCIM stops at the licence check with USERI3 still 1: the connector waits until AutoCAD is closed, as a user would.
-                Threading.SpinWait.SpinUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains("SCIM Lock not found"), 120000)
+                Assert.True(WaitForLog(fx, "SCIM Lock not found"))
                 Assert.False(connect.IsCompleted)
                 KillHost(fx.Folder)
                 Assert.True(connect.Wait(30000), "The connector still waits for AutoCAD.")
-
-                Dim printed = File.ReadAllText(log)
-                Assert.Contains("Command: SCIMCONNECT", printed)
-                Assert.Contains("SCIM Lock not found", printed)
-                Dim dwg = Directory.GetFiles(fx.Folder, "*Cabinet.dwg", SearchOption.AllDirectories).Single()
-                Dim solids = Xml.Linq.XDocument.Load(dwg).Descendants("solid").Select(Function(x) x.Elements("xdata").Select(Function(d) d.@value).ToList())
-                Assert.Equal({"Cabinet-Back", "Cabinet-Side", "Cabinet-Top"}, solids.Select(Function(x) x(x.IndexOf("CREC_NAME") + 1)).OrderBy(Function(n) n))
-                Assert.Equal(3, solids.Where(Function(x) x(x.IndexOf("CREC_LABEL1") + 1) = "Shelf A").Count)
+                AssertNamed(fx)
             Finally
-                KillHost(fx.Folder)
-                Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)
-                    For Each n In names
-                        If kept(n) IsNot Nothing Then k.SetValue(n, kept(n)) Else k.DeleteValue(n, False)
-                    Next
-                End Using
-                Flush()
+                Restore(fx, kept)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' The toolbar path: TranslateAsync shows the progress dialog and returns while the connector drives AutoCAD in the
+    ''' background; once the import is done the dialog is disposed on the UI thread, then SCIMCONNECT runs.
+    ''' </summary>
+    <Fact>
+    Public Sub ToolbarConnectShowsTheProgressDialogUntilTheImportIsDone()
+        Using fx As New Fixture
+            Dim kept As Dictionary(Of String, Object) = Nothing
+            Dim p = StartAcadSettings(fx, kept)
+            Try
+                Call New SwModelTranslator().TranslateAsync(fx.App, p, False)
+                Dim dialog = Application.OpenForms.OfType(Of ProgressDialog)().Single()
+                Assert.True(dialog.Visible)
+                Assert.True(Threading.SpinWait.SpinUntil(Function()
+                                                             Application.DoEvents()
+                                                             Return dialog.IsDisposed
+                                                         End Function, 120000), "The progress dialog stays.")
+                Assert.True(WaitForLog(fx, "SCIM Lock not found"))
+                KillHost(fx.Folder)
+                AssertNamed(fx)
+            Finally
+                Restore(fx, kept)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>A part of three bodies, and AutoCAD's settings pointing at the host started in the work folder.</summary>
+    Private Shared Function StartAcadSettings(fx As Fixture, ByRef kept As Dictionary(Of String, Object)) As PartDocClass
+        fx.Settings(True, {}, {})
+        Dim p = fx.Part("Cabinet", "Maple", {"Side", "Top", "Back"}, "Label1=Shelf A")
+        Dim bin = Path.GetDirectoryName(GetType(AcadConnectTests).Assembly.Location)
+        kept = Names.ToDictionary(Function(n) n, Function(n) Registry.GetValue(SCIM_KEY, n, Nothing))
+        File.Copy(Process.GetCurrentProcess().MainModule.FileName, Path.Combine(fx.Folder, "acad"))
+        File.WriteAllText(Path.Combine(fx.Folder, "acad.sh"), "#!/bin/sh" & vbLf & "echo $$ > acad.pid" & vbLf &
+                          "exec ./acad '" & Path.Combine(bin, "acad.exe") & "' ""$@"" < /dev/null > acad.log 2>&1" & vbLf)
+        Process.Start("chmod", "+x """ & fx.Folder & "/acad"" """ & fx.Folder & "/acad.sh""").WaitForExit()
+        Registry.SetValue(SCIM_KEY, "SCIMNamedPipeGateWay", fx.Folder)
+        Registry.SetValue(SCIM_KEY, "WCFFlagFileName", Path.Combine(fx.Folder, "StartWCFServer.txt"))
+        Registry.SetValue(SCIM_KEY, "CurrentAcadPath", Path.Combine(fx.Folder, "acad.sh"))
+        Registry.SetValue(SCIM_KEY, "SWExportOnly", "0")
+        Flush() ' Mono writes registry changes to disk later; the host reads them at once
+        Return p
+    End Function
+
+    Private Shared Function WaitForLog(fx As Fixture, text As String) As Boolean
+        Dim log = Path.Combine(fx.Folder, "acad.log")
+        Return Threading.SpinWait.SpinUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains(text), 120000)
+    End Function
+
+    ''' <summary>The drawing SCIMCONNECT saved: the three imported solids named after the part's bodies, with its label.</summary>
+    Private Shared Sub AssertNamed(fx As Fixture)
+        Dim printed = File.ReadAllText(Path.Combine(fx.Folder, "acad.log"))
+        Assert.Contains("Command: SCIMCONNECT", printed)
+        Dim dwg = Directory.GetFiles(fx.Folder, "*Cabinet.dwg", SearchOption.AllDirectories).Single()
+        Dim solids = Xml.Linq.XDocument.Load(dwg).Descendants("solid").Select(Function(x) x.Elements("xdata").Select(Function(d) d.@value).ToList())
+        Assert.Equal({"Cabinet-Side", "Cabinet-Top", "Cabinet-Back"}, solids.Select(Function(x) x(x.IndexOf("CREC_NAME") + 1)))
+        Assert.Equal(3, solids.Where(Function(x) x(x.IndexOf("CREC_LABEL1") + 1) = "Shelf A").Count)
+    End Sub
+
+    Private Shared Sub Restore(fx As Fixture, kept As Dictionary(Of String, Object))
+        KillHost(fx.Folder)
+        Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)
+            For Each n In Names
+                If kept(n) IsNot Nothing Then k.SetValue(n, kept(n)) Else k.DeleteValue(n, False)
+            Next
+        End Using
+        Flush()
     End Sub
 
     ''' <summary>Ends the host the script started, by the process id it wrote.</summary>
