@@ -29,15 +29,6 @@ Public Class AcadConnectTests
             Flush() ' Mono writes registry changes to disk later; the host reads them at once
             Try
                 ConnectTests.RunConnectStepsAfterTheGate(w)
-                ' Under MONO_IOMAP the add-in wrote its C:\ files into one C:/ folder, while the plug-in's File.Exists takes
-                ' the literal names: linked as tests/CabinetRecognition.Tests/HostRun.vb links them (the settings file too).
-                Dim dwg = Directory.GetFiles(w.Folder, "Cabinet.dwg", SearchOption.AllDirectories).Single()
-                Dim iscc = Directory.GetFiles(w.Folder, "temp.iscc", SearchOption.AllDirectories).Single()
-                Dim settings = Directory.CreateDirectory(Path.Combine(w.Folder, "C:/Users/Public/Documents/BraviNor.Com/Solid-CIM3D")).FullName
-                For Each link In {(iscc, "C:\zalrelio_work\temp.iscc"), (dwg, "c:\zalrelio_work\Cabinet.dwg"), (dwg, "c:/zalrelio_work/Cabinet.dwg"),
-                                  (w.Folder & "/C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\Settings.xml", settings & "/Settings.xml")}
-                    If Not File.Exists(link.Item2) Then Process.Start("ln", "-s '" & link.Item1 & "' '" & link.Item2 & "'").WaitForExit()
-                Next
                 Dim cmd = w.Command("m_ValnoTiaCmd")
                 cmd.GetType().GetField("frmProgressBar1", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(cmd, Activator.CreateInstance(cmd.GetType().Assembly.GetType("ValnoTia.frmProgressBar")))
                 Dim connect = Task.Run(Sub() Workbench.CallOn(cmd, "RunSCIMinACAD", False))
@@ -50,7 +41,7 @@ Public Class AcadConnectTests
                 Assert.Contains("Command: SCIMCONNECT", printed)
                 Assert.Contains("SCIM Lock not found", printed)
                 ' The drawing inserted from the 3D DWG, saved with each part's name in the XData of its solid.
-                Dim parts = Xml.Linq.XDocument.Load(dwg).Descendants("solid").Select(Function(x) x.Elements("xdata").Where(Function(d) d.@code = "1000").Select(Function(d) d.@value).FirstOrDefault())
+                Dim parts = Xml.Linq.XDocument.Load("c:\zalrelio_work\Cabinet.dwg").Descendants("solid").Select(Function(x) x.Elements("xdata").Where(Function(d) d.@code = "1000").Select(Function(d) d.@value).FirstOrDefault())
                 Assert.Equal({"Bottom", "Front", "Plain", "Side", "Side", "Top"}, parts.OrderBy(Function(n) n))
             Finally
                 Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)

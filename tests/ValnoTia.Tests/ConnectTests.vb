@@ -22,7 +22,7 @@ Public Class ConnectTests
         Using w As New Workbench
             RunConnectStepsAfterTheGate(w)
 
-            Dim iscc = File.ReadAllLines(Path.Combine("C:", "zalrelio_work", "temp.iscc"))
+            Dim iscc = File.ReadAllLines("C:\zalrelio_work\temp.iscc")
             Assert.Equal("Inventor-Solid-CIM 3D Connection file", iscc(0))
             Assert.Equal("c:\zalrelio_work\Cabinet.dwg", iscc(1))
             ' Twelve lines a part: name, stock, grain, material, Label1..Label8. Side stands twice; the drawer's
@@ -35,8 +35,8 @@ Public Class ConnectTests
             Assert.Equal({"Plain", "", "0", "Generic", "", "", "", "", "", "", "", ""}, parts(3))
 
             ' The 3D DWG: the AutoCAD stand-in's drawing file, a solid for each part.
-            Assert.Equal(6, Xml.Linq.XDocument.Load(Path.Combine("c:", "zalrelio_work", "Cabinet.dwg")).Descendants("solid").Count())
-            Dim bom = File.ReadAllLines(Path.Combine("c:", "zalrelio_work", "Cabinet_BOM.xls")).Select(Function(l) l.Split(CChar(vbTab))).ToList()
+            Assert.Equal(6, Xml.Linq.XDocument.Load("c:\zalrelio_work\Cabinet.dwg").Descendants("solid").Count())
+            Dim bom = File.ReadAllLines("c:\zalrelio_work\Cabinet_BOM.xls").Select(Function(l) l.Split(CChar(vbTab))).ToList()
             Assert.Equal({"1", "Side", "2", "MAP-075", ""}, bom(1))
             Assert.Equal(6, bom.Count)
         End Using
@@ -51,7 +51,7 @@ Public Class ConnectTests
 
             Assert.Single(messages)
             Assert.Contains("not compatible with this version of Autodesk Inventor", messages(0))
-            Assert.False(File.Exists(Path.Combine("c:", "zalrelio_work", "Cabinet.dwg")))
+            Assert.False(File.Exists("c:\zalrelio_work\Cabinet.dwg"))
         End Using
     End Sub
 

@@ -6,7 +6,7 @@ Imports Inventor
 ''' <summary>
 ''' Inventor (the stand-in) with the add-in activated as Inventor activates it, and a cabinet assembly active:
 ''' Side twice, Top (with a grain direction sketch), Plain (no iProperties set) and the sub-assembly Drawer
-''' (Front, Bottom). Files go to a fresh folder made the current one, with the add-in's C:\zalrelio_work in it.
+''' (Front, Bottom). Files go to a fresh folder made the current one, where the add-in's C:\ names land as they are.
 ''' </summary>
 Friend NotInheritable Class Workbench
     Implements IDisposable
@@ -18,9 +18,7 @@ Friend NotInheritable Class Workbench
     Private Const Flags As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
 
     Public Sub New()
-        ' The code spells the folder both ways (C: and c:), one folder on Windows.
-        Directory.CreateDirectory(Path.Combine(Folder, "C:", "zalrelio_work"))
-        Directory.CreateDirectory(Path.Combine(Folder, "c:", "zalrelio_work"))
+        Directory.CreateDirectory(Folder)
         System.Environment.CurrentDirectory = Folder
         Server = CType(Activator.CreateInstance(GetType(Command).Assembly.GetTypes().First(
             Function(t) t.GetCustomAttributes(GetType(ProgIdAttribute), False).Cast(Of ProgIdAttribute)().Any(Function(p) p.Value = "ValnoTia.StandardAddInServer"))), ApplicationAddInServer)
