@@ -1,6 +1,7 @@
 ' Stand-in for AutoCAD itself: the host's own commands, made with the stand-in's API as a user would make things at
 ' AutoCAD's command line: BOX, PLINE, CIRCLE, EXTRUDE, SUBTRACT, UNION, MOVE, ROTATE, SCALE, ERASE, LIST, SAVEAS, SAVE,
-' OPEN, NEW, NETLOAD, SCRIPT, SETVAR, -DWGUNITS, -INSERT, VPOINT, ZOOM, IMPORT and QUIT (-PLOT and -EXPORT: PlotCommands).
+' OPEN, NEW, NETLOAD, SCRIPT, SETVAR, -DWGUNITS, -INSERT, VPOINT, ZOOM, IMPORT (STEP files of box solids) and QUIT
+' (-PLOT and -EXPORT: PlotCommands).
 Imports System.Globalization
 Imports System.IO
 Imports Autodesk.AutoCAD.Colors
@@ -399,7 +400,7 @@ Public Module HostCommands
         Dim r = Ed.GetString(New PromptStringOptions(vbLf & "Enter block name or [?]: "))
         If r.Status <> PromptStatus.OK OrElse r.StringResult = "" Then Return
         Dim exploded = r.StringResult.StartsWith("*")
-        Dim f = r.StringResult.TrimStart("*"c)
+        Dim f = FileNamed(r.StringResult.TrimStart("*"c))
         Dim p = Ed.GetPoint(vbLf & "Specify insertion point: ")
         If p.Status <> PromptStatus.OK Then Return
         Dim sc = Ed.GetDouble(New PromptDoubleOptions(vbLf & "Specify scale factor <1>: ") With {.AllowNone = True, .AllowZero = False})
@@ -490,11 +491,41 @@ Public Module HostCommands
     Private Sub Zoom()
         Ed.GetString(vbLf & "Enter an option [All/Center/Dynamic/Extents/Previous/Scale/Window/Object] <real time>: ")
     End Sub
+    ''' <summary>
+    ''' IMPORT of a STEP file in the stand-ins' plain form (stubs/PlainStep): each BLOCK becomes a box solid in model space,
+    ''' in file order, its lengths converted to the drawing's units (INSUNITS). Any other file is refused.
+    ''' </summary>
     Private Sub ImportCmd()
         Dim r = Ed.GetString(New PromptStringOptions(vbLf & "Enter import file name: ") With {.AllowSpaces = True})
         If r.Status <> PromptStatus.OK Then Return
-        CommandLine.WriteLine("Import of " & r.StringResult & " is not possible here: this AutoCAD stand-in reads only its own drawing files.")
+        Dim f = FileNamed(r.StringResult.Trim().Trim(""""c))
+        Dim inches As Boolean
+        Dim blocks = If(File.Exists(f), PlainStep.Read(f, inches), Nothing)
+        If blocks Is Nothing Then
+            CommandLine.WriteLine("Import of " & r.StringResult & " is not possible here: this AutoCAD stand-in reads only its own drawing files and STEP files of box solids (BLOCK).")
+            Return
+        End If
+        Dim metres = {0.0, 0.0254, 0.3048, 1609.344, 0.001, 0.01, 1.0, 1000.0}
+        Dim u = CInt(Doc.Database.Insunits)
+        Dim k = If(u > 0 AndAlso u < metres.Length, If(inches, 0.0254, 0.001) / metres(u), 1.0)
+        For Each b In blocks
+            Dim s = New Solid3d()
+            s.CreateBox(b.DX * k, b.DY * k, b.DZ * k)
+            s.TransformBy(Matrix3d.Displacement(New Vector3d((b.X + b.DX / 2) * k, (b.Y + b.DY / 2) * k, (b.Z + b.DZ / 2) * k)))
+            AddToModel(s)
+        Next
+        CommandLine.WriteLine("Import of " & r.StringResult & ": " & blocks.Count & " solids.")
     End Sub
+
+    ''' <summary>
+    ''' The file a name given at the command line stands for. AutoCAD on Windows takes \ and / alike in a drive path (the
+    ''' add-ins send C:/... for a file they wrote as C:\...); here each form is a name of its own, so a drive path not found
+    ''' as given is looked for in the other form.
+    ''' </summary>
+    Private Function FileNamed(name As String) As String
+        If File.Exists(name) OrElse Not Text.RegularExpressions.Regex.IsMatch(name, "^[A-Za-z]:[\\/]") Then Return name
+        Return If({name.Replace("/", "\"), name.Replace("\", "/")}.FirstOrDefault(Function(n) File.Exists(n)), name)
+    End Function
     Private Sub Quit()
         Autodesk.AutoCAD.ApplicationServices.Application.Quit()
     End Sub

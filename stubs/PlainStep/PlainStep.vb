@@ -1,8 +1,8 @@
 ' Shared by the stand-ins (not part of any vendor's API): the one plain form of STEP file they exchange. The Solid Edge
 ' and SolidWorks stand-ins export their bodies in it and the AutoCAD stand-in's IMPORT reads it (the file is compiled
 ' into each). An ISO-10303-21 file, one entity a line, whose DATA section holds one length unit (inch or millimetre);
-' per body in order, a placement (its lower corner, z and x axes), a BLOCK solid of its size and a MANIFOLD_SOLID_BREP
-' naming it after the body; and last one ADVANCED_BREP_SHAPE_REPRESENTATION listing those solids in order.
+' per body, a placement (its lower corner, z and x axes), a BLOCK solid of its size and a MANIFOLD_SOLID_BREP naming it
+' after the body; and last one ADVANCED_BREP_SHAPE_REPRESENTATION listing those solids in body order.
 Imports System.Globalization
 Imports System.IO
 Imports System.Text
@@ -20,7 +20,11 @@ Friend Module PlainStep
         Return v.ToString("0.0#####", CultureInfo.InvariantCulture)
     End Function
 
-    Friend Sub Write(fileName As String, inches As Boolean, blocks As IEnumerable(Of Block))
+    ''' <summary>
+    ''' Writes the blocks (in body order, as the shape representation lists them); lastFirst writes their entities from
+    ''' the last body to the first, as a writer may order its entities its own way.
+    ''' </summary>
+    Friend Sub Write(fileName As String, inches As Boolean, blocks As IEnumerable(Of Block), Optional lastFirst As Boolean = False)
         Dim sb As New StringBuilder
         sb.AppendLine("ISO-10303-21;")
         sb.AppendLine("HEADER;")
@@ -31,16 +35,22 @@ Friend Module PlainStep
         sb.AppendLine("DATA;")
         sb.AppendLine(If(inches, "#1=(CONVERSION_BASED_UNIT('INCH',$)LENGTH_UNIT()NAMED_UNIT(*));", "#1=(LENGTH_UNIT()NAMED_UNIT(*)SI_UNIT(.MILLI.,.METRE.));"))
         Dim n = 2
+        Dim bodies As New List(Of String)
         Dim solids As New List(Of String)
         For Each b In blocks
-            sb.AppendLine(String.Format("#{0}=CARTESIAN_POINT('',({1},{2},{3}));", n, F(b.X), F(b.Y), F(b.Z)))
-            sb.AppendLine(String.Format("#{0}=DIRECTION('',(0.,0.,1.));", n + 1))
-            sb.AppendLine(String.Format("#{0}=DIRECTION('',(1.,0.,0.));", n + 2))
-            sb.AppendLine(String.Format("#{0}=AXIS2_PLACEMENT_3D('',#{1},#{2},#{3});", n + 3, n, n + 1, n + 2))
-            sb.AppendLine(String.Format("#{0}=BLOCK('{1}',#{2},{3},{4},{5});", n + 4, b.Name.Replace("'", "''"), n + 3, F(b.DX), F(b.DY), F(b.DZ)))
-            sb.AppendLine(String.Format("#{0}=MANIFOLD_SOLID_BREP('{1}',#{2});", n + 5, b.Name.Replace("'", "''"), n + 4))
+            bodies.Add(String.Join(vbCrLf, {
+                String.Format("#{0}=CARTESIAN_POINT('',({1},{2},{3}));", n, F(b.X), F(b.Y), F(b.Z)),
+                String.Format("#{0}=DIRECTION('',(0.,0.,1.));", n + 1),
+                String.Format("#{0}=DIRECTION('',(1.,0.,0.));", n + 2),
+                String.Format("#{0}=AXIS2_PLACEMENT_3D('',#{1},#{2},#{3});", n + 3, n, n + 1, n + 2),
+                String.Format("#{0}=BLOCK('{1}',#{2},{3},{4},{5});", n + 4, b.Name.Replace("'", "''"), n + 3, F(b.DX), F(b.DY), F(b.DZ)),
+                String.Format("#{0}=MANIFOLD_SOLID_BREP('{1}',#{2});", n + 5, b.Name.Replace("'", "''"), n + 4)}))
             solids.Add("#" & (n + 5))
             n += 6
+        Next
+        If lastFirst Then bodies.Reverse()
+        For Each body In bodies
+            sb.AppendLine(body)
         Next
         sb.AppendLine(String.Format("#{0}=ADVANCED_BREP_SHAPE_REPRESENTATION('',({1}),#1);", n, String.Join(",", solids)))
         sb.AppendLine("ENDSEC;")

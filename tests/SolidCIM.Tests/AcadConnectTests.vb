@@ -85,12 +85,16 @@ Public Class AcadConnectTests
         Return Threading.SpinWait.SpinUntil(Function() File.Exists(log) AndAlso File.ReadAllText(log).Contains(text), 120000)
     End Function
 
-    ''' <summary>The drawing SCIMCONNECT saved: the three imported solids named after the part's bodies, with its label.</summary>
+    ''' <summary>
+    ''' The drawing SCIMCONNECT saved: the three imported solids, each named after the body at its place (0.1 m apart
+    ''' along x), with the part's label.
+    ''' </summary>
     Private Shared Sub AssertNamed(fx As Fixture)
         Dim printed = File.ReadAllText(Path.Combine(fx.Folder, "acad.log"))
         Assert.Contains("Command: SCIMCONNECT", printed)
-        Dim dwg = Directory.GetFiles(fx.Folder, "*Cabinet.dwg", SearchOption.AllDirectories).Single()
-        Dim solids = Xml.Linq.XDocument.Load(dwg).Descendants("solid").Select(Function(x) x.Elements("xdata").Select(Function(d) d.@value).ToList())
+        Dim solids = Xml.Linq.XDocument.Load(File.OpenRead(Directory.GetFiles(fx.Folder, "*Cabinet.dwg").Single())).Descendants("solid").
+            OrderBy(Function(x) Double.Parse(x.Element("lump").@frame.Split(" "c)(3), Globalization.CultureInfo.InvariantCulture)).
+            Select(Function(x) x.Elements("xdata").Select(Function(d) d.@value).ToList()).ToList()
         Assert.Equal({"Cabinet-Side", "Cabinet-Top", "Cabinet-Back"}, solids.Select(Function(x) x(x.IndexOf("CREC_NAME") + 1)))
         Assert.Equal(3, solids.Where(Function(x) x(x.IndexOf("CREC_LABEL1") + 1) = "Shelf A").Count)
     End Sub
