@@ -50,8 +50,6 @@ Public Class CommandTests
     <Fact>
     Public Sub ConnectOnADocumentWithNoPartsWritesOnlyTheHeader()
         Dim dir = TempDir()
-        Dim work = Path.Combine(dir, "C:", "zalrelio_work")
-        Directory.CreateDirectory(work)
         Dim doc As New Document("Empty Model")
         doc.Add(New Material With {.Name = "Maple 3/4"})
         Dim keep = Environment.CurrentDirectory
@@ -61,10 +59,10 @@ Public Class CommandTests
         Finally
             Environment.CurrentDirectory = keep
         End Try
-        Dim lines = File.ReadAllLines(Path.Combine(work, "temp.iscc"))
+        Dim lines = File.ReadAllLines(Path.Combine(dir, "C:\zalrelio_work\temp.iscc"))
         Assert.Equal(3, lines.Length)
         Assert.Equal("C:\zalrelio_work\Empty Model.dwg", lines(1))
-        Assert.Empty(Directory.GetFiles(work, "*.dwg"))
+        Assert.Empty(Directory.GetFiles(dir, "*.dwg"))
     End Sub
 
     ''' <summary>
@@ -75,7 +73,6 @@ Public Class CommandTests
     <Fact>
     Public Sub ConnectExportsThePartsAndDrivesAutoCADToSCIMConnectOnTheDrawing()
         Dim dir = TempDir()
-        Dim work = Path.Combine(dir, "C:", "zalrelio_work")
         Dim doc As New Document("Cabinet")
         Dim maple = doc.Add(New Material With {.Name = "Maple 3/4"})
         Dim air = doc.Add(New Material With {.Name = "Air"})
@@ -85,8 +82,6 @@ Public Class CommandTests
         doc.Add(New Part With {.Name = "Part", .MaterialId = air.Id, .X = 0.0625, .DX = 2.875, .DY = 1.8, .DZ = 0.01})
         Dim keep = Environment.CurrentDirectory
         Using acad As New AcadHost(dir)
-            acad.LinkLiteral("C:\zalrelio_work\temp.iscc")
-            acad.LinkLiteral("C:\zalrelio_work\Cabinet.dwg")
             acad.FinishAfterLicenceCheck()
             ' SCIMCONNECT takes the file only if its unpadded minute stamp is within 1 of its own: not across a minute :09 or :59
             If Date.Now.Second > 50 Then Threading.Thread.Sleep((61 - Date.Now.Second) * 1000)
@@ -98,10 +93,10 @@ Public Class CommandTests
             End Try
             Assert.Contains("SCIM Lock not found", acad.Output)
         End Using
-        Dim lines = File.ReadAllLines(Path.Combine(work, "temp.iscc"))
+        Dim lines = File.ReadAllLines(Path.Combine(dir, "C:\zalrelio_work\temp.iscc"))
         Assert.Equal({"Left Side", "Right Side", "Part_1"}, {lines(3), lines(15), lines(27)})
         ' The drawing SCIMCONNECT saved: the three solids, each named from the file.
-        Dim names = AcadHost.XDataOfSolids(Path.Combine(work, "Cabinet.dwg"), "CREC_NAME")
+        Dim names = AcadHost.XDataOfSolids(Path.Combine(dir, "C:\zalrelio_work\Cabinet.dwg"), "CREC_NAME")
         names.Sort()
         Assert.Equal({"Left Side", "Part_1", "Right Side"}, names.ToArray)
     End Sub

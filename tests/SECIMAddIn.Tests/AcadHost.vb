@@ -7,9 +7,10 @@ Imports Acad = Autodesk.AutoCAD.DatabaseServices
 
 ''' <summary>
 ''' Points the add-ins' AutoCAD settings at the AutoCAD stand-in host for one test: CurrentAcadPath names
-''' a script in the test's folder that starts acad.exe with the plug-in (first input from acad.in, output
-''' to acad.log, process id to acad.pid); the pipe gateway is that folder (a ServiceWire pipe name on Mono
-''' must be an absolute path) and the flag file lies in it. Dispose ends the host and puts the settings back.
+''' a script in the test's folder that starts acad.exe with the plug-in there (first input from acad.in, output
+''' to acad.log, process id to acad.pid), where the add-in works too, so the C:\ names both use are the same
+''' files; the pipe gateway is that folder (a ServiceWire pipe name on Mono must be an absolute path) and the
+''' flag file lies in it. Dispose ends the host and puts the settings back.
 ''' </summary>
 Friend Class AcadHost
     Implements IDisposable
@@ -26,10 +27,6 @@ Friend Class AcadHost
             _kept(n) = Registry.GetValue(SCIM_KEY, n, Nothing)
         Next
         Dim bin = Path.GetDirectoryName(GetType(AcadHost).Assembly.Location)
-        ' The plug-in's fixed C:\ paths under MONO_IOMAP: FileStream maps them into this folder while
-        ' File.Exists does not, so each file it checks is its literal name, linked to the mapped one.
-        LinkLiteral("C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\Settings.xml", True)
-        Directory.CreateDirectory(Path.Combine(dir, "C:", "zalrelio_work"))
         File.WriteAllLines(Path.Combine(dir, "acad.in"), startInput)
         Dim script = Path.Combine(dir, "acad.sh")
         File.WriteAllText(script, "#!/bin/sh" & vbLf & "cd '" & dir & "'" & vbLf & "echo $$ > acad.pid" & vbLf &
@@ -42,14 +39,6 @@ Friend Class AcadHost
         Using k = Registry.CurrentUser.OpenSubKey(SCIM_KEY.Substring("HKEY_CURRENT_USER\".Length), True)
             k.Flush()
         End Using
-    End Sub
-
-    ''' <summary>Links the literal name of a C:\ path in the host's folder and the name MONO_IOMAP maps it to (the settings file: the other way round).</summary>
-    Public Sub LinkLiteral(windowsPath As String, Optional literalIsTheFile As Boolean = False)
-        Dim mapped = Path.Combine(_dir, windowsPath.Replace("\", "/"))
-        Dim literal = Path.Combine(_dir, windowsPath)
-        Directory.CreateDirectory(Path.GetDirectoryName(mapped))
-        Process.Start("ln", "-s """ & If(literalIsTheFile, literal & """ """ & mapped, mapped & """ """ & literal) & """").WaitForExit()
     End Sub
 
     ''' <summary>The XData string the solids of a saved drawing carry for an application, in drawing order.</summary>

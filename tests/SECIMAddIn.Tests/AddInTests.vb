@@ -160,9 +160,8 @@ Public Class AddInTests
 
     ''' <summary>
     ''' Behind the gate: ACADConnector starts the AutoCAD host by the settings' path and drives it over the
-    ''' pipe. The host can't read the STEP file, so it starts with the cabinet's bodies as boxes, as the
-    ''' import would give them; SCIMCONNECT names them from the .iscc the export wrote, then SCIM stops at
-    ''' the licence check.
+    ''' pipe; the host imports the STEP file and SCIMCONNECT names its solids from the .iscc the export
+    ''' wrote, then SCIM stops at the licence check.
     ''' </summary>
     <Fact>
     Public Sub ACADConnectorStartsAutoCADWhoseSCIMConnectReadsTheIscc()
@@ -183,7 +182,7 @@ Public Class AddInTests
         Invoke(ribbon, "GetPartInfo", asm, Path.Combine(dir, "Cabinet.iscc"), False)
         asm.SaveAs(stp)
         Dim keep = Environment.CurrentDirectory
-        Using acad As New AcadHost(dir, "BOX 0,0,0 0.75,23.25,30", "BOX 35.25,0,0 36,23.25,30", "BOX 0.75,0,29.25 35.25,23.25,30", "BOX 0.75,23.25,0 35.25,23.5,30")
+        Using acad As New AcadHost(dir)
             acad.FinishAfterLicenceCheck()
             Environment.CurrentDirectory = dir
             Try
@@ -193,11 +192,11 @@ Public Class AddInTests
             End Try
             Assert.Contains("SCIM Lock not found", acad.Output)
         End Using
-        ' The drawing SCIMCONNECT saved under the .iscc's name: each box named, with its label.
-        Dim dwg = Path.Combine(dir, "C:", "zalrelio_work", "Cabinet.dwg")
+        ' The drawing SCIMCONNECT saved under the .iscc's name: the imported solids, in the STEP file's order,
+        ' each named after its body, with its label.
+        Dim dwg = Path.Combine(dir, "C:\zalrelio_work\Cabinet.dwg")
         Dim named = AcadHost.XDataOfSolids(dwg, "CREC_NAME").Zip(AcadHost.XDataOfSolids(dwg, "CREC_LABEL1"), Function(n, l) n & "|" & l).ToList
-        named.Sort()
-        Assert.Equal({"Back|", "Side|Left/Right", "Side|Left/Right", "Top|"}, named.ToArray)
+        Assert.Equal({"Side|Left/Right", "Side|Left/Right", "Top|", "Back|"}, named.ToArray)
     End Sub
 
 End Class

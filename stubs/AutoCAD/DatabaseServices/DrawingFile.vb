@@ -139,7 +139,10 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If Not IO.File.Exists(fileName) Then Throw New Runtime.Exception(Runtime.ErrorStatus.FileNotFound, fileName)
             Dim root As XElement
             Try
-                root = XElement.Load(fileName)
+                ' read through a stream: a file name taken as a URI would have its \ turned into /
+                Using s = IO.File.OpenRead(fileName)
+                    root = XElement.Load(s)
+                End Using
             Catch ex As Xml.XmlException
                 Throw New Runtime.Exception(Runtime.ErrorStatus.InvalidDwgVersion, "Not a drawing of this stand-in: " & fileName)
             End Try
