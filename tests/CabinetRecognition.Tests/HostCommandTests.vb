@@ -138,7 +138,7 @@ Public Class HostCommandTests
         Dim dir = HostRun.NewFolder()
         HostRun.Run(dir, TwoPanels, "CIRCLE 6,6,0 0.25", "EXTRUDE L", "", "0.75", "SUBTRACT", "1,1,0.3", "", "L", "", "SCFC ALL", "")
 
-        Dim csv = Directory.GetFiles(HostRun.InZalrelioWork(dir, Path.Combine("SCIM", "FeatureCheck")), "Drawing1_*.csv").OrderBy(Function(f) f).Select(Function(f) File.ReadAllLines(f)).ToList()
+        Dim csv = Directory.GetFiles(dir, "*.csv").Where(Function(f) f.StartsWith(HostRun.InZalrelioWork(dir, "SCIM\FeatureCheck\Drawing1_"))).OrderBy(Function(f) f).Select(Function(f) File.ReadAllLines(f)).ToList()
         Assert.Equal(2, csv.Count)
         Dim holed = csv.Single(Function(c) c.Contains("7,Cylinder,2"))  ' the hole's wall, and its circle in top and bottom
         Assert.Equal(2, holed.Where(Function(l) l = ",,,2,Interior,1,0,1,0").Count())

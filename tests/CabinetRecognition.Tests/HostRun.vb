@@ -4,9 +4,7 @@ Imports CabinetRecognition
 
 ' Runs the AutoCAD stand-in host (stubs/AcadHost, acad.exe) as README starts it, with the plug-in as this test
 ' project built it, in a fresh folder: commands are typed on its standard input and its command line is returned.
-' The folder holds what the plug-in's fixed C:\ paths reach under MONO_IOMAP (C:/zalrelio_work, ...). Mono's
-' File.Exists does not map those paths while its FileStream does, so the settings file is the literal
-' "C:\Users\...\Settings.xml" in the folder, reached from the mapped path too.
+' The plug-in's fixed C:\ names are files of that folder as the code names them (no MONO_IOMAP).
 Public Module HostRun
 
     Public ReadOnly Property RepoRoot As String
@@ -21,15 +19,9 @@ Public Module HostRun
 
     Public Function NewFolder() As String
         Dim dir = Path.Combine(Path.GetTempPath(), "cabrec-host-" & Guid.NewGuid().ToString("N").Substring(0, 8))
-        Directory.CreateDirectory(Path.Combine(dir, "C:", "zalrelio_work", "SCIM", "FeatureCheck"))
+        Directory.CreateDirectory(dir)
         ' Mono's file dialogs open on the desktop folder and refuse a choice while it is missing
         Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Desktop"))
-        Dim settingsDir = Path.Combine(dir, "C:", "Users", "Public", "Documents", "BraviNor.Com", "Solid-CIM3D")
-        Directory.CreateDirectory(settingsDir)
-        Dim literal = Path.Combine(dir, Settings.AppSettingsFolder & "Settings.xml")
-        Using p = Process.Start(New ProcessStartInfo("ln", "-s """ & literal & """ """ & Path.Combine(settingsDir, "Settings.xml") & """") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
         Return dir
     End Function
 
@@ -39,7 +31,7 @@ Public Module HostRun
         Dim psi As New ProcessStartInfo("mono", """" & host & """ """ & GetType(CabRecFuncs).Assembly.Location & """") With {
             .WorkingDirectory = folder, .UseShellExecute = False,
             .RedirectStandardInput = True, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        psi.EnvironmentVariables.Remove("MONO_IOMAP")
         If String.IsNullOrEmpty(psi.EnvironmentVariables("DISPLAY")) Then psi.EnvironmentVariables("DISPLAY") = ":99"
         Using p = Process.Start(psi)
             Dim err = p.StandardError.ReadToEndAsync()
@@ -52,7 +44,7 @@ Public Module HostRun
     End Function
 
     Public Function InZalrelioWork(folder As String, name As String) As String
-        Return Path.Combine(folder, "C:", "zalrelio_work", name)
+        Return Path.Combine(folder, "C:\zalrelio_work\" & name)
     End Function
 
 End Module
