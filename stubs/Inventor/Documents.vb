@@ -139,14 +139,15 @@ Namespace Inventor
 
         ''' <summary>
         ''' Writes a .dwg copy as the drawing file the AutoCAD stand-in opens: each visible body a box solid in
-        ''' model space, in the document's length units, in the order of the SOLID lines.
+        ''' model space, in the document's length units, from the last SOLID line to the first (SCIMCONNECT names
+        ''' the first solid it finds after the connection file's last part).
         ''' </summary>
         Private Sub SaveAsDrawing(fileName As String)
             Dim db As New Acad.Database(True, True)
             Using tr = db.TransactionManager.StartTransaction()
                 Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
                 Dim ms = CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForWrite), Acad.BlockTableRecord)
-                For Each line In SolidLines()
+                For Each line In Enumerable.Reverse(SolidLines())
                     ' SOLID name minX minY minZ maxX maxY maxZ, in centimetres
                     Dim v = line.Split(" "c).Reverse().Take(6).Reverse().Select(Function(t) UnitsOfMeasure.ConvertUnits(Double.Parse(t, Globalization.CultureInfo.InvariantCulture), UnitsTypeEnum.kCentimeterLengthUnits, UnitsTypeEnum.kDefaultDisplayLengthUnits)).ToArray()
                     Dim s As New Acad.Solid3d

@@ -143,7 +143,8 @@ Namespace Autodesk.Revit.DB
 
         ''' <summary>
         ''' Exports the given views to folder\name.dwg as a drawing the AutoCAD stand-in opens: each part
-        ''' visible in them becomes a box solid in model space, in inches, with its material, in element order.
+        ''' visible in them becomes a box solid in model space, in inches, with its material, from the last element
+        ''' to the first (SCIMCONNECT names the first solid it finds after the connection file's last part).
         ''' </summary>
         Public Function Export(folder As String, name As String, views As ICollection(Of ElementId), options As DWGExportOptions) As Boolean
             ' Exporting a view in a temporary isolate mode asks the user first; an add-in may answer.
@@ -160,7 +161,7 @@ Namespace Autodesk.Revit.DB
                 For Each vid In views
                     Dim v = TryCast(GetElement(vid), View)
                     If v Is Nothing Then Continue For
-                    For Each p In _elements.OfType(Of Part).Where(Function(x) v.IsVisible(x.Id))
+                    For Each p In _elements.OfType(Of Part).Where(Function(x) v.IsVisible(x.Id)).Reverse()
                         Dim s As New Acad.Solid3d
                         s.SetDatabaseDefaults(db)
                         s.CreateBox(p.DX * 12, p.DY * 12, p.DZ * 12)

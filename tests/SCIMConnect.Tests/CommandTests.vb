@@ -95,10 +95,10 @@ Public Class CommandTests
         End Using
         Dim lines = File.ReadAllLines(Path.Combine(dir, "C:\zalrelio_work\temp.iscc"))
         Assert.Equal({"Left Side", "Right Side", "Part_1"}, {lines(3), lines(15), lines(27)})
-        ' The drawing SCIMCONNECT saved: the three solids, each named from the file.
+        ' The drawing SCIMCONNECT saved: the three solids as the export wrote them (last part first), each named
+        ' after its part from the file.
         Dim names = AcadHost.XDataOfSolids(Path.Combine(dir, "C:\zalrelio_work\Cabinet.dwg"), "CREC_NAME")
-        names.Sort()
-        Assert.Equal({"Left Side", "Part_1", "Right Side"}, names.ToArray)
+        Assert.Equal({"Part_1", "Right Side", "Left Side"}, names.ToArray)
     End Sub
 
 End Class
