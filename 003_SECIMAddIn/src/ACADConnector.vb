@@ -140,10 +140,10 @@ Public Class ACADConnector
             sStr = String.Format("MEASUREMENT {0} ", CInt(unitType).ToString)
             objWCF.AcadSendCommand(sStr)
             ' For bracket.stp, this gives bracket.iscc and bracket.scr in the same folder as the
-            ' STEP file.
-            sFinalDir = System.IO.Path.GetFileNameWithoutExtension(dwfFilePath)
-            sFinalFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(dwfFilePath), sFinalDir) & ".iscc"
-            sFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(dwfFilePath), sFinalDir) & ".scr"
+            ' STEP file, named as the export wrote it (only the Import line takes the / form).
+            sFinalDir = System.IO.Path.GetFileNameWithoutExtension(stepFileName)
+            sFinalFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(stepFileName), sFinalDir) & ".iscc"
+            sFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(stepFileName), sFinalDir) & ".scr"
 
             ' The script is always recreated, so it holds exactly one Import line for this file.
             If File.Exists(sFile) Then

@@ -176,25 +176,26 @@ Public Class AddInTests
         SetField(ribbon, "objApp", app)
         Invoke(ribbon, "ReadSCIMSettings")
         Dim asm = CType(app.ActiveDocument, AssemblyDocument)
-        Dim stp = Path.Combine(dir, "Cabinet.stp")
-        ' The header Connect writes before GetPartInfo adds the parts.
-        File.WriteAllLines(Path.Combine(dir, "Cabinet.iscc"), {"Solid Edge-Solid-CIM 3D Connection file", stp, "0"})
-        Invoke(ribbon, "GetPartInfo", asm, Path.Combine(dir, "Cabinet.iscc"), False)
-        asm.SaveAs(stp)
+        ' The job folder's files as Connect names them, in the work folder where AutoCAD starts too.
         Dim keep = Environment.CurrentDirectory
-        Using acad As New AcadHost(dir)
-            acad.FinishAfterLicenceCheck()
-            Environment.CurrentDirectory = dir
-            Try
+        Environment.CurrentDirectory = dir
+        Try
+            Dim stp = "C:\zalrelio_work\SE_SCIM\Cabinet\Cabinet.stp"
+            ' The header Connect writes before GetPartInfo adds the parts.
+            File.WriteAllLines("C:\zalrelio_work\SE_SCIM\Cabinet\Cabinet.iscc", {"Solid Edge-Solid-CIM 3D Connection file", stp, "0"})
+            Invoke(ribbon, "GetPartInfo", asm, "C:\zalrelio_work\SE_SCIM\Cabinet\Cabinet.iscc", False)
+            asm.SaveAs(stp)
+            Using acad As New AcadHost(dir)
+                acad.FinishAfterLicenceCheck()
                 Assert.True(New SECIMAddIn.ACADConnector().RunSCIMinACAD(stp, "", SECIMAddIn.ACADConnector.UnitType_e.Imperial))
-            Finally
-                Environment.CurrentDirectory = keep
-            End Try
-            Assert.Contains("SCIM Lock not found", acad.Output)
-        End Using
+                Assert.Contains("SCIM Lock not found", acad.Output)
+            End Using
+        Finally
+            Environment.CurrentDirectory = keep
+        End Try
         ' The drawing SCIMCONNECT saved under the .iscc's name: the imported solids, in the STEP file's order,
         ' each named after its body, with its label.
-        Dim dwg = Path.Combine(dir, "C:\zalrelio_work\Cabinet.dwg")
+        Dim dwg = Directory.GetFiles(dir, "*Cabinet.dwg").Single()
         Dim named = AcadHost.XDataOfSolids(dwg, "CREC_NAME").Zip(AcadHost.XDataOfSolids(dwg, "CREC_LABEL1"), Function(n, l) n & "|" & l).ToList
         Assert.Equal({"Side|Left/Right", "Side|Left/Right", "Top|", "Back|"}, named.ToArray)
     End Sub
