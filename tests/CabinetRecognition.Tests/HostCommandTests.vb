@@ -177,11 +177,12 @@ Public Class HostCommandTests
     <Fact>
     Public Sub CrecWaitForFileWaitsUntilTheFileIsThere()
         Dim dir = HostRun.NewFolder()
-        Dim file = Path.Combine(dir, "late.txt")
+        ' a Windows name (the command turns each / into \\), a file of the host's folder
+        Dim file = "C:\zalrelio_work\late.txt"
         Dim watch = Diagnostics.Stopwatch.StartNew()
         Dim writer = Threading.Tasks.Task.Run(Sub()
                                                   Threading.Thread.Sleep(1500)
-                                                  IO.File.WriteAllText(file, "here")
+                                                  IO.File.WriteAllText(Path.Combine(dir, file), "here")
                                               End Sub)
         HostRun.Run(dir, "CRECWAITFORFILE", file)
         writer.Wait()
