@@ -41,8 +41,8 @@ Public Module ScimDrawing
         Next
     End Sub
 
-    ''' <summary>The settings as SCIM loads them first, from a settings folder of the test's own: under MONO_IOMAP the
-    ''' fixed C:\ folder's Settings.xml is written (FileStream maps the path) but never found (File.Exists doesn't).</summary>
+    ''' <summary>The settings as SCIM loads them first, from a settings folder of the test's own (the fixed C:\ name
+    ''' would be a file of the runner's folder).</summary>
     Private ReadOnly SettingsDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "scim-settings-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
     Public Sub LoadSettings()
         InSettingsDir(AddressOf SCIMSET_StandAlone.GetSolidCIMSettings)
