@@ -109,8 +109,9 @@ Namespace Inventor
         End Sub
 
         ''' <summary>
-        ''' Writes the document as plain text: a header line, then one SOLID line per visible body (name and
-        ''' range box in centimetres), parts of an assembly included. A plain save also names the document.
+        ''' Writes the document as plain text: a header line, its units, material, iProperties and occurrences (their
+        ''' files), then one SOLID line per visible body (name and range box in centimetres), parts of an assembly
+        ''' included. A plain save also names the document. The start example (stubs/InventorHost) reads it back.
         ''' </summary>
         Public Sub SaveAs(fileName As String, saveCopyAs As Boolean)
             If fileName.EndsWith(".dwg", StringComparison.OrdinalIgnoreCase) Then
@@ -119,6 +120,16 @@ Namespace Inventor
             End If
             Using writer As New StreamWriter(fileName)
                 writer.WriteLine("Inventor stand-in document " & Path.GetFileName(If(FullFileName = "", fileName, FullFileName)))
+                writer.WriteLine("UNITS " & UnitsOfMeasure.LengthUnits.ToString())
+                If TypeOf Me Is PartDocument Then writer.WriteLine("MATERIAL " & CType(Me, PartDocument).ComponentDefinition.Material.Name)
+                For Each ps As PropertySet In PropertySets
+                    For Each p As [Property] In ps
+                        If CStr(p.Value) <> "" Then writer.WriteLine("PROPERTY " & ps.Name & "|" & p.Name & "|" & CStr(p.Value))
+                    Next
+                Next
+                For Each occ As ComponentOccurrence In If(TryCast(Me, AssemblyDocument)?.ComponentDefinition.Occurrences, New ComponentOccurrences)
+                    writer.WriteLine("OCCURRENCE " & occ.ReferencedDocumentDescriptor.ReferencedDocument.FullFileName)
+                Next
                 For Each line In SolidLines()
                     writer.WriteLine(line)
                 Next
@@ -128,14 +139,15 @@ Namespace Inventor
 
         ''' <summary>
         ''' Writes a .dwg copy as the drawing file the AutoCAD stand-in opens: each visible body a box solid in
-        ''' model space, in the document's length units, in the order of the SOLID lines.
+        ''' model space, in the document's length units, from the last SOLID line to the first (SCIMCONNECT names
+        ''' the first solid it finds after the connection file's last part).
         ''' </summary>
         Private Sub SaveAsDrawing(fileName As String)
             Dim db As New Acad.Database(True, True)
             Using tr = db.TransactionManager.StartTransaction()
                 Dim bt = CType(tr.GetObject(db.BlockTableId, Acad.OpenMode.ForRead), Acad.BlockTable)
                 Dim ms = CType(tr.GetObject(bt(Acad.BlockTableRecord.ModelSpace), Acad.OpenMode.ForWrite), Acad.BlockTableRecord)
-                For Each line In SolidLines()
+                For Each line In Enumerable.Reverse(SolidLines())
                     ' SOLID name minX minY minZ maxX maxY maxZ, in centimetres
                     Dim v = line.Split(" "c).Reverse().Take(6).Reverse().Select(Function(t) UnitsOfMeasure.ConvertUnits(Double.Parse(t, Globalization.CultureInfo.InvariantCulture), UnitsTypeEnum.kCentimeterLengthUnits, UnitsTypeEnum.kDefaultDisplayLengthUnits)).ToArray()
                     Dim s As New Acad.Solid3d

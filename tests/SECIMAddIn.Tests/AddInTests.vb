@@ -160,9 +160,8 @@ Public Class AddInTests
 
     ''' <summary>
     ''' Behind the gate: ACADConnector starts the AutoCAD host by the settings' path and drives it over the
-    ''' pipe. The host can't read the STEP file, so it starts with the cabinet's bodies as boxes, as the
-    ''' import would give them; SCIMCONNECT names them from the .iscc the export wrote, then SCIM stops at
-    ''' the licence check.
+    ''' pipe; the host imports the STEP file and SCIMCONNECT names its solids from the .iscc the export
+    ''' wrote, then SCIM stops at the licence check.
     ''' </summary>
     <Fact>
     Public Sub ACADConnectorStartsAutoCADWhoseSCIMConnectReadsTheIscc()
@@ -177,27 +176,28 @@ Public Class AddInTests
         SetField(ribbon, "objApp", app)
         Invoke(ribbon, "ReadSCIMSettings")
         Dim asm = CType(app.ActiveDocument, AssemblyDocument)
-        Dim stp = Path.Combine(dir, "Cabinet.stp")
-        ' The header Connect writes before GetPartInfo adds the parts.
-        File.WriteAllLines(Path.Combine(dir, "Cabinet.iscc"), {"Solid Edge-Solid-CIM 3D Connection file", stp, "0"})
-        Invoke(ribbon, "GetPartInfo", asm, Path.Combine(dir, "Cabinet.iscc"), False)
-        asm.SaveAs(stp)
+        ' The job folder's files as Connect names them, in the work folder where AutoCAD starts too.
         Dim keep = Environment.CurrentDirectory
-        Using acad As New AcadHost(dir, "BOX 0,0,0 0.75,23.25,30", "BOX 35.25,0,0 36,23.25,30", "BOX 0.75,0,29.25 35.25,23.25,30", "BOX 0.75,23.25,0 35.25,23.5,30")
-            acad.FinishAfterLicenceCheck()
-            Environment.CurrentDirectory = dir
-            Try
+        Environment.CurrentDirectory = dir
+        Try
+            Dim stp = "C:\zalrelio_work\SE_SCIM\Cabinet\Cabinet.stp"
+            ' The header Connect writes before GetPartInfo adds the parts.
+            File.WriteAllLines("C:\zalrelio_work\SE_SCIM\Cabinet\Cabinet.iscc", {"Solid Edge-Solid-CIM 3D Connection file", stp, "0"})
+            Invoke(ribbon, "GetPartInfo", asm, "C:\zalrelio_work\SE_SCIM\Cabinet\Cabinet.iscc", False)
+            asm.SaveAs(stp)
+            Using acad As New AcadHost(dir)
+                acad.FinishAfterLicenceCheck()
                 Assert.True(New SECIMAddIn.ACADConnector().RunSCIMinACAD(stp, "", SECIMAddIn.ACADConnector.UnitType_e.Imperial))
-            Finally
-                Environment.CurrentDirectory = keep
-            End Try
-            Assert.Contains("SCIM Lock not found", acad.Output)
-        End Using
-        ' The drawing SCIMCONNECT saved under the .iscc's name: each box named, with its label.
-        Dim dwg = Path.Combine(dir, "C:", "zalrelio_work", "Cabinet.dwg")
+                Assert.Contains("SCIM Lock not found", acad.Output)
+            End Using
+        Finally
+            Environment.CurrentDirectory = keep
+        End Try
+        ' The drawing SCIMCONNECT saved under the .iscc's name: the imported solids, in the STEP file's order,
+        ' each named after its body, with its label.
+        Dim dwg = Directory.GetFiles(dir, "*Cabinet.dwg").Single()
         Dim named = AcadHost.XDataOfSolids(dwg, "CREC_NAME").Zip(AcadHost.XDataOfSolids(dwg, "CREC_LABEL1"), Function(n, l) n & "|" & l).ToList
-        named.Sort()
-        Assert.Equal({"Back|", "Side|Left/Right", "Side|Left/Right", "Top|"}, named.ToArray)
+        Assert.Equal({"Side|Left/Right", "Side|Left/Right", "Top|", "Back|"}, named.ToArray)
     End Sub
 
 End Class
