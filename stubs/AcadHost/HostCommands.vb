@@ -502,7 +502,7 @@ Public Module HostCommands
         Dim inches As Boolean
         Dim blocks = If(File.Exists(f), PlainStep.Read(f, inches), Nothing)
         If blocks Is Nothing Then
-            CommandLine.WriteLine("Import of " & r.StringResult & " is not possible here: this AutoCAD stand-in reads only its own drawing files and STEP files of box solids (BLOCK).")
+            CommandLine.WriteLine("Import of " & r.StringResult.Trim() & " is not possible here: this AutoCAD stand-in reads only its own drawing files and STEP files of box solids (BLOCK).")
             Return
         End If
         Dim metres = {0.0, 0.0254, 0.3048, 1609.344, 0.001, 0.01, 1.0, 1000.0}
@@ -514,7 +514,7 @@ Public Module HostCommands
             s.TransformBy(Matrix3d.Displacement(New Vector3d((b.X + b.DX / 2) * k, (b.Y + b.DY / 2) * k, (b.Z + b.DZ / 2) * k)))
             AddToModel(s)
         Next
-        CommandLine.WriteLine("Import of " & r.StringResult & ": " & blocks.Count & " solids.")
+        CommandLine.WriteLine("Import of " & r.StringResult.Trim() & ": " & blocks.Count & " solids.")
     End Sub
 
     ''' <summary>

@@ -21,7 +21,14 @@ Public Class HostCommandTests
         lines.AddRange({"Bottom", "Birch", "0", "Birch Ply"}) : lines.AddRange(Enumerable.Range(1, labels).Select(Function(i) "B" & i))
         Dim file = Path.Combine(folder, name & ".iscc")
         IO.File.WriteAllLines(file, lines)
-        IO.File.WriteAllText(Path.Combine(folder, name & ".step"), "ISO-10303-21;")
+        ' the STEP file in the stand-ins' plain form: two boxes in inches, Side then Bottom
+        IO.File.WriteAllLines(Path.Combine(folder, name & ".step"), {"ISO-10303-21;", "HEADER;", "ENDSEC;", "DATA;",
+            "#1=(CONVERSION_BASED_UNIT('INCH',$)LENGTH_UNIT()NAMED_UNIT(*));",
+            "#2=CARTESIAN_POINT('',(0.,0.,0.));", "#3=DIRECTION('',(0.,0.,1.));", "#4=DIRECTION('',(1.,0.,0.));",
+            "#5=AXIS2_PLACEMENT_3D('',#2,#3,#4);", "#6=BLOCK('Side',#5,24.,30.,0.75);", "#7=MANIFOLD_SOLID_BREP('Side',#6);",
+            "#8=CARTESIAN_POINT('',(30.,0.,0.));", "#9=AXIS2_PLACEMENT_3D('',#8,#3,#4);",
+            "#10=BLOCK('Bottom',#9,24.,12.,0.75);", "#11=MANIFOLD_SOLID_BREP('Bottom',#10);",
+            "#12=ADVANCED_BREP_SHAPE_REPRESENTATION('',(#7,#11),#1);", "ENDSEC;", "END-ISO-10303-21;"})
         Return file
     End Function
 
@@ -99,10 +106,10 @@ Public Class HostCommandTests
         Dim dir = HostRun.NewFolder()
         WriteIscc(dir, "f360", "Fusion-Solid-CIM 3D Connection file#MM")
         Dim stepFile = Path.Combine(dir, "f360.step")
-        Dim out = HostRun.Run(dir, TwoPanels, "SCIM360", stepFile, "(getvar ""MEASUREMENT"")", "(getvar ""INSUNITS"")")
+        Dim out = HostRun.Run(dir, "SCIM360", stepFile, "(getvar ""MEASUREMENT"")", "(getvar ""INSUNITS"")")
 
         Assert.Contains("Drawing units: 1=Inches 2=Feet 3=Millimeters 4=Centimeters 5=Meters <1>: 3", out)
-        Assert.Contains("Import of """ & stepFile & """", out)
+        Assert.Contains("Import of """ & stepFile & """: 2 solids.", out)
         Assert.Contains("Specify a view point: 1,-1,1", out)
         Assert.Contains(LockRefused, out)
         Assert.Contains("(getvar ""MEASUREMENT"")" & vbLf & "1" & vbLf, out.Replace(vbCr, ""))
@@ -117,10 +124,10 @@ Public Class HostCommandTests
         Directory.CreateDirectory(Path.Combine(dir, "step"))
         Dim stepFile = Path.Combine(dir, "step", "cab.step")
         File.Move(Path.Combine(dir, "cab.step"), stepFile)
-        Dim out = HostRun.Run(dir, TwoPanels, "SCSW", stepFile, iscc)
+        Dim out = HostRun.Run(dir, "SCSW", stepFile, iscc)
 
         Assert.Contains("[Import ISCC File from SolidWorks] File name: " & iscc, out)
-        Assert.Contains("Import of """ & stepFile & """", out)
+        Assert.Contains("Import of """ & stepFile & """: 2 solids.", out)
         Assert.Contains(LockRefused, out)
         Assert.Equal({"Bottom/B1/BIRCH PLY", "Side/S1/MAPLE 34"}, SavedParts(HostRun.InZalrelioWork(dir, "cab.dwg")))
     End Sub
