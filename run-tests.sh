@@ -4,8 +4,7 @@
 set -uo pipefail
 cd "$(dirname "$0")"
 # The add-in chains run without MONO_IOMAP: every process takes a C:\ name as the same literal file of the folder it
-# was started in (README, "Paths"). drareDex's and telnoRia's tests hand the code Unix folders that it extends with
-# \-separated names, which only MONO_IOMAP maps: those two run with it.
+# was started in (README, "Paths").
 unset MONO_IOMAP
 if [ -z "${DISPLAY:-}" ]; then
   if ! pgrep -f "Xvfb :99" >/dev/null; then
@@ -21,10 +20,7 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 dlls=$(ls tests/*/bin/Debug/*.Tests.dll 2>/dev/null)
 [ -n "$dlls" ] || { echo "0 passed, 1 failed"; exit 1; }
 out=$(mktemp)
-mapped=$(echo "$dlls" | grep -E '/(drareDex|telnoRia)\.Tests\.dll$')
-literal=$(echo "$dlls" | grep -vE '/(drareDex|telnoRia)\.Tests\.dll$')
-[ -z "$mapped" ] || MONO_IOMAP=all mono "$runner" $mapped -noappdomain -parallel none 2>&1 | tee "$out"
-mono "$runner" $literal -noappdomain -parallel none 2>&1 | tee -a "$out"
+mono "$runner" $dlls -noappdomain -parallel none 2>&1 | tee "$out"
 read -r total failed < <(grep -E 'Total: +[0-9]+, Errors: +[0-9]+, Failed: +[0-9]+, Skipped: +[0-9]+' "$out" |
   sed -E 's/.*Total: +([0-9]+), Errors: +([0-9]+), Failed: +([0-9]+), Skipped: +([0-9]+).*/\1 \2 \3 \4/' |
   awk '{t += $1 - $4; f += $2 + $3} END {print t + 0, f + 0}')

@@ -83,20 +83,22 @@ Public Class BuilderTests
 
     <Fact>
     Public Sub LabelTemplatesTakeTheConfigurationsNameAndGoWithIt()
-        Dim templates = Path.Combine(Db.Folder, "rcim", "LabelTemplates")
-        Directory.CreateDirectory(templates)
-        System.IO.File.WriteAllText(Path.Combine(templates, "part.xaml"), "<part/>")
-        System.IO.File.WriteAllText(Path.Combine(templates, "Friday_job.xaml"), "<job/>")
+        ' RCIMROOT\LabelTemplates by the program folder's Windows name (DatabaseFixture): its templates are the files of
+        ' the current folder whose names begin so.
+        Const templates As String = "C:\Router-CIM\LabelTemplates\"
+        Dim templatesThere = Function() Directory.GetFiles(Db.Folder).Select(Function(f) Path.GetFileName(f)).Where(Function(f) f.StartsWith(templates)).Select(Function(f) f.Substring(templates.Length)).OrderBy(Function(f) f).ToArray()
+        System.IO.File.WriteAllText(templates & "part.xaml", "<part/>")
+        System.IO.File.WriteAllText(templates & "Friday_job.xaml", "<job/>")
         Dim config As New LabelConfiguration With {.Name = "Friday", .PartLabelTemplate = "part.xaml", .JobLabelTemplate = "Friday_job.xaml"}
         LabelConfigurationHelper.CheckLabelTemplatesAgainstLabelConfiguration(config)
 
         ' The part template is copied under the configuration's name; the job template has it already.
-        Assert.Equal("<part/>", System.IO.File.ReadAllText(Path.Combine(templates, "Friday_part.xaml")))
-        Assert.Equal({"Friday_job.xaml", "Friday_part.xaml", "part.xaml"}, Directory.GetFiles(templates).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+        Assert.Equal("<part/>", System.IO.File.ReadAllText(templates & "Friday_part.xaml"))
+        Assert.Equal({"Friday_job.xaml", "Friday_part.xaml", "part.xaml"}, templatesThere())
         Assert.EndsWith("LabelTemplates\Friday_scrap.xaml", config.ScrapLabelTemplate)
 
         LabelConfigurationHelper.DeleteConfigurationSupportingFiles(New LabelConfiguration With {.PartLabelTemplate = "Friday_part.xaml", .JobLabelTemplate = "Friday_job.xaml", .ScrapLabelTemplate = "none.xaml"})
-        Assert.Equal({"part.xaml"}, Directory.GetFiles(templates).Select(Function(f) Path.GetFileName(f)).ToArray())
+        Assert.Equal({"part.xaml"}, templatesThere())
     End Sub
 
     <Fact>
@@ -105,9 +107,11 @@ Public Class BuilderTests
         Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "shape done " & code, .Thickness = "0.75"})
         Dim materialId = Db.Data.Material_Function_Return_MaterialID_from_MatCode(code)
         Dim drawings = Path.Combine(Db.Folder, "drawings")
-        Dim markers = Path.Combine(Db.Folder, "shapedone", "kitchen", code)
+        ' The shape-done folder by a Windows name: the markers are files of the current folder (DatabaseFixture) named
+        ' as the code builds them, <folder>\<drawing>\<material>\<part>.dwg.
+        Const shapeDone As String = "C:\shapedone"
+        Dim markers = shapeDone & "\kitchen\" & code & "\"
         Directory.CreateDirectory(drawings)
-        Directory.CreateDirectory(markers)
         Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " shapes", .ShapeDone = True, .PrimaryDrawing = "kitchen.dwg"}
         Db.Data.Job_Function_InsertNewJobRecord(job)
         Dim guids As New Dictionary(Of String, String)
@@ -120,16 +124,18 @@ Public Class BuilderTests
                 .MaterialID = materialId, .ShapeDone = True, .Backside = "0", .PartType = "DWG"})
         Next
         ' Side and Top were marked after their drawings were saved; Side's marking is finished.
-        System.IO.File.WriteAllText(Path.Combine(markers, "Side.dwg"), "")
-        System.IO.File.WriteAllText(Path.Combine(markers, "Side.dat"), "True")
-        System.IO.File.WriteAllText(Path.Combine(markers, "Top.dwg"), "")
+        System.IO.File.WriteAllText(markers & "Side.dwg", "")
+        ' The code reads the .dat as GetDirectoryName(marker) & "\" & its name without extension: with no "/" in the
+        ' marker's name that folder is "", so the name it reads begins with "\".
+        System.IO.File.WriteAllText("\" & markers & "Side.dat", "True")
+        System.IO.File.WriteAllText(markers & "Top.dwg", "")
         Db.Errors.AssertNone()
 
         Dim sysDef = Db.Data.SysDef
         Dim before = (sysDef.ShapeDone, sysDef.ShapeDoneFolder)
         Try
             sysDef.ShapeDone = True
-            sysDef.ShapeDoneFolder = Path.Combine(Db.Folder, "shapedone")
+            sysDef.ShapeDoneFolder = shapeDone
             Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(job.JobGUID, False).ReturnStatus)
             Dim helper As New ShapeDoneListHelper(Db.Data)
             helper.ProcessShapeDoneLayers(job.JobGUID)
@@ -153,9 +159,10 @@ Public Class BuilderTests
             Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID, .PartName = code,
                 .MaterialID = Db.Data.Material_Function_Return_MaterialID_from_MatCode(code)})
         Next
-        Dim output = Path.Combine(Db.Folder, "results")
-        Directory.CreateDirectory(output)
-        System.IO.File.WriteAllLines(Path.Combine(output, "MATERIAL-DPS.dat"), {
+        ' The job's output folder by a Windows name, as LabelManager builds it from GCodeFileDir; its files are files of
+        ' the current folder (DatabaseFixture).
+        Const output As String = "C:\ncfiles\results"
+        System.IO.File.WriteAllLines(output & "\MATERIAL-DPS.dat", {
             "1,Plywood,12.5,90,40,-2," & codes(0) & ",N1.nc,48,96,1,Y",
             "2,MDF,8,60,30,1," & codes(1) & ",N2.nc,49,97,2,N",
             "3,cut short"})

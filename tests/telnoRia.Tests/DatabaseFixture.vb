@@ -4,8 +4,10 @@ Imports Xunit
 
 ''' <summary>
 ''' Opens the telnoRia database once for all tests, as the program does: New clsInterface with the
-''' connection name that db/start-db.sh registers. The settings it reads point at a folder of the
-''' test run; errors the code reports (and swallows) are collected from the trace.
+''' connection name that db/start-db.sh registers. The program and work folders it reads keep their
+''' Windows names (C:\Router-CIM, C:\zalrelio_work), which land as files of those literal names in a
+''' folder of the test run, made the current one (README, "Paths"); errors the code reports (and
+''' swallows) are collected from the trace.
 ''' </summary>
 Public Class DatabaseFixture
     Implements IDisposable
@@ -18,15 +20,16 @@ Public Class DatabaseFixture
     Public ReadOnly OpenErrors As String
     ''' <summary>A prefix no earlier run used, so records made by the tests never meet old ones.</summary>
     Public ReadOnly RunTag As String = Guid.NewGuid().ToString("N").Substring(0, 8)
+    Private ReadOnly _previousFolder As String = Environment.CurrentDirectory
 
     Public Sub New()
         Folder = Path.Combine(Path.GetTempPath(), "telnoRia.Tests", RunTag)
-        Directory.CreateDirectory(Path.Combine(Folder, "rcim", "ncpost"))
-        Directory.CreateDirectory(Path.Combine(Folder, "work"))
+        Directory.CreateDirectory(Folder)
+        Environment.CurrentDirectory = Folder
         Const key As String = "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM"
         Registry.SetValue(key, "SuppressErrorDialogs", "1")
-        Registry.SetValue(key, "AppFolder", Path.Combine(Folder, "rcim"))
-        Registry.SetValue(key, "ZALRELIOWorkLoc", Path.Combine(Folder, "work"))
+        Registry.SetValue(key, "AppFolder", "C:\Router-CIM")
+        Registry.SetValue(key, "ZALRELIOWorkLoc", "C:\zalrelio_work")
         Trace.Listeners.Add(Errors)
         Data = New telnoRia.clsInterface(False, False, ConnectionName, True)
         OpenErrors = Errors.TakeAll()
@@ -48,6 +51,7 @@ Public Class DatabaseFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Trace.Listeners.Remove(Errors)
+        Environment.CurrentDirectory = _previousFolder
     End Sub
 
 End Class
