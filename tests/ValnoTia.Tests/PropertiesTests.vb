@@ -14,12 +14,15 @@ Public Class PropertiesTests
         Private ReadOnly _connection As String
         Private Const RouterCim As String = "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM"
         Private ReadOnly _appFolder As Object = Microsoft.Win32.Registry.GetValue(RouterCim, "AppFolder", Nothing)
+        Private ReadOnly _workFolder As Object = Microsoft.Win32.Registry.GetValue(RouterCim, "ZALRELIOWorkLoc", Nothing)
 
         Public Sub New()
             ' 010 opens the database with its program folder (AppFolder) in reach: one of the test's own
             Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "ValnoTia.Tests", Guid.NewGuid().ToString("N"))
             IO.Directory.CreateDirectory(IO.Path.Combine(folder, "ncpost"))
             Microsoft.Win32.Registry.SetValue(RouterCim, "AppFolder", folder)
+            ' the work folder an install names (010 keeps Machines.XML there), a file of the current folder here
+            Microsoft.Win32.Registry.SetValue(RouterCim, "ZALRELIOWorkLoc", "C:\zalrelio_work")
             Dim key = "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager"
             _connection = CStr(Microsoft.Win32.Registry.GetValue(key & "\ConnectionStrings", CStr(Microsoft.Win32.Registry.GetValue(key, "dbActiveDatabase", "")), ""))
             Run("DELETE FROM Material WHERE MatCode LIKE @prefix", "@prefix", "VTQ-%")
@@ -40,6 +43,7 @@ Public Class PropertiesTests
 
         Public Sub Dispose() Implements IDisposable.Dispose
             If _appFolder IsNot Nothing Then Microsoft.Win32.Registry.SetValue(RouterCim, "AppFolder", _appFolder)
+            If _workFolder IsNot Nothing Then Microsoft.Win32.Registry.SetValue(RouterCim, "ZALRELIOWorkLoc", _workFolder)
             Run("DELETE FROM Material WHERE MatCode LIKE @prefix", "@prefix", "VTQ-%")
         End Sub
     End Class
