@@ -37,7 +37,9 @@ Public Module PlotCommands
         Dim def = Path.ChangeExtension(If(Doc.Database.Filename <> "", Doc.Database.Filename, Path.Combine(Directory.GetCurrentDirectory(), Path.GetFileName(Doc.Name))), Nothing) & "-Model" & ext
         Dim r = Ed.GetString(New PromptStringOptions(vbLf & "Enter file name <" & def & ">: ") With {.AllowSpaces = True})
         If r.Status <> PromptStatus.OK Then Return Nothing
-        Return If(r.StringResult = "", def, r.StringResult)
+        If r.StringResult = "" Then Return def
+        ' a drive path is one file whichever separator it is given with, as on Windows: the \ form names it here
+        Return If(Text.RegularExpressions.Regex.IsMatch(r.StringResult, "^[A-Za-z]:[\\/]"), r.StringResult.Replace("/", "\"), r.StringResult)
     End Function
 
     ''' <summary>-PLOT, not detailed: layout, page setup, output device (a name's start picks it), the file name for the
