@@ -405,7 +405,7 @@ Public Class CabRecFuncs
         PStrO.AllowSpaces = True
         Dim PRES As PromptResult = ED.GetString(PStrO)
         If PRES.Status = PromptStatus.OK Then
-            Dim fileToMonitor As String = PRES.StringResult.Replace("/", "\\")
+            Dim fileToMonitor As String = PRES.StringResult.Replace("/", "\")
 
             If fileToMonitor.Trim <> "" Then
 

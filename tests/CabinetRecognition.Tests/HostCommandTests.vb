@@ -184,14 +184,14 @@ Public Class HostCommandTests
     <Fact>
     Public Sub CrecWaitForFileWaitsUntilTheFileIsThere()
         Dim dir = HostRun.NewFolder()
-        ' a Windows name (the command turns each / into \\), a file of the host's folder
+        ' the PDF script names the file with / (BuildPDFExportCmd); the command looks for it under its \ name
         Dim file = "C:\zalrelio_work\late.txt"
         Dim watch = Diagnostics.Stopwatch.StartNew()
         Dim writer = Threading.Tasks.Task.Run(Sub()
                                                   Threading.Thread.Sleep(1500)
                                                   IO.File.WriteAllText(Path.Combine(dir, file), "here")
                                               End Sub)
-        HostRun.Run(dir, "CRECWAITFORFILE", file)
+        HostRun.Run(dir, "CRECWAITFORFILE", file.Replace("\", "/"))
         writer.Wait()
         Assert.InRange(watch.Elapsed.TotalSeconds, 1.5, 4.5)
     End Sub
