@@ -46,12 +46,12 @@ Public Module HostCommands
         PlotCommands.Register()
     End Sub
 
-    Private ReadOnly Property Doc As Document
+    Friend ReadOnly Property Doc As Document
         Get
             Return Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument
         End Get
     End Property
-    Private ReadOnly Property Ed As Editor
+    Friend ReadOnly Property Ed As Editor
         Get
             Return Doc.Editor
         End Get

@@ -13,17 +13,6 @@ Public Module PlotCommands
         CommandLine.RegisterBuiltin("-EXPORT", AddressOf ExportCmd)
     End Sub
 
-    Private ReadOnly Property Doc As Document
-        Get
-            Return Autodesk.AutoCAD.ApplicationServices.Application.DocumentManager.MdiActiveDocument
-        End Get
-    End Property
-    Private ReadOnly Property Ed As Editor
-        Get
-            Return Doc.Editor
-        End Get
-    End Property
-
     Private Function YesNo(message As String, yesDefault As Boolean) As Boolean?
         Dim o = New PromptKeywordOptions(message)
         o.Keywords.Add("Yes") : o.Keywords.Add("No")
