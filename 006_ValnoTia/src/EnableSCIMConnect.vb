@@ -296,7 +296,7 @@ Class SylaNia3DSettings
         ' The path goes to Process.Start as a file name, not as a command line, so the space
         ' needs no quoting. AppFolder must end with a separator. The call returns as soon as
         ' the program starts.
-        System.Diagnostics.Process.Start(PublicFunctions.AppFolder + "SylaNia Settings.exe")
+        System.Diagnostics.Process.Start(PublicFunctions.AppFolder + "Solid-Cim Settings.exe")
     End Sub
     Public Overrides Sub StopCommand()
 

@@ -38,6 +38,27 @@ Public Class AddinTests
         End Using
     End Sub
 
+    ''' <summary>Settings starts the settings editor 011 builds, `Solid-Cim Settings.exe`, from AppFolder.</summary>
+    <Fact>
+    Public Sub SettingsStartsTheEditor011Builds()
+        Using fx As New Fixture
+            fx.Settings(False, {}, {})
+            fx.App.NewPart()
+            Dim addin = Connect(fx)
+            Dim exe = addin.AppFolder & "Solid-Cim Settings.exe", mark = Path.Combine(fx.Folder, "started")
+            Directory.CreateDirectory(addin.AppFolder)
+            File.WriteAllText(exe, "#!/bin/sh" & vbLf & "touch '" & mark & "'" & vbLf)
+            Process.Start("chmod", "+x """ & exe & """").WaitForExit()
+
+            Assert.Empty(Fixture.Messages(Sub() Assert.True(fx.App.PressCommand("Solid-Seltevia Settings"))))
+            For i = 1 To 50
+                If File.Exists(mark) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(File.Exists(mark))
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Connect refuses an unsaved document with its message, and a saved one at the version gate (no
     ''' ApplicationGUID is registered here); neither writes any output.

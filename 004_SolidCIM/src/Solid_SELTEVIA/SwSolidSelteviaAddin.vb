@@ -521,8 +521,8 @@ Public Class SwSolidSelteviaAddin
         End If
         Call GenerateSettingsXML(PropertySetDict)
         ' The tool is started even when GenerateSettingsXML wrote nothing.
-        If System.IO.File.Exists(AppFolder & "Solid-Seltevia Settings.exe") Then
-            System.Diagnostics.Process.Start(AppFolder & "Solid-Seltevia Settings.exe")
+        If System.IO.File.Exists(AppFolder & "Solid-Cim Settings.exe") Then
+            System.Diagnostics.Process.Start(AppFolder & "Solid-Cim Settings.exe")
         Else
             Dim msg As String = "Solid-Seltevia Settings Not Available." & vbNewLine _
             & "Please make sure Solid-Seltevia is installed"
