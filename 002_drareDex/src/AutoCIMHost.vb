@@ -53,6 +53,7 @@ Public Class AutoCIMHost
             ' Outside one, OperationContext.Current is Nothing and the catch below reports the
             ' connection as inactive, so this must be called from an incoming call.
             CallbackCommands = OperationContext.Current.GetCallbackChannel(Of IWCFAutoCIMCallbacks)()
+            WCFTransport.KeepCallbackOperations(CallbackCommands)
             Connected = True
 
             ' The confirmation callbacks are not made here. They run 250 ms later from the timer,

@@ -7,7 +7,7 @@ Imports System.ServiceModel
 ''' 127.0.0.1, on a port taken from the pipe path (TcpBasePort + 0..9999), and the binding the
 ''' files name is a NetTcpBinding without security. The addresses pass through ChannelAddress where
 ''' BravinorWCFHost and BravinorWCFClient store them (hostServiceChannel, clientServiceChannel). To go
-''' back to named pipes on Windows, remove this file and those two calls.
+''' back to named pipes on Windows, remove this file, those two calls and AutoCIMHost's KeepCallbackOperations.
 ''' </summary>
 Public Module WCFTransport
 
@@ -29,6 +29,21 @@ Public Module WCFTransport
         Next
         Return "net.tcp://127.0.0.1:" & (TcpBasePort + hash).ToString() & path
     End Function
+
+    ''' <summary>
+    ''' Mono's callback channel (GetCallbackChannel) takes each call's operation by name from a contract that lists the
+    ''' service contract's operations before the callback contract's, so a callback named as a service operation went
+    ''' out as that one: IWCFAutoCIMCallbacks' one-way MoveToPriorityQueue as IWCFAutoCIM's request-reply one, waiting
+    ''' for a reply that never comes. This leaves only the callback contract's operations in that channel's contract.
+    ''' </summary>
+    Public Sub KeepCallbackOperations(ByVal callbackChannel As Object)
+        Dim proxy As Object = Runtime.Remoting.RemotingServices.GetRealProxy(callbackChannel)
+        Dim channel As Object = proxy.GetType().GetField("channel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(proxy)
+        Dim contract As Description.ContractDescription = CType(channel.GetType().GetField("contract", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(channel), Description.ContractDescription)
+        For Each operation As Description.OperationDescription In contract.Operations.Where(Function(o) o.SyncMethod.DeclaringType IsNot contract.CallbackContractType).ToList()
+            contract.Operations.Remove(operation)
+        Next
+    End Sub
 
 End Module
 

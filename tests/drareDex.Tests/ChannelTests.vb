@@ -98,6 +98,26 @@ Public Class ChannelTests
     End Sub
 
     <Fact>
+    Public Sub AutoCIM_HostMovesJobsBetweenQueuesAndReturns()
+        ' One-way callbacks named as request-reply operations of the service contract.
+        Dim host As New AutoCIMHost("net.pipe://localhost/AutoCIM/T14")
+        host.StartWCFTransmitter()
+        Dim client As New AutoCIMClient("net.pipe://localhost/AutoCIM/T14")
+        Dim toPriority As String = Nothing, toStandard As String = Nothing
+        AddHandler client.MoveToPriorityQueue_Forwarder, Sub(g) toPriority = g
+        AddHandler client.MoveToStandardQueue_Forwarder, Sub(g) toStandard = g
+        Try
+            Connect(host, client)
+            Assert.True(Task.Run(Sub() host.MoveJobToPriorityQueue("g-1")).Wait(3000), "MoveJobToPriorityQueue did not return")
+            Assert.True(Task.Run(Sub() host.MoveJobToStandardQueue("g-3")).Wait(3000), "MoveJobToStandardQueue did not return")
+            Assert.True(Wait.Until(Function() toPriority = "g-1" AndAlso toStandard = "g-3", 5000))
+        Finally
+            client.StopTransmittingAsync(True)
+            host.StopWCFTransmitter()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AutoCIMServer_CallBeforeConnecting_ClientReconnects()
         ' As a caller: events subscribed and a call made before the client is connected. The call
         ' closes the channel and the client's Closed handler rebuilds it (automatic restart). The
