@@ -6,6 +6,9 @@ cd "$(dirname "$0")"
 # The add-in chains run without MONO_IOMAP: every process takes a C:\ name as the same literal file of the folder it
 # was started in (README, "Paths").
 unset MONO_IOMAP
+# Mono keeps one thread-pool thread busy for each open duplex WCF channel, and the channel tests leave their clients'
+# channels open: the test process starts with a pool of about 100 threads (README, "Build and test").
+export MONO_THREADS_PER_CPU=$((100 / $(nproc) + 1))
 if [ -z "${DISPLAY:-}" ]; then
   if ! pgrep -f "Xvfb :99" >/dev/null; then
     rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
