@@ -3,6 +3,7 @@
 # loads db/schema.sql (tables and procedures; safe to load again) and sets the connection string
 # where 010 reads it: HKCU\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings, value
 # "telnoRia" (Mono's registry), with DBManager\dbActiveDatabase naming it. Safe to run again.
+# Flush() saves the keys now: Mono saves a new key from a timer or at exit, and csharp may die at exit first.
 set -euo pipefail
 here="$(cd "$(dirname "$0")" && pwd)"
 DB_NAME="${TELNORIA_DB:-telnoria}"
@@ -27,5 +28,5 @@ GRANT ALL PRIVILEGES ON \`${DB_NAME}\`.* TO '${DB_USER}'@'127.0.0.1';
 SQL
 mysql --user=root "${DB_NAME}" < "${here}/schema.sql"
 
-csharp -e "Microsoft.Win32.Registry.SetValue(@\"HKEY_CURRENT_USER\\Software\\BRAVINOR.COM\\Applications\\DBManager\\ConnectionStrings\", \"${CONN_NAME}\", \"Server=127.0.0.1;Port=3306;Database=${DB_NAME};User ID=${DB_USER};Password=${DB_PASS}\"); Microsoft.Win32.Registry.SetValue(@\"HKEY_CURRENT_USER\\Software\\BRAVINOR.COM\\Applications\\DBManager\", \"dbActiveDatabase\", \"${CONN_NAME}\");" >/dev/null
+csharp -e "var k = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(@\"Software\\BRAVINOR.COM\\Applications\\DBManager\"); var c = k.CreateSubKey(\"ConnectionStrings\"); c.SetValue(\"${CONN_NAME}\", \"Server=127.0.0.1;Port=3306;Database=${DB_NAME};User ID=${DB_USER};Password=${DB_PASS}\"); k.SetValue(\"dbActiveDatabase\", \"${CONN_NAME}\"); c.Flush(); k.Flush();" >/dev/null
 echo "telnoRia database ready on 127.0.0.1:3306 (${DB_NAME})"
