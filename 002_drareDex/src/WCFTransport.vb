@@ -216,7 +216,10 @@ End Class
 
 ''' <summary>
 ''' One session on the host's side. Whichever reader comes first reads the session for both and
-''' leaves a message that is not its own in the other's queue.
+''' leaves a message that is not its own in the other's queue. A callback another thread sends while
+''' the dispatcher handles a message waits until the dispatcher is back for the next one: Mono runs a
+''' host's operations on its own threads (it ignores UseSynchronizationContext), so QUIT, queued by
+''' SolidCIM's SendCommand, sent HostInitiatedShutdown and ended AutoCAD before that call's reply went.
 ''' </summary>
 Friend Class CallbackReplyChannel
     Inherits Channels.ChannelBase
@@ -227,6 +230,7 @@ Friend Class CallbackReplyChannel
     Private ReadOnly requests As New Queue(Of Channels.Message)
     Private reading As Boolean = False
     Private ended As Boolean = False
+    Private handling As Threading.Thread = Nothing
 
     Public Sub New(ByVal manager As Channels.ChannelManagerBase, ByVal inner As Channels.IDuplexSessionChannel)
         MyBase.New(manager)
@@ -331,10 +335,22 @@ Friend Class CallbackReplyChannel
 
     ''' <summary>The dispatcher's read: the next message that is not a reply.</summary>
     Public Function TryReceive(ByVal timeout As TimeSpan, ByRef message As Channels.Message) As Boolean Implements Channels.IInputChannel.TryReceive
-        Return Take(False, timeout, message)
+        Handled(Nothing)
+        Dim got As Boolean = Take(False, timeout, message)
+        If got AndAlso message IsNot Nothing Then Handled(Threading.Thread.CurrentThread)
+        Return got
     End Function
 
+    ''' <summary>The thread that handles the message the dispatcher has taken; Nothing when it is back for the next.</summary>
+    Private Sub Handled(ByVal thread As Threading.Thread)
+        SyncLock replies
+            handling = thread
+            Threading.Monitor.PulseAll(replies)
+        End SyncLock
+    End Sub
+
     Public Function BeginTryReceive(ByVal timeout As TimeSpan, ByVal callback As AsyncCallback, ByVal state As Object) As IAsyncResult Implements Channels.IInputChannel.BeginTryReceive
+        Handled(Nothing)
         Dim work As Task(Of Tuple(Of Boolean, Channels.Message)) = Task.Factory.StartNew(Function(s)
                                                                                                Dim message As Channels.Message = Nothing
                                                                                                Dim got As Boolean = Take(False, timeout, message)
@@ -347,6 +363,8 @@ Friend Class CallbackReplyChannel
     Public Function EndTryReceive(ByVal result As IAsyncResult, ByRef message As Channels.Message) As Boolean Implements Channels.IInputChannel.EndTryReceive
         Dim r As Tuple(Of Boolean, Channels.Message) = CType(result, Task(Of Tuple(Of Boolean, Channels.Message))).Result
         message = r.Item2
+        ' Mono handles the message on the thread that ends the receive
+        If r.Item1 AndAlso message IsNot Nothing Then Handled(Threading.Thread.CurrentThread)
         Return r.Item1
     End Function
 
@@ -377,10 +395,17 @@ Friend Class CallbackReplyChannel
     End Function
 
     Public Sub Send(ByVal message As Channels.Message) Implements Channels.IOutputChannel.Send
-        inner.Send(message)
+        Send(message, DefaultSendTimeout)
     End Sub
 
     Public Sub Send(ByVal message As Channels.Message, ByVal timeout As TimeSpan) Implements Channels.IOutputChannel.Send
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        SyncLock replies
+            While message.Headers.RelatesTo Is Nothing AndAlso handling IsNot Nothing AndAlso handling IsNot Threading.Thread.CurrentThread AndAlso
+                  State = CommunicationState.Opened AndAlso waited.Elapsed < timeout
+                Threading.Monitor.Wait(replies, 100)
+            End While
+        End SyncLock
         inner.Send(message, timeout)
     End Sub
 

@@ -41,6 +41,9 @@ Public Class ServerTests
             client.Proxy.ActiveDocSendCommand("PRELOADSCIM ")
             Dim scim = ConnectSolidCIM(acad)
             scim.StopTransmittingAsync(True)
+            ' closed too: the host's HostInitiatedShutdown rebuilds a stopped client's channel, and it would
+            ' take the SolidCIM callbacks of the next test's host (same address)
+            scim.DisposeWCF(True)
         End Using
     End Sub
 
@@ -58,6 +61,7 @@ Public Class ServerTests
             Assert.True(Wait.Until(Function() shutDown, 10000), "no HostInitiatedShutdown: " & acad.Output)
             Assert.True(acad.Exited(10000))
             scim.StopTransmittingAsync(True)
+            scim.DisposeWCF(True)
         End Using
     End Sub
 
@@ -71,6 +75,7 @@ Public Class ServerTests
             Assert.True(File.Exists(saved), acad.Output)
             Assert.DoesNotContain("Unknown command """ & saved.ToUpperInvariant(), acad.Output)
             scim.StopTransmittingAsync(True)
+            scim.DisposeWCF(True)
         End Using
         File.Delete(saved)
     End Sub
