@@ -773,12 +773,12 @@ namespace Infragistics.Windows.Controls
             switch ( verticalAlignment )
             {
                 case VerticalAlignment.Center:
-                    position.Y = bounds.Top + ( bounds.Height + totalTextHeight ) / 2;
+                    position.Y = bounds.Top + ( bounds.Height - totalTextHeight ) / 2 + baselineHeight;
                     break;
 
                 case VerticalAlignment.Top:
                 case VerticalAlignment.Stretch:
-                    position.Y = baselineHeight;
+                    position.Y = bounds.Top + baselineHeight;
                     break;
 
                 case VerticalAlignment.Bottom:
@@ -799,7 +799,7 @@ namespace Infragistics.Windows.Controls
 
                     case TextAlignment.Left:
                     case TextAlignment.Justify:
-                        position.X = 0;
+                        position.X = bounds.Left;
                         break;
 
                     case TextAlignment.Right:
@@ -1080,7 +1080,7 @@ namespace Infragistics.Windows.Controls
                                             }
 
                                             int charsToRemove = index - firstCharIndex;
-                                            if (charsToRemove == 0 && spaceIndices.Count > 0 && fText._advanceWidths[index] == 0 && glyphIndices[index] == fText._blankGlythIndex)
+                                            if (charsToRemove == 0 && spaceIndices.Count > 0 && fText._advanceWidths[index] == 0 && fText._glyphIndices[index] == fText._blankGlythIndex)
                                                 break;
 
                                             char wordBreakAfterChar = firstCharIndex + glyphIndices.Count < fText._glyphIndices.Length ? charsWithGlyphs[firstCharIndex + glyphIndices.Count] : '\0';
