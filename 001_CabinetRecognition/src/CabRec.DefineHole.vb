@@ -40,7 +40,7 @@ Partial Public Class CabRec
         Dim cls As Boolean
         Dim dgn As Integer
         Dim mxO, mnO As Point3d
-        Dim test, test3, HoleFnd As Boolean
+        Dim sectionAdded, loopUsable, HoleFnd As Boolean
         Dim bot As Double
         Dim cinx, cinx2 As Integer
         Dim pla1, cp1 As Point2d
@@ -67,7 +67,7 @@ Partial Public Class CabRec
         btms.Add(bot) 'Store bottom edge
         fcs.Add(fac)
 
-        test = True
+        sectionAdded = True
         lp.Dispose()
 
         'Collect edge, face and dia
@@ -81,12 +81,12 @@ Partial Public Class CabRec
         ' Each pass starts from the newest edge in eds, checks the faces that edge borders, and
         ' adds at most one new coaxial section. The walk ends after a pass that adds nothing, so
         ' the collections list the sections in the order they were reached.
-        While test
+        While sectionAdded
             eOut = eds(eds.Count)
-            test = False
+            sectionAdded = False
 
             For Each lp In eOut.Loops
-                test3 = True
+                loopUsable = True
 
                 'Check if loop has a point which can be used for connectivity 
                 'Some loops have 0 length edges
@@ -94,21 +94,21 @@ Partial Public Class CabRec
                 ' A loop whose extents are all under 1e-6 has shrunk to a point, so it cannot link
                 ' to a neighbouring section and is skipped.
                 If Abs(mxO.X - mnO.X) < 0.000001 And Abs(mxO.Y - mnO.Y) < 0.000001 And Abs(mxO.Z - mnO.Z) < 0.000001 Then
-                    test3 = False
+                    loopUsable = False
                 End If
 
                 'Check if loop is a hole lying on same face
-                If test3 Then
+                If loopUsable Then
                     If Not fac.Equals(lp.Face) Then  'It is possible for 1 edge to border the same face multiple times
                         'Get the face
                         fac = lp.Face
                         Try
                             For Each lp2 In fac.Loops
-                                test3 = True
+                                loopUsable = True
 
                                 SupportFunctions.GetMinMaxOfLoop(lp2, mnO, mxO)
                                 If Abs(mxO.X - mnO.X) < 0.000001 And Abs(mxO.Y - mnO.Y) < 0.000001 And Abs(mxO.Z - mnO.Z) < 0.000001 Then
-                                    test3 = False
+                                    loopUsable = False
                                     'Use inner bound loop when no connectivity
                                     If fac.Loops.Count = 2 Then
                                         'Check if this inner loop can be used for countersink
@@ -120,7 +120,7 @@ Partial Public Class CabRec
                                             ' A point loop on a two-loop face centred on the axis
                                             ' repeats the previous edge and diameter. This keeps
                                             ' the four collections the same length while recording
-                                            ' the point's Z as a bottom. test is not set, so the
+                                            ' the point's Z as a bottom. sectionAdded is not set, so the
                                             ' walk does not continue from here.
                                             eds.Add(eds(eds.Count))
                                             fcs.Add(fac)
@@ -131,7 +131,7 @@ Partial Public Class CabRec
                                 End If
 
                                 'Check if inner bound loop
-                                If test3 Then
+                                If loopUsable Then
                                     ' Skip the loop we arrived through, or the walk would return
                                     ' to the section it came from.
                                     If Not lp.Equals(lp2) Then
@@ -195,7 +195,7 @@ Partial Public Class CabRec
                                                     ' loop's join the hole, so neighbouring holes are
                                                     ' not merged.
                                                     If pla1.GetDistanceTo(cp1) < 0.001 Then
-                                                        test = True
+                                                        sectionAdded = True
                                                         eds.Add(eIn)
                                                         fcs.Add(fac)
                                                         dia = Abs(mxO.X - mnO.X)
@@ -212,27 +212,27 @@ Partial Public Class CabRec
                                             End If
                                             ' Stop at the first accepted edge so the next pass
                                             ' continues from it.
-                                            If test Then Exit For
+                                            If sectionAdded Then Exit For
                                             eIn.Dispose()
                                         Next
                                     End If
                                 End If
 
                                 lp2.Dispose()
-                                If test Then Exit For
+                                If sectionAdded Then Exit For
                             Next
                         Catch exb As Br.Exception
                             'Do Nothing, Opp caught while accessing inner bound
                             'Correct face does not have bound loop
-                            If Not test Then fcs.Add(fac)
+                            If Not sectionAdded Then fcs.Add(fac)
                         End Try
                     End If
                 End If
                 lp.Dispose()
-                If test Then Exit For
+                If sectionAdded Then Exit For
             Next
 
-            If test Then
+            If sectionAdded Then
                 ' The next pass compares against the face just added, so that face is not entered
                 ' again.
                 fac = fcs(fcs.Count)
