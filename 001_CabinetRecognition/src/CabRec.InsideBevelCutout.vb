@@ -19,7 +19,7 @@ Partial Public Class CabRec
         Dim vExtSolExtPt As Point3d
         Dim Cont As Boolean
         Dim FaceCont As Boolean
-        Dim flag As Boolean
+        Dim cutSucceeded As Boolean
         Dim Face As Autodesk.AutoCAD.BoundaryRepresentation.Face = Nothing
         Dim FaceLoop As BoundaryLoop
         Dim FaceCurve As Autodesk.AutoCAD.Geometry.NurbSurface = Nothing
@@ -456,11 +456,11 @@ EndFaceCheck:
                             ' Without a second argument, Slice keeps one side in BevelSolid and
                             ' discards the other.
                             BevelSolid.Slice(allBoundedByZPlane)
-                            flag = True
+                            cutSucceeded = True
                         Catch ex As SystemException
-                            flag = False
+                            cutSucceeded = False
                         End Try
-                        If flag = True Then
+                        If cutSucceeded = True Then
                             Cont = True
                             Try
                                 ' A part at or below 0.000001 volume counts as empty and is not
@@ -505,11 +505,11 @@ EndFaceCheck:
                             Dim tSolid As Solid3d = Trans.GetObject(id, OpenMode.ForWrite)
                             TopBevelSolid.BooleanOperation(BooleanOperationType.BoolSubtract, tSolid.Clone)
                         Next
-                        flag = True
+                        cutSucceeded = True
                     Catch ex As Exception
-                        flag = False
+                        cutSucceeded = False
                     End Try
-                    If flag = True Then
+                    If cutSucceeded = True Then
                         Cont = True
                         Try
                             If TopBevelSolid.MassProperties.Volume < 0.000001 Then
@@ -532,7 +532,7 @@ EndFaceCheck:
                 ' Every created solid is appended to BoolSolIDs, which grows by one each time. It
                 ' is also added to SolidsProducedFromMiter under a key equal to the dictionary's
                 ' count before the add (0, 1, 2, ...).
-                If flag = True Or ContinueFullProcess = True Then
+                If cutSucceeded = True Or ContinueFullProcess = True Then
                     For n As Integer = 0 To uBevelEntIDs.Count - 1
                         BevelSolid = Trans.GetObject(uBevelEntIDs.Item(n), OpenMode.ForWrite)
                         ' ReDim Preserve grows the array to BoolSolCnt + 1 items; for example,
@@ -551,7 +551,7 @@ EndFaceCheck:
                         BevelSolid.Erase()
                     Next
                 End If
-                If uBevelEntIDs.Count > 0 And (flag Or ContinueFullProcess) Then
+                If uBevelEntIDs.Count > 0 And (cutSucceeded Or ContinueFullProcess) Then
                     If Not IsNothing(solt) Then
                         If Not solt.IsDisposed Then
                             solt.Erase()
