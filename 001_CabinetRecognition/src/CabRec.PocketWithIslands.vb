@@ -43,7 +43,7 @@ Partial Public Class CabRec
         Dim cham As Double = 0
         Dim chamh As Double = 0
         Dim j As Integer, index As Integer
-        Dim flag As Boolean
+        Dim isProfile As Boolean
         Dim pocketdir As String = ""
         Dim pocketside As String
         Dim isInToCheck As Boolean
@@ -149,14 +149,14 @@ Partial Public Class CabRec
                                                 ' A copy is kept before extending, because ENT is
                                                 ' replaced by the extended result.
                                                 If cr > 0 Or chamh > 0 Then clone = ENT.Clone()
-                                                ENT = SupportFunctions.ExtendCutOutUsingProfile(ENT, cr, chamh, flag)
+                                                ENT = SupportFunctions.ExtendCutOutUsingProfile(ENT, cr, chamh, isProfile)
                                                 ' When the extension does not succeed and there is a
                                                 ' radius or chamfer, ENT goes back to the unextended
                                                 ' copy. The copy is then offset by -cr and -chamh to
                                                 ' make the edge profile.
-                                                If Not flag And (cr > 0 Or chamh > 0) Then
+                                                If Not isProfile And (cr > 0 Or chamh > 0) Then
                                                     ENT = clone.Clone()
-                                                    clone = SupportFunctions.ExtendCutOutUsingProfile(clone, -cr, -chamh, flag)
+                                                    clone = SupportFunctions.ExtendCutOutUsingProfile(clone, -cr, -chamh, isProfile)
                                                     layername = ""
                                                     If cr > 0 Then
                                                         pocketdepth = cr
