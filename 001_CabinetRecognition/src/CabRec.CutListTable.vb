@@ -12,7 +12,7 @@ Partial Public Class CabRec
 
         Dim index1, index2, index3 As Integer
         Dim tableIndex As Integer
-        Dim temp1 As Integer
+        Dim tableRow As Integer
         Dim colinit, colct As Integer
 
         Dim t As Double
@@ -446,7 +446,7 @@ Partial Public Class CabRec
         table1.Layer = "_CabzzzTable"
         table1.Position = New Point3d(0, 0, 0)
 
-        temp1 = 0
+        tableRow = 0
         index2 = 0
         index1 = 0
         index2 = index2 + 1
@@ -457,21 +457,21 @@ Partial Public Class CabRec
         ' matching ColWidths.
         table1.InsertColumns(0, 14.25, 6)
 
-        range1 = CellRange.Create(table1, temp1, 0, temp1, 6)
+        range1 = CellRange.Create(table1, tableRow, 0, tableRow, 6)
         table1.MergeCells(range1)
-        table1.Rows(temp1).Height = titleHt
-        table1.Cells(temp1, 0).TextHeight = ColHdrTitleHgt
-        table1.Cells(temp1, 0).Alignment = CellAlignment.MiddleCenter
-        table1.Cells(temp1, 0).TextString = "Materials"
-        temp1 = temp1 + 1
+        table1.Rows(tableRow).Height = titleHt
+        table1.Cells(tableRow, 0).TextHeight = ColHdrTitleHgt
+        table1.Cells(tableRow, 0).Alignment = CellAlignment.MiddleCenter
+        table1.Cells(tableRow, 0).TextString = "Materials"
+        tableRow = tableRow + 1
 
-        table1.InsertRows(temp1, HeaderRowHt, 1)
+        table1.InsertRows(tableRow, HeaderRowHt, 1)
         index2 = index2 + 1
         index1 = index1 + 1
         current_y = current_y + HeaderRowHt
 
         'Column headers
-        range1 = CellRange.Create(table1, temp1, 4, temp1, 6)
+        range1 = CellRange.Create(table1, tableRow, 4, tableRow, 6)
         table1.MergeCells(range1)
         ColHeaderMats(0) = "Num."
         ColHeaderMats(1) = "Name"
@@ -481,18 +481,18 @@ Partial Public Class CabRec
         ColHeaderMats(5) = ""
         ColHeaderMats(6) = ""
 
-        table1.Rows(temp1).Height = HeaderRowHt
+        table1.Rows(tableRow).Height = HeaderRowHt
         For colinit = 0 To 6
-            table1.Cells(temp1, colinit).TextHeight = ColHdrCellHgt
-            table1.Cells(temp1, colinit).Alignment = CellAlignment.MiddleCenter
-            table1.Cells(temp1, colinit).TextString = ColHeaderMats(colinit)
+            table1.Cells(tableRow, colinit).TextHeight = ColHdrCellHgt
+            table1.Cells(tableRow, colinit).Alignment = CellAlignment.MiddleCenter
+            table1.Cells(tableRow, colinit).TextString = ColHeaderMats(colinit)
         Next
 
         Dim mPartCount As Integer = 0
 
         tableIndex = UBound(ThickQty)
         Do While (tableIndex >= 0)
-            temp1 = temp1 + 1
+            tableRow = tableRow + 1
             index2 = index2 + 1
             ' Paging happens only when PageCol is supplied. index2 counts rows on the current
             ' page, including the title and header rows. Past numOfRowsPerPage, the page is frozen
@@ -570,7 +570,7 @@ Partial Public Class CabRec
                 table1.Layer = "_CabzzzTable"
                 table1.Position = New Point3d(0, 0, 0)
 
-                temp1 = 0
+                tableRow = 0
                 ' After a break, index2 restarts at 2 for the repeated title and header rows.
                 index2 = 0
                 index2 = index2 + 1
@@ -579,21 +579,21 @@ Partial Public Class CabRec
 
                 table1.InsertColumns(0, 14.25, 6)
 
-                range1 = CellRange.Create(table1, temp1, 0, temp1, 6)
+                range1 = CellRange.Create(table1, tableRow, 0, tableRow, 6)
                 table1.MergeCells(range1)
-                table1.Rows(temp1).Height = titleHt
-                table1.Cells(temp1, 0).TextHeight = ColHdrTitleHgt
-                table1.Cells(temp1, 0).Alignment = CellAlignment.MiddleCenter
-                table1.Cells(temp1, 0).TextString = "Materials"
-                temp1 = temp1 + 1
+                table1.Rows(tableRow).Height = titleHt
+                table1.Cells(tableRow, 0).TextHeight = ColHdrTitleHgt
+                table1.Cells(tableRow, 0).Alignment = CellAlignment.MiddleCenter
+                table1.Cells(tableRow, 0).TextString = "Materials"
+                tableRow = tableRow + 1
 
-                table1.InsertRows(temp1, HeaderRowHt, 1)
+                table1.InsertRows(tableRow, HeaderRowHt, 1)
                 index2 = index2 + 1
                 index1 = index1 + 1
                 current_y = current_y + HeaderRowHt
 
                 'Column headers
-                range1 = CellRange.Create(table1, temp1, 4, temp1, 6)
+                range1 = CellRange.Create(table1, tableRow, 4, tableRow, 6)
                 table1.MergeCells(range1)
                 ColHeaderMats(0) = "Num."
                 ColHeaderMats(1) = "Name"
@@ -603,24 +603,24 @@ Partial Public Class CabRec
                 ColHeaderMats(5) = ""
                 ColHeaderMats(6) = ""
 
-                table1.Rows(temp1).Height = HeaderRowHt
+                table1.Rows(tableRow).Height = HeaderRowHt
                 For colinit = 0 To 6
-                    table1.Cells(temp1, colinit).TextHeight = ColHdrCellHgt
-                    table1.Cells(temp1, colinit).Alignment = CellAlignment.MiddleCenter
-                    table1.Cells(temp1, colinit).TextString = ColHeaderMats(colinit)
+                    table1.Cells(tableRow, colinit).TextHeight = ColHdrCellHgt
+                    table1.Cells(tableRow, colinit).Alignment = CellAlignment.MiddleCenter
+                    table1.Cells(tableRow, colinit).TextString = ColHeaderMats(colinit)
                 Next
-                ' temp1 moves past the new header so the data row inserted below lands at row 2.
-                temp1 = temp1 + 1
+                ' tableRow moves past the new header so the data row inserted below lands at row 2.
+                tableRow = tableRow + 1
             End If
 
             mPartCount = mPartCount + 1
 
-            table1.InsertRows(temp1, cellWdth, 1)
+            table1.InsertRows(tableRow, cellWdth, 1)
             index1 = index1 + 1
 
             current_y = current_y + cellWdth
 
-            range1 = CellRange.Create(table1, temp1, 4, temp1, 6)
+            range1 = CellRange.Create(table1, tableRow, 4, tableRow, 6)
             table1.MergeCells(range1)
 
             ' ThickQtyRow values are 1-based, which matches Collection indexing.
@@ -639,13 +639,13 @@ Partial Public Class CabRec
             ColHeaders(5) = ""
             ColHeaders(6) = ""
 
-            table1.Rows(temp1).Height = cellWdth
-            table1.Rows(temp1).TextHeight = cellHgt
+            table1.Rows(tableRow).Height = cellWdth
+            table1.Rows(tableRow).TextHeight = cellHgt
             For colct = 0 To 6
                 table1.Columns(colct).Width = ColWidths(colct)
-                table1.Cells(temp1, colct).TextHeight = cellHgt
-                table1.Cells(temp1, colct).Alignment = CellAlignment.MiddleCenter
-                table1.Cells(temp1, colct).TextString = ColHeaders(colct)
+                table1.Cells(tableRow, colct).TextHeight = cellHgt
+                table1.Cells(tableRow, colct).Alignment = CellAlignment.MiddleCenter
+                table1.Cells(tableRow, colct).TextString = ColHeaders(colct)
             Next
 
             ' Only the name cell can stay editable, and only for a real name with no specific
@@ -654,34 +654,34 @@ Partial Public Class CabRec
 
                 If colct = 1 Then
                     If ColHeaders(1).ToUpper = "REMOVED" Then
-                        table1.Cells(temp1, colct).State = CellStates.ContentReadOnly
+                        table1.Cells(tableRow, colct).State = CellStates.ContentReadOnly
                     Else
                         If materialID.Handle.Value Then
-                            table1.Cells(temp1, colct).State = CellStates.ContentReadOnly
+                            table1.Cells(tableRow, colct).State = CellStates.ContentReadOnly
                         End If
                     End If
                 Else
-                    table1.Cells(temp1, colct).State = CellStates.ContentReadOnly
+                    table1.Cells(tableRow, colct).State = CellStates.ContentReadOnly
                 End If
             Next
 
             tableIndex = tableIndex - 1
         Loop
 
-        temp1 = temp1 + 1
-        table1.InsertRows(temp1, titleHt, 1)
+        tableRow = tableRow + 1
+        table1.InsertRows(tableRow, titleHt, 1)
         index2 = index2 + 1
         index1 = index1 + 1
         current_y = current_y + titleHt
-        range1 = CellRange.Create(table1, temp1, 0, temp1, 6)
+        range1 = CellRange.Create(table1, tableRow, 0, tableRow, 6)
         table1.MergeCells(range1)
-        table1.Rows(temp1).Height = titleHt
-        table1.Cells(temp1, 0).TextHeight = ColHdrTitleHgt
-        table1.Cells(temp1, 0).Alignment = CellAlignment.MiddleCenter
-        table1.Cells(temp1, 0).TextString = "Parts"
-        temp1 = temp1 + 1
+        table1.Rows(tableRow).Height = titleHt
+        table1.Cells(tableRow, 0).TextHeight = ColHdrTitleHgt
+        table1.Cells(tableRow, 0).Alignment = CellAlignment.MiddleCenter
+        table1.Cells(tableRow, 0).TextString = "Parts"
+        tableRow = tableRow + 1
 
-        table1.InsertRows(temp1, HeaderRowHt, 1)
+        table1.InsertRows(tableRow, HeaderRowHt, 1)
         index2 = index2 + 1
         index1 = index1 + 1
         current_y = current_y + HeaderRowHt
@@ -695,17 +695,17 @@ Partial Public Class CabRec
         ColHeaderParts(5) = "Qty."
         ColHeaderParts(6) = "Has BackSide"
 
-        table1.Rows(temp1).Height = HeaderRowHt
+        table1.Rows(tableRow).Height = HeaderRowHt
 
         For colinit = 0 To 6
-            table1.Cells(temp1, colinit).TextHeight = ColHdrCellHgt
-            table1.Cells(temp1, colinit).Alignment = CellAlignment.MiddleCenter
-            table1.Cells(temp1, colinit).TextString = ColHeaderParts(colinit)
+            table1.Cells(tableRow, colinit).TextHeight = ColHdrCellHgt
+            table1.Cells(tableRow, colinit).Alignment = CellAlignment.MiddleCenter
+            table1.Cells(tableRow, colinit).TextString = ColHeaderParts(colinit)
         Next
 
         tableIndex = 0
         For Each PRow In PList
-            temp1 = temp1 + 1
+            tableRow = tableRow + 1
             index2 = index2 + 1
             If IsNothing(PageCol) = False And index2 > Settings.numOfRowsPerPage Then
                 X_Table = X_Table + 1
@@ -768,7 +768,7 @@ Partial Public Class CabRec
                 table1.Layer = "_CabzzzTable"
                 table1.Position = New Point3d(0, 0, 0)
 
-                temp1 = 0
+                tableRow = 0
                 index2 = 0
                 index2 = index2 + 1
                 index1 = index1 + 1
@@ -776,15 +776,15 @@ Partial Public Class CabRec
 
                 table1.InsertColumns(0, 14.25, 6)
 
-                range1 = CellRange.Create(table1, temp1, 0, temp1, 6)
+                range1 = CellRange.Create(table1, tableRow, 0, tableRow, 6)
                 table1.MergeCells(range1)
-                table1.Rows(temp1).Height = titleHt
-                table1.Cells(temp1, 0).TextHeight = ColHdrTitleHgt
-                table1.Cells(temp1, 0).Alignment = CellAlignment.MiddleCenter
-                table1.Cells(temp1, 0).TextString = "Parts"
-                temp1 = temp1 + 1
+                table1.Rows(tableRow).Height = titleHt
+                table1.Cells(tableRow, 0).TextHeight = ColHdrTitleHgt
+                table1.Cells(tableRow, 0).Alignment = CellAlignment.MiddleCenter
+                table1.Cells(tableRow, 0).TextString = "Parts"
+                tableRow = tableRow + 1
 
-                table1.InsertRows(temp1, HeaderRowHt, 1)
+                table1.InsertRows(tableRow, HeaderRowHt, 1)
                 index2 = index2 + 1
                 index1 = index1 + 1
                 current_y = current_y + HeaderRowHt
@@ -798,18 +798,18 @@ Partial Public Class CabRec
                 ColHeaderParts(5) = "Qty."
                 ColHeaderParts(6) = "Has BackSide"
 
-                table1.Rows(temp1).Height = HeaderRowHt
+                table1.Rows(tableRow).Height = HeaderRowHt
 
                 For colinit = 0 To 6
-                    table1.Cells(temp1, colinit).TextHeight = ColHdrCellHgt
-                    table1.Cells(temp1, colinit).Alignment = CellAlignment.MiddleCenter
-                    table1.Cells(temp1, colinit).TextString = ColHeaderParts(colinit)
+                    table1.Cells(tableRow, colinit).TextHeight = ColHdrCellHgt
+                    table1.Cells(tableRow, colinit).Alignment = CellAlignment.MiddleCenter
+                    table1.Cells(tableRow, colinit).TextString = ColHeaderParts(colinit)
                 Next
-                temp1 = temp1 + 1
+                tableRow = tableRow + 1
             End If
             tableIndex = tableIndex + 1
 
-            table1.InsertRows(temp1, cellWdth, 1)
+            table1.InsertRows(tableRow, cellWdth, 1)
             index1 = index1 + 1
             current_y = current_y + cellWdth
 
@@ -820,8 +820,8 @@ Partial Public Class CabRec
             ColHeaders(5) = CStr(PRow.Quantity)
             ColHeaders(6) = PRow.HasBackSide
 
-            table1.Rows(temp1).Height = cellWdth
-            table1.Rows(temp1).TextHeight = cellHgt
+            table1.Rows(tableRow).Height = cellWdth
+            table1.Rows(tableRow).TextHeight = cellHgt
 
             For colct = 0 To 6
 
@@ -839,12 +839,12 @@ Partial Public Class CabRec
                 ' The Image cell shows a block thumbnail, so its text height matches the row
                 ' height.
                 If colct = 3 Then
-                    table1.Cells(temp1, colct).TextHeight = cellWdth
-                    table1.Cells(temp1, colct).Alignment = CellAlignment.MiddleCenter
+                    table1.Cells(tableRow, colct).TextHeight = cellWdth
+                    table1.Cells(tableRow, colct).Alignment = CellAlignment.MiddleCenter
                 Else
-                    table1.Cells(temp1, colct).TextHeight = cellHgt
-                    table1.Cells(temp1, colct).Alignment = CellAlignment.MiddleCenter
-                    table1.Cells(temp1, colct).TextString = ColHeaders(colct)
+                    table1.Cells(tableRow, colct).TextHeight = cellHgt
+                    table1.Cells(tableRow, colct).Alignment = CellAlignment.MiddleCenter
+                    table1.Cells(tableRow, colct).TextString = ColHeaders(colct)
                 End If
 
             Next
@@ -867,7 +867,7 @@ Partial Public Class CabRec
                 End While
                 ent1.Dispose()
 
-                table1.Cells(temp1, 3).BlockTableRecordId = twinNum
+                table1.Cells(tableRow, 3).BlockTableRecordId = twinNum
 
             End If
 
@@ -877,10 +877,10 @@ Partial Public Class CabRec
                 If colinit <> 1 Then
                     If colinit = 6 Then
                         If PRow.HasBackSide <> "" Then
-                            table1.Cells(temp1, colinit).State = CellStates.ContentReadOnly
+                            table1.Cells(tableRow, colinit).State = CellStates.ContentReadOnly
                         End If
                     Else
-                        table1.Cells(temp1, colinit).State = CellStates.ContentReadOnly
+                        table1.Cells(tableRow, colinit).State = CellStates.ContentReadOnly
                     End If
                 End If
             Next
@@ -889,19 +889,19 @@ Partial Public Class CabRec
 
         ' The total is MaterialsCount, the number of parts matched in the materials pass. Before
         ' merging, each part is counted once.
-        temp1 = temp1 + 1
-        table1.InsertRows(temp1, HeaderRowHt, 1)
-        range1 = CellRange.Create(table1, temp1, 0, temp1, 4)
+        tableRow = tableRow + 1
+        table1.InsertRows(tableRow, HeaderRowHt, 1)
+        range1 = CellRange.Create(table1, tableRow, 0, tableRow, 4)
         table1.MergeCells(range1)
 
-        table1.Rows(temp1).Height = HeaderRowHt
-        table1.Cells(temp1, 0).TextHeight = ColHdrCellHgt
-        table1.Cells(temp1, 0).Alignment = CellAlignment.MiddleRight
-        table1.Cells(temp1, 0).TextString = "Total Parts "
-        table1.Cells(temp1, 5).TextHeight = ColHdrCellHgt
-        table1.Cells(temp1, 5).Alignment = CellAlignment.MiddleCenter
-        table1.Cells(temp1, 5).TextString = CStr(MaterialsCount)
-        table1.Cells(temp1, 5).State = CellStates.ContentReadOnly
+        table1.Rows(tableRow).Height = HeaderRowHt
+        table1.Cells(tableRow, 0).TextHeight = ColHdrCellHgt
+        table1.Cells(tableRow, 0).Alignment = CellAlignment.MiddleRight
+        table1.Cells(tableRow, 0).TextString = "Total Parts "
+        table1.Cells(tableRow, 5).TextHeight = ColHdrCellHgt
+        table1.Cells(tableRow, 5).Alignment = CellAlignment.MiddleCenter
+        table1.Cells(tableRow, 5).TextString = CStr(MaterialsCount)
+        table1.Cells(tableRow, 5).State = CellStates.ContentReadOnly
 
         ' When paging, the last partial page is always written as its own block.
         If IsNothing(PageCol) = False Then
