@@ -40,7 +40,7 @@ Partial Public Class CabRec
         Dim ent As Entity
         Dim blkref As BlockReference
         Dim boid As ObjectId
-        Dim thing As DBObjectCollection
+        Dim explodedItems As DBObjectCollection
         Dim loopTrans As Transaction
         Dim blocktr As BlockTableRecord
         Dim sol As Autodesk.AutoCAD.DatabaseServices.Solid3d
@@ -94,7 +94,7 @@ Partial Public Class CabRec
 
         Dim LayerName As ResultBuffer
 
-        Dim thingnull As DBObject
+        Dim explodedItem As DBObject
 
         ' 1001 is the XData group code for the application name and 1000 is the code for a string
         ' value.
@@ -180,11 +180,11 @@ Partial Public Class CabRec
                                         'try to explode the block into items
                                         Try
                                             'collect items from explode
-                                            thing = New DBObjectCollection()
+                                            explodedItems = New DBObjectCollection()
                                             ' Explode returns new entities that are not in the
                                             ' database. They must be appended to a space below, or
                                             ' the block's contents are lost when it is erased.
-                                            ent.Explode(thing)
+                                            ent.Explode(explodedItems)
 
                                             ' A successful explode forces another pass so that any
                                             ' block references inside are processed.
@@ -199,9 +199,9 @@ Partial Public Class CabRec
                                             it = 0
 
                                             'remember whether there were multiple solidworks blocks being processed to be used for a process to determine if the solidworks file has a single part in an assembly
-                                            For Each thingnull In thing
+                                            For Each explodedItem In explodedItems
 
-                                                ent = thingnull
+                                                ent = explodedItem
                                                 blocktr.AppendEntity(ent)
                                                 loopTrans.AddNewlyCreatedDBObject(ent, True)
 
