@@ -207,7 +207,7 @@ Partial Public Class CabRec
 
         Dim pl As Polyline
         Dim plmp As Polyline
-        Dim t As String = ""
+        Dim layerName As String = ""
         Dim i As Integer
 
         Dim LayerColor As Integer = 7
@@ -251,18 +251,18 @@ Partial Public Class CabRec
         pl.Thickness = -thickness
 
 
-        t = "501_450_TLTL_" & CStr(LayerColor) & _HMIFeatureSuffix
+        layerName = "501_450_TLTL_" & CStr(LayerColor) & _HMIFeatureSuffix
 
-        If Not LT.Has(t) Then
+        If Not LT.Has(layerName) Then
             Dim LayActRec As New LayerTableRecord
             With LayActRec
-                .Name = t
+                .Name = layerName
             End With
             LT.Add(LayActRec)
             Trans.AddNewlyCreatedDBObject(LayActRec, True)
         End If
 
-        ent.Layer = t
+        ent.Layer = layerName
 
         'assign the Xdata to the tooling to have post regenerate it as a block
         Dim xDataRB As New ResultBuffer(New TypedValue(xDataCode, xDataApp), New TypedValue(xDataValue, "PD"))
@@ -271,9 +271,9 @@ Partial Public Class CabRec
 
         'offset the main layer to the new tool path
         plmp = CType(pl.Clone, Polyline)
-        t = "503_450_TLTL_" & CStr(LayerColor) & _HMIFeatureSuffix
+        layerName = "503_450_TLTL_" & CStr(LayerColor) & _HMIFeatureSuffix
 
-        Call AddHMIToolPath(plmp, t, BTR2, newDB, newBTR, newLT)
+        Call AddHMIToolPath(plmp, layerName, BTR2, newDB, newBTR, newLT)
 
         'generate offset of 20mm between consecutive paths, filling the auger profile
         Dim SingleSideWidth As Double = pl.StartPoint.DistanceTo(pl.EndPoint) / 2
@@ -281,7 +281,7 @@ Partial Public Class CabRec
         ' For example, with start and end 1.0 Units apart, the half width is 0.5 Units, which
         ' gives 2 passes at 0.2 Units each.
         Dim PathsNum As Integer = CInt(Math.Truncate(SingleSideWidth / (0.2 * Units)))
-        Dim t4 As String
+        Dim fillLayerName As String
 
 
         ' Pass count is capped at LayerColor - 1, which is 6.
@@ -297,9 +297,9 @@ Partial Public Class CabRec
         ' consecutive passes meet at the same end when all vertices are joined into one path.
         ' Offsets that yield no curve are skipped.
         For x = 1 To PathsNum ' -> PathsNum è il numero di offset propnuto.
-            ' t4 is set only inside the loop. When PathsNum is 0, pts stays empty and no fill path
+            ' fillLayerName is set only inside the loop. When PathsNum is 0, pts stays empty and no fill path
             ' is added.
-            t4 = "501_450_TLTL_" & CStr(LayerColor - 1) & _HMIFeatureSuffix
+            fillLayerName = "501_450_TLTL_" & CStr(LayerColor - 1) & _HMIFeatureSuffix
             offsetmp = -0.2 * x
             colPl = pl.GetOffsetCurves(offsetmp)
             If colPl.Count > 0 Then
@@ -323,7 +323,7 @@ Partial Public Class CabRec
                 pl1.AddVertexAt(pl1.NumberOfVertices, pts(x), 0, 0, 0)
             Next
             pl1.Thickness = -thickness
-            Call AddHMIToolPath(pl1, t4, BTR2, newDB, newBTR, newLT)
+            Call AddHMIToolPath(pl1, fillLayerName, BTR2, newDB, newBTR, newLT)
         End If
 
         ' End cut: ptCenterArc lies 0.125 along the path and ptFeed lies offset1 (0.3 Units) along
@@ -373,9 +373,9 @@ Partial Public Class CabRec
         pl2.AddVertexAt(pl2.NumberOfVertices, ptPivot, 0, 0, 0)
         pl2.ReverseCurve()
 
-        t = "503_730_TLNL" & _HMIFeatureSuffix
+        layerName = "503_730_TLNL" & _HMIFeatureSuffix
         pl2.Thickness = -thickness
-        Call AddHMIToolPath(pl2, t, BTR2, newDB, newBTR, newLT)
+        Call AddHMIToolPath(pl2, layerName, BTR2, newDB, newBTR, newLT)
         ' This starts a new polyline, so the other end cut does not add onto the vertices already
         ' passed on.
         pl2 = New Polyline
@@ -426,9 +426,9 @@ Partial Public Class CabRec
         pl2.AddVertexAt(pl2.NumberOfVertices, ptPivot, 0, 0, 0)
         pl2.ReverseCurve()
 
-        t = "501_730_TLNL" & _HMIFeatureSuffix
+        layerName = "501_730_TLNL" & _HMIFeatureSuffix
         pl2.Thickness = -thickness
-        Call AddHMIToolPath(pl2, t, BTR2, newDB, newBTR, newLT)
+        Call AddHMIToolPath(pl2, layerName, BTR2, newDB, newBTR, newLT)
 
 
         ' pl is ent, so this leaves the entity opposite to the direction it had after the check
