@@ -33,7 +33,7 @@ Partial Public Class CabRec
         Dim minV As Double
         Dim FaceCenter As Point2d
         Dim surfPt As PointOnSurface
-        Dim FaceNomral As Vector3d
+        Dim FaceNormal As Vector3d
         Dim BrepMinP As Point3d
         Dim BrepMaxP As Point3d
         Dim BevelAngle As Double
@@ -120,20 +120,20 @@ Partial Public Class CabRec
                                         FaceCenter = New Point2d(minU, minV)
                                         surfPt = New PointOnSurface(FaceSurface, FaceCenter)
                                         Using surfPt
-                                            FaceNomral = surfPt.GetNormal(FaceCenter)
+                                            FaceNormal = surfPt.GetNormal(FaceCenter)
                                         End Using
                                     End Using
                                     ' The normal is flipped when the face runs against its
                                     ' surface, so that it points out of the solid.
-                                    If Face.IsOrientToSurface = False Then FaceNomral = FaceNomral.Negate()
+                                    If Face.IsOrientToSurface = False Then FaceNormal = FaceNormal.Negate()
                                     ' Faces within 0.001 of vertical or horizontal are skipped,
                                     ' leaving only tilted ones.
-                                    If Math.Abs(FaceNomral.Z) > 0.001 And Math.Abs(FaceNomral.Z) < (1 - 0.001) Then
+                                    If Math.Abs(FaceNormal.Z) > 0.001 And Math.Abs(FaceNormal.Z) < (1 - 0.001) Then
                                         ' Acos of the normal's Z gives 0 to 180 degrees, and
                                         ' values past 90 have 90 taken off. For example, Z = 0.5
                                         ' gives 60 degrees, while Z = -0.5 gives 120, which is
                                         ' reported as 30.
-                                        BevelAngle = Math.Abs(Math.Acos(FaceNomral.Z))
+                                        BevelAngle = Math.Abs(Math.Acos(FaceNormal.Z))
                                         If BevelAngle > Math.PI / 2 Then
                                             BevelAngle -= (Math.PI / 2)
                                         End If
@@ -148,14 +148,14 @@ Partial Public Class CabRec
                                                 Dim nxx = BevelFacesNormals.Item(ss)
                                                 FNormsKVP = nxx
                                                 nFaceNormal = FNormsKVP.Value
-                                                If Math.Abs(nFaceNormal.X - FaceNomral.X) > 0.01 Or Math.Abs(nFaceNormal.Y - FaceNomral.Y) > 0.01 Or Math.Abs(nFaceNormal.Z - FaceNomral.Z) > 0.01 Then
+                                                If Math.Abs(nFaceNormal.X - FaceNormal.X) > 0.01 Or Math.Abs(nFaceNormal.Y - FaceNormal.Y) > 0.01 Or Math.Abs(nFaceNormal.Z - FaceNormal.Z) > 0.01 Then
                                                 Else
                                                     ' BevelFaces and BevelFacesNormals are always added
                                                     ' to together, so item ss of each (1-based) is the
                                                     ' same face. That face's first vertex is tested
                                                     ' against the plane through this face.
                                                     SolPt = SolBrep.Faces(CInt(BevelFaces.Item(ss))).Loops(0).Vertices(0).Point
-                                                    If SupportFunctions.IsPointOnPlane(FaceNomral, SolPt, Face.Loops(0).Vertices(0).Point) Then
+                                                    If SupportFunctions.IsPointOnPlane(FaceNormal, SolPt, Face.Loops(0).Vertices(0).Point) Then
                                                         'Only one face can have these matching conditions,
                                                         'so ignore all the rest and exit
                                                         AddThisFace = False
@@ -175,7 +175,7 @@ Partial Public Class CabRec
                                             End If
                                             xAngles.Add(BevelAngle)
                                             BevelFaces.Add(BevInx, CStr(BevInx))
-                                            FNormsKVP = New KeyValuePair(Of Integer, Vector3d)(BevInx, FaceNomral)
+                                            FNormsKVP = New KeyValuePair(Of Integer, Vector3d)(BevInx, FaceNormal)
                                             BevelFacesNormals.Add(FNormsKVP, CStr(BevInx))
                                             ' The first accepted face fixes the direction sign. A
                                             ' later face with the opposite Z sign marks the set
@@ -184,7 +184,7 @@ Partial Public Class CabRec
                                             If DirectionIndicator = 0 Then
                                                 'If bevel cutout then FNormal will point downwards
                                                 'So DirectionIndicator will be set to -1 for bevel cutout
-                                                If FaceNomral.Z < 0 Then
+                                                If FaceNormal.Z < 0 Then
                                                     DirectionIndicator = -1
                                                     DirectionConsistent = True
                                                 Else
@@ -192,7 +192,7 @@ Partial Public Class CabRec
                                                     DirectionConsistent = True
                                                 End If
                                             Else
-                                                If (FaceNomral.Z > 0 And DirectionIndicator < 0) Or (FaceNomral.Z < 0 And DirectionIndicator > 0) Then
+                                                If (FaceNormal.Z > 0 And DirectionIndicator < 0) Or (FaceNormal.Z < 0 And DirectionIndicator > 0) Then
                                                     DirectionConsistent = False
                                                     GoTo EndFaceCheck
                                                 End If
@@ -215,13 +215,13 @@ Partial Public Class CabRec
                                         FaceCenter = New Point2d(minU, minV)
                                         surfPt = New PointOnSurface(FaceSurface, FaceCenter)
                                         Using surfPt
-                                            FaceNomral = surfPt.GetNormal(FaceCenter)
-                                            If Face.IsOrientToSurface = False Then FaceNomral = FaceNomral.Negate()
+                                            FaceNormal = surfPt.GetNormal(FaceCenter)
+                                            If Face.IsOrientToSurface = False Then FaceNormal = FaceNormal.Negate()
                                             ' The dot product with the Z axis is just the normal's
                                             ' Z. Unlike the flat case, near-vertical and
                                             ' near-horizontal normals are not filtered out, so the
                                             ' angle range alone decides.
-                                            BevelAngle = Math.Acos(FaceNomral.DotProduct(New Vector3d(0, 0, 1)))
+                                            BevelAngle = Math.Acos(FaceNormal.DotProduct(New Vector3d(0, 0, 1)))
                                             If BevelAngle > Math.PI / 2 Then
                                                 BevelAngle -= (Math.PI / 2)
                                             End If
@@ -234,12 +234,12 @@ Partial Public Class CabRec
                                         'of angles will be 0 (zero); otherwise the range value increases.
                                         xAngles.Add(BevelAngle)
                                         BevelFaces.Add(BevInx, CStr(BevInx))
-                                        FNormsKVP = New KeyValuePair(Of Integer, Vector3d)(BevInx, FaceNomral)
+                                        FNormsKVP = New KeyValuePair(Of Integer, Vector3d)(BevInx, FaceNormal)
                                         BevelFacesNormals.Add(FNormsKVP, CStr(BevInx))
                                         If DirectionIndicator = 0 Then
                                             'If bevel cutout then FNormal will point downwards
                                             'So DirectionIndicator will be set to -1 for bevel cutout
-                                            If FaceNomral.Z < 0 Then
+                                            If FaceNormal.Z < 0 Then
                                                 DirectionIndicator = -1
                                                 DirectionConsistent = True
                                             Else
@@ -247,7 +247,7 @@ Partial Public Class CabRec
                                                 DirectionConsistent = True
                                             End If
                                         Else
-                                            If (FaceNomral.Z > 0 And DirectionIndicator < 0) Or (FaceNomral.Z < 0 And DirectionIndicator > 0) Then
+                                            If (FaceNormal.Z > 0 And DirectionIndicator < 0) Or (FaceNormal.Z < 0 And DirectionIndicator > 0) Then
                                                 DirectionConsistent = False
                                             End If
                                         End If
@@ -414,10 +414,10 @@ EndFaceCheck:
                         Face = SolBrep.Faces(FNormsKVP.Key)
                         vExtSolPt = Face.BoundBlock.GetMinimumPoint
                         vExtSolExtPt = Face.BoundBlock.GetMaximumPoint
-                        FaceNomral = FNormsKVP.Value
+                        FaceNormal = FNormsKVP.Value
                         ' As in the outline path, downward normals use the face's lowest point and
                         ' the others its highest.
-                        If FaceNomral.Z < 0 Then
+                        If FaceNormal.Z < 0 Then
                             SolPt = vExtSolPt
                         Else
                             SolPt = vExtSolExtPt
@@ -438,7 +438,7 @@ EndFaceCheck:
                             End Using
                         End If
                         'Get the angle between the face normal and the Z axis
-                        BevelAngle = Math.Abs(Math.Acos(FaceNomral.Z))
+                        BevelAngle = Math.Abs(Math.Acos(FaceNormal.Z))
                         If BevelAngle > Math.PI / 2 Then
                             BevelAngle -= (Math.PI / 2)
                         End If
@@ -446,10 +446,10 @@ EndFaceCheck:
                         ' horizontal edge. Crossing with the edge, rotating about it and crossing
                         ' back only scales it by the squared edge length. The plane passes through
                         ' Vertex1 of that edge, so it always contains the edge.
-                        Dim myVec As Vector3d = nFaceNormal.CrossProduct(FaceNomral)
+                        Dim myVec As Vector3d = nFaceNormal.CrossProduct(FaceNormal)
                         myVec = myVec.RotateBy(BevelAngle, nFaceNormal)
-                        FaceNomral = myVec.CrossProduct(nFaceNormal)
-                        allBoundedByZPlane = New Plane(SolPt, FaceNomral)
+                        FaceNormal = myVec.CrossProduct(nFaceNormal)
+                        allBoundedByZPlane = New Plane(SolPt, FaceNormal)
 
                         BevelSolid = solt.Clone
                         Try
