@@ -20,7 +20,7 @@ Partial Public Class CabRec
         'makes one sided panels this is the option for a machine type
         'the solid has 7 planes not much to cut here
         'go through each face get the loop and find which one is in the top Z and Bottom Z
-        Dim LenghtR As Double, WidthR As Double, AreaR As Double
+        Dim LengthR As Double, WidthR As Double, AreaR As Double
 
         Dim LyrName As String = ""
         Dim NormalVect As Vector3d
@@ -332,13 +332,13 @@ Partial Public Class CabRec
                                             pln.AddVertexAt(ii, New Point2d(pl2dc(ii).X, pl2dc(ii).Y), plBulge(ii), 0, 0)
                                         Next
                                         If ZALVEBEXApp Then
-                                            LenghtR = System.Math.Abs(pln.GeometricExtents.MinPoint.X - pln.GeometricExtents.MaxPoint.X)
+                                            LengthR = System.Math.Abs(pln.GeometricExtents.MinPoint.X - pln.GeometricExtents.MaxPoint.X)
                                             WidthR = System.Math.Abs(pln.GeometricExtents.MinPoint.Y - pln.GeometricExtents.MaxPoint.Y)
-                                            If LenghtR < WidthR Then
+                                            If LengthR < WidthR Then
                                                 ' The target sizes 1.5 by 1.6 are matched in either
                                                 ' orientation. They are compared as given, while the
                                                 ' tolerance scales with Units.
-                                                If System.Math.Abs(LenghtR - 1.5) < 0.001 * Units And System.Math.Abs(WidthR - 1.6) < 0.001 * Units Then
+                                                If System.Math.Abs(LengthR - 1.5) < 0.001 * Units And System.Math.Abs(WidthR - 1.6) < 0.001 * Units Then
                                                     LyrName = "HMIL2CPToeKick" + CutPlaneLayerName
                                                     If Not LT.Has(LyrName) Then
                                                         Dim tp2 As LayerTableRecord = New LayerTableRecord()
@@ -349,7 +349,7 @@ Partial Public Class CabRec
                                                     pln.Layer = LyrName
                                                 End If
                                             Else
-                                                If System.Math.Abs(LenghtR - 1.6) < 0.001 * Units And System.Math.Abs(WidthR - 1.5) < 0.001 * Units Then
+                                                If System.Math.Abs(LengthR - 1.6) < 0.001 * Units And System.Math.Abs(WidthR - 1.5) < 0.001 * Units Then
                                                     LyrName = "HMIL2CPToeKick" + CutPlaneLayerName
                                                     If Not LT.Has(LyrName) Then
                                                         Dim tp2 As LayerTableRecord = New LayerTableRecord()
@@ -433,8 +433,8 @@ Partial Public Class CabRec
                                             completed = True
                                         Else
                                             If ZALVEBEXApp Then
-                                                If LenghtR < WidthR Then
-                                                    LoopArcLength = LenghtR
+                                                If LengthR < WidthR Then
+                                                    LoopArcLength = LengthR
                                                 Else
                                                     LoopArcLength = WidthR
                                                 End If
