@@ -176,11 +176,11 @@ Partial Public Class CabRec
                                 Else
                                     Dim added As Boolean = False
                                     For i = 1 To faceslist.Count
-                                        Dim xxx As Object = faceslist(i)
+                                        Dim entry As Object = faceslist(i)
                                         Dim faceinf1 As FaceInxZ
                                         ' An empty slot is replaced by a new FaceInxZ so the
                                         ' comparison can still run.
-                                        If xxx Is Nothing Then faceinf1 = New FaceInxZ Else faceinf1 = xxx
+                                        If entry Is Nothing Then faceinf1 = New FaceInxZ Else faceinf1 = entry
                                         Dim face1Z As Double = faceinf1.FaceZ
                                         If FaceZ > face1Z Then
                                             faceslist.Add(faceinf, Before:=i)
@@ -274,9 +274,9 @@ Partial Public Class CabRec
                                         Else
                                             Dim added As Boolean = False
                                             For i = 1 To faceslist.Count
-                                                Dim xxx As Object = faceslist(i)
+                                                Dim entry As Object = faceslist(i)
                                                 Dim faceinf1 As FaceInxZ
-                                                If xxx Is Nothing Then faceinf1 = New FaceInxZ Else faceinf1 = xxx
+                                                If entry Is Nothing Then faceinf1 = New FaceInxZ Else faceinf1 = entry
 
                                                 Dim face1Z As Double = faceinf1.FaceZ
                                                 ' The insertion position compares maxZ, the cone's
@@ -763,9 +763,9 @@ Partial Public Class CabRec
             ' handled in the order of solids: CutOutSolid, LastSolid, then the rest.
             If countFixture = solids.Count Then
                 For i = 1 To entitiesinfolist.Count
-                    Dim xxx = entitiesinfolist(i)
+                    Dim entry = entitiesinfolist(i)
                     Dim entinfo As EntityInfo
-                    If xxx Is Nothing Then entinfo = New EntityInfo Else entinfo = xxx
+                    If entry Is Nothing Then entinfo = New EntityInfo Else entinfo = entry
                     Dim ent As Autodesk.AutoCAD.DatabaseServices.Entity = entinfo.Entity
 
 
@@ -869,9 +869,9 @@ Partial Public Class CabRec
 
 
                 For i = 1 To entitiesinfolist.Count
-                    Dim xxx = entitiesinfolist(i)
+                    Dim entry = entitiesinfolist(i)
                     Dim entinfo As EntityInfo
-                    If xxx Is Nothing Then entinfo = New EntityInfo Else entinfo = xxx
+                    If entry Is Nothing Then entinfo = New EntityInfo Else entinfo = entry
                     Dim ent As Autodesk.AutoCAD.DatabaseServices.Entity = entinfo.Entity
 
                     If entinfo.TouchesTop = True Then
