@@ -140,7 +140,7 @@ Partial Public Class CabRec
         If _Rounded = False And Beveldone = False And FeatInFeat = False Then
 
             'create a brep to determine if a face is sloped
-            br = New Brep(CType(solt, Entity))
+            br = New Brep(solt)
 
             Using br
                 FirstFacefound = False
@@ -195,7 +195,7 @@ Partial Public Class CabRec
 
         ' A new Brep is built because the one above was disposed by its Using block. This one
         ' serves all three branches below and is disposed at the end.
-        br = New Brep(CType(solt, Entity))
+        br = New Brep(solt)
         TopFace = False
         BottomFace = False
 

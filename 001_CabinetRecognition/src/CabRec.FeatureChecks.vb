@@ -190,7 +190,7 @@ Partial Public Class CabRec
         '*** Make a copy of the solid for testing
         copySol = CType(oSol.Clone, Solid3d)
         '*** Get the brep
-        solBrep = New Brep(CType(copySol, Entity))
+        solBrep = New Brep(copySol)
 
         '*** Use a new brep block to work with the solid. This ensures disposal.
         Using solBrep
@@ -256,7 +256,7 @@ Partial Public Class CabRec
             cSol = Trans.GetObject(solID, OpenMode.ForRead)
 
             '*** Get the brep
-            solBrep = New Brep(CType(cSol, Entity))
+            solBrep = New Brep(cSol)
 
             '*** Use a new brep block to work with the solid. This ensures disposal.
             Using solBrep
@@ -379,7 +379,7 @@ Partial Public Class CabRec
 
         If Abs(extBlock1.MinPoint.Z - extBlock2.MaxPoint.Z) < ZeroTol * Units Then
             '*** Get the brep
-            solBrep = New Brep(CType(Solid_1, Entity))
+            solBrep = New Brep(Solid_1)
 
             '*** Use a new brep block to work with the solid. This ensures disposal.
             Using solBrep
@@ -411,7 +411,7 @@ Partial Public Class CabRec
             End Using
 
             '*** Get the brep
-            solBrep = New Brep(CType(Solid_2, Entity))
+            solBrep = New Brep(Solid_2)
 
             '*** Use a new brep block to work with the solid. This ensures disposal.
             Using solBrep
@@ -487,7 +487,7 @@ Partial Public Class CabRec
         If Abs(extBlock1.MinPoint.Z - solExtBlock1.MaxPoint.Z) < ZeroTol * Units Then
             Dim solBrep As Brep
             Dim face As Face
-            solBrep = New Brep(CType(solBig, Entity))
+            solBrep = New Brep(solBig)
 
             Using solBrep
                 For Each face In solBrep.Faces
@@ -515,7 +515,7 @@ Partial Public Class CabRec
                 Next
             End Using
 
-            solBrep = New Brep(CType(sol, Entity))
+            solBrep = New Brep(sol)
 
             Using solBrep
                 For Each face In solBrep.Faces

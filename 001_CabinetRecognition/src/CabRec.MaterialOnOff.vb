@@ -148,9 +148,9 @@ Partial Public Class CabRec
                             Dim Ent3DSld As Solid3d = Trans.GetObject(PartGroupEntity, OpenMode.ForWrite)
                             ' Solids follow the same rule as the top hatch.
                             If (AllMaterials = True) Or (B = True And CInt(Answer) + 1 = Part.MaterialIndex) Then
-                                DirectCast(Ent3DSld, Entity).Visible = True
+                                Ent3DSld.Visible = True
                             Else
-                                DirectCast(Ent3DSld, Entity).Visible = False
+                                Ent3DSld.Visible = False
                             End If
 
                         Else

@@ -658,7 +658,7 @@ Partial Public Class CabRec
 
         'check enti irregolari
         If Abs(mPoly.NumberOfVertices - modelPoly.NumberOfVertices) < 2 And Abs(mPoly.Length - modelPoly.Length) < 0.01 And
-          Abs(DirectCast(mPoly, Curve).Area - DirectCast(modelPoly, Curve).Area) < 0.01 And mPoly.Closed = modelPoly.Closed Then
+          Abs(mPoly.Area - modelPoly.Area) < 0.01 And mPoly.Closed = modelPoly.Closed Then
             Return True
         Else
             Return False

@@ -26,11 +26,11 @@ Partial Public Class CabRec
     ' first to make the same ExtendedNestOffset always grow it the same way. This also changes the
     ' source polyline itself.
     If SupportFunctions.PlineDirection(ptlist, blglist) < 0.0 Then
-      CType(pline, Autodesk.AutoCAD.DatabaseServices.Curve).ReverseCurve()
+      pline.ReverseCurve()
     End If
     Dim tempPline As Autodesk.AutoCAD.DatabaseServices.Polyline
     ' Only the first curve the offset returns is used.
-    tempPline = CType(pline, Autodesk.AutoCAD.DatabaseServices.Curve).GetOffsetCurves(Settings.ExtendedNestOffset)(0)
+    tempPline = pline.GetOffsetCurves(Settings.ExtendedNestOffset)(0)
     'make sure the Extended nest layer is in the new database
     If Not newLT.Has(Settings.ExtendedNestLayer) Then
       Dim idMap As New Autodesk.AutoCAD.DatabaseServices.IdMapping
