@@ -80,7 +80,6 @@ Partial Public Class CabRec
         'in english units
         If Settings.Measurement = 0 Then
         Else
-            Dim tmp As Integer = Settings.Measurement
         End If
 
         Dim maxpoint1 As Double = solt.GeometricExtents.MaxPoint.Z
