@@ -57,7 +57,7 @@ Public Class clsSettingsLM
     Private _sZALRELIOWorkFolder As String = (Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\BraviNor.Com\Router-CIM")
     Private _AUTOROOT As String = ""
     Private _RCIMROOT As String = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AppFolder", "C:\Router-CIM"), String)
-    Friend _RCIMROOT_Slash As String = "" ''CIM-28320
+    Friend _RCIMROOT_Slash As String = ""
     Private _ZALRELIOWork As String = ""
 
     Private _LastPAGImportLocation As String = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:  \zalrelio_work"), String)
@@ -116,15 +116,15 @@ Public Class clsSettingsLM
     ''' throws at construction.
     ''' </summary>
     Private _LockType As Boolean = CBool(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "LockType", "0")) ''CIM-31709
-    Private _SecondaryLabelPrinter As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\InstalledSecondShifts", "SecondaryLabelPrinter", "")) ''CIM-28320
+    Private _SecondaryLabelPrinter As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\InstalledSecondShifts", "SecondaryLabelPrinter", ""))
     ''' <summary>
     ''' An empty string means never set; SecondaryLabels derives and persists a value.
     ''' </summary>
-    Private _SecondaryLabels As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\InstalledSecondShifts", "SecondaryLabels", "")) ''CIM-28320
+    Private _SecondaryLabels As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\InstalledSecondShifts", "SecondaryLabels", ""))
     Private _AcadHeight As Single
     Private _AcadWidth As Single
     Private _SDI As Integer = CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "CustomerSDI", "99"))
-    Private _JobRunStartDelay As Integer = CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "JobRunStartDelay", "1000")) ''CIM-39804 09/21/09
+    Private _JobRunStartDelay As Integer = CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "JobRunStartDelay", "1000"))
     Private _AutoCADViewWindowWidth As Integer
     Private _AutoCADViewWindowHeight As Integer
     Private _AutoCADMainWindowState As Integer
@@ -412,7 +412,7 @@ Public Class clsSettingsLM
     ''' so the registry receives the underlying integer as a DWORD. On read, any stored integer is
     ''' cast, including one with no matching member.
     ''' </summary>
-    Public Property PartCutOrder() As clsGlobalEnums.PartCutOrderEnum ''CIM-47323
+    Public Property PartCutOrder() As clsGlobalEnums.PartCutOrderEnum
         Get
             Dim enumVal As clsGlobalEnums.PartCutOrderEnum = CType(CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "PartCutOrder", 0)), clsGlobalEnums.PartCutOrderEnum)
             Return enumVal
@@ -563,7 +563,7 @@ Public Class clsSettingsLM
         End Set
     End Property
 
-#Region "LettereaseSetting" ''CIM-22097
+#Region "LettereaseSetting"
     Public Property LettereaseLocation() As String
         Get
             _LettereaseLocation = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "LettereaseLocation", "C:\LE16"), String)
@@ -726,7 +726,7 @@ Public Class clsSettingsLM
     ReadOnly Property AUTOROOT() As String
         Get
             If _AUTOROOT.Length = 0 Then
-                _AUTOROOT = RCIMROOT & "/Automation" ''CIM-30032
+                _AUTOROOT = RCIMROOT & "/Automation"
             End If
             Return _AUTOROOT
         End Get
@@ -751,13 +751,13 @@ Public Class clsSettingsLM
     ''' Converts backslashes: "C:\X\Y" becomes "C:/X/Y". The default is empty, and an empty result
     ''' is not cached, so it is reread on every call.
     ''' </summary>
-    ReadOnly Property RCIMROOT_Slash() As String ''CIM-28320
+    ReadOnly Property RCIMROOT_Slash() As String
         Get
             If _RCIMROOT_Slash.Length = 0 Then
                 _RCIMROOT_Slash = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AppFolder", ""))
                 _RCIMROOT_Slash = _RCIMROOT_Slash.Replace("\", "/")
             End If
-            Return _RCIMROOT_Slash ''CIM-28320
+            Return _RCIMROOT_Slash
         End Get
     End Property
 #End Region '11/15/2007
@@ -923,7 +923,7 @@ Public Class clsSettingsLM
     ''' The field is already Boolean, so this returns the flag as CBool parsed it at construction.
     ''' Numeric text other than "0" counts as True, for example "2".
     ''' </summary>
-    Public Property DynamicProxyEnabled() As Boolean ''CIM-29980
+    Public Property DynamicProxyEnabled() As Boolean
         Get
             Dim bValue As Boolean = False
             If _DynamicProxyEnabled = CBool("1") Then
@@ -1493,7 +1493,7 @@ Public Class clsSettingsLM
     ''' An empty value means never set. It is derived from DorlaLixCustomLabel and persisted, so
     ''' later reads use only the stored "0" or "1"; any other text gives False.
     ''' </summary>
-    Public Property SecondaryLabels() As Boolean ''CIM-28320
+    Public Property SecondaryLabels() As Boolean
         Get
             Dim bValue As Boolean
             If _SecondaryLabels = "" Then
