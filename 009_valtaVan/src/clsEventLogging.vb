@@ -49,7 +49,7 @@ Public Class clsEventLogging
             ZALRELIOEventLog.Source = csCustomLogName
             ' The source key is joined with no separator, e.g. "ZALRELIO_Automation_Application_Log
             ' Event Foo has fired ".
-            ZALRELIOEventLog.WriteEntry(CStr(SourceName.ToString) & CStr(psMessage), psMessageType)
+            ZALRELIOEventLog.WriteEntry(SourceName.ToString & psMessage, psMessageType)
         Catch ex As Exception
         Finally
             ' Runs on success and failure, so the EventLog created for each call is always
