@@ -96,23 +96,23 @@ ByRef lpszFile As String) As Integer
             ' This device context is the reference DC for the output metafile created below,
             ' so the bitmap size and the pixel format chosen above decide its reference
             ' surface.
-            Dim ht As IntPtr = graph.GetHdc()
+            Dim hdc As IntPtr = graph.GetHdc()
 
             Dim mf As New Imaging.Metafile(psFileNameIn)
             ' GetHenhmetafile leaves mf unusable for drawing, so its bits are copied into a
             ' stream and rebuilt as objMeta, which is what gets drawn below.
             Dim henh As IntPtr = mf.GetHenhmetafile
             'get the size of the metafile bits
-            Dim dr As Integer = GetMetaFileBitsEx(henh, 0, Nothing)
+            Dim nBitsSize As Integer = GetMetaFileBitsEx(henh, 0, Nothing)
             'initialize the byte array and set to size
-            Dim buffer(dr) As Byte
+            Dim buffer(nBitsSize) As Byte
             'reload the info to the buffer
-            GetMetaFileBitsEx(henh, dr, buffer)
+            GetMetaFileBitsEx(henh, nBitsSize, buffer)
             'Create memory stream and write metafile bits to stream
             Dim stream As New MemoryStream
-            ' VB sizes buffer by its upper bound, so it holds dr + 1 bytes; only the first dr
+            ' VB sizes buffer by its upper bound, so it holds nBitsSize + 1 bytes; only the first nBitsSize
             ' bytes reach the stream.
-            stream.Write(buffer, 0, dr)
+            stream.Write(buffer, 0, nBitsSize)
             stream.Seek(0, 0)
 
             'Create new metafile from stream
@@ -122,7 +122,7 @@ ByRef lpszFile As String) As Integer
             DeleteMetaFile(henh)
 
             'This is a hack we use to get the wall size return correctly potentially
-            graph = graph.FromImage(New Imaging.Metafile(sWMFFileNameOut, ht))
+            graph = graph.FromImage(New Imaging.Metafile(sWMFFileNameOut, hdc))
 
             ' Integer / gives Double here, so a zero height gives Infinity or NaN rather than
             ' an exception.
@@ -190,19 +190,19 @@ ByRef lpszFile As String) As Integer
 
             'set the graphic handle
             Dim graph As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(objBitmap)
-            Dim ht As IntPtr = graph.GetHdc()
+            Dim hdc As IntPtr = graph.GetHdc()
 
             Dim mf As New Imaging.Metafile(psFileNameIn)
             Dim henh As IntPtr = mf.GetHenhmetafile
             'get the size of the metafile bits
-            Dim dr As Integer = GetMetaFileBitsEx(henh, 0, Nothing)
+            Dim nBitsSize As Integer = GetMetaFileBitsEx(henh, 0, Nothing)
             'initialize the byte array and set to size
-            Dim buffer(dr) As Byte
+            Dim buffer(nBitsSize) As Byte
             'reload the info to the buffer
-            GetMetaFileBitsEx(henh, dr, buffer)
+            GetMetaFileBitsEx(henh, nBitsSize, buffer)
             'Create memory stream and write metafile bits to stream
             Dim stream As New MemoryStream
-            stream.Write(buffer, 0, dr)
+            stream.Write(buffer, 0, nBitsSize)
             stream.Seek(0, 0)
 
             'Create new metafile from stream
@@ -212,7 +212,7 @@ ByRef lpszFile As String) As Integer
             DeleteMetaFile(henh)
 
             'This is a hack we use to get the wall size return correctly potentially
-            graph = Graphics.FromImage(New Imaging.Metafile(sWMFFileNameOut, ht))
+            graph = Graphics.FromImage(New Imaging.Metafile(sWMFFileNameOut, hdc))
 
             Dim srcaspect As Single = CSng(objMeta.Size.Width / objMeta.Size.Height) 'set the aspect of the metafile
 
@@ -392,23 +392,23 @@ ByRef lpszFile As String) As Integer
     Private Function GetScaledImageSize(psImage As Image, psScaleFactor As Integer) As ImageDimensions
         'Ratio = Image dimenion/ choosen sacling factor.  
 
-        Dim objDAImage As Integer = psImage.Height
-        Dim objDALargest As Integer = psImage.Width
-        Dim objDARatio As Decimal
+        Dim nHeight As Integer = psImage.Height
+        Dim nWidth As Integer = psImage.Width
+        Dim nRatio As Decimal
 
         ' The longer side becomes psScaleFactor and the other keeps the aspect: 600 x 400 with
         ' factor 150 gives ratio 4 and 150 x 100. A zero factor throws OverflowException when
         ' the Infinity quotient is stored as Decimal.
-        If objDAImage >= objDALargest Then
+        If nHeight >= nWidth Then
             'Image is in portrait mode
-            objDARatio = objDAImage / psScaleFactor
+            nRatio = nHeight / psScaleFactor
         Else
             'Image is in the landscape mode
-            objDARatio = objDALargest / psScaleFactor
+            nRatio = nWidth / psScaleFactor
         End If
         Dim objDimensions As New ImageDimensions
-        objDimensions.Height = objDAImage / objDARatio
-        objDimensions.Width = objDALargest / objDARatio
+        objDimensions.Height = nHeight / nRatio
+        objDimensions.Width = nWidth / nRatio
 
         Return objDimensions
     End Function
@@ -506,36 +506,34 @@ ByRef lpszFile As String) As Integer
     ''' The Using block disposes the bitmap passed in, so callers must use only the returned
     ''' clone. Pixels equal to backgroundColor or to transparent black count as background.
     ''' </summary>
-    Public Function CropImage(psFileName As System.Drawing.Bitmap, backgroundColor As Color, Optional margin As Integer = 0) As System.Drawing.Bitmap
+    Public Function CropImage(psBitmap As System.Drawing.Bitmap, backgroundColor As Color, Optional margin As Integer = 0) As System.Drawing.Bitmap
 
         Try
 
             Dim croppedRect As Rectangle
             Dim croppedImage As Bitmap
 
-            ' Usually started in a hurry, the local variable naming is shortcutting... 
-            Dim r As Integer = 0, l As Integer
-            ' b ends as the smallest y of content and t as the largest.
-            Dim t As Integer = 0, b As Integer
-            Using bmp21 As Bitmap = psFileName
+            Dim maxX As Integer = 0, minX As Integer
+            Dim maxY As Integer = 0, minY As Integer
+            Using inputBitmap As Bitmap = psBitmap
 
                 ' Finding the boundary of the picture that aren't the same of the 'backgroundcolor'
                 ' The Color structure is a value, and it benefits of an overloaded operator ==   (...and != btw)
-                l = psFileName.Width : b = psFileName.Height ' start the 'minimum search' with the highest values
-                For y As Integer = 0 To psFileName.Height - 1    ' Line by line, scan the pixels
-                    For x As Integer = 0 To psFileName.Width - 1
-                        Dim pixelColor As Color = psFileName.GetPixel(x, y)
+                minX = psBitmap.Width : minY = psBitmap.Height ' start the 'minimum search' with the highest values
+                For y As Integer = 0 To psBitmap.Height - 1    ' Line by line, scan the pixels
+                    For x As Integer = 0 To psBitmap.Width - 1
+                        Dim pixelColor As Color = psBitmap.GetPixel(x, y)
                         If (pixelColor <> backgroundColor And pixelColor <> Color.FromArgb(0)) Then ' is it not background/transparent ?
 
-                            If (x < l) Then ' then adjust the result, a pixel with another color
-                                l = x
-                            ElseIf (x > r) Then
-                                r = x
+                            If (x < minX) Then ' then adjust the result, a pixel with another color
+                                minX = x
+                            ElseIf (x > maxX) Then
+                                maxX = x
                             End If
-                            If (y < b) Then
-                                b = y
-                            ElseIf (y > t) Then
-                                t = y
+                            If (y < minY) Then
+                                minY = y
+                            ElseIf (y > maxY) Then
+                                maxY = y
                             End If
 
                         End If
@@ -545,8 +543,8 @@ ByRef lpszFile As String) As Integer
                 ' Example: content x 10..50, y 5..20, margin 2 gives Rectangle(8, 3, 45, 20);
                 ' the +1 keeps the last row and column. A margin reaching past the bitmap
                 ' makes Clone throw, and Nothing is returned after the message box.
-                croppedRect = New Rectangle(l - margin, b - margin, r - l + 2 * margin + 1, t - b + 2 * margin + 1)
-                croppedImage = psFileName.Clone(croppedRect, psFileName.PixelFormat)
+                croppedRect = New Rectangle(minX - margin, minY - margin, maxX - minX + 2 * margin + 1, maxY - minY + 2 * margin + 1)
+                croppedImage = psBitmap.Clone(croppedRect, psBitmap.PixelFormat)
 
             End Using
 
@@ -580,12 +578,12 @@ ByRef lpszFile As String) As Integer
         graph.PixelOffsetMode = System.Drawing.Drawing2D.PixelOffsetMode.HighQuality
         graph.CompositingQuality = System.Drawing.Drawing2D.CompositingQuality.HighQuality
 
-        Dim ht As IntPtr = graph.GetHdc()
+        Dim hdc As IntPtr = graph.GetHdc()
         Dim rect As New RectangleF(0.0F, 0.0F, resultBitmap.Size.Width, resultBitmap.Size.Height)
-        Dim mf As New Imaging.Metafile(filePath, ht, rect, MetafileFrameUnit.Pixel)
+        Dim mf As New Imaging.Metafile(filePath, hdc, rect, MetafileFrameUnit.Pixel)
         ' The HDC is released before drawing, since a Graphics cannot be used while its HDC is
         ' held.
-        graph.ReleaseHdc(ht)
+        graph.ReleaseHdc(hdc)
 
         Dim mfHeader As MetafileHeader = mf.GetMetafileHeader()
         Dim g2 As Graphics = Graphics.FromImage(mf)
@@ -646,7 +644,7 @@ ByRef lpszFile As String) As Integer
     Public Function AutosizeImage(ByVal imgOrg As Bitmap, psWidth As Single, psHeight As Single) As Bitmap
         Try
             Dim bitm As Drawing.Bitmap
-            Dim iTempHt As Double
+            Dim iRatio As Double
             Dim iRatioWd As Double = imgOrg.Width / psWidth
             Dim iRatioHt As Double = imgOrg.Height / psHeight
             ' The image is only ever shrunk, keeping its aspect by the larger ratio: 1600 x
@@ -654,18 +652,18 @@ ByRef lpszFile As String) As Integer
             ' ratio exceeds 1, the copy keeps its size.
             If (iRatioWd > 1) Or (iRatioHt > 1) Then
                 If iRatioWd > iRatioHt Then
-                    iTempHt = iRatioWd
+                    iRatio = iRatioWd
                 Else
-                    iTempHt = iRatioHt
+                    iRatio = iRatioHt
                 End If
-                bitm = New Bitmap(CInt(imgOrg.Width / iTempHt), CInt(imgOrg.Height / iTempHt))
+                bitm = New Bitmap(CInt(imgOrg.Width / iRatio), CInt(imgOrg.Height / iRatio))
                 bitm.SetResolution(imgOrg.HorizontalResolution, imgOrg.VerticalResolution)
                 Dim grphs As Graphics = Graphics.FromImage(bitm) '### image to be converted
                 grphs.SmoothingMode = SmoothingMode.HighQuality
                 grphs.InterpolationMode = InterpolationMode.HighQualityBicubic
                 grphs.PixelOffsetMode = PixelOffsetMode.HighQuality
                 grphs.CompositingQuality = CompositingQuality.HighQuality
-                grphs.DrawImage(imgOrg, New Rectangle(0, 0, imgOrg.Width / iTempHt, imgOrg.Height / iTempHt), 0, 0, imgOrg.Width, imgOrg.Height, GraphicsUnit.Pixel)
+                grphs.DrawImage(imgOrg, New Rectangle(0, 0, imgOrg.Width / iRatio, imgOrg.Height / iRatio), 0, 0, imgOrg.Width, imgOrg.Height, GraphicsUnit.Pixel)
                 grphs.Dispose()
             Else
                 bitm = New Bitmap(imgOrg.Width, imgOrg.Height)
