@@ -50,21 +50,19 @@ Partial Public Class clsSettings
         Get
             ' Registry.GetValue returns the default "0" when the key exists but the value is
             ' missing. That "0" is the not-found marker tested below.
-            Dim a As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0"))
+            Dim sFileNames As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0"))
 
             ' On first use, the default executable list is written and then read back, so the
             ' registry and the returned list agree.
-            If a = "0" Then
+            If sFileNames = "0" Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "acad.exe,acadm.exe")
-                a = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0"))
+                sFileNames = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0"))
             End If
 
             ' The stored value is one comma-separated string. For example, "acad.exe,acadm.exe"
             ' splits into two entries, "acad.exe" and "acadm.exe". No trimming is done, so a space
             ' after a comma stays in the name.
-            Dim x() As String = a.Split(CType(",", Char))
-
-            For Each item As String In x
+            For Each item As String In sFileNames.Split(","c)
                 ' Items are appended to _AutocadFileNames, which this file never creates, so the
                 ' list must be assigned before the first read.
                 _AutocadFileNames.Add(item)
@@ -96,17 +94,17 @@ Partial Public Class clsSettings
 
     Public ReadOnly Property LoadStartupDWGbyCommandLine() As Boolean
         Get
-            Dim boolFlag As Boolean = False
+            Dim bLoadByCommandLine As Boolean = False
 
             ' Only the exact string "0" means False. Any other content, including an unset field,
             ' returns True.
             If _LoadStartupDWGbyCommandLine = "0" Then
-                boolFlag = False
+                bLoadByCommandLine = False
             Else
-                boolFlag = True
+                bLoadByCommandLine = True
             End If
 
-            Return boolFlag
+            Return bLoadByCommandLine
         End Get
     End Property
 
