@@ -599,7 +599,7 @@ Partial Public Class clsSettings
 
             ' A cut order of 0 or cloud nesting turns async off. Only MATERIAL with local nesting
             ' turns it on. Any other order leaves AsyncNest as it was.
-            If Me.PartCutOrder = 0 Then
+            If Me.PartCutOrder = clsGlobalEnums.PartCutOrderEnum.PARTNUM Then
                 Me.AlternativeNestEngineSettings.AsyncNest = False
             Else
                 If Me.AlternativeNestEngineSettings.NestInCloud = True Then
