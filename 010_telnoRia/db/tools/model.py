@@ -2,7 +2,7 @@
 """Writes the EF model of CurrentDatabase (src/Data Model/Model1.csdl, .ssdl, .msl) and db/schema.sql.
 
 Inputs: properties.tsv (PropertyDump over telnoRia.dll), the sets of CurrentDatabase (DbSet properties) and
-the function wrappers of src/CurrentDatabase*.vb and src/database1.Context.vb (ExecuteFunction and their
+the function wrappers of src/CurrentDatabase*.vb (ExecuteFunction and their
 ObjectParameter names). Procedures: the table P below, in their plainest form.
 Run from this folder: python3 model.py properties.tsv
 """
@@ -13,7 +13,17 @@ OUT=os.path.join(HERE,'..','..')+'/'
 props=collections.defaultdict(list)
 for l in open(sys.argv[1] if len(sys.argv)>1 else 'properties.tsv'):
     t,n,ty,nul=l.rstrip('\n').split('\t'); props[t].append((n,ty,nul=='1'))
-files=sorted(glob.glob(SRC+'CurrentDatabase*.vb'))+[SRC+'database1.Context.vb']
+# The pieces in the order the model was written from: a function's parameters keep the order of the first piece naming them.
+PIECES='''InsertSystemDefaultsAndDynVarsFromEntities LabelConfigEntitiesAndConstructors DbSets MaterialsInsertAndSelect
+ PartRecordInsertAndSelect PartRecordUpdateAndScrapDelete ScrapInsertSelectAndUpdate SystemDefaultsInsertAndSelect
+ SystemDefaultsUpdateAndDeleteAuditTrailToExcLayer DeleteAndGetProcedures PartRecordInsertFromEntity InsertDynVarsToMatCrossRef
+ InsertMaterialsToOutsideLayers InsertPartRecordAndScrap InsertSystemDefaultsToWizFormat UpdateAuditTrailToIncLayer
+ UpdateLabelCaptionsToOutsideLayers UpdatePartRecordAndScrap UpdateSystemDefaultsToUserButtons LogEntrySysVarAndLimitCheckerProcedures
+ LayerAndLookupProcedures PartRecordUpdateFromEntity LockAndCleanupProcedures LabelConfigurationProcedures InsertJobRecord
+ UpdateJobRecord InsideLayerTemplateAndVersionProcedures DbSetsInterferenceCheckLayers InsertJobRecordFromEntity
+ UpdateJobRecordFromEntity UpdateJobDefaultsFromEntity SystemDefaultsInsertFromEntity SystemDefaultsUpdateAndLayersFromEntities
+ WizFormatAndUpdateSystemDefaultsFromEntities Designer MaterialTypeProcedures'''.split()
+files=[SRC+'CurrentDatabase.'+p+'.vb' for p in PIECES]+[SRC+'CurrentDatabase.vb',SRC+'CurrentDatabaseConfiguration.vb',SRC+'CurrentDatabase.MaterialsUpdate.vb']
 funcs=collections.OrderedDict()
 VBT={'String':'String','Boolean':'Boolean','Integer':'Int32','Long':'Int64','Short':'Int16','Double':'Double','Single':'Single','Decimal':'Decimal','Date':'DateTime','DateTime':'DateTime','Byte()':'Byte[]','Byte':'Byte','Guid':'Guid','Int32':'Int32','Int64':'Int64'}
 def vbtype(s):
