@@ -320,12 +320,12 @@ Public Class SystemDefault
     ''' "12.5" gives 12 and "13.5" gives 14, because VB rounds halves to even.
     ''' </summary>
     Public Function SysPrefID_(Optional objSourceData As Object = Nothing) As Long
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         ' Must come before the GetType checks, because calling GetType on Nothing throws
         ' NullReferenceException. DBNull.Value is not Nothing and falls through to the default
         ' instead.
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             ' CLng(True) is -1 in VB, not 1, and False gives 0.
             tempData = CLng(objSourceData)
@@ -353,9 +353,9 @@ Public Class SystemDefault
     ''' the exact runtime type, so a Byte or Decimal input also gives "".
     ''' </summary>
     Public Function AcadLoc_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             ' CStr of a Boolean yields "True" or "False", not "1" or "0". Code reading this as a
             ' path would get that literal word.
@@ -379,9 +379,9 @@ Public Class SystemDefault
     ''' trimming is done, so surrounding spaces are kept.
     ''' </summary>
     Public Function ZalrelioLoc_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -403,9 +403,9 @@ Public Class SystemDefault
     ''' unlike DefaultMultiPostDir_.
     ''' </summary>
     Public Function KnwDwgDir_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -426,9 +426,9 @@ Public Class SystemDefault
     ''' Text conversion. A missing value gives "", which callers must treat as "no folder set".
     ''' </summary>
     Public Function DOITFileDir_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -449,9 +449,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback for Nothing, DBNull and unlisted types.
     ''' </summary>
     Public Function GCodeFileDir_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -472,9 +472,9 @@ Public Class SystemDefault
     ''' Text conversion. No trailing separator is added or removed.
     ''' </summary>
     Public Function DefaultSCNDir_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -496,9 +496,9 @@ Public Class SystemDefault
     ''' normalisation happens here.
     ''' </summary>
     Public Function DefaultDWGDir_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -519,9 +519,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback. Numeric input such as 7 becomes "7".
     ''' </summary>
     Public Function DefaultDXFDir_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -541,9 +541,9 @@ Public Class SystemDefault
     ''' Layer-list text is returned unsplit. Any separator inside the stored value is kept as it is.
     ''' </summary>
     Public Function OutsideNestLayers_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -564,9 +564,9 @@ Public Class SystemDefault
     ''' Text conversion. An empty result means no value was stored or the type was not recognised.
     ''' </summary>
     Public Function DOITLayers_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -587,9 +587,9 @@ Public Class SystemDefault
     ''' Text conversion. Booleans become "True" or "False" rather than a layer name.
     ''' </summary>
     Public Function StartPointShiftLayers_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -610,9 +610,9 @@ Public Class SystemDefault
     ''' Text conversion with no existence check on the path.
     ''' </summary>
     Public Function M2CPath_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -634,9 +634,9 @@ Public Class SystemDefault
     ''' part.
     ''' </summary>
     Public Function M2CVersion_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -657,9 +657,9 @@ Public Class SystemDefault
     ''' Text conversion kept separate from M2CVersion_. Both use the same blank fallback.
     ''' </summary>
     Public Function M2CFullVersion_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -680,9 +680,9 @@ Public Class SystemDefault
     ''' Text conversion with no path check. Nothing and DBNull give "".
     ''' </summary>
     Public Function DataBasePath_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -703,9 +703,9 @@ Public Class SystemDefault
     ''' Text conversion. A missing file name gives "".
     ''' </summary>
     Public Function LabelFile_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -727,9 +727,9 @@ Public Class SystemDefault
     ''' a number is left to the caller.
     ''' </summary>
     Public Function SmallArea_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -750,9 +750,9 @@ Public Class SystemDefault
     ''' Text conversion. Any leading dot in the stored extension is kept as it is.
     ''' </summary>
     Public Function GCodeExt_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -776,9 +776,9 @@ Public Class SystemDefault
     ''' both -1 and 2 give True. The Nullable result always has a value.
     ''' </summary>
     Public Function IsOldFormat_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -804,9 +804,9 @@ Public Class SystemDefault
     ''' missing value is False.
     ''' </summary>
     Public Function ScrapManagement_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -827,9 +827,9 @@ Public Class SystemDefault
     ''' Flag conversion. "1" and "True" give True, and "0" and "False" give False.
     ''' </summary>
     Public Function WmfFile_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -850,9 +850,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback for Nothing and DBNull.
     ''' </summary>
     Public Function RenameLayers_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -875,9 +875,9 @@ Public Class SystemDefault
     ''' rounded half to even, so "2.5" gives 2 and "3.5" gives 4.
     ''' </summary>
     Public Function MeasurementSystem_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             ' CInt(True) is -1, so a Boolean True stored here yields -1.
             tempData = CInt(objSourceData)
@@ -887,7 +887,7 @@ Public Class SystemDefault
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -907,9 +907,9 @@ Public Class SystemDefault
     ''' Text conversion. A missing material gives "", not a default material name.
     ''' </summary>
     Public Function DefaultMaterial_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -931,9 +931,9 @@ Public Class SystemDefault
     ''' here.
     ''' </summary>
     Public Function DefaultInQueue_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -954,9 +954,9 @@ Public Class SystemDefault
     ''' Text conversion. Nothing and DBNull give "".
     ''' </summary>
     Public Function DefaultOutQueue_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -977,9 +977,9 @@ Public Class SystemDefault
     ''' Text conversion with the same blank fallback as the other queue settings.
     ''' </summary>
     Public Function DefaultStaticQueue_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1001,16 +1001,16 @@ Public Class SystemDefault
     ''' gives -1, not 1.
     ''' </summary>
     Public Function DefaultQty_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1029,16 +1029,16 @@ Public Class SystemDefault
     ''' OverflowException.
     ''' </summary>
     Public Function NameSpace1_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1056,16 +1056,16 @@ Public Class SystemDefault
     ''' Same Integer rules as NameSpace1_. Nothing, DBNull and non-numeric text all give 0.
     ''' </summary>
     Public Function NameSpace2_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1083,16 +1083,16 @@ Public Class SystemDefault
     ''' Integer conversion. Half values round to even: "6.5" gives 6 and "7.5" gives 8.
     ''' </summary>
     Public Function NameSpace3_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1110,16 +1110,16 @@ Public Class SystemDefault
     ''' Integer conversion. A Long above 2147483647 throws instead of being clipped.
     ''' </summary>
     Public Function NameSpace4_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1137,16 +1137,16 @@ Public Class SystemDefault
     ''' Integer conversion with a 0 fallback. True gives -1 and False gives 0.
     ''' </summary>
     Public Function NameSpace5_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1165,9 +1165,9 @@ Public Class SystemDefault
     ''' thrown.
     ''' </summary>
     Public Function AxesIdentifier_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1188,9 +1188,9 @@ Public Class SystemDefault
     ''' Flag conversion. Any non-zero number turns the option on.
     ''' </summary>
     Public Function UseDelimiter_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1212,16 +1212,16 @@ Public Class SystemDefault
     ''' the same as a stored 0.
     ''' </summary>
     Public Function DelimiterStandard_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
-            tempData = CInt(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CInt(objSourceData)
             Else
-                tempData = CInt(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CInt(objSourceData)
@@ -1239,9 +1239,9 @@ Public Class SystemDefault
     ''' Text conversion. A single-character delimiter is kept as it is, including spaces.
     ''' </summary>
     Public Function DelimiterOther_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1263,9 +1263,9 @@ Public Class SystemDefault
     ''' rules.
     ''' </summary>
     Public Function MatAttrib1_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1286,9 +1286,9 @@ Public Class SystemDefault
     ''' Same as MatAttrib1_: Nothing, DBNull and unlisted types give "".
     ''' </summary>
     Public Function MatAttrib2_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1309,9 +1309,9 @@ Public Class SystemDefault
     ''' Text conversion. A number 3 gives "3".
     ''' </summary>
     Public Function MatAttrib3_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1332,9 +1332,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function MatAttrib4_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1355,9 +1355,9 @@ Public Class SystemDefault
     ''' Text conversion. A Boolean gives "True" or "False".
     ''' </summary>
     Public Function MatAttrib5_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1378,9 +1378,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function MatAttrib6_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1401,9 +1401,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function MatAttrib7_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1424,9 +1424,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function MatAttrib8_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1447,9 +1447,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function MatAttrib9_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1470,9 +1470,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function MatAttrib10_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1494,9 +1494,9 @@ Public Class SystemDefault
     ''' False.
     ''' </summary>
     Public Function TurnOffThoughtBubbleHelp_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1517,9 +1517,9 @@ Public Class SystemDefault
     ''' Text conversion with no folder existence check.
     ''' </summary>
     Public Function ShapeDoneFolder_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1541,9 +1541,9 @@ Public Class SystemDefault
     ''' and every other string give False, and no string input throws.
     ''' </summary>
     Public Function ShapeDone_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             ' A Boolean input passes through unchanged.
             tempData = CBool(objSourceData)
@@ -1574,9 +1574,9 @@ Public Class SystemDefault
     ''' Text conversion. A missing path gives "".
     ''' </summary>
     Public Function AutoNestPartsPath_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1597,9 +1597,9 @@ Public Class SystemDefault
     ''' Flag conversion. "1" and "True" give True, and non-Boolean, non-numeric text throws.
     ''' </summary>
     Public Function OutsideLayerPrefix_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1620,9 +1620,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback for Nothing and DBNull.
     ''' </summary>
     Public Function EnableTiaraSS_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1643,9 +1643,9 @@ Public Class SystemDefault
     ''' Flag conversion. Any non-zero number enables the option.
     ''' </summary>
     Public Function EnableMaterialHandling_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1666,9 +1666,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function EnableGCodeScanning_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1690,9 +1690,9 @@ Public Class SystemDefault
     ''' existence.
     ''' </summary>
     Public Function DefaultPrinter_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1713,9 +1713,9 @@ Public Class SystemDefault
     ''' Flag conversion. "0" gives False and "1" gives True.
     ''' </summary>
     Public Function AutoPrintLimitCheckRpt_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1736,9 +1736,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function IncludeDynVars_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1759,9 +1759,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function EnablePartPreview_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1784,16 +1784,16 @@ Public Class SystemDefault
     ''' OverflowException.
     ''' </summary>
     Public Function MatDescCode_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1811,16 +1811,16 @@ Public Class SystemDefault
     ''' Long conversion. Negative values such as "-200" pass through, since there is no range check.
     ''' </summary>
     Public Function WindowWidth_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1838,16 +1838,16 @@ Public Class SystemDefault
     ''' Long conversion with a 0 fallback. Half values round to even: "600.5" gives 600.
     ''' </summary>
     Public Function WindowHeight_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1865,16 +1865,16 @@ Public Class SystemDefault
     ''' Long conversion. A missing or non-numeric value gives 0.
     ''' </summary>
     Public Function lvJobsHeight_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1892,16 +1892,16 @@ Public Class SystemDefault
     ''' Long conversion with the same guard and fallback as lvJobsHeight_.
     ''' </summary>
     Public Function dgPartsHeight_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1919,16 +1919,16 @@ Public Class SystemDefault
     ''' Long conversion. A missing distance gives 0, the same as a stored 0.
     ''' </summary>
     Public Function SplitContainerDistance_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1946,16 +1946,16 @@ Public Class SystemDefault
     ''' Long conversion with a 0 fallback for Nothing, DBNull and non-numeric text.
     ''' </summary>
     Public Function PAGMaterials_(Optional objSourceData As Object = Nothing) As Nullable(Of Long)
-        Dim tempData As Long = CLng(0)
+        Dim tempData As Long = 0
         If objSourceData Is Nothing Then
-            tempData = CLng(0)
+            tempData = 0
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CLng(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             If IsNumeric(objSourceData) Then
                 tempData = CLng(objSourceData)
             Else
-                tempData = CLng(0)
+                tempData = 0
             End If
         ElseIf objSourceData.GetType Is GetType(Short) Then
             tempData = CLng(objSourceData)
@@ -1973,9 +1973,9 @@ Public Class SystemDefault
     ''' Flag conversion. Unparseable text throws InvalidCastException.
     ''' </summary>
     Public Function ContinuousJobId_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -1996,9 +1996,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function SubfolderCodeSingleDWGs_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2019,9 +2019,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function SubfolderLabels_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2042,9 +2042,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function SubfolderNestedDWGS_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2065,9 +2065,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function SubfolderReports_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2088,9 +2088,9 @@ Public Class SystemDefault
     ''' Text conversion. A missing wizard name gives "".
     ''' </summary>
     Public Function DefaultImpWizard_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2111,9 +2111,9 @@ Public Class SystemDefault
     ''' Flag conversion with a False fallback.
     ''' </summary>
     Public Function ShowPartProperties_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2134,9 +2134,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function TouchNPrintLabel_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2157,9 +2157,9 @@ Public Class SystemDefault
     ''' Text conversion with a blank fallback.
     ''' </summary>
     Public Function DefMatNewMaterials_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2180,9 +2180,9 @@ Public Class SystemDefault
     ''' Flag conversion. A missing or DBNull lock flag reads as not locked.
     ''' </summary>
     Public Function RecordLocked_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2275,9 +2275,9 @@ Public Class SystemDefault
     ''' Flag conversion. A missing value gives False.
     ''' </summary>
     Public Function ManagedRecordLocking_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2298,9 +2298,9 @@ Public Class SystemDefault
     ''' Flag conversion feeding ShowLimitCheckDialog, with a False fallback.
     ''' </summary>
     Public Function ShowLimitCheckDlg_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
-        Dim tempData As Boolean = CBool(False)
+        Dim tempData As Boolean = False
         If objSourceData Is Nothing Then
-            tempData = CBool(False)
+            tempData = False
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2347,7 +2347,7 @@ Public Class SystemDefault
     ''' gives 2. True gives -1, the same value as Nothing.
     ''' </summary>
     Public Function CodeSingleOutput_(Optional objSourceData As Object = Nothing) As Nullable(Of Integer)
-        Dim tempData As Integer = CInt(0)
+        Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
             ' -1 here differs from the 0 start value, which is what unmatched types return.
             tempData = CInt(-1)
