@@ -45,21 +45,21 @@ Partial Public Class clsInterface
                 System.IO.Directory.CreateDirectory(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost")
             End If
 
-            Dim s As String
+            Dim postFile As String
             Dim iCount As Integer = 0
-            Dim e As Integer
-            For Each s In My.Computer.FileSystem.GetFiles(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost")
-                Dim fi As System.IO.FileInfo = New System.IO.FileInfo(s)
+            Dim column As Integer
+            For Each postFile In My.Computer.FileSystem.GetFiles(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost")
+                Dim fi As System.IO.FileInfo = New System.IO.FileInfo(postFile)
                 If fi.Extension.ToUpper = ".$PP" Then
-                    e = 0
-                    SequenceTasks(iCount, e) = fi.Name
-                    e = 1
+                    column = 0
+                    SequenceTasks(iCount, column) = fi.Name
+                    column = 1
                     ' The name is upper-cased before the swap, so "mill.$pp" becomes "MILL.TSL".
                     ' Any file system lookup on Windows is case-insensitive, so the upper-case
                     ' name still finds the file.
-                    SequenceTasks(iCount, e) = fi.Name.ToUpper.Replace("$PP", "TSL")
-                    If My.Computer.FileSystem.FileExists(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, e)) = True Then
-                        Dim file As System.IO.StreamReader = New System.IO.StreamReader(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, e))
+                    SequenceTasks(iCount, column) = fi.Name.ToUpper.Replace("$PP", "TSL")
+                    If My.Computer.FileSystem.FileExists(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, column)) = True Then
+                        Dim file As System.IO.StreamReader = New System.IO.StreamReader(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, column))
                         Dim prev As String
                         Dim line As String
                         'Parse through until we find the section.
@@ -71,7 +71,7 @@ Partial Public Class clsInterface
                         'Now get the next line which should be the (LIST line.
                         line = file.ReadLine()
                         prev = ""
-                        e = 2
+                        column = 2
                         Do
                             line = file.ReadLine.ToUpper.Trim
                             ' This marker ends the task list. The tasks of one file fill columns
@@ -85,8 +85,8 @@ Partial Public Class clsInterface
                             If prev = "(LIST" Then
                                 ' The quotes and the "SEQ_SORT - " prefix are stripped, so a line
                                 ' reading "SEQ_SORT - DRILL" in quotes is stored as DRILL.
-                                SequenceTasks(iCount, e) = line.Replace(Chr(34), "").Replace("SEQ_SORT - ", "")
-                                e = e + 1
+                                SequenceTasks(iCount, column) = line.Replace(Chr(34), "").Replace("SEQ_SORT - ", "")
+                                column = column + 1
                             End If
                             prev = line
                         Loop
@@ -178,9 +178,8 @@ Partial Public Class clsInterface
         Try
             mReturnValue.ReturnStatus = True
 
-            Dim test As List(Of LabelCaption) = bsGlobals.AutomationDB.spGetLabelCaptions.ToList
-            If test.Count = 1 Then
-                Dim bo As New LabelCaption
+            Dim labelCaptions As List(Of LabelCaption) = bsGlobals.AutomationDB.spGetLabelCaptions.ToList
+            If labelCaptions.Count = 1 Then
             Else
                 mReturnValue.ReturnStatus = False
                 mReturnValue.ReturnMessage = "No records found in LabelCaption table"
