@@ -217,13 +217,13 @@ Public Class JobResultsBuilder
         Try
             If File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & materialCode & "_sym.xml") Then
 
-                Dim x As New XmlSerializer(GetType(GeometricInsertionResults))
+                Dim serializer As New XmlSerializer(GetType(GeometricInsertionResults))
 
                 Dim tmpGeo As GeometricInsertionResults
 
                 Using tmpTextReader As TextReader = New StreamReader(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & materialCode & "_sym.xml")
 
-                    tmpGeo = CType(x.Deserialize(tmpTextReader), GeometricInsertionResults)
+                    tmpGeo = CType(serializer.Deserialize(tmpTextReader), GeometricInsertionResults)
 
                 End Using
 
@@ -244,7 +244,7 @@ Public Class JobResultsBuilder
 
         Try
 
-            Dim x As New XmlSerializer(GetType(GeometricInsertionResults))
+            Dim serializer As New XmlSerializer(GetType(GeometricInsertionResults))
 
             Dim tmpGeo As GeometricInsertionResults
 
@@ -253,7 +253,7 @@ Public Class JobResultsBuilder
 
                 Using tmpTextReader As TextReader = New StreamReader(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & materialCode & "_sym.xml")
 
-                    tmpGeo = CType(x.Deserialize(tmpTextReader), GeometricInsertionResults)
+                    tmpGeo = CType(serializer.Deserialize(tmpTextReader), GeometricInsertionResults)
 
                 End Using
 
@@ -299,20 +299,20 @@ Public Class JobResultsBuilder
 
         Try
 
-            Dim x As New XmlSerializer(GetType(NestingSummaryReport))
+            Dim serializer As New XmlSerializer(GetType(NestingSummaryReport))
 
 
             If File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & matcode & "_sum.xml") Then
 
-                Dim tmpGeo As NestingSummaryReport
+                Dim tmpSummary As NestingSummaryReport
                 Using tmpTextReader As TextReader = New StreamReader(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & matcode & "_sum.xml")
 
-                    tmpGeo = CType(x.Deserialize(tmpTextReader), NestingSummaryReport)
+                    tmpSummary = CType(serializer.Deserialize(tmpTextReader), NestingSummaryReport)
 
                 End Using
 
 
-                Return tmpGeo
+                Return tmpSummary
             End If
 
         Catch
@@ -325,18 +325,18 @@ Public Class JobResultsBuilder
     ''' </summary>
     Private Function LoadSUMfile(matcode As String) As NestingSummaryReport
 
-        Dim x As New XmlSerializer(GetType(NestingSummaryReport))
+        Dim serializer As New XmlSerializer(GetType(NestingSummaryReport))
 
         Try
 
             If File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & matcode & "_sum.xml") Then
 
-                Dim tmpGeo As NestingSummaryReport
+                Dim tmpSummary As NestingSummaryReport
                 Using tmpTextReader As TextReader = New StreamReader(bsGlobals.objCommonSettings.RCIMROOT & "\task\" & matcode & "_sum.xml")
 
-                    tmpGeo = CType(x.Deserialize(tmpTextReader), NestingSummaryReport)
+                    tmpSummary = CType(serializer.Deserialize(tmpTextReader), NestingSummaryReport)
 
-                    jobResults.SumList.Add(tmpGeo)
+                    jobResults.SumList.Add(tmpSummary)
 
                 End Using
 
