@@ -228,10 +228,10 @@ Partial Public Class clsInterface
 
     End Function
     ''' <summary>
-    ''' This looks up by description, whatever the parameter is called.
+    ''' This looks up by description.
     ''' </summary>
-    Private Function Material_Function_GetEntity_Using_MatDesc_Dup(ByVal MatCode As String) As Material
-        Dim oList As List(Of Material) = AutomationDB.sp_Materials_SelectRowByMatDesc(MatCode).ToList
+    Private Function Material_Function_GetEntity_Using_MatDesc_Dup(ByVal MatDesc As String) As Material
+        Dim oList As List(Of Material) = AutomationDB.sp_Materials_SelectRowByMatDesc(MatDesc).ToList
 
         Dim result As New Material
         Try
@@ -269,9 +269,9 @@ Partial Public Class clsInterface
         Return result
 
     End Function
-    Public Function Material_Function_GetEntity_Using_MatDesc1(ByVal MatCode As String) As Material
+    Public Function Material_Function_GetEntity_Using_MatDesc1(ByVal MatDesc As String) As Material
 
-        Dim oList As List(Of Material) = AutomationDB.sp_Materials_SelectRowByMatDesc(MatCode).ToList
+        Dim oList As List(Of Material) = AutomationDB.sp_Materials_SelectRowByMatDesc(MatDesc).ToList
         Dim result = New Material
 
         Try
