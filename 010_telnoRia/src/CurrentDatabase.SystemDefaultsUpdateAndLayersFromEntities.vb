@@ -324,15 +324,15 @@ Partial Public Class CurrentDatabase
     ''' Sends only the GUID and the layer name. RecordLocked is not passed, so this method cannot
     ''' change a layer's lock flag. In this file only spInsertExcLayer passes it.
     ''' </summary>
-    Public Overridable Function spUpdateExcLayer(psExludeLayer As ExcLayer) As Integer
+    Public Overridable Function spUpdateExcLayer(psExcludeLayer As ExcLayer) As Integer
         ' The GUID is a String in this model, not a Guid, so it is tested against Nothing and
         ' typed as String.
-        Dim ExcLayerGUIDParameter As ObjectParameter = If(psExludeLayer.ExcLayerGUID IsNot Nothing,
-                                              New ObjectParameter("ExcLayerGUID", psExludeLayer.ExcLayerGUID),
+        Dim ExcLayerGUIDParameter As ObjectParameter = If(psExcludeLayer.ExcLayerGUID IsNot Nothing,
+                                              New ObjectParameter("ExcLayerGUID", psExcludeLayer.ExcLayerGUID),
                                               New ObjectParameter("ExcLayerGUID", GetType(String)))
 
-        Dim excLayerNameParameter As ObjectParameter = If(psExludeLayer.LayerName IsNot Nothing,
-                                                              New ObjectParameter("LayerName", psExludeLayer.LayerName),
+        Dim excLayerNameParameter As ObjectParameter = If(psExcludeLayer.LayerName IsNot Nothing,
+                                                              New ObjectParameter("LayerName", psExcludeLayer.LayerName),
                                                               New ObjectParameter("LayerName", GetType(String)))
 
         Return ObjectAdapter.ExecuteFunction("spUpdateExcLayer",
@@ -343,16 +343,16 @@ Partial Public Class CurrentDatabase
     ''' Adds an exclude layer with the GUID the caller supplies. No GUID is generated here, so a
     ''' Nothing GUID is sent as a NULL String. RecordLocked is passed directly and needs a value.
     ''' </summary>
-    Public Overridable Function spInsertExcLayer(psExludeLayer As ExcLayer) As Integer
-        Dim ExcLayerGUIDParameter As ObjectParameter = If(psExludeLayer.ExcLayerGUID IsNot Nothing,
-                                              New ObjectParameter("ExcLayerGUID", psExludeLayer.ExcLayerGUID),
+    Public Overridable Function spInsertExcLayer(psExcludeLayer As ExcLayer) As Integer
+        Dim ExcLayerGUIDParameter As ObjectParameter = If(psExcludeLayer.ExcLayerGUID IsNot Nothing,
+                                              New ObjectParameter("ExcLayerGUID", psExcludeLayer.ExcLayerGUID),
                                               New ObjectParameter("ExcLayerGUID", GetType(String)))
 
-        Dim excLayerNameParameter As ObjectParameter = If(psExludeLayer.LayerName IsNot Nothing,
-                                                              New ObjectParameter("LayerName", psExludeLayer.LayerName),
+        Dim excLayerNameParameter As ObjectParameter = If(psExcludeLayer.LayerName IsNot Nothing,
+                                                              New ObjectParameter("LayerName", psExcludeLayer.LayerName),
                                                               New ObjectParameter("LayerName", GetType(String)))
 
-        Dim recordLockParameter As ObjectParameter = New ObjectParameter("RecordLocked", psExludeLayer.RecordLocked)
+        Dim recordLockParameter As ObjectParameter = New ObjectParameter("RecordLocked", psExcludeLayer.RecordLocked)
 
         Return ObjectAdapter.ExecuteFunction("spInsertExcLayer",
             ExcLayerGUIDParameter, excLayerNameParameter, recordLockParameter)

@@ -334,12 +334,12 @@ Partial Public Class clsInterface
     ''' <summary>
     ''' Delete an outside layer from the layer mapping database for a single material type
     ''' </summary>
-    ''' <param name="psMatCode"></param>
+    ''' <param name="psOutsideLayerGUID"></param>
     ''' <returns></returns>
-    Public Function DeleteOutSideLayer(psMatCode As String) As clsReturnValueBase
+    Public Function DeleteOutSideLayer(psOutsideLayerGUID As String) As clsReturnValueBase
         DeleteOutSideLayer = New clsReturnValueBase
         Try
-            DeleteOutSideLayer.ReturnInteger = AutomationDB.spDeleteOutsideLayers(psMatCode)
+            DeleteOutSideLayer.ReturnInteger = AutomationDB.spDeleteOutsideLayers(psOutsideLayerGUID)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
@@ -457,14 +457,14 @@ Partial Public Class clsInterface
     ''' <summary>
     ''' Used to insert a new excluded layer from the layer mapper program
     ''' </summary>
-    ''' <param name="psOutsideLayer"></param>
+    ''' <param name="psExcludedLayer"></param>
     ''' <returns></returns>
-    Public Function InsertNewExcludedeLayer(psOutsideLayer As ExcLayer) As clsReturnValueBase
+    Public Function InsertNewExcludedeLayer(psExcludedLayer As ExcLayer) As clsReturnValueBase
 
         InsertNewExcludedeLayer = New clsReturnValueBase
 
         Try
-            InsertNewExcludedeLayer.ReturnInteger = AutomationDB.spInsertExcLayer(psOutsideLayer)
+            InsertNewExcludedeLayer.ReturnInteger = AutomationDB.spInsertExcLayer(psExcludedLayer)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
@@ -476,14 +476,14 @@ Partial Public Class clsInterface
     ''' <summary>
     ''' Used to update an excluded layer record from the layer mapper program
     ''' </summary>
-    ''' <param name="psOutsideLayer"></param>
+    ''' <param name="psExcludedLayer"></param>
     ''' <returns></returns>
-    Public Function UpdateExcludedLayer(psOutsideLayer As ExcLayer) As clsReturnValueBase
+    Public Function UpdateExcludedLayer(psExcludedLayer As ExcLayer) As clsReturnValueBase
 
         UpdateExcludedLayer = New clsReturnValueBase
 
         Try
-            UpdateExcludedLayer.ReturnInteger = AutomationDB.spUpdateExcLayer(psOutsideLayer)
+            UpdateExcludedLayer.ReturnInteger = AutomationDB.spUpdateExcLayer(psExcludedLayer)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
@@ -495,14 +495,14 @@ Partial Public Class clsInterface
     ''' <summary>
     ''' Used to insert a new included layer from the layer mapper program
     ''' </summary>
-    ''' <param name="psOutsideLayer"></param>
+    ''' <param name="psIncludedLayer"></param>
     ''' <returns></returns>
-    Public Function InsertNewIncludedLayer(psOutsideLayer As IncLayer) As clsReturnValueBase
+    Public Function InsertNewIncludedLayer(psIncludedLayer As IncLayer) As clsReturnValueBase
 
         InsertNewIncludedLayer = New clsReturnValueBase
 
         Try
-            InsertNewIncludedLayer.ReturnInteger = AutomationDB.spInsertIncLayer(psOutsideLayer)
+            InsertNewIncludedLayer.ReturnInteger = AutomationDB.spInsertIncLayer(psIncludedLayer)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
@@ -514,14 +514,14 @@ Partial Public Class clsInterface
     ''' <summary>
     ''' Used to update an included layer record from the layer mapper program
     ''' </summary>
-    ''' <param name="psOutsideLayer"></param>
+    ''' <param name="psIncludedLayer"></param>
     ''' <returns></returns>
-    Public Function UpdateIncludedLayer(psOutsideLayer As IncLayer) As clsReturnValueBase
+    Public Function UpdateIncludedLayer(psIncludedLayer As IncLayer) As clsReturnValueBase
 
         UpdateIncludedLayer = New clsReturnValueBase
 
         Try
-            UpdateIncludedLayer.ReturnInteger = AutomationDB.spUpdateIncLayer(psOutsideLayer)
+            UpdateIncludedLayer.ReturnInteger = AutomationDB.spUpdateIncLayer(psIncludedLayer)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
