@@ -42,7 +42,7 @@ Partial Public Class MainWindow
     End Sub
 #End Region
 
-#Region "Layer colour buttons (MainWindow.4.xaml)"
+#Region "Layer colour buttons (MainWindow.View.xaml)"
     Private Sub btnBevel_Click(sender As Object, e As RoutedEventArgs)
         btnColor_Click(sender, e)
     End Sub
