@@ -19,16 +19,16 @@ Partial Public Class MainWindow
 
 #Region "Settings Folder"
     ''' <summary>
-    ''' Fills the feature layer-name boxes and colour buttons. With Flag True each collection entry
+    ''' Fills the feature layer-name boxes and colour buttons. With FromCollection True each collection entry
     ''' is matched by Default_LayerName, and entries with an unlisted name are skipped. Any control
-    ''' with no matching entry keeps its current value. With Flag False the collection is never
+    ''' with no matching entry keeps its current value. With FromCollection False the collection is never
     ''' read, so it may be Nothing, and every feature is reset to its default name on white.
     ''' </summary>
-    Private Sub Set_Colors_Layers(Flag As Boolean, Optional Color_Layer_Collection As ObservableCollection(Of LayerNameAndColor) = Nothing)
+    Private Sub Set_Colors_Layers(FromCollection As Boolean, Optional Color_Layer_Collection As ObservableCollection(Of LayerNameAndColor) = Nothing)
         Dim LayerNamecolor As LayerNameAndColor
         Dim cnt As Integer = 0
         Try
-            If Flag Then
+            If FromCollection Then
                 While cnt <= Color_Layer_Collection.Count
                     LayerNamecolor = Color_Layer_Collection(cnt)
                     ' ToUpper makes "bevel", "Bevel" and "BEVEL" land in the same case. If two
