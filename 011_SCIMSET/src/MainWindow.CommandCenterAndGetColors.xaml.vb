@@ -76,12 +76,12 @@ Partial Public Class MainWindow
                 Settings.SettingsFileName = System.IO.Path.GetFileNameWithoutExtension(file).ToUpper()
             End If
 
-            ' Flag is set before the unit routine runs so that the routine can read it.
+            ' UnitConversion is set before the unit routine runs so that the routine can read it.
             If MetricCheck = 1 Then
-                Flag = 1
+                UnitConversion = 1
                 RadMetric_Checked()
             Else
-                Flag = 0
+                UnitConversion = 0
                 RadInch_Checked()
             End If
 

@@ -248,8 +248,8 @@ Partial Public Class MainWindow
          Settings.HatchColorRGB = {0, 255, 0}
          Settings.IgnoreColorRGB = {255, 0, 0}
          LinkSettings()
-         ' Flag 0 selects the no-scaling branch of Convert_Units.
-         Flag = 0
+         ' UnitConversion 0 selects the no-scaling branch of Convert_Units.
+         UnitConversion = 0
 
          RadInch_Checked()
          ViewModel.TypeList = Settings.MaterialTypeList
@@ -367,12 +367,12 @@ Partial Public Class MainWindow
 
       Try
 
-         ' Flag 0 leaves the value, 1 multiplies by 25.4, and anything else divides. With Decimals
-         ' 3, "2" under Flag 1 becomes "50.800", and "50.8" under Flag 2 becomes "2.000".
-         If Flag = 0 Then
+         ' UnitConversion 0 leaves the value, 1 multiplies by 25.4, and anything else divides. With Decimals
+         ' 3, "2" under UnitConversion 1 becomes "50.800", and "50.8" under UnitConversion 2 becomes "2.000".
+         If UnitConversion = 0 Then
             ' no conversion
             val = FormatNumber(Math.Round(CDbl(val) * ConvFactor, Decimals), Decimals)
-         ElseIf Flag = 1 Then
+         ElseIf UnitConversion = 1 Then
             ' convert from inch -> metric
             val = FormatNumber(Math.Round(CDbl(val) * metricConv, Decimals), Decimals)
          Else

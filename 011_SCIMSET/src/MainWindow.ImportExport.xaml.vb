@@ -95,8 +95,8 @@ Partial Public Class MainWindow
             If UnitFlag = 1 Then
                 RadMetric.IsChecked = True
             Else
-                'Set Flag to zero to prevent change processing of the UnitSystemCode
-                Flag = 0
+                'Set UnitConversion to zero to prevent change processing of the UnitSystemCode
+                UnitConversion = 0
                 ' RadInch was already checked at the top, so checking it again would not raise
                 ' Checked. The handler is therefore called directly.
                 RadInch_Checked()
@@ -244,15 +244,15 @@ Partial Public Class MainWindow
                 GroupSCIMSettingsUnits.IsEnabled = False
 
             Case "1"
-                ' Flag is set before IsChecked because checking the button raises its Checked
+                ' UnitConversion is set before IsChecked because checking the button raises its Checked
                 ' handler straight away.
-                Flag = 1
+                UnitConversion = 1
                 RadMetric.IsChecked = True
                 GroupSCIMSettingsUnits.IsEnabled = False
 
             Case Else
                 If GetSetting("SCIM_SETTINGS", "USER_SETTINGS", "UNITS", "INCH") = "METRIC" Then
-                    Flag = 1
+                    UnitConversion = 1
                     RadMetric.IsChecked = True
                     GroupSCIMSettingsUnits.IsEnabled = True
                 Else

@@ -17,7 +17,7 @@ Partial Public Class MainWindow
     ''' </summary>
     Public AppFolder As String = "C:\Program Files\BraviNor.com, Inc\Solid-CIM3D\"
     Public AppSettingsFolder As String = "C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\"
-    Private Flag As Integer = 0
+    Private UnitConversion As Integer = 0
     Private Errors As Integer = 0
     Private Symbols(8, 4) As String
     Private CutoutMinMax(3, 2) As String
@@ -228,7 +228,7 @@ Partial Public Class MainWindow
         Else
             ' RadInch is already checked here, so setting it again would raise no Checked event.
             ' The handler is therefore called directly.
-            Flag = 0
+            UnitConversion = 0
             RadInch_Checked()
         End If
 
@@ -333,7 +333,7 @@ Partial Public Class MainWindow
                 If CheckUnits = 1 Then
                     RadMetric.IsChecked = True
                 Else
-                    Flag = 0
+                    UnitConversion = 0
                     RadInch_Checked()
                 End If
 

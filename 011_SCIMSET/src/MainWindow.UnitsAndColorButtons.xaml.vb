@@ -7,7 +7,7 @@ Partial Public Class MainWindow
 #Region "Units"
     ''' <summary>
     ''' Length boxes shown in the chosen unit (the boxes txtBoxNumbers_LostFocus checks). Values are kept in
-    ''' inches in the settings: Flag 1 turns the shown inches into millimetres, 2 turns millimetres back,
+    ''' inches in the settings: UnitConversion 1 turns the shown inches into millimetres, 2 turns millimetres back,
     ''' 0 only formats them.
     ''' </summary>
     Private Function LengthBoxes() As TextBox()
@@ -31,14 +31,14 @@ Partial Public Class MainWindow
         Dec_Units = 4
         ConvertLengthBoxes()
         ' The next switch to metric multiplies by 25.4.
-        Flag = 1
+        UnitConversion = 1
     End Sub
 
     Private Sub RadMetric_Checked() Handles RadMetric.Checked
         Dec_Units = 2
         ConvertLengthBoxes()
         ' The next switch to inches divides by 25.4.
-        Flag = 2
+        UnitConversion = 2
     End Sub
 #End Region
 
