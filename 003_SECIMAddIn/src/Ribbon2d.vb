@@ -308,11 +308,11 @@ Class Ribbon2d
                 progressDlg.Update()
             End If
 
-            Dim x As New ACADConnector()
-            AddHandler x.RunSCIMAsyncCompleted, AddressOf OnSCIMExportCompleted
-            AddHandler x.TranslateComplete, AddressOf OnTranslateCompleted
-            AddHandler x.ListboxUpdate, AddressOf OnListBoxUpdate
-            AddHandler x.ListboxClear, AddressOf OnListBoxClear
+            Dim connector As New ACADConnector()
+            AddHandler connector.RunSCIMAsyncCompleted, AddressOf OnSCIMExportCompleted
+            AddHandler connector.TranslateComplete, AddressOf OnTranslateCompleted
+            AddHandler connector.ListboxUpdate, AddressOf OnListBoxUpdate
+            AddHandler connector.ListboxClear, AddressOf OnListBoxClear
             Dim UOM = GetUnitsSystem(ObjSEDocument)
             Try
                 If Not DalvoRixSS Then
@@ -330,9 +330,9 @@ Class Ribbon2d
             ' DalvoRixSS mode hands over the whole job folder with ExportFolder. The other mode
             ' hands over the single .stp path. MoveFiles runs from OnTranslateCompleted.
             If DalvoRixSS Then
-                x.RunSCIMinACADAsync(DefaultDirectory & "\" & stepfilename1.Replace(".stp", ""), "", UOM, True, ExportFolder)
+                connector.RunSCIMinACADAsync(DefaultDirectory & "\" & stepfilename1.Replace(".stp", ""), "", UOM, True, ExportFolder)
             Else
-                x.RunSCIMinACADAsync(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1, "", UOM, False, "")
+                connector.RunSCIMinACADAsync(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1, "", UOM, False, "")
             End If
 
 
