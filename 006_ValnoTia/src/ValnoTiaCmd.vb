@@ -691,8 +691,8 @@ Partial Friend Class ValnoTiaCmd
         sErrorStep = sErrorStep + 1
 
         Dim ErrorExists As Boolean
-        Dim MyCode As String
-        Dim ProcessID As Integer
+        Dim KeepRunningReply As String
+        Dim ShowResultFolderValue As Integer
 
         Try
 
@@ -753,16 +753,16 @@ Partial Friend Class ValnoTiaCmd
 
         ' USERS3, USERI4 and USERS4 are read outside any Try, so a failure here reaches the
         ' caller.
-        MyCode = objwcfcom.GetVar("USERS3")
-        ProcessID = CInt(objwcfcom.GetVar("USERI4"))
+        KeepRunningReply = objwcfcom.GetVar("USERS3")
+        ShowResultFolderValue = CInt(objwcfcom.GetVar("USERI4"))
         ResultFileFolder = objwcfcom.GetVar("USERS4")
 
         ' Any value of USERI4 other than 0 or 1 leaves ShowResultFolder as it was.
-        If ProcessID = 0 Then
+        If ShowResultFolderValue = 0 Then
 
             ShowResultFolder = False
 
-        ElseIf ProcessID = 1 Then
+        ElseIf ShowResultFolderValue = 1 Then
 
             ShowResultFolder = True
 
@@ -770,7 +770,7 @@ Partial Friend Class ValnoTiaCmd
 
         ' AutoCAD is closed unless SCIMCONNECT returned exactly "KEEP AUTOCAD RUNNING". In ACIM
         ' mode it is always closed.
-        If MyCode <> "KEEP AUTOCAD RUNNING" Or SCIMConnectACIM = True Then
+        If KeepRunningReply <> "KEEP AUTOCAD RUNNING" Or SCIMConnectACIM = True Then
 
             Dim processes() As Process = Process.GetProcessesByName("acad")
 
@@ -786,7 +786,7 @@ Partial Friend Class ValnoTiaCmd
 
             End Try
 
-            frmProgressBar1.lblProgress.Text = "Waiting for AutoCAD to close..." & objwcfcom.GetVar("USERI3") & " " & MyCode
+            frmProgressBar1.lblProgress.Text = "Waiting for AutoCAD to close..." & objwcfcom.GetVar("USERI3") & " " & KeepRunningReply
             frmProgressBar1.Refresh()
             frmProgressBar1.PrgrsBar.Value = 100
             frmProgressBar1.PrgrsBar.Refresh()
