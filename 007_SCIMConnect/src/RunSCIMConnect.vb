@@ -294,11 +294,11 @@ Public Module RunSCIMConnect
             Dim strExcMsg As String = exc.Message.ToString
         End Try
 
-        Dim Result2 As String = objWcfCom.GetVar("USERS3")
-        Dim Result3 As Integer = objWcfCom.GetVar("USERI4")
+        Dim KeepRunningReply As String = objWcfCom.GetVar("USERS3")
+        Dim ShowResultFolderValue As Integer = objWcfCom.GetVar("USERI4")
 
         ' The comparison is exact and case-sensitive; any other reply stops AutoCAD.
-        If Result2 <> "KEEP AUTOCAD RUNNING" Then
+        If KeepRunningReply <> "KEEP AUTOCAD RUNNING" Then
             ' Only the first process named acad is killed; errors from Kill are ignored.
             Dim acadarray As Process() = Process.GetProcessesByName("acad")
             Try
