@@ -41,8 +41,8 @@ Class Ribbon2d
     Private buffer As StringBuilder = New StringBuilder
     Private steploc As String = "C:\Program Files\Solid Edge ST10\Preferences\Translators\STEP.ini"
     Private path As String
-    Private stepfilename As String
-    Private stepfilename1 As String
+    Private documentFileName As String
+    Private stepFileName As String
     Private DefaultDirectory As String = "C:\zalrelio_work\SE_SCIM"
     Private progressDlg As ProgressDialog
     Private SecondShift As String = ""
@@ -132,28 +132,28 @@ Class Ribbon2d
                 If ObjSEDocument.type = 1 Then
                     path = ObjSEDocument.FullName
                     If path.Contains("/") Then
-                        stepfilename = path.Substring(path.LastIndexOf("/") + 1)
+                        documentFileName = path.Substring(path.LastIndexOf("/") + 1)
                     Else
-                        stepfilename = path.Substring(path.LastIndexOf("\") + 1)
+                        documentFileName = path.Substring(path.LastIndexOf("\") + 1)
                     End If
-                    stepfilename = stepfilename.Substring(0, stepfilename.IndexOf(".par") + 4)
+                    documentFileName = documentFileName.Substring(0, documentFileName.IndexOf(".par") + 4)
                 ElseIf ObjSEDocument.type = 4 Then
                     path = ObjSEDocument.FullName
                     If path.Contains("/") Then
-                        stepfilename = path.Substring(path.LastIndexOf("/") + 1)
+                        documentFileName = path.Substring(path.LastIndexOf("/") + 1)
                     Else
-                        stepfilename = path.Substring(path.LastIndexOf("\") + 1)
+                        documentFileName = path.Substring(path.LastIndexOf("\") + 1)
                     End If
-                    stepfilename = stepfilename.Substring(0, stepfilename.IndexOf(".psm") + 4)
+                    documentFileName = documentFileName.Substring(0, documentFileName.IndexOf(".psm") + 4)
                 ElseIf ObjSEDocument.type = 3 Then
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
                     path = objAsm.FullName
                     If path.Contains("/") Then
-                        stepfilename = path.Substring(path.LastIndexOf("/") + 1)
+                        documentFileName = path.Substring(path.LastIndexOf("/") + 1)
                     Else
-                        stepfilename = path.Substring(path.LastIndexOf("\") + 1)
+                        documentFileName = path.Substring(path.LastIndexOf("\") + 1)
                     End If
-                    stepfilename = stepfilename.Substring(0, stepfilename.IndexOf(".asm") + 4)
+                    documentFileName = documentFileName.Substring(0, documentFileName.IndexOf(".asm") + 4)
                 End If
 
             Catch ex As Exception
@@ -161,32 +161,32 @@ Class Ribbon2d
                 Exit Sub
             End Try
 
-            If stepfilename.Contains("asm") Then
-                stepfilename1 = stepfilename.Replace("asm", "stp")
-            ElseIf stepfilename.Contains("psm") Then
-                stepfilename1 = stepfilename.Replace("psm", "stp")
-            ElseIf stepfilename.Contains("par") Then
-                stepfilename1 = stepfilename.Replace("par", "stp")
+            If documentFileName.Contains("asm") Then
+                stepFileName = documentFileName.Replace("asm", "stp")
+            ElseIf documentFileName.Contains("psm") Then
+                stepFileName = documentFileName.Replace("psm", "stp")
+            ElseIf documentFileName.Contains("par") Then
+                stepFileName = documentFileName.Replace("par", "stp")
             End If
 
             ' Removes the characters / \ : * ? < > | , ' ; = and " from the document file name,
             ' one at a time.
             Dim viarray As String() = trimversion.Split(" ")
             For i = 0 To UBound(viarray)
-                stepfilename = stepfilename.Replace(viarray(i), "")
+                documentFileName = documentFileName.Replace(viarray(i), "")
             Next
             ' The job folder is deleted and recreated, so each run starts empty. Every job folder path
             ' is the STEP name without ".stp" ("Bracket"), so all files of the job go to one folder.
-            If Not Directory.Exists(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\") Then
-                Directory.CreateDirectory(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\")
+            If Not Directory.Exists(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\") Then
+                Directory.CreateDirectory(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\")
             Else
-                Dim di As New IO.DirectoryInfo(DefaultDirectory & "\" & stepfilename1.Replace(".stp", ""))
+                Dim di As New IO.DirectoryInfo(DefaultDirectory & "\" & stepFileName.Replace(".stp", ""))
                 di.Delete(True)
-                Directory.CreateDirectory(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\")
+                Directory.CreateDirectory(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\")
             End If
             Try
-                If My.Computer.FileSystem.FileExists(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace("stp", "iscc")) Then
-                    My.Computer.FileSystem.DeleteFile(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace("stp", "iscc"))
+                If My.Computer.FileSystem.FileExists(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace("stp", "iscc")) Then
+                    My.Computer.FileSystem.DeleteFile(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace("stp", "iscc"))
                 End If
             Catch exx As Exception
 
@@ -201,9 +201,9 @@ Class Ribbon2d
 
                     ' In the mode where DalvoRixSS is False, the header is written once here.
                     ' GetPartInfo then appends a block for each part to this same file.
-                    Using sw As StreamWriter = New StreamWriter(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace("stp", "iscc"), True)
+                    Using sw As StreamWriter = New StreamWriter(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace("stp", "iscc"), True)
                         sw.WriteLine("Solid Edge-Solid-CIM 3D Connection file")
-                        sw.WriteLine(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
+                        sw.WriteLine(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
                         sw.WriteLine(datetime)
 
                     End Using
@@ -216,10 +216,10 @@ Class Ribbon2d
                 End Try
             End If
             ObjSEPropertySet = ObjSEDocument.Properties
-            sFolderFiles = DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace("stp", "iscc")
-            Dim FolderOutputTool = DefaultDirectory & "\" & stepfilename1.Replace(".stp", "")
+            sFolderFiles = DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace("stp", "iscc")
+            Dim FolderOutputTool = DefaultDirectory & "\" & stepFileName.Replace(".stp", "")
             Try
-                If stepfilename.Contains("asm") Then
+                If documentFileName.Contains("asm") Then
                     objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
                     objOccus = objAsm.Occurrences
@@ -249,7 +249,7 @@ Class Ribbon2d
             End Try
 
             Try
-                If (stepfilename.Contains("psm") OrElse stepfilename.Contains("par")) Then
+                If (documentFileName.Contains("psm") OrElse documentFileName.Contains("par")) Then
                     ' A single sheet-metal document in DalvoRixSS mode: flat DXF, STEP and a
                     ' per-part connection file. Plain parts get none of these files in this mode.
                     If DalvoRixSS And ObjSEDocument.type = 4 Then
@@ -263,7 +263,7 @@ Class Ribbon2d
                         Dim modelsIndex As Models = Nothing
                         Dim modelIndex As Model = Nothing
                         Dim SheetMetalDocument As SheetMetalDocument = Nothing
-                        Dim StepFileName2 As String = DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1.Replace(".stp", "") & ".dxf"
+                        Dim dxfFileName As String = DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace(".stp", "") & ".dxf"
                         SheetMetalDocument = TryCast(objApp.ActiveDocument, SheetMetalDocument)
 
                         If SheetMetalDocument.FlatPatternModels.Count > 0 Then
@@ -277,14 +277,14 @@ Class Ribbon2d
                             flatPatternModelIndex.Body.Visible = True
                             If flatPatternModelsIndex.Count > 0 Then
                                 modelsIndex = SheetMetalDocument.Models
-                                If System.IO.File.Exists(StepFileName2) Then
-                                    System.IO.File.Delete(StepFileName2)
+                                If System.IO.File.Exists(dxfFileName) Then
+                                    System.IO.File.Delete(dxfFileName)
                                 End If
-                                modelsIndex.SaveAsFlatDXFEx(StepFileName2, lateralFaceIndex, lateralEdgeIndex, lateralVertexIndex, True)
-                                If System.IO.File.Exists(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1) Then
-                                    System.IO.File.Delete(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
+                                modelsIndex.SaveAsFlatDXFEx(dxfFileName, lateralFaceIndex, lateralEdgeIndex, lateralVertexIndex, True)
+                                If System.IO.File.Exists(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName) Then
+                                    System.IO.File.Delete(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
                                 End If
-                                ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
+                                ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
                                 modelIndex = modelsIndex.Item(1)
                             End If
                             modelIndex = modelsIndex.Item(1)
@@ -300,7 +300,7 @@ Class Ribbon2d
             End Try
             ' The progress dialog is made here unless the assembly export in DalvoRixSS mode already
             ' created one.
-            If Not DalvoRixSS Or Not stepfilename.Contains("asm") Then
+            If Not DalvoRixSS Or Not documentFileName.Contains("asm") Then
                 progressDlg = New ProgressDialog()
                 progressDlg.SetProgressBarMode(ProgressDialog.eProgressBarMode.indeterminated)
                 progressDlg.Show()
@@ -317,9 +317,9 @@ Class Ribbon2d
             Try
                 If Not DalvoRixSS Then
                     If (ObjSEDocument.type = 1 Or 4) Then
-                        ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
+                        ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
                     Else
-                        objAsm.SaveAs(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1)
+                        objAsm.SaveAs(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
                     End If
                 End If
             Catch ex As Exception
@@ -330,9 +330,9 @@ Class Ribbon2d
             ' DalvoRixSS mode hands over the whole job folder with ExportFolder. The other mode
             ' hands over the single .stp path. MoveFiles runs from OnTranslateCompleted.
             If DalvoRixSS Then
-                connector.RunSCIMinACADAsync(DefaultDirectory & "\" & stepfilename1.Replace(".stp", ""), "", UOM, True, ExportFolder)
+                connector.RunSCIMinACADAsync(DefaultDirectory & "\" & stepFileName.Replace(".stp", ""), "", UOM, True, ExportFolder)
             Else
-                connector.RunSCIMinACADAsync(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & stepfilename1, "", UOM, False, "")
+                connector.RunSCIMinACADAsync(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName, "", UOM, False, "")
             End If
 
 
@@ -546,7 +546,7 @@ Class Ribbon2d
             progressDlg.Dispose()
         End If
         If DalvoRixSS Then
-            MoveFiles(DefaultDirectory & "\" & stepfilename1.Replace(".stp", ""), ExportFolder)
+            MoveFiles(DefaultDirectory & "\" & stepFileName.Replace(".stp", ""), ExportFolder)
         End If
 
     End Sub
@@ -1013,7 +1013,7 @@ Class Ribbon2d
             ' The STEP path is built from the job folder of the active document, not from
             ' Filename. For every part of an assembly it therefore points into the same job
             ' folder.
-            sw.WriteLine(DefaultDirectory & "\" & stepfilename1.Replace(".stp", "") & "\" & PartName & ".stp")
+            sw.WriteLine(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & PartName & ".stp")
             sw.WriteLine(datetime)
             sw.WriteLine(PartName)
             sw.WriteLine("")
