@@ -307,8 +307,8 @@ Public Class SwModelTranslator
             Dim fileName As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() + ".sldprt")
 
             ' Save assembly as PRT file
-            Dim success2 As Boolean = SaveAs(model, fileName)
-            If success2 Then
+            Dim savedAsPart As Boolean = SaveAs(model, fileName)
+            If savedAsPart Then
                 ' Create a copy of the PRT file that represents the active configuration
                 ' of the assembly
 
@@ -670,8 +670,8 @@ Public Class SwModelTranslator
     ''' </summary>
     Private Function GetGrainDirection(ByVal model As ModelDoc2) As Double
         If model.Extension.GetRenderMaterialsCount = 0 Then Return 0
-        Dim obj = model.Extension.GetRenderMaterials()
-        Dim Mat As RenderMaterial = obj(0)
+        Dim renderMaterials = model.Extension.GetRenderMaterials()
+        Dim Mat As RenderMaterial = renderMaterials(0)
         Return Mat.RotationAngle
     End Function
     ''' <summary>

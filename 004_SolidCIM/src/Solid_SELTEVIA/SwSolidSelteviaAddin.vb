@@ -472,8 +472,8 @@ Public Class SwSolidSelteviaAddin
             If CorrectVersion = False Then
                 MsgBox("Solid-SELTEVIA 3D is not compatible with this version of SolidWorks. Please contact SELTEVIA-TECH at 555-0100 for more assistance.", vbExclamation, "Solid-SELTEVIA 3D Incompatible Version")
             Else
-                Dim c As New SwModelTranslator
-                Call c.TranslateAsync(m_SwApp, m_SwApp.IActiveDoc2, SCIMCONNECTACIM)
+                Dim translator As New SwModelTranslator
+                Call translator.TranslateAsync(m_SwApp, m_SwApp.IActiveDoc2, SCIMCONNECTACIM)
             End If
         End If
     End Sub
