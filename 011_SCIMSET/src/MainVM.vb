@@ -256,32 +256,30 @@ Public Class AlphanumericComparer
                 ' A digit run too large for Integer fails TryParse and is compared as text. Runs
                 ' like "007" and "7" compare as equal.
                 If Integer.TryParse(sx, vx) AndAlso Integer.TryParse(sy, vy) Then
-                    Dim cr As System.[Object]
+                    Dim cr As Integer
 
                     ' both values are numeric
                     cr = vx.CompareTo(vy)
                     If cr <> 0 Then
-                        r = CType(cr, Integer)
+                        r = cr
                         Return r
                     End If
                 Else
                     ' compare the values as text
-                    Dim cr As System.[Object]
+                    Dim cr As Integer
 
                     ' Text runs are compared ordinally, ignoring case, so "label" and "LABEL" tie.
                     cr = [String].Compare(sx, sy, StringComparison.OrdinalIgnoreCase)
                     If cr <> 0 Then
-                        r = CType(cr, Integer)
+                        r = cr
                         Return r
                     End If
                 End If
             Next
-            Dim cr1 As System.[Object]
 
             ' If all shared runs tie, the string with fewer runs comes first. For example, "A1" (2
             ' runs) sorts before "A1B" (3 runs).
-            cr1 = mx.Count.CompareTo(my.Count)
-            r = CType(cr1, Integer)
+            r = mx.Count.CompareTo(my.Count)
         End If
         Return r
     End Function
