@@ -190,16 +190,16 @@ Partial Public Class MainWindow
             Set_Colors_Layers(False, Nothing)
         End If
 
-        ' x counts only BAND symbols, so it is also the next free row in Symbols.
-        Dim x As Integer = 0
+        ' bandRow counts only BAND symbols, so it is also the next free row in Symbols.
+        Dim bandRow As Integer = 0
         For Each Sym As SCIMSettings.Symbol In Settings.SymbolCol
             ' Matching is case-sensitive and by substring, and the first match wins. A Type
             ' containing both BAND and TOP is stored as an edgeband. Type must not be Nothing.
             If Sym.Type.Contains("BAND") Then
-                Symbols(x, 0) = Sym.Appearance
-                Symbols(x, 1) = Sym.Description
-                Symbols(x, 2) = Sym.Offset
-                x += 1
+                Symbols(bandRow, 0) = Sym.Appearance
+                Symbols(bandRow, 1) = Sym.Description
+                Symbols(bandRow, 2) = Sym.Offset
+                bandRow += 1
             ElseIf Sym.Type.Contains("TOP") Then
                 txtTopSymbol.Text = Sym.Appearance
             ElseIf Sym.Type.Contains("X-AXIS") Then
