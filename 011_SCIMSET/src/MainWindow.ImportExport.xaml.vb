@@ -229,16 +229,16 @@ Partial Public Class MainWindow
 
         'Get the Shellern Version, if not there get it from the other key
         Settings.Version = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "VERSION", "")
-        Dim obj As String
+        Dim AcadUnits As String
         If Settings.Version = "" Then Settings.Version = Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "VERSION", "")
         lblVersion.Content = "Version: " + Settings.Version
 
         'Determine the units and toggle the radio button
-        obj = GetSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD", "")
+        AcadUnits = GetSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD", "")
 
         ' An ACAD value of "0" or "1" fixes the units and locks the group. Otherwise the UNITS
         ' setting decides and the user may change it.
-        Select Case obj
+        Select Case AcadUnits
             Case "0"
                 RadInch.IsChecked = True
                 GroupSCIMSettingsUnits.IsEnabled = False
