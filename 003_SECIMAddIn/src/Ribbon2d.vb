@@ -64,7 +64,7 @@ Class Ribbon2d
 
     Public Overrides Sub OnControlClick(control As RibbonControl)
         Dim version As String = ""
-        Dim version1 As String = ""
+        Dim majorVersion As String = ""
         Dim trimversion As String = "/ \ : * ? < > | , ' ; = """
         If (control.CommandId = 0) Then
             Try
@@ -75,7 +75,7 @@ Class Ribbon2d
 
                 ' Major version is the text before the first ".", for example "226.x" gives "226".
                 ' CheckSoftwareVersion parses it the same way.
-                version1 = version.Substring(0, version.IndexOf("."))
+                majorVersion = version.Substring(0, version.IndexOf("."))
                 If Not CheckSoftwareVersion() Then
                     MsgBox("Solid-CIM 3D is not compatible with this version of Solid Edge. Please contact BRAVINOR at 800-555-0199 for more assistance.", MsgBoxStyle.Exclamation, "Solid-CIM 3D Incompatible Version")
                     Exit Sub
@@ -87,7 +87,7 @@ Class Ribbon2d
 
                 ' The major version picks the STEP.ini path. For any version not listed, the value
                 ' set in the field declaration is used.
-                Select Case version1
+                Select Case majorVersion
                     Case "226"
                         steploc = "C:\Program Files\Siemens\Solid Edge 2026\Preferences\Translators\STEP.ini"
                     Case "225"
