@@ -283,7 +283,7 @@ Public Class ACADConnector
 
         Dim ACADObjCreated As Boolean = False
 
-        Dim objACADcurrDoc2 As Autodesk.AutoCAD.Interop.AcadDocument
+        Dim objACADcurrDoc As Autodesk.AutoCAD.Interop.AcadDocument
 
 
         Dim openFileName As String = ""
@@ -347,28 +347,28 @@ Public Class ACADConnector
                 If File.Exists(sFinalDir) Then
 
                     IsAutoCADReady(app)
-                    objACADcurrDoc2 = OpenDoc(app, sFinalDir)
-                    ActivateDoc(objACADcurrDoc2)
+                    objACADcurrDoc = OpenDoc(app, sFinalDir)
+                    ActivateDoc(objACADcurrDoc)
 
                     openFileName = sFinalDir
 
                 Else
 
                     If System.IO.File.Exists(app.Preferences.Files.QNewTemplateFile) Then
-                        objACADcurrDoc2 = OpenDoc(app, app.Preferences.Files.QNewTemplateFile)
+                        objACADcurrDoc = OpenDoc(app, app.Preferences.Files.QNewTemplateFile)
                         IsAutoCADReady(app)
-                        SaveDoc(objACADcurrDoc2, Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dwg")
-                        ActivateDoc(objACADcurrDoc2)
+                        SaveDoc(objACADcurrDoc, Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dwg")
+                        ActivateDoc(objACADcurrDoc)
 
                         openFileName = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dwg"
 
                     Else
                         If System.IO.File.Exists(app.Preferences.Files.TemplateDwgPath & "\" & sDefaultTemplate) Then
 
-                            objACADcurrDoc2 = app.Documents.Add("acad.dwt")
+                            objACADcurrDoc = app.Documents.Add("acad.dwt")
                             IsAutoCADReady(app)
-                            SaveDoc(objACADcurrDoc2, Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dwg")
-                            ActivateDoc(objACADcurrDoc2)
+                            SaveDoc(objACADcurrDoc, Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dwg")
+                            ActivateDoc(objACADcurrDoc)
 
                             openFileName = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dwg"
 
