@@ -104,7 +104,7 @@ Public Class FindLocation
         Dim SegmentLengths(UBound(SegmentList)) As Double
         Call OrderSegments(SegmentList, SegmentLengths)
 
-        Dim FoundPoints As List(Of Point2d) = CreatePointPossiblities(LabelSize_X, LabelSize_Y, SegmentList, SegmentLengths, DrawPoints)
+        Dim FoundPoints As List(Of Point2d) = CreatePointPossibilities(LabelSize_X, LabelSize_Y, SegmentList, SegmentLengths, DrawPoints)
 
         ' All candidates are re-sorted by distance from StartPoint, so the nearest are tried
         ' first. ShootRays instead keeps longest-segment order.
@@ -236,7 +236,7 @@ Public Class FindLocation
         Dim SegmentLengths(UBound(SegmentList)) As Double
         Call OrderSegments(SegmentList, SegmentLengths)
 
-        Dim FoundPoints As List(Of Point2d) = CreatePointPossiblities(LabelSize_X, LabelSize_Y, SegmentList, SegmentLengths, DrawPoints)
+        Dim FoundPoints As List(Of Point2d) = CreatePointPossibilities(LabelSize_X, LabelSize_Y, SegmentList, SegmentLengths, DrawPoints)
 
         '________________________
         ReturnBoolean = False
@@ -267,7 +267,7 @@ Public Class FindLocation
 
     End Function
 
-    Private Function CreatePointPossiblities(ByVal LabelSize_X As Double, ByVal LabelSize_Y As Double, ByVal Segments() As KeyValuePair(Of Point3d, Point3d), _
+    Private Function CreatePointPossibilities(ByVal LabelSize_X As Double, ByVal LabelSize_Y As Double, ByVal Segments() As KeyValuePair(Of Point3d, Point3d), _
                                 ByVal SegmentLengths() As Double, ByVal DrawPoints As Boolean) As List(Of Point2d)
 
         Dim KeyPoint As KeyValuePair(Of Point3d, Point3d)
@@ -371,7 +371,7 @@ Public Class FindLocation
         Dim MaxP As Point3d
         Dim MinP As Point3d
         Dim LabelDot As DBPoint
-        Dim teacher As Integer = 0
+        Dim rotationAngle As Integer = 0
         Dim SkipBoolean As Boolean = True
         Dim IncrementAngle As Integer = 5
         Dim MaxAngle As Integer = 45
@@ -397,7 +397,7 @@ Public Class FindLocation
         ' unrotated fit anywhere beats any rotated one. If no pass succeeds, the loop ends and the
         ' function returns a zero Point2d. FoundPoint is then False, or unchanged when PointList
         ' is empty, and Rotation is left untouched.
-        Do Until teacher > MaxAngle
+        Do Until rotationAngle > MaxAngle
             If ChangeRotation = True Then ChangeRotation = False
 
             For Iteration = 0 To PointList.Count - 1
@@ -417,7 +417,7 @@ Public Class FindLocation
                 RotationMidPoint = New Point3d(ReturnPline.GeometricExtents.MinPoint.X + LabelSize_X / 2, ReturnPline.GeometricExtents.MinPoint.Y + LabelSize_Y / 2, 0)
 
                 If SkipBoolean = False Then
-                    ReturnPline.TransformBy(Matrix3d.Rotation(teacher * (Math.PI / 180), CCS.Zaxis, RotationMidPoint))
+                    ReturnPline.TransformBy(Matrix3d.Rotation(rotationAngle * (Math.PI / 180), CCS.Zaxis, RotationMidPoint))
                     ' The returned point is vertex 0, the lower-left corner rotated about the
                     ' centre. It is not the minimum of the rotated box.
                     PointToAdd = New Point2d(ReturnPline.StartPoint.X, ReturnPline.StartPoint.Y)
@@ -508,10 +508,10 @@ Public Class FindLocation
 
             ' The first pass is unrotated; the sweep then starts at -45.
             If SkipBoolean = True Then
-                teacher = -45
+                rotationAngle = -45
                 SkipBoolean = False
             Else
-                teacher += IncrementAngle
+                rotationAngle += IncrementAngle
             End If
 
         Loop
