@@ -73,18 +73,18 @@ Public Class OpenKeyhole
         For fc = 1 To Settings.Decs - 1
             preccalc = preccalc * 0.1
         Next
-        Dim Brechte As New Brep(solc2)
+        Dim solBrep As New Brep(solc2)
 
-        Using Brechte
+        Using solBrep
 
             keyhole = False
             ' Only solids with exactly 16 faces are searched. Any other solid leaves keyhole
             ' False, so no hole or slot is added.
-            If Brechte.Faces.Count = 16 Then
+            If solBrep.Faces.Count = 16 Then
                 fc = 0
-                ' fc must count faces in the same order as Brechte.Faces, because FaceNb later
-                ' indexes Brechte.Faces with it.
-                For Each fea As Face In Brechte.Faces
+                ' fc must count faces in the same order as solBrep.Faces, because FaceNb later
+                ' indexes solBrep.Faces with it.
+                For Each fea As Face In solBrep.Faces
                     Using fea
                         If fea.Loops.Count = 1 Then
                             Using nurbface As NurbSurface = fea.GetSurfaceAsNurb
@@ -203,7 +203,7 @@ endLoop:
             If keyhole = True Then
                 If Not Cir Is Nothing Then
 
-                    Using Brechte.Faces(FaceNb)
+                    Using solBrep.Faces(FaceNb)
 
                         ' For example, a diameter of 8 with MaxDrillDiameter 10 gives D = -2. That
                         ' is below the threshold, so the hole gets a Hole_ name.
@@ -235,15 +235,15 @@ endLoop:
         DefineFourAxis(solc2, partExtents, 0, 0, 0, 0, 0, 0, mat, solExtents, AxYSize, AxXSize, 0, topZ, botZ, 0, axe4, maxPt, minPt, Settings.CutPlaneLayerName, False, False, Nothing)
         If Settings.CutPlaneLayerName <> "" Then
             ' A fresh Brep is built because the first one was disposed when its Using block ended.
-            Brechte = New Brep(solc2)
-            Using Brechte
+            solBrep = New Brep(solc2)
+            Using solBrep
                 Dim FlatFaces As New Dictionary(Of Double, List(Of Integer))
-                AnalyzeFaces(Brechte, FlatFaces, 0.001)
+                AnalyzeFaces(solBrep, FlatFaces, 0.001)
                 ' The slot path is only tried when flat faces sit at exactly three distinct Z
                 ' levels.
                 If FlatFaces.Count = 3 Then
 
-                    If CreateSlotFeature(Brechte, FlatFaces, axe4, mat) = True Then
+                    If CreateSlotFeature(solBrep, FlatFaces, axe4, mat) = True Then
                         ' The keyhole circle is added, and completed is set, only when the slot
                         ' path is also created.
                         _acad.AddEntity(Cir, pltline, False)
