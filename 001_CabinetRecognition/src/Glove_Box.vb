@@ -85,9 +85,9 @@ Public Class Glove_Box
         Dim topFaceZ As Double
         Dim currentZ As Double
         Dim topFaceInfo As FaceInfo
-        Dim iztFaceInfo As FaceInfo
+        Dim listedFaceInfo As FaceInfo
         Dim currentfaceZ As Double
-        Dim dcldfjp As Double = 0.001 * Units
+        Dim thicknessTolerance As Double = 0.001 * Units
         completed = False
         ' Tolerance is 10^-(Decs-1), e.g. Decs = 4 gives 0.001; with Decs of 1 or less the loop
         ' does not run and the tolerance stays 1.
@@ -138,10 +138,10 @@ Public Class Glove_Box
                                         clsfaces1.Add(FaceInfo)
                                     Else
                                         For j = 1 To clsfaces1.Count
-                                            iztFaceInfo = clsfaces1(j)
-                                            currentfaceZ = iztFaceInfo.FaceZ
+                                            listedFaceInfo = clsfaces1(j)
+                                            currentfaceZ = listedFaceInfo.FaceZ
                                             If Math.Abs(currentZ - currentfaceZ) < 0.01 * Units Then
-                                                If FaceInfo.Area > iztFaceInfo.Area Then
+                                                If FaceInfo.Area > listedFaceInfo.Area Then
                                                     ' Removing at j and inserting before j puts the
                                                     ' larger face in the same slot, so the descending
                                                     ' order is kept.
@@ -154,8 +154,8 @@ Public Class Glove_Box
                                         Next
                                         If use Then
                                             For j = 1 To clsfaces1.Count
-                                                iztFaceInfo = clsfaces1(j)
-                                                currentfaceZ = iztFaceInfo.FaceZ
+                                                listedFaceInfo = clsfaces1(j)
+                                                currentfaceZ = listedFaceInfo.FaceZ
                                                 ' If higher than the i_th entry then add before it in the list 
                                                 ' or add it to the bottom of the list
                                                 If currentZ > currentfaceZ Then
@@ -183,7 +183,7 @@ Public Class Glove_Box
         End Using
         ' Requires exactly three Z levels, and a thickness within 0.7 to 0.8 units allowing 0.001
         ' units either way.
-        If clsfaces1.Count = 3 AndAlso (PanelThicknessLow <= dcFtInch + dcldfjp And PanelThicknessHigh >= dcFtInch - dcldfjp) Then
+        If clsfaces1.Count = 3 AndAlso (PanelThicknessLow <= dcFtInch + thicknessTolerance And PanelThicknessHigh >= dcFtInch - thicknessTolerance) Then
             ' Item 2 is the middle Z level, the floor of the lip.
             topFaceInfo = clsfaces1(2)
             topFaceZ = topFaceInfo.FaceZ
