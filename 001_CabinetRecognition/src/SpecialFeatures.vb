@@ -106,7 +106,7 @@ Partial Public Class SpecialFeatures
 
         Dim nobrep As Brep
         Dim nobface As Autodesk.AutoCAD.BoundaryRepresentation.Face
-        Dim easyw As BoundaryLoop
+        Dim faceLoop As BoundaryLoop
         Dim edge As Autodesk.AutoCAD.BoundaryRepresentation.Edge
         Dim degree As Integer
         Dim NC3d As NurbCurve3d
@@ -182,11 +182,11 @@ Partial Public Class SpecialFeatures
                                 Using surface
                                     If surface.DegreeInU = 1 And surface.DegreeInV = 1 Then
 
-                                        easyw = nobface.Loops(0)
+                                        faceLoop = nobface.Loops(0)
 
-                                        Using easyw
-                                            If easyw.LoopType = LoopType.LoopExterior Then
-                                                Call SupportFunctions.GetMinMaxOfLoop(easyw, pminj, pmaxj)
+                                        Using faceLoop
+                                            If faceLoop.LoopType = LoopType.LoopExterior Then
+                                                Call SupportFunctions.GetMinMaxOfLoop(faceLoop, pminj, pmaxj)
 
                                                 ' The whole loop must lie on the top plane within
                                                 ' ed.
@@ -195,11 +195,11 @@ Partial Public Class SpecialFeatures
                                                     ' Only the first top face with a matching edge count
                                                     ' is examined. breaker ends the scan whether or not
                                                     ' it matched.
-                                                    If (nobrep.Faces.Count = 10 And easyw.Edges.Count = 8) Or (nobrep.Faces.Count = 18 And easyw.Edges.Count = 16) Then
+                                                    If (nobrep.Faces.Count = 10 And faceLoop.Edges.Count = 8) Or (nobrep.Faces.Count = 18 And faceLoop.Edges.Count = 16) Then
 
                                                         ver = 0
                                                         arccount = 0
-                                                        For Each edge In easyw.Edges
+                                                        For Each edge In faceLoop.Edges
                                                             Using edge
                                                                 NC3d = edge.GetCurveAsNurb()
 
@@ -258,7 +258,7 @@ Partial Public Class SpecialFeatures
                     nobface = nobrep.Faces(jres)
 
                     Using nobface
-                        easyw = nobface.Loops(0)
+                        faceLoop = nobface.Loops(0)
                         ' With topZ = 0.75 and botZ = 0, this gives 0.75. The value sets both the
                         ' layer name and the extrusion depth.
                         jthick = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
@@ -272,7 +272,7 @@ Partial Public Class SpecialFeatures
                         ' A BREP exception ends the edge walk silently. Curves gathered up to that
                         ' point are still converted.
                         Try
-                            For Each edge In easyw.Edges
+                            For Each edge In faceLoop.Edges
                                 Using edge
                                     Using c As Autodesk.AutoCAD.Geometry.Curve3d = edge.Curve
                                         If Not IsNothing(c) Then
