@@ -37,7 +37,7 @@ Partial Public Class SpecialFeatures
         Dim FirstRecBase As Collection
 
         Dim Point1 As Point3d
-        Dim facolor As String = ""
+        Dim layerName As String = ""
         Dim lt1 As LayerTableRecord
         Dim solBrep As Brep
         Dim brepFace As Autodesk.AutoCAD.BoundaryRepresentation.Face
@@ -272,22 +272,22 @@ Partial Public Class SpecialFeatures
                                             BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
 
 
-                                            facolor = "HMITrashCan" & "_" & Cabinetnames
+                                            layerName = "HMITrashCan" & "_" & Cabinetnames
 
 
                                             ' The layer is created only if it is missing, and the
                                             ' table is upgraded to write only in that case. The
                                             ' layer must exist before it is assigned on the next
                                             ' step.
-                                            If Not LT.Has(facolor) Then
+                                            If Not LT.Has(layerName) Then
                                                 lt1 = New LayerTableRecord
-                                                lt1.Name = facolor
+                                                lt1.Name = layerName
                                                 LT.UpgradeOpen()
                                                 LT.Add(lt1)
                                                 Trans.AddNewlyCreatedDBObject(lt1, True)
                                             End If
 
-                                            FirstRec.Layer = facolor
+                                            FirstRec.Layer = layerName
                                             BTR.AppendEntity(FirstRec)
                                             Trans.AddNewlyCreatedDBObject(FirstRec, True)
 
