@@ -140,7 +140,7 @@ Partial Public Class SpecialFeatures
             If found = True Then
                 Dim AccresPersonalize As Double = 6.241
                 Dim AccresStand As Double = 4.5
-                Dim tolerance4707 As Double = 0.001
+                Dim depthTolerance As Double = 0.001
                 Dim profileLength As Double
                 Dim layerSuffix As String = ""
                 If Math.Abs(midAccres - AccresPersonalize) <= tolerance * Units Then
@@ -156,13 +156,13 @@ Partial Public Class SpecialFeatures
                     If Math.Abs(profileLength - 4.872) < 0.01 Then
                         ' The depth must fall in 0.7 to 0.8 inclusive, with a slack of 0.001 on
                         ' each end.
-                        If depth + tolerance4707 >= 0.7000 And depth - tolerance4707 <= 0.8000 Then
+                        If depth + depthTolerance >= 0.7000 And depth - depthTolerance <= 0.8000 Then
                             layerSuffix = "CS0804M0"
                         End If
                     ElseIf Math.Abs(profileLength - 5.692) < 0.01 Then
                         ' This profile has only an upper depth limit. Any depth up to 0.501
                         ' matches.
-                        If depth - tolerance4707 <= 0.5000 Then
+                        If depth - depthTolerance <= 0.5000 Then
                             layerSuffix = "WOYA302"
                         End If
                     End If
@@ -175,11 +175,11 @@ Partial Public Class SpecialFeatures
                     End If
 
                     If Math.Abs(profileLength - 4.622) < 0.01 Then
-                        If depth + tolerance4707 >= 0.7000 And depth - tolerance4707 <= 0.8000 Then
+                        If depth + depthTolerance >= 0.7000 And depth - depthTolerance <= 0.8000 Then
                             layerSuffix = "CS0804T0"
                         End If
                     ElseIf Math.Abs(profileLength - 0.125) < 0.01 Then
-                        If depth + tolerance4707 >= 0.7000 And depth - tolerance4707 <= 0.8000 Then
+                        If depth + depthTolerance >= 0.7000 And depth - depthTolerance <= 0.8000 Then
                             layerSuffix = "CS0804S0"
                         End If
                     End If
@@ -195,7 +195,7 @@ Partial Public Class SpecialFeatures
                         ' topZ 0.4 and botZ -0.35 give 0.05 here but 0.75 for depth. The depth
                         ' checks above use depth, while the layer name and thickness use this
                         ' value.
-                        Dim depth4707 As Double = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        Dim layerDepth As Double = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
                         Dim fixedPoint As New Point3d
                         ' The sketch plane sits at topZ with a +Z normal, so the outline is drawn
                         ' on the top face.
@@ -242,7 +242,7 @@ Partial Public Class SpecialFeatures
                         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
 
                         Dim Decs As Integer = Settings.Decs
-                        Dim valueD As String = FormatNumber(SupportFunctions.ConvertToMeasure(depth4707), Decs)
+                        Dim valueD As String = FormatNumber(SupportFunctions.ConvertToMeasure(layerDepth), Decs)
                         ' The layer name has the form HMI_FF73H_<suffix>_<depth formatted to Decs
                         ' decimals>.
                         layerSuffix = "HMI_FF73H_" & layerSuffix & "_" & valueD
@@ -261,7 +261,7 @@ Partial Public Class SpecialFeatures
                         pLine.Layer = layerSuffix
                         ' A negative thickness extrudes the outline downward from the top face by
                         ' the cutout depth.
-                        pLine.Thickness = -depth4707
+                        pLine.Thickness = -layerDepth
                         BTR.AppendEntity(pLine)
                         Trans.AddNewlyCreatedDBObject(pLine, True)
 
