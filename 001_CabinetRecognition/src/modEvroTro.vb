@@ -2244,7 +2244,7 @@ Module modEvroTro
     End Sub
     ''' <summary>
     ''' This works like the L2CP toe kick with a 0.25 × Units step. Narrow outlines change the slot
-    ''' geometry through flag.
+    ''' geometry through isNarrow.
     ''' </summary>
     Private Sub CreateZALVEBEXToeKickPaths(ByRef ent As Entity, ByRef BTR2 As BlockTableRecord, ByRef newDB As Database, ByRef newBTR As BlockTableRecord, ByRef newLT As LayerTable)
         Dim LayerName As String = ""
@@ -2396,14 +2396,14 @@ Module modEvroTro
             Pline2.Thickness = -zT
             AddZALVEBEXToolPath(Pline2, LayerName, BTR2, newDB, newBTR, newLT)
         End If
-        ' flag repeats the test above. A narrow outline with no pocket passes changes the slots
+        ' isNarrow repeats the test above. A narrow outline with no pocket passes changes the slots
         ' below: on one side slotoffset is left out, and on the other side the direction is taken
         ' to the end of the first segment instead of to the dimple point.
-        Dim flag As Boolean = False
+        Dim isNarrow As Boolean = False
         If Abs(Abs(minw) - 0.25) < 0.001 * Settings.Units Or Abs(minw) < 0.25 Then
-            flag = True
+            isNarrow = True
         Else
-            flag = False
+            isNarrow = False
         End If
         Dim xdelta As Double = Abs(retPline.StartPoint.X - retPline.EndPoint.X)
         Dim ydelta As Double = Abs(retPline.StartPoint.Y - retPline.EndPoint.Y)
@@ -2425,7 +2425,7 @@ Module modEvroTro
                 End If
                 ' Only for narrow outlines is the slot direction taken from the start toward the
                 ' end of the first segment, instead of toward the dimple point.
-                If flag Then
+                If isNarrow Then
                     p2 = retPline.GetPointAtDist(lsegStart.Length)
                 End If
                 offset = offset + slotoffset
@@ -2437,7 +2437,7 @@ Module modEvroTro
                     offset = ydelta
                 End If
                 ' A narrow outline's shorter-component slot gets no slotoffset.
-                If Not flag Then
+                If Not isNarrow Then
                     offset = offset + slotoffset
                 End If
             End If
@@ -2449,7 +2449,7 @@ Module modEvroTro
                 Else
                     offset = xdelta
                 End If
-                If flag Then
+                If isNarrow Then
                     p2 = retPline.GetPointAtDist(lsegStart.Length)
                 End If
                 offset = offset + slotoffset
@@ -2511,7 +2511,7 @@ Module modEvroTro
                 Else
                     offset = ydelta
                 End If
-                If Not flag Then
+                If Not isNarrow Then
                     offset = offset + slotoffset
                 End If
             Else
@@ -2521,7 +2521,7 @@ Module modEvroTro
                 Else
                     offset = xdelta
                 End If
-                If flag Then
+                If isNarrow Then
                     p2 = retPline.GetPointAtDist(lsegStart.Length)
                 End If
                 offset = offset + slotoffset
@@ -2542,7 +2542,7 @@ Module modEvroTro
                 Else
                     offset = xdelta
                 End If
-                If flag Then
+                If isNarrow Then
                     p2 = retPline.GetPointAtDist(lsegStart.Length)
                 End If
                 offset = offset + slotoffset
