@@ -1941,7 +1941,7 @@ Module modEvroTro
         Dim Rds As Integer = 8
         Dim dimple As Double = 0.25 * Settings.Units
         Dim slotoffset As Double = 0.125 * Settings.Units
-        Dim radiuous As Double = 0.2 * Settings.Units
+        Dim radius As Double = 0.2 * Settings.Units
 
         Dim newRegApp = "ZALRELIO_PREDEF"
         Dim RegTable As RegAppTable = Trans.GetObject(DB.RegAppTableId, OpenMode.ForRead)
@@ -1969,7 +1969,7 @@ Module modEvroTro
         End If
         ' Here the third step reverses when clockwise is positive, which is the opposite of the
         ' shelf routine. So when PlineDirection is nonzero, the outline ends up running against
-        ' its positive direction, and both loop branches below give an offset of +radiuous × f.
+        ' its positive direction, and both loop branches below give an offset of +radius × f.
         ' flip is -1 only when the first segment was the shorter one.
         Dim flip As Double = 1
         Dim lseg1 As LineSegment2d = retPline.GetLineSegment2dAt(0)
@@ -2027,7 +2027,7 @@ Module modEvroTro
         If Abs(Abs(minw) - 0.25) < 0.001 * Settings.Units Or Abs(minw) < 0.25 Then
             iteration = 0
         Else
-            iteration = CInt(Fix(wVal / (radiuous * Settings.Units)))
+            iteration = CInt(Fix(wVal / (radius * Settings.Units)))
             If iteration > (Rds - 1) Then
                 iteration = Rds - 1
             End If
@@ -2039,7 +2039,7 @@ Module modEvroTro
         For f As Integer = 1 To iteration
             If clockwise > 0 Then
                 LayerName = "501_450_TLTL_6" & ZALVEBEXFeatureSuffix
-                offset = -radiuous * f * flip
+                offset = -radius * f * flip
                 Dim objcol As DBObjectCollection
 
                 objcol = retPline.GetOffsetCurves(offset)
@@ -2057,7 +2057,7 @@ Module modEvroTro
                 End If
             Else
                 LayerName = "501_450_TLTL_6" & ZALVEBEXFeatureSuffix
-                offset = radiuous * f * flip
+                offset = radius * f * flip
                 Dim objcol As DBObjectCollection
 
                 objcol = retPline.GetOffsetCurves(offset)
@@ -2260,7 +2260,7 @@ Module modEvroTro
         Dim Rds As Integer = 7
         Dim dimple As Double = 0.3 * Settings.Units
         Dim slotoffset As Double = 0.3 * Settings.Units
-        Dim radiuous As Double = 0.25 * Settings.Units
+        Dim radius As Double = 0.25 * Settings.Units
 
         Dim newRegApp = "ZALRELIO_PREDEF"
         Dim RegTable As RegAppTable = Trans.GetObject(DB.RegAppTableId, OpenMode.ForRead)
@@ -2286,7 +2286,7 @@ Module modEvroTro
             clockwise = clockwise * -1
         End If
         ' Same orientation rule as the L2CP toe kick. When PlineDirection is nonzero, the outline
-        ' runs against its positive direction and each pass is offset by +radiuous × f.
+        ' runs against its positive direction and each pass is offset by +radius × f.
         Dim flip As Double = 1
         Dim lseg1 As LineSegment2d = retPline.GetLineSegment2dAt(0)
         Dim lseg2 As LineSegment2d = retPline.GetLineSegment2dAt(retPline.NumberOfVertices - 2)
@@ -2340,7 +2340,7 @@ Module modEvroTro
         If Abs(Abs(minw) - 0.25) < 0.001 * Settings.Units Or Abs(minw) < 0.25 Then
             iteration = 0
         Else
-            iteration = CInt(Fix(wVal / (radiuous * Settings.Units)))
+            iteration = CInt(Fix(wVal / (radius * Settings.Units)))
             If iteration > (Rds - 1) Then
                 iteration = Rds - 1
             End If
@@ -2352,7 +2352,7 @@ Module modEvroTro
         For f As Integer = 1 To iteration
             If clockwise > 0 Then
                 LayerName = "501_450_TLTL_" & (Rds - 1) & ZALVEBEXFeatureSuffix
-                offset = -radiuous * f * flip
+                offset = -radius * f * flip
                 Dim objcol As DBObjectCollection
 
                 objcol = retPline.GetOffsetCurves(offset)
@@ -2370,7 +2370,7 @@ Module modEvroTro
                 End If
             Else
                 LayerName = "501_450_TLTL_" & (Rds - 1) & ZALVEBEXFeatureSuffix
-                offset = radiuous * f * flip
+                offset = radius * f * flip
                 Dim objcol As DBObjectCollection
 
                 objcol = retPline.GetOffsetCurves(offset)
