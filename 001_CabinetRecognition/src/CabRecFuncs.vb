@@ -1704,7 +1704,7 @@ Public Class CabRecFuncs
 
         Dim unitstr As String
         Dim ACADFILEDIA As String
-        Dim ActiveSettinggar As String
+        Dim measurementCommand As String
         Using docLock = Application.DocumentManager.MdiActiveDocument.LockDocument()
             Application.SetSystemVariable("USERS5", ForgeFile)
             Application.SetSystemVariable("FILEDIA", 0)
@@ -1718,21 +1718,21 @@ Public Class CabRecFuncs
 
         End Using
         If unitstr = "IN" Or unitstr = "FT" Then
-            ActiveSettinggar = "MEASUREMENT 0 "
+            measurementCommand = "MEASUREMENT 0 "
             If ACADFILEDIA = "1" Then 'Changing to Metric when it doesn't need
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "1" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
             Else
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "1" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
             End If
-            acadApp.ActiveDocument.SendCommand(ActiveSettinggar)
+            acadApp.ActiveDocument.SendCommand(measurementCommand)
         ElseIf unitstr = "MM" Or unitstr = "M" Or unitstr = "CM" Then
-            ActiveSettinggar = "MEASUREMENT 1 "
+            measurementCommand = "MEASUREMENT 1 "
             If ACADFILEDIA = "0" Then 'Changing to Imperial when it doesn't need
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "3" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
             Else
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "3" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
             End If
-            acadApp.ActiveDocument.SendCommand(ActiveSettinggar)
+            acadApp.ActiveDocument.SendCommand(measurementCommand)
         End If
 
         acadApp.ActiveDocument.SendCommand("_script " & ScriptFile & vbCr)
