@@ -2496,7 +2496,7 @@ Public Class CabRecFuncs
         Dim collPartNames As New Collection
         Dim dictSequence As New Dictionary(Of Integer, String)
         Dim sStockName As String = ""
-        Dim collMetarialsCol As New Collection
+        Dim collMaterialsCol As New Collection
         Dim collGrainDirCol As New Collection
         Dim collMaterialNames As New Collection
         Dim collLabels As New Collection
@@ -2583,7 +2583,7 @@ Public Class CabRecFuncs
 
                         sDir = ConnectionFile.ReadLine.Trim
                         sPart = sPart.ToUpper
-                        If Not collMetarialsCol.Contains(sPart) Then collMetarialsCol.Add(sDir, sPart)
+                        If Not collMaterialsCol.Contains(sPart) Then collMaterialsCol.Add(sDir, sPart)
 
                         sDir = ConnectionFile.ReadLine.Trim
                         iDir = CInt(sDir)
@@ -2679,7 +2679,7 @@ Public Class CabRecFuncs
 
                                     sDir = ConnectionFile.ReadLine.Trim
                                     sPart = sPart.ToUpper
-                                    If Not collMetarialsCol.Contains(sPart) Then collMetarialsCol.Add(sDir, sPart)
+                                    If Not collMaterialsCol.Contains(sPart) Then collMaterialsCol.Add(sDir, sPart)
 
                                     sDir = ConnectionFile.ReadLine.Trim
                                     iDir = CInt(sDir)
@@ -2798,11 +2798,11 @@ Public Class CabRecFuncs
 
                     If Not PSR.Value Is Nothing Then PSR.Value.Dispose()
 
-                    CabRecognition.StockNames = collMetarialsCol
+                    CabRecognition.StockNames = collMaterialsCol
 
                     CabRecognition.GrainDirections = collGrainDirCol
                     CabRecognition.Labels = collLabels
-                    PersistScimConnectStockNames(collMetarialsCol, collGrainDirCol, collPartNames)
+                    PersistScimConnectStockNames(collMaterialsCol, collGrainDirCol, collPartNames)
                     DB.SaveAs(SwPartFile, DwgVersion.Current)
                 End If
             Else
