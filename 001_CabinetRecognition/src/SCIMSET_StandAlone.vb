@@ -63,7 +63,7 @@ Module SCIMSET_StandAlone
     ''' </summary>
     Private Sub LinkSettings(SettingsPath As String)
         Dim SCIMSettings As New SCIMSettings
-        Dim SerilizationController As New SettingsSerializer
+        Dim SerializationController As New SettingsSerializer
 
 
         ' MEASUREMENT is 0 for imperial drawings and 1 for metric drawings.
@@ -85,7 +85,7 @@ Module SCIMSET_StandAlone
         End If
 
         'Deserialize
-        SCIMSettings = SerilizationController.DeserializeConfiguration(SettingsPath)
+        SCIMSettings = SerializationController.DeserializeConfiguration(SettingsPath)
 
         ' Link Deserialized settings to Backend
         Settings.CubeLimit = SCIMSettings.CubeLimit * dMultiplier
@@ -249,7 +249,7 @@ Module SCIMSET_StandAlone
     ''' whatever SCIM_Settings already holds.
     ''' </summary>
     Private Sub GenerateXML(ByRef SCIM_Settings As SCIMSettings)
-        Dim SerilizerController As New SettingsSerializer
+        Dim SerializerController As New SettingsSerializer
         Dim LayerNameAndColor As SCIMSettings.LayerNameAndColor
         Dim Symbol As SCIMSettings.Symbol
 
@@ -389,7 +389,7 @@ Module SCIMSET_StandAlone
         SCIM_Settings.MinimumAngle = Settings.MinimumAngle
 
         ' Always written to AppSettingsFolder, whichever file the settings were read from.
-        SerilizerController.SerializeConfiguration(AppSettingsFolder & "Settings.xml", SCIM_Settings)
+        SerializerController.SerializeConfiguration(AppSettingsFolder & "Settings.xml", SCIM_Settings)
     End Sub
 
     ''' <summary>
