@@ -66,7 +66,7 @@ Public Class Dog_Bone
         Dim degree As Integer
         Dim nurbC3d As NurbCurve3d
         Dim nurbSurf As NurbSurface = Nothing
-        Dim secMaxLenght As Double
+        Dim secMaxLength As Double
         Dim min0 As Integer
         Dim iTransFile As Double
 
@@ -87,9 +87,9 @@ Public Class Dog_Bone
         Dim osloop As Collection
         Dim FeatureName As String = ""
         Dim lght As Double = 0
-        Dim lenght As Double = 0
+        Dim length As Double = 0
 
-        Dim MaxLenght As Double = 0
+        Dim MaxLength As Double = 0
 
         ' Indicatore per ciclare tra i valori
         Dim nIndex As Integer = 0
@@ -156,20 +156,20 @@ Public Class Dog_Bone
                                                                     ' edge seen so far. polyMid2 keeps the midpoint of
                                                                     ' an edge matching that length within 0.001 * Units.
                                                                     ' Their distance becomes the first size in the name.
-                                                                    If MaxLenght = 0 Then
-                                                                        MaxLenght = poly.Length
+                                                                    If MaxLength = 0 Then
+                                                                        MaxLength = poly.Length
 
                                                                         polyMid = poly.GetPointAtDist(poly.Length / 2)
-                                                                    ElseIf Abs(poly.Length - MaxLenght) < 0.001 * Units Then
+                                                                    ElseIf Abs(poly.Length - MaxLength) < 0.001 * Units Then
 
                                                                         polyMid2 = poly.GetPointAtDist(poly.Length / 2)
 
                                                                     Else
-                                                                        If MaxLenght >= poly.Length Then
+                                                                        If MaxLength >= poly.Length Then
 
                                                                         Else
                                                                             polyMid = poly.GetPointAtDist(poly.Length / 2)
-                                                                            MaxLenght = poly.Length
+                                                                            MaxLength = poly.Length
                                                                         End If
                                                                     End If
 
@@ -269,12 +269,12 @@ Public Class Dog_Bone
                         myc1.Dispose()
                     Next
                     ' For two opposite straight sides offset by 20, this gives 20.
-                    lenght = polyMid.DistanceTo(polyMid2)
+                    length = polyMid.DistanceTo(polyMid2)
 
                     ' The name has the form HMIDogBone_<length>_<height>, each with Settings.Decs
                     ' decimals. For example, converted values 20 and 18 with Decs 1 give
                     ' HMIDogBone_20.0_18.0.
-                    FeatureName = "HMIDogBone_" & FormatNumber(ConvertToMeasure(lenght), Settings.Decs, , , ) & "_" & FormatNumber(ConvertToMeasure(height), Settings.Decs, , , )
+                    FeatureName = "HMIDogBone_" & FormatNumber(ConvertToMeasure(length), Settings.Decs, , , ) & "_" & FormatNumber(ConvertToMeasure(height), Settings.Decs, , , )
                     ' This assignment requires the converted entity to be a Polyline; any other
                     ' type fails the implicit conversion.
                     polyline2 = adrill

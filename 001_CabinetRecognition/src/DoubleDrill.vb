@@ -59,7 +59,7 @@ Public Class DoubleDrill
         Dim ledgeinfo As Edge
         Dim nurbC3d As NurbCurve3d
         Dim nurbSurf As NurbSurface = Nothing
-        Dim secMaxLenght As Double
+        Dim secMaxLength As Double
         Dim min0 As Integer
         Dim iTransFile As Double
 
@@ -79,9 +79,9 @@ Public Class DoubleDrill
         Dim height As Double
         Dim osloop As Collection
         Dim FeatureName As String = ""
-        Dim lenght As Double = 0
+        Dim length As Double = 0
 
-        Dim MaxLenght As Double = 0
+        Dim MaxLength As Double = 0
 
 
         ' Indicatore per ciclare tra i valori
