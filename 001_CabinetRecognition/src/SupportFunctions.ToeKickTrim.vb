@@ -82,10 +82,10 @@ Partial Module SupportFunctions
                         dbbulges.Add(ToeKick.GetBulgeAt(i))
                     Next
 
-                    Dim oirientation As Double = PlineDirection(vtsAngles, dbbulges)
+                    Dim orientation As Double = PlineDirection(vtsAngles, dbbulges)
                     ' Reverses every toe kick with a positive PlineDirection, so all of them run
                     ' the same way before they are matched to the outline.
-                    If oirientation > 0 Then ToeKick.ReverseCurve()
+                    If orientation > 0 Then ToeKick.ReverseCurve()
 
                     ToeKicks.Add(ToeKick)
                 End If
@@ -108,8 +108,8 @@ Partial Module SupportFunctions
                             dbbulges.Add(ToeKick.GetBulgeAt(j))
                         Next
 
-                        Dim oirientation = PlineDirection(vtsAngles, dbbulges)
-                        If oirientation > 0 Then ToeKick.ReverseCurve()
+                        Dim orientation = PlineDirection(vtsAngles, dbbulges)
+                        If orientation > 0 Then ToeKick.ReverseCurve()
 
                         ToeKicks.Add(ToeKick)
                     End If
