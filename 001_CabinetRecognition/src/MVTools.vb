@@ -1156,7 +1156,7 @@ Public Class MVTools
 #Region "MV_JobNumber"
 
     Private Function MV_JobNumber() As String
-        Dim room As Integer
+        Dim seed As Integer
         Dim randnum As Integer
         Dim jobnumber As String
         Dim C1 As System.DateTime
@@ -1164,8 +1164,8 @@ Public Class MVTools
         C1 = System.DateTime.Now
         ' The seed is minute + second + millisecond, which ranges from 0 to 1177. Runs with equal
         ' sums get the same number from 0 to 9999. At 12:30:15.400 the seed is 445.
-        room = C1.Minute + C1.Second + C1.Millisecond
-        randnum = CInt(room)
+        seed = C1.Minute + C1.Second + C1.Millisecond
+        randnum = seed
         Dim Rand As New Random(randnum)
         ' FormatNumber groups thousands, so "4,321" has its comma removed.
         jobnumber = FormatNumber(CDbl(Rand.Next(10000)), 0).Replace(",", "")
