@@ -278,25 +278,25 @@ Partial Public Class CabRec
                                 SolDummyLine.Normal = NewPlaneNormal
 
                                 PlnePnt = New Point3d(MinPt.X, MinPt.Y, MaxPt.Z)
-                                DefaultCoords = DirectCast(PlnePnt.Convert2d(NewPlane), Point2d)
+                                DefaultCoords = PlnePnt.Convert2d(NewPlane)
                                 SolDummyLine.AddVertexAt(SolDummyLine.NumberOfVertices, DefaultCoords, 0, 0, 0.0)
 
                                 PlnePnt = New Point3d(MaxPt.X, MinPt.Y, MaxPt.Z)
-                                DefaultCoords = DirectCast(PlnePnt.Convert2d(NewPlane), Point2d)
+                                DefaultCoords = PlnePnt.Convert2d(NewPlane)
                                 SolDummyLine.AddVertexAt(SolDummyLine.NumberOfVertices, DefaultCoords, 0, 0, 0.0)
 
                                 PlnePnt = New Point3d(MaxPt.X, MaxPt.Y, MaxPt.Z)
-                                DefaultCoords = DirectCast(PlnePnt.Convert2d(NewPlane), Point2d)
+                                DefaultCoords = PlnePnt.Convert2d(NewPlane)
                                 SolDummyLine.AddVertexAt(SolDummyLine.NumberOfVertices, DefaultCoords, 0, 0, 0.0)
 
                                 PlnePnt = New Point3d(MinPt.X, MaxPt.Y, MaxPt.Z)
-                                DefaultCoords = DirectCast(PlnePnt.Convert2d(NewPlane), Point2d)
+                                DefaultCoords = PlnePnt.Convert2d(NewPlane)
                                 SolDummyLine.AddVertexAt(SolDummyLine.NumberOfVertices, DefaultCoords, 0, 0, 0.0)
 
                                 ' The first corner is repeated as a fifth vertex and the polyline
                                 ' is also marked closed.
                                 PlnePnt = New Point3d(MinPt.X, MinPt.Y, MaxPt.Z)
-                                DefaultCoords = DirectCast(PlnePnt.Convert2d(NewPlane), Point2d)
+                                DefaultCoords = PlnePnt.Convert2d(NewPlane)
                                 SolDummyLine.AddVertexAt(SolDummyLine.NumberOfVertices, DefaultCoords, 0, 0, 0.0)
                                 'close dummy line'
                                 SolDummyLine.Closed = True
