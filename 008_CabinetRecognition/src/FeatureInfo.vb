@@ -15,7 +15,7 @@ Public Class FeatureInfo
 
     Public Property CutPlaneLayerName() As String
 
-    Public Property IsOptimzed() As Boolean
+    Public Property IsOptimized() As Boolean
 
     Public Property OptimizingSolids() As Dictionary(Of ObjectId, ObjectId)
 
