@@ -172,11 +172,11 @@ endLoop:
                                     Using ebs As ExternalBoundedSurface = fea.Surface
 
                                         If ebs.IsCylinder = True Then
-                                            Dim ric As Cylinder = ebs.BaseSurface
-                                            If Math.Abs(ric.Radius * 2 - Size1) < 0.01 * Units Then
+                                            Dim holeCylinder As Cylinder = ebs.BaseSurface
+                                            If Math.Abs(holeCylinder.Radius * 2 - Size1) < 0.01 * Units Then
                                                 ' The height span of the matching cylinder is taken
                                                 ' as the hole depth.
-                                                thick = Math.Abs(ric.Height.UpperBound - ric.Height.LowerBound)
+                                                thick = Math.Abs(holeCylinder.Height.UpperBound - holeCylinder.Height.LowerBound)
                                             End If
                                         End If
 
