@@ -74,7 +74,7 @@ Public Class Shelf_Pocket
 
         Dim valueX, valueY As Double
 
-        Dim fitz As Integer
+        Dim curveDegree As Integer
         Dim LoopCurv As NurbCurve3d
         Dim APoint, BPoint As Point3d
         Dim BoundLoopDone As Boolean
@@ -120,8 +120,8 @@ Public Class Shelf_Pocket
                                                         Using Edg
                                                             LoopCurv = Edg.GetCurveAsNurb
                                                             Using LoopCurv
-                                                                fitz = LoopCurv.Degree
-                                                                Select Case fitz
+                                                                curveDegree = LoopCurv.Degree
+                                                                Select Case curveDegree
                                                                     Case 1
                                                                         LEC += 1
                                                                         ' Every degree-1 edge counts toward LEC. Only a line
