@@ -70,7 +70,7 @@ Partial Module SupportFunctions
         Dim closestpt As Autodesk.AutoCAD.Geometry.Point3d
         Dim firstDeriv As Autodesk.AutoCAD.Geometry.Vector3d
         Dim rorientvec As Autodesk.AutoCAD.Geometry.Vector3d
-        Dim ael As Double
+        Dim sideAngle As Double
 
         Try
             Dim brp As Autodesk.AutoCAD.BoundaryRepresentation.Brep = _
@@ -143,10 +143,10 @@ Partial Module SupportFunctions
                                         ' direction.
                                         rorientvec = firstDeriv.RotateBy(-1.5707963267948966, Vector3d.ZAxis)
 
-                                        ael = rorientvec.AngleOnPlane(New Geometry.Plane(closestpt, Vector3d.ZAxis))
+                                        sideAngle = rorientvec.AngleOnPlane(New Geometry.Plane(closestpt, Vector3d.ZAxis))
                                         ' Radians to degrees, e.g. 1.5708 gives 90.0. AngleOnPlane
                                         ' returns 0 up to 2 pi, so the result is 0 to 360.
-                                        ael = ael * 57.29577951308232
+                                        sideAngle = sideAngle * 57.29577951308232
 
                                         ' An angled face clears the side flags regardless of area,
                                         ' and a later flat side face clears it again, so face
@@ -277,16 +277,16 @@ Partial Module SupportFunctions
 
                 ' Angles that round to 0, 90, 180 or 270 reuse the side names. Any other angle is
                 ' named from its one-decimal value, e.g. 45.04 gives "ANGLE_45.0".
-                If FormatNumber(Math.Round(ael, 1), 1) = "270.0" Then
+                If FormatNumber(Math.Round(sideAngle, 1), 1) = "270.0" Then
                     CutPlaneLayerName = "FRONT"
-                ElseIf FormatNumber(Math.Round(ael, 1), 1) = "90.0" Then
+                ElseIf FormatNumber(Math.Round(sideAngle, 1), 1) = "90.0" Then
                     CutPlaneLayerName = "BACK"
-                ElseIf FormatNumber(Math.Round(ael, 1), 1) = "0.0" Then
+                ElseIf FormatNumber(Math.Round(sideAngle, 1), 1) = "0.0" Then
                     CutPlaneLayerName = "RIGHT"
-                ElseIf FormatNumber(Math.Round(ael, 1), 1) = "180.0" Then
+                ElseIf FormatNumber(Math.Round(sideAngle, 1), 1) = "180.0" Then
                     CutPlaneLayerName = "LEFT"
                 Else
-                    CutPlaneLayerName = "ANGLE_" & FormatNumber(Math.Round(ael, 1), 1)
+                    CutPlaneLayerName = "ANGLE_" & FormatNumber(Math.Round(sideAngle, 1), 1)
                 End If
                 ' Rotating about the tangent through the profile point lays the angled face flat.
                 tmat = Autodesk.AutoCAD.Geometry.Matrix3d.Rotation(-1.5707963267948966, firstDeriv, closestpt)
