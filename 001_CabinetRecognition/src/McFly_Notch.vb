@@ -61,7 +61,7 @@ Public Class McFly_Notch
         Dim bl As BoundaryLoop, ed As Edge
         Dim oldCones As Integer, newCones As Integer
         Dim degree As Integer, sp As NurbCurve3d
-        Dim loupe As NurbSurface = Nothing
+        Dim faceSurface As NurbSurface = Nothing
         Dim excCrv As ExternalCurve3d
         Dim mPoly As Polyline, entloop As Entity = Nothing, mPln As Plane = Nothing, mpt3d As New Point3d
         Dim LAYname As String = ""
@@ -89,11 +89,11 @@ Public Class McFly_Notch
                         Using face
                             ' A single loop means the face has no holes.
                             If face.Loops.Count = 1 Then
-                                loupe = face.GetSurfaceAsNurb()
-                                Using loupe
+                                faceSurface = face.GetSurfaceAsNurb()
+                                Using faceSurface
                                     ' Requiring degree 1 both ways keeps flat faces and drops
                                     ' curved side faces.
-                                    If loupe.DegreeInU = 1 And loupe.DegreeInV = 1 Then
+                                    If faceSurface.DegreeInU = 1 And faceSurface.DegreeInV = 1 Then
                                         bl = face.Loops(0)
                                         Using bl
                                             If bl.LoopType = LoopType.LoopExterior Then

@@ -59,7 +59,7 @@ Public Class Narnia_Notch
         Dim bl As BoundaryLoop, ed As Edge
         Dim newCones As Integer
         Dim degree As Integer, sp As NurbCurve3d
-        Dim ns As Double, loupe As NurbSurface = Nothing
+        Dim ns As Double, faceSurface As NurbSurface = Nothing
         Dim excCrv As ExternalCurve3d, AA As CircularArc3d
         Dim mPoly As Polyline, entloop As Entity = Nothing, mPln As Plane = Nothing, mpt3d As New Point3d
 
@@ -81,9 +81,9 @@ Public Class Narnia_Notch
                     For Each face In brp.Faces
                         Using face
                             If face.Loops.Count = 1 Then
-                                loupe = face.GetSurfaceAsNurb()
-                                Using loupe
-                                    If loupe.DegreeInU = 1 And loupe.DegreeInV = 1 Then
+                                faceSurface = face.GetSurfaceAsNurb()
+                                Using faceSurface
+                                    If faceSurface.DegreeInU = 1 And faceSurface.DegreeInV = 1 Then
                                         bl = face.Loops(0)
                                         Using bl
                                             If bl.LoopType = LoopType.LoopExterior Then
