@@ -216,11 +216,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
         Public Property PrincipalAxes As Vector3d()
         Public Property RadiiOfGyration As Vector3d
         Public Property Extents As Extents3d
-        Public ReadOnly Property MomentsOfIntertia As Vector3d
-            Get
-                Return MomentsOfInertia
-            End Get
-        End Property
     End Class
     Public Class Solid3dMassProperties
         Inherits MassProperties
