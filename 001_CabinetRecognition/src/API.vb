@@ -390,7 +390,7 @@ Public Class CabPart
     Private _HasBackSide As Boolean
     Private _Quantity As Integer
     Private _Extents As Extents3d
-    Private _MomentsOfInteria As Vector3d
+    Private _MomentsOfInertia As Vector3d
     Private _TopArea As Double
     Private _BotArea As Double
     Private _Thickness As Double
@@ -650,12 +650,12 @@ Public Class CabPart
             _Extents = value
         End Set
     End Property
-    Public Property MomentsOfInteria() As Vector3d
+    Public Property MomentsOfInertia() As Vector3d
         Get
-            Return _MomentsOfInteria
+            Return _MomentsOfInertia
         End Get
         Set(ByVal value As Vector3d)
-            _MomentsOfInteria = value
+            _MomentsOfInertia = value
         End Set
     End Property
     Public Property TopArea() As Double

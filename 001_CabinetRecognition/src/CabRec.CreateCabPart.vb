@@ -86,7 +86,7 @@ Partial Public Class CabRec
             'Set the extent of the part using the extent value calculated within CabFeats object (Coordinate system in which the extent is obtained is the Origin).
             CabPart.Extents = CabFeats.Extents
             'Save the moments of inertia for the future internal usage (ex. sorting purposes).
-            CabPart.MomentsOfInteria = CabFeats.MomentsOfInteria
+            CabPart.MomentsOfInertia = CabFeats.MomentsOfInertia
             'Set the calculated thickness into the CabPart (metric or other units based upon the setting)
             CabPart.Thickness = SupportFunctions.ConvertToMeasure(Math.Round(CabFeats.thickness, Decs))
             CabPart.LngSideVector = CabFeats.lngSideVector

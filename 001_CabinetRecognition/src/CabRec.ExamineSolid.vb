@@ -263,7 +263,7 @@ Partial Public Class CabRec
                     ReturnFeatures.Centroid = sol.MassProperties.Centroid
                     ReturnFeatures.Volume = sol.MassProperties.Volume
                     ReturnFeatures.Extents = sol.GeometricExtents
-                    ReturnFeatures.MomentsOfInteria = sol.MassProperties.MomentsOfInertia
+                    ReturnFeatures.MomentsOfInertia = sol.MassProperties.MomentsOfInertia
                     ReturnFeatures.lngSideVector = lngSideVector
                     ReturnFeatures.Flipped = Flipped
                     ReturnFeatures.RotFcePlane = rotFceplane

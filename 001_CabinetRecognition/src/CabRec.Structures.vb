@@ -146,7 +146,7 @@ Partial Public Class CabRec
         Dim Centroid As Point3d
         Dim Volume As Double
         Dim Extents As Extents3d
-        Dim MomentsOfInteria As Vector3d
+        Dim MomentsOfInertia As Vector3d
         Dim Features As Collection
         Dim lngSideVector As Vector3d
         Dim XAxisAngle As Double 'P2C or DL only

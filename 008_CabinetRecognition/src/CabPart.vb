@@ -117,7 +117,7 @@ Public Class CabPart
     ''' </summary>
     Property Quantity As Integer
     Property Extents As Extents3d
-    Property MomentsOfInteria As Autodesk.AutoCAD.Geometry.Vector3d
+    Property MomentsOfInertia As Autodesk.AutoCAD.Geometry.Vector3d
     Property TopArea As Double
     Property BotArea As Double
     ''' <summary>

@@ -415,7 +415,7 @@ Public Class CabRec
         Public Centroid As Point3d
         Public Volume As Double
         Public Extents As Extents3d
-        Public MomentsOfInteria As Autodesk.AutoCAD.Geometry.Vector3d
+        Public MomentsOfInertia As Autodesk.AutoCAD.Geometry.Vector3d
         Public Features As Collection
         Public lngSideVector As Autodesk.AutoCAD.Geometry.Vector3d
         Public XAxisAngle As Double
