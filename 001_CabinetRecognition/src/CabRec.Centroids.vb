@@ -151,7 +151,7 @@ Partial Public Class CabRec
             If part1.OutsidePointsCol.Count = part2.OutsidePointsCol.Count Then
                 'find the matching pt
                 For pt = 0 To part1.OutsidePointsCol.Count - 1
-                    If Not SupportFunctions.ArePointsSimiliar(part1.OutsidePointsCol(ndx), part2.OutsidePointsCol(pt), res1) Then
+                    If Not SupportFunctions.ArePointsSimilar(part1.OutsidePointsCol(ndx), part2.OutsidePointsCol(pt), res1) Then
                         chkLine = False
                     Else
                         chkLine = True
@@ -180,7 +180,7 @@ Partial Public Class CabRec
                     ' Points are paired by index only, with no reversed order tried, so both
                     ' outlines must run the same way round.
                     For j = 0 To part1.OutsidePointsCol.Count - 1
-                        If Not SupportFunctions.ArePointsSimiliar(part1.OutsidePointsCol(j), part2.OutsidePointsCol(j), res1) And
+                        If Not SupportFunctions.ArePointsSimilar(part1.OutsidePointsCol(j), part2.OutsidePointsCol(j), res1) And
                             Abs(part1.OutsideBulgeCol(j) - part2.OutsideBulgeCol(j)) < res1 Then
                             ChkCentroids = False
                             Exit Function

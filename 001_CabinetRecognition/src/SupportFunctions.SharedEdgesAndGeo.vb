@@ -85,28 +85,28 @@ Partial Module SupportFunctions
                                                                 ' can grow but never shrink. Example: shared edge
                                                                 ' (0,0,0)-(10,0,0) with neighbour (10,0,0)-(15,0,0)
                                                                 ' ends up as (0,0,0)-(15,0,0).
-                                                                If ArePointsSimiliar(ed3.Vertex1.Point, ed1.Vertex1.Point, 0.001) Then
+                                                                If ArePointsSimilar(ed3.Vertex1.Point, ed1.Vertex1.Point, 0.001) Then
                                                                     pt3 = New Point3d(ed3.Vertex2.BoundBlock.basepoint.X, ed3.Vertex2.BoundBlock.basepoint.Y, ed3.Vertex2.BoundBlock.basepoint.Z)
                                                                     If pt3.DistanceTo(pt2) <= pt1.DistanceTo(pt2) Then
 
                                                                     Else
                                                                         pt1 = pt3
                                                                     End If
-                                                                ElseIf ArePointsSimiliar(ed3.Vertex1.Point, ed1.Vertex2.Point, 0.001) Then
+                                                                ElseIf ArePointsSimilar(ed3.Vertex1.Point, ed1.Vertex2.Point, 0.001) Then
                                                                     pt3 = New Point3d(ed3.Vertex2.BoundBlock.basepoint.X, ed3.Vertex2.BoundBlock.basepoint.Y, ed3.Vertex2.BoundBlock.basepoint.Z)
                                                                     If pt3.DistanceTo(pt1) <= pt2.DistanceTo(pt1) Then
 
                                                                     Else
                                                                         pt2 = pt3
                                                                     End If
-                                                                ElseIf ArePointsSimiliar(ed3.Vertex2.Point, ed1.Vertex1.Point, 0.001) Then
+                                                                ElseIf ArePointsSimilar(ed3.Vertex2.Point, ed1.Vertex1.Point, 0.001) Then
                                                                     pt3 = New Point3d(ed3.Vertex1.BoundBlock.basepoint.X, ed3.Vertex1.BoundBlock.basepoint.Y, ed3.Vertex1.BoundBlock.basepoint.Z)
                                                                     If pt3.DistanceTo(pt2) <= pt1.DistanceTo(pt2) Then
 
                                                                     Else
                                                                         pt1 = pt3
                                                                     End If
-                                                                ElseIf ArePointsSimiliar(ed3.Vertex2.Point, ed1.Vertex2.Point, 0.001) Then
+                                                                ElseIf ArePointsSimilar(ed3.Vertex2.Point, ed1.Vertex2.Point, 0.001) Then
                                                                     pt3 = New Point3d(ed3.Vertex1.BoundBlock.basepoint.X, ed3.Vertex1.BoundBlock.basepoint.Y, ed3.Vertex1.BoundBlock.basepoint.Z)
                                                                     If pt3.DistanceTo(pt1) <= pt2.DistanceTo(pt1) Then
 
@@ -127,28 +127,28 @@ Partial Module SupportFunctions
                                                         With ed3
                                                             If Not ed3.Equals(ed1) Then
                                                                 If ed3.BoundBlock.Direction1.IsCodirectionalTo(ed1.BoundBlock.Direction1) And ed3.BoundBlock.Direction2.IsCodirectionalTo(ed1.BoundBlock.Direction2) And ed3.BoundBlock.Direction3.IsCodirectionalTo(ed1.BoundBlock.Direction3) Then
-                                                                    If ArePointsSimiliar(ed3.Vertex1.Point, ed1.Vertex1.Point, 0.001) Then
+                                                                    If ArePointsSimilar(ed3.Vertex1.Point, ed1.Vertex1.Point, 0.001) Then
                                                                         pt3 = New Point3d(ed3.Vertex2.BoundBlock.basepoint.X, ed3.Vertex2.BoundBlock.basepoint.Y, ed3.Vertex2.BoundBlock.basepoint.Z)
                                                                         If pt3.DistanceTo(pt2) <= pt1.DistanceTo(pt2) Then
 
                                                                         Else
                                                                             pt1 = pt3
                                                                         End If
-                                                                    ElseIf ArePointsSimiliar(ed3.Vertex1.Point, ed1.Vertex2.Point, 0.001) Then
+                                                                    ElseIf ArePointsSimilar(ed3.Vertex1.Point, ed1.Vertex2.Point, 0.001) Then
                                                                         pt3 = New Point3d(ed3.Vertex2.BoundBlock.basepoint.X, ed3.Vertex2.BoundBlock.basepoint.Y, ed3.Vertex2.BoundBlock.basepoint.Z)
                                                                         If pt3.DistanceTo(pt1) <= pt2.DistanceTo(pt1) Then
 
                                                                         Else
                                                                             pt2 = pt3
                                                                         End If
-                                                                    ElseIf ArePointsSimiliar(ed3.Vertex2.Point, ed1.Vertex1.Point, 0.001) Then
+                                                                    ElseIf ArePointsSimilar(ed3.Vertex2.Point, ed1.Vertex1.Point, 0.001) Then
                                                                         pt3 = New Point3d(ed3.Vertex1.BoundBlock.basepoint.X, ed3.Vertex1.BoundBlock.basepoint.Y, ed3.Vertex1.BoundBlock.basepoint.Z)
                                                                         If pt3.DistanceTo(pt2) <= pt1.DistanceTo(pt2) Then
 
                                                                         Else
                                                                             pt1 = pt3
                                                                         End If
-                                                                    ElseIf ArePointsSimiliar(ed3.Vertex2.Point, ed1.Vertex2.Point, 0.001) Then
+                                                                    ElseIf ArePointsSimilar(ed3.Vertex2.Point, ed1.Vertex2.Point, 0.001) Then
                                                                         pt3 = New Point3d(ed3.Vertex1.BoundBlock.basepoint.X, ed3.Vertex1.BoundBlock.basepoint.Y, ed3.Vertex1.BoundBlock.basepoint.Z)
                                                                         If pt3.DistanceTo(pt1) <= pt2.DistanceTo(pt1) Then
 

@@ -445,13 +445,13 @@ Partial Module SupportFunctions
 
                 If i <> j Then
                     cH = DirectCast(Curves.Item(j), Curve3d)
-                    If ArePointsSimiliar(cE.StartPoint, cH.StartPoint, 0.001) Then
+                    If ArePointsSimilar(cE.StartPoint, cH.StartPoint, 0.001) Then
                         keeping.Add(j)
-                    ElseIf ArePointsSimiliar(cE.StartPoint, cH.EndPoint, 0.001) Then
+                    ElseIf ArePointsSimilar(cE.StartPoint, cH.EndPoint, 0.001) Then
                         keeping.Add(j)
-                    ElseIf ArePointsSimiliar(cE.EndPoint, cH.StartPoint, 0.001) Then
+                    ElseIf ArePointsSimilar(cE.EndPoint, cH.StartPoint, 0.001) Then
                         keeping.Add(j)
-                    ElseIf ArePointsSimiliar(cE.EndPoint, cH.EndPoint, 0.001) Then
+                    ElseIf ArePointsSimilar(cE.EndPoint, cH.EndPoint, 0.001) Then
                         keeping.Add(j)
                     End If
                 End If
@@ -484,14 +484,14 @@ Partial Module SupportFunctions
                     If upos.ContainsKey(j) = False Then
                         cH = DirectCast(Curves.Item(j), Curve3d)
 
-                        If ArePointsSimiliar(pos, cH.StartPoint, 0.001) Then
+                        If ArePointsSimilar(pos, cH.StartPoint, 0.001) Then
                             pos = cH.EndPoint
                             ndx.Add(j)
                             ndir.Add(1)
                             upos.Add(j, j)
                             Exit For
 
-                        ElseIf ArePointsSimiliar(pos, cH.EndPoint, 0.001) Then
+                        ElseIf ArePointsSimilar(pos, cH.EndPoint, 0.001) Then
                             pos = cH.StartPoint
                             ndir.Add(-1)
                             ndx.Add(j)

@@ -659,7 +659,7 @@ Partial Module SupportFunctions
         Return False
 
     End Function
-    Public Function ArePointsSimiliar(Pt1 As Point3d, Pt2 As Point3d, tol As Double) As Boolean
+    Public Function ArePointsSimilar(Pt1 As Point3d, Pt2 As Point3d, tol As Double) As Boolean
         ' Each axis is compared separately against a strict limit, so the matching region is a
         ' cube, not a sphere. Example: with tol 0.01, points 0.009 apart on every axis match
         ' although their distance is about 0.0156.

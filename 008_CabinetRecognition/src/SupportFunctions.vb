@@ -98,7 +98,7 @@ Module SupportFunctions
 
     End Function
 
-    Function ArePointsSimiliar(ByVal Pt1 As Point3d, ByVal Pt2 As Point3d, ByVal tol As Double) As Boolean
+    Function ArePointsSimilar(ByVal Pt1 As Point3d, ByVal Pt2 As Point3d, ByVal tol As Double) As Boolean
     End Function
 
     Function DoFacesShareEdge(ByVal sol As Solid3d, ByVal FaceIndex As Integer, ByVal FaceIndex2 As Integer, Optional ByVal OtherFaces As Collection = Nothing, Optional ByVal AnyEdge As Boolean = False) As Collection
