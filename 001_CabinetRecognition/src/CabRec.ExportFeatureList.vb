@@ -198,7 +198,7 @@ Partial Public Class CabRec
                                 FeatInfo.Layer = TmpPline.Layer
                                 FeatInfo.Area = FormatNumber(TmpPline.Area, Decs)
                                 FeatInfo.PolylineInfo.Closed = TmpPline.Closed
-                                FeatInfo.PolylineInfo.NumberofVerticies = TmpPline.NumberOfVertices
+                                FeatInfo.PolylineInfo.NumberOfVertices = TmpPline.NumberOfVertices
                                 'Define the distance from origin for use in sorting
                                 FeatInfo.Distance = TmpPline.GetClosestPointTo(New Point3d(0, 0, 0), False).DistanceTo(New Point3d(0, 0, 0))
                                 Dim PtColl As New Point3dCollection
@@ -323,7 +323,7 @@ Partial Public Class CabRec
                                 objHeightStreamWriter.WriteLine("Feature Type: " & FeatInfo.Type)
                                 objHeightStreamWriter.WriteLine("Feature Area: " & FeatInfo.Area)
                                 objHeightStreamWriter.WriteLine("Feature Layer: " & FeatInfo.Layer)
-                                objHeightStreamWriter.WriteLine("Number of Verticies: " & FeatInfo.PolylineInfo.NumberofVerticies)
+                                objHeightStreamWriter.WriteLine("Number of Verticies: " & FeatInfo.PolylineInfo.NumberOfVertices)
                                 objHeightStreamWriter.WriteLine("Is Feature Closed: " & FeatInfo.PolylineInfo.Closed)
                                 ' Points and bulges share indices, so Bulge n belongs to the
                                 ' segment starting at Point n.

@@ -167,7 +167,7 @@ Partial Public Class CabRec
 
     Structure PolylineType
 
-        Dim NumberofVerticies As Integer
+        Dim NumberOfVertices As Integer
         Dim Points As Point3dCollection
         Dim Bulges As DoubleCollection
         Dim Closed As Boolean

@@ -322,11 +322,11 @@ Public Class CabRec
         Dim Extents As Extents3d
     End Structure
     ''' <summary>
-    ''' NumberofVerticies is a separate count, and nothing keeps it equal to Points.Count. Points
+    ''' NumberOfVertices is a separate count, and nothing keeps it equal to Points.Count. Points
     ''' and Bulges are Nothing in a default value.
     ''' </summary>
     Structure PolylineType
-        Dim NumberofVerticies As Integer
+        Dim NumberOfVertices As Integer
         Dim Points As Point3dCollection
         Dim Bulges As DoubleCollection
         Dim Closed As Boolean
