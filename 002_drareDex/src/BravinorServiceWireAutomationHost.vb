@@ -179,13 +179,13 @@ Public MustInherit Class BravinorServiceWireAutomationHost
             End Get
         End Property
 
-        Private _concurrencyMode1 As ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default
+        Private _concurrencyMode As ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default
         Protected Property ConcurrencyMode As ServiceDataContracts.ConcurrencyModeEnum
             Get
-                Return _concurrencyMode1
+                Return _concurrencyMode
             End Get
             Set(ByVal value As ServiceDataContracts.ConcurrencyModeEnum)
-                _concurrencyMode1 = value
+                _concurrencyMode = value
             End Set
         End Property
 

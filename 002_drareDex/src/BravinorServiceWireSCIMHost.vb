@@ -43,7 +43,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
     ''' The dead heartbeat limit is 120000 milliseconds, which is two minutes.
     ''' </summary>
     Private _DeadHeartBeatInterval As Integer = 120000
-    Dim _concurrencyMode1 As ConcurrencyModeEnum = ConcurrencyModeEnum.Concurrency_Mode_Default
+    Dim _concurrencyMode As ConcurrencyModeEnum = ConcurrencyModeEnum.Concurrency_Mode_Default
 
     Public Property DebugTrace() As Boolean
         Get
@@ -175,10 +175,10 @@ Public MustInherit Class BravinorServiceWireSCIMHost
 
     Protected Property ConcurrencyMode() As ConcurrencyModeEnum
         Get
-            Return _concurrencyMode1
+            Return _concurrencyMode
         End Get
         Set(ByVal value As ConcurrencyModeEnum)
-            _concurrencyMode1 = value
+            _concurrencyMode = value
         End Set
     End Property
     Public Overridable Function StopWCFTransmitter() As Boolean

@@ -151,7 +151,7 @@ Public MustInherit Class BravinorWCFHost
     ''' Set by the constructor and read once per start, before the host opens; changes made after
     ''' Open have no effect on the running host.
     ''' </summary>
-    Private _concurrencyMode1 As drareDex.ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default
+    Private _concurrencyMode As drareDex.ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default
 
 
     ''' <summary>
@@ -251,10 +251,10 @@ Public MustInherit Class BravinorWCFHost
 
     Protected Property ConcurrencyMode As drareDex.ServiceDataContracts.ConcurrencyModeEnum
         Get
-            Return _concurrencyMode1
+            Return _concurrencyMode
         End Get
         Set(ByVal value As drareDex.ServiceDataContracts.ConcurrencyModeEnum)
-            _concurrencyMode1 = value
+            _concurrencyMode = value
 
         End Set
     End Property
