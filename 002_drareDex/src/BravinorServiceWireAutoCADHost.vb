@@ -190,10 +190,10 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
 #Region "Class Constructor Function"
 
-  Public Sub New(serviceChannel As String, CallingModule As String, Optional psConcurrancyMode As ConcurrencyModeEnum = ConcurrencyModeEnum.Concurrency_Mode_Default)
+  Public Sub New(serviceChannel As String, CallingModule As String, Optional psConcurrencyMode As ConcurrencyModeEnum = ConcurrencyModeEnum.Concurrency_Mode_Default)
     Dim MethodName As String = MethodBase.GetCurrentMethod.Name
     Try
-      ConcurrencyMode = psConcurrancyMode
+      ConcurrencyMode = psConcurrencyMode
       ParentModule = CallingModule
       hostServiceChannel = serviceChannel
 

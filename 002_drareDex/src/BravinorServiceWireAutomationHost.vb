@@ -191,13 +191,13 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
 #End Region
 
-        Public Sub New(ByVal serviceChannel As String, ByVal CallingModule As String, Optional ByVal psConcurrancyMode As ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default)
+        Public Sub New(ByVal serviceChannel As String, ByVal CallingModule As String, Optional ByVal psConcurrencyMode As ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default)
 
             Dim lsProcName As String = System.Reflection.MethodBase.GetCurrentMethod().Name
 
             Try
 
-                ConcurrencyMode = psConcurrancyMode
+                ConcurrencyMode = psConcurrencyMode
                 ParentModule = CallingModule
 
                 hostServiceChannel = serviceChannel

@@ -69,7 +69,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
         End Set
     End Property
 
-    Sub New(serviceChannel As String, CallingModule As String, Optional psConcurrancyMode As ConcurrencyModeEnum = ConcurrencyModeEnum.Concurrency_Mode_Default)
+    Sub New(serviceChannel As String, CallingModule As String, Optional psConcurrencyMode As ConcurrencyModeEnum = ConcurrencyModeEnum.Concurrency_Mode_Default)
         '*****************************************************************************************
         'Purpose: Creates the initial instance of this class.
         'Calls: N/A
@@ -83,7 +83,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
         Dim MethodName = System.Reflection.MethodBase.GetCurrentMethod.Name
         ' Errors are logged and not rethrown, so the instance is still created.
         Try
-            ConcurrencyMode = psConcurrancyMode
+            ConcurrencyMode = psConcurrencyMode
             Me.ParentModule = CallingModule
             hostServiceChannel = serviceChannel
         Catch ex As Exception

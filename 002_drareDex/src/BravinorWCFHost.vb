@@ -297,7 +297,7 @@ Public MustInherit Class BravinorWCFHost
     ''' The constructor only stores its settings; no host exists until StartWCFTransmitter calls
     ''' InitializeHost.
     ''' </summary>
-    Public Sub New(ByVal serviceChannel As String, ByVal CallingModule As String, Optional ByVal psConcurrancyMode As drareDex.ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default)
+    Public Sub New(ByVal serviceChannel As String, ByVal CallingModule As String, Optional ByVal psConcurrencyMode As drareDex.ServiceDataContracts.ConcurrencyModeEnum = ServiceDataContracts.ConcurrencyModeEnum.Concurrency_Mode_Default)
 
         MyBase.New()
 
@@ -308,7 +308,7 @@ Public MustInherit Class BravinorWCFHost
 
         Try
 
-            Me.ConcurrencyMode = psConcurrancyMode
+            Me.ConcurrencyMode = psConcurrencyMode
 
             Me.ParentModule = CallingModule
 
