@@ -246,7 +246,7 @@ Public Class AutomationHost
         ''' Builds one-job parallel lists. Entry i of every list describes the same job, and the
         ''' runner receives them in this order.
         ''' </summary>
-        Private Sub AutomationTestFoward(AutomationJobFileLocation As String) Implements IWCFAutomation.TestAutomation
+        Private Sub AutomationTestForward(AutomationJobFileLocation As String) Implements IWCFAutomation.TestAutomation
 
             Dim CSVFileLocList As New List(Of String)
             Dim impTemplateList As New List(Of String)

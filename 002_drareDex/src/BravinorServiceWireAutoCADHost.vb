@@ -232,7 +232,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
   Public Overridable Function StopWCFTransmitter() As Boolean
     Dim MethodName As String = MethodBase.GetCurrentMethod.Name
     _transmitting = False
-    Dim sucess As Boolean = True
+    Dim success As Boolean = True
     Try
       _connected = False
       ' These fields are cleared so that the next session's first heartbeat only seeds the timer
@@ -242,10 +242,10 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
       RaiseEvent ConnectionInactive()
 
     Catch ex As Exception
-      sucess = False
+      success = False
 
     End Try
-    Return sucess
+    Return success
 
   End Function
 

@@ -77,7 +77,7 @@ Module GlobalFunctions
     ''' </summary>
     Public Function DeleteFileWithRetries(sFileName As String, nRetryCount As Integer, nSleepInterval As Integer) As Boolean
         Dim success As Boolean = False
-        Dim errorsThatOccured As String
+        Dim errorsThatOccurred As String
         Dim retryCount As Integer
 
         If My.Computer.FileSystem.FileExists(sFileName) Then
@@ -94,9 +94,9 @@ Module GlobalFunctions
                     ' After nRetryCount failures the full exception details are logged, and the
                     ' method gives up with success still False.
                     If (retryCount >= nRetryCount) Then
-                        errorsThatOccured = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString)
-                        errorsThatOccured = errorsThatOccured & "Tried to delete " & sFileName & " " & nRetryCount & " times and failed. System is moving on." & vbNewLine & errorsThatOccured
-                        objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, errorsThatOccured)
+                        errorsThatOccurred = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString)
+                        errorsThatOccurred = errorsThatOccurred & "Tried to delete " & sFileName & " " & nRetryCount & " times and failed. System is moving on." & vbNewLine & errorsThatOccurred
+                        objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, errorsThatOccurred)
                         bDone = True
                     End If
                 End Try

@@ -10,7 +10,7 @@ Imports Microsoft.Win32
 Public Class SolidCIMACADSettings
 
     Private _SCIMWorkFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\BraviNor.Com\Solid-CIM3D"
-    Private _getIntevalTimer As Integer = 0
+    Private _getIntervalTimer As Integer = 0
     ''' <summary>
     ''' Initializers run in declaration order. This reads SCIMWorkFolder, so _SCIMWorkFolder must
     ''' stay above it. Later changes to the folder do not update this name.
@@ -184,8 +184,8 @@ Public Class SolidCIMACADSettings
         Get
             ' Zero means not yet read, so a stored 0 is reread on every call. "1000" gives 1000,
             ' and non-numeric text throws InvalidCastException.
-            If _getIntevalTimer = 0 Then _getIntevalTimer = CInt(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "WCFHostStartDelay", "1000"))
-            Return _getIntevalTimer
+            If _getIntervalTimer = 0 Then _getIntervalTimer = CInt(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "WCFHostStartDelay", "1000"))
+            Return _getIntervalTimer
         End Get
     End Property
 

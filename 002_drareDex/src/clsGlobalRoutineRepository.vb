@@ -184,7 +184,7 @@ Public Class clsGlobalRoutineRepository
     Public Function GetACADProcessID(Optional ByVal CurrentAcadProcessID As Integer = -1) As Integer
         ' Stays 0 when no other matching process exists or enumeration throws, so 0 means none was
         ' found.
-        Dim nProseccID As Integer = 0
+        Dim nProcessID As Integer = 0
 
         Try
 
@@ -203,7 +203,7 @@ Public Class clsGlobalRoutineRepository
                         ' As a side effect, the found Id is also stored in
                         ' bsAppProperties.nACADProcessID.
                         bsAppProperties.nACADProcessID = p.Id
-                        nProseccID = CInt(bsAppProperties.nACADProcessID)
+                        nProcessID = CInt(bsAppProperties.nACADProcessID)
 
                         Exit For
                     End If
@@ -216,7 +216,7 @@ Public Class clsGlobalRoutineRepository
             Dim sResult As String = objGlobalEventHandler.RecordExceptionInfo(ex, "AutoCIMCore", System.Reflection.MethodBase.GetCurrentMethod.Name, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
             objGlobalEventHandler.EventLog_ACIM_General_Exception("AutoCIMCore", System.Reflection.MethodBase.GetCurrentMethod.Name, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, sResult)
         End Try
-        Return nProseccID
+        Return nProcessID
 
     End Function
 
