@@ -260,18 +260,18 @@ Public Class ACADManagedAssmClient
         End If
     End Sub
 
-    Public Function GetPost(ByVal psFileName1 As String) As String
+    Public Function GetPost(ByVal psFileName As String) As String
 
-        Dim returnValue1 As String = ""
+        Dim returnValue As String = ""
         If Me.NoWcf = False Then
             If Me.connected And Not Me.Commands Is Nothing Then
                 ' The suffix is added only to a host result. For example, a host reply "A1"
                 ' returns "A1.$PP". When disconnected or NoWcf, the result is "" with no suffix.
-                returnValue1 = Me.Commands.GetPost(psFileName1) & ".$PP"
+                returnValue = Me.Commands.GetPost(psFileName) & ".$PP"
             End If
         End If
 
-        Return returnValue1
+        Return returnValue
 
     End Function
 
@@ -323,12 +323,12 @@ Public Class ACADManagedAssmClient
         Return returnValue
     End Function
 
-    Public Function GetTextEntities(ByVal psFileName1 As String) As valtaVan.ZALRELIO_Shared_Datatypes.TextEntity
+    Public Function GetTextEntities(ByVal psFileName As String) As valtaVan.ZALRELIO_Shared_Datatypes.TextEntity
         ' When NoWcf is set, a new empty TextEntity is returned.
         Dim returnValue As New valtaVan.ZALRELIO_Shared_Datatypes.TextEntity
 
         If Me.NoWcf = False Then
-            returnValue = Me.Commands.GetTextEntities(psFileName1)
+            returnValue = Me.Commands.GetTextEntities(psFileName)
         End If
 
         Return returnValue

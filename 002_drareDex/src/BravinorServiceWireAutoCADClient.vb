@@ -298,8 +298,8 @@ Public MustInherit Class BravinorServiceWireAutoCADClient
         Try
             ' The second argument is the endpoint's connect timeout in milliseconds, so one
             ' attempt can hold its worker thread for up to 50 s.
-            Dim endpoint1 = New NamedPipes.NpEndPoint(clientServiceChannel, 50000)
-            Dim cfactory As New NamedPipes.NpClient(Of IWCFAcad)(endpoint1)
+            Dim endpoint = New NamedPipes.NpEndPoint(clientServiceChannel, 50000)
+            Dim cfactory As New NamedPipes.NpClient(Of IWCFAcad)(endpoint)
             ' The callback pipe name is the service channel plus a fixed suffix, so "Acad" gives
             ' "AcadCallbackChannel" and the server must call back on exactly that name. A new host
             ' is built on every connection attempt.

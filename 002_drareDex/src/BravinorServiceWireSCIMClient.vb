@@ -568,8 +568,8 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
         ' heartbeats take over.
         tmConnection.Stop()
         Try
-            Dim bResult1 As Boolean = Await ConnectToWCFTransmitter()
-            If bResult1 = True Then
+            Dim bResult As Boolean = Await ConnectToWCFTransmitter()
+            If bResult = True Then
                 Connected = True
             Else
                 Connected = False
