@@ -79,7 +79,6 @@ Public Class AutoCIMHost
     Public Overrides Function StopWCFTransmitter() As Boolean
 
 
-        Dim x As Boolean
         ' The shutdown notice has to go out before the base class stops the host, because the
         ' channel cannot be used after that. If this callback throws, the exception propagates and
         ' the base stop is not reached.
@@ -88,8 +87,7 @@ Public Class AutoCIMHost
             CallbackCommands.HostInitiatedShutdown()
 
         End If
-        x = MyBase.StopWCFTransmitter
-        Return x
+        Return MyBase.StopWCFTransmitter
     End Function
     ''' <summary>
     ''' Both callbacks run on a pool task, and any exception is discarded. The connection-active

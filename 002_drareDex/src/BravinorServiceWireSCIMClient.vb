@@ -244,10 +244,9 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
     End Sub
     Public Sub InitializeServiceWireCallBackHost(ByVal HostServiceChannel As String)
         NphostNameCallBack = New NamedPipes.NpHost(HostServiceChannel, logger, stats)
-        Dim BravinorServiceWireSCIMClient As BravinorServiceWireSCIMClient = Me
         ' The cast throws InvalidCastException if the derived class does not implement
         ' IWCFSolidCimCallbacks.
-        NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(CType(CObj(BravinorServiceWireSCIMClient), IWCFSolidCimCallbacks))
+        NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(CType(CObj(Me), IWCFSolidCimCallbacks))
         NphostNameCallBack.Open()
     End Sub
 
