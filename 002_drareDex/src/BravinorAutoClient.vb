@@ -206,10 +206,9 @@ Public MustInherit Class BravinorAutoClient
         Try
             NphostNameCallBack = New ServiceWire.NamedPipes.NpHost(HostServiceChannel, logger, stats)
 
-            ' The CType goes through Object so it compiles for any subclass. If the runtime
-            ' instance does not implement IWCFSolidCimCallbacks it throws InvalidCastException,
-            ' which is logged below and leaves the callback host unopened.
-            NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(CType(CObj(Me), IWCFSolidCimCallbacks))
+            ' If the runtime instance does not implement IWCFSolidCimCallbacks the CType throws
+            ' InvalidCastException, which is logged below and leaves the callback host unopened.
+            NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(CType(Me, IWCFSolidCimCallbacks))
             NphostNameCallBack.Open()
         Catch ex As Exception
             Dim ErrorString As String = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, sCurrentProcedure, System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name)

@@ -246,7 +246,7 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
         NphostNameCallBack = New NamedPipes.NpHost(HostServiceChannel, logger, stats)
         ' The cast throws InvalidCastException if the derived class does not implement
         ' IWCFSolidCimCallbacks.
-        NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(CType(CObj(Me), IWCFSolidCimCallbacks))
+        NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(CType(Me, IWCFSolidCimCallbacks))
         NphostNameCallBack.Open()
     End Sub
 

@@ -131,7 +131,7 @@ Public Class CallbackReplyBindingElement
     Public Overrides Function BuildChannelListener(Of TChannel As {Class, Channels.IChannel})(ByVal context As Channels.BindingContext) As Channels.IChannelListener(Of TChannel)
         Dim inner As Channels.IChannelListener(Of TChannel) = context.BuildInnerChannelListener(Of TChannel)()
         If GetType(TChannel) IsNot GetType(Channels.IDuplexSessionChannel) Then Return inner
-        Return CType(CObj(New CallbackReplyListener(CType(CObj(inner), Channels.IChannelListener(Of Channels.IDuplexSessionChannel)))), Channels.IChannelListener(Of TChannel))
+        Return CType(New CallbackReplyListener(CType(inner, Channels.IChannelListener(Of Channels.IDuplexSessionChannel))), Channels.IChannelListener(Of TChannel))
     End Function
 
 End Class
