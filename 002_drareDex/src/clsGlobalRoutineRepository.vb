@@ -236,8 +236,8 @@ Public Class clsGlobalRoutineRepository
         Dim myLength = name.Length
         ' An empty name makes Substring throw before the Try, so that exception reaches the
         ' caller.
-        Dim myVar As String = name.Substring(myLength - 1, 1)
-        If myVar = "\" Then
+        Dim lastChar As String = name.Substring(myLength - 1, 1)
+        If lastChar = "\" Then
             ' Drops one trailing backslash, e.g. "C:\Temp\" becomes "C:\Temp" and the test file is
             ' "C:\Temp\<guid>.txt".
             name = name.Substring(0, myLength - 1)
@@ -273,7 +273,7 @@ Public Class clsGlobalRoutineRepository
         Dim UNCPath As String = ""
         Dim DriveType As Integer
         Dim driveList As DriveInfo() = DriveInfo.GetDrives()
-        Dim chk As DriveInfo
+        Dim drive As DriveInfo
         Dim ll As Integer
         Dim LocalDriveChar As String
         Dim RemoteDrive As String
@@ -310,10 +310,10 @@ Public Class clsGlobalRoutineRepository
             ' no drive, leaves DriveType at 0 and is returned unchanged.
             LocalDriveChar = sFilePath.Substring(0, 3).ToUpper
             'CALCULATE THE DRIVE TYPE TO SEE IF IT IS LOCAL OR REMOTE
-            For Each chk In driveList
+            For Each drive In driveList
 
-                If chk.Name = LocalDriveChar Then
-                    DriveType = chk.DriveType
+                If drive.Name = LocalDriveChar Then
+                    DriveType = drive.DriveType
                     Exit For
                 End If
             Next
