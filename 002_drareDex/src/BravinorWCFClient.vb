@@ -137,7 +137,7 @@ Public MustInherit Class BravinorWCFClient
         If DebugTrace = True Then objGlobalEventHandler.EventLog_ACIM_General_Log(ProcessName, FileName, "Entering method " & ProcessName & " in " & FileName & ":" & ParentModule)
 
         Try
-            Dim olSaveTimeout As TimeSpan = pipeFactory.Endpoint.Binding.CloseTimeout
+            Dim savedCloseTimeout As TimeSpan = pipeFactory.Endpoint.Binding.CloseTimeout
             If disposing Then
                 AutomaticRestart = False
                 Try
@@ -155,7 +155,7 @@ Public MustInherit Class BravinorWCFClient
                 Finally
                     ' Puts back the timeout that was in force before, whether Close succeeded or
                     ' Abort ran.
-                    pipeFactory.Endpoint.Binding.CloseTimeout = olSaveTimeout
+                    pipeFactory.Endpoint.Binding.CloseTimeout = savedCloseTimeout
                 End Try
             End If
             Try
@@ -253,7 +253,7 @@ Public MustInherit Class BravinorWCFClient
             ' Timers stop before the factory closes so no tick uses a closing channel.
             ' StartTransmittingAsync at the end restarts contact attempts after 2.5 s.
             StopTransmittingAsync(False)
-            Dim olSaveTimeout As TimeSpan = pipeFactory.Endpoint.Binding.CloseTimeout
+            Dim savedCloseTimeout As TimeSpan = pipeFactory.Endpoint.Binding.CloseTimeout
 
             Try
                 If pipeFactory IsNot Nothing AndAlso pipeFactory.State <> CommunicationState.Faulted Then
@@ -264,7 +264,7 @@ Public MustInherit Class BravinorWCFClient
                 End If
             Catch
                 pipeFactory.Abort()
-                pipeFactory.Endpoint.Binding.CloseTimeout = olSaveTimeout
+                pipeFactory.Endpoint.Binding.CloseTimeout = savedCloseTimeout
                 RaiseConnectionInactiveEvent()
             End Try
 
@@ -629,16 +629,16 @@ Public MustInherit Class BravinorWCFClient
     End Property
     Public Property DebugTrace() As Boolean
         Get
-            Dim rbFlag As Boolean = False
+            Dim debugtraceOut As Boolean = False
             ' Only "1" turns tracing on; any other value gives False.
             If _DebugTrace = "0" Then
-                rbFlag = False
+                debugtraceOut = False
             ElseIf _DebugTrace = "1" Then
-                rbFlag = True
+                debugtraceOut = True
             Else
-                rbFlag = False
+                debugtraceOut = False
             End If
-            Return rbFlag
+            Return debugtraceOut
 
         End Get
         Set(ByVal value As Boolean)
