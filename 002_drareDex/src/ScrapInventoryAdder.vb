@@ -34,12 +34,12 @@ Public Class ScrapInventoryAdder
                 scrapTotalCost = (XAlreadyset * YAlreadyset / materialArea) * oScrapMat.Cost
             End If
             Dim ScrapMatID As Long = DbData.Material_Function_Return_MaterialID_from_MatCode(inventoryRequest.MatCode)
-            Dim tempMat As telnoRia.Material = IsMaterialScrapRedirected(ScrapMatID)
+            Dim redirectedMat As telnoRia.Material = IsMaterialScrapRedirected(ScrapMatID)
             ' A MaterialID of -1 means no redirect, or the lookup failed.
-            If tempMat.MaterialID > -1 Then
+            If redirectedMat.MaterialID > -1 Then
                 bScrapDiffMat = True
-                ScrapMatID = tempMat.MaterialID
-                inventoryRequest.MatCode = tempMat.MatCode
+                ScrapMatID = redirectedMat.MaterialID
+                inventoryRequest.MatCode = redirectedMat.MatCode
             End If
             Dim newScrap As New telnoRia.Scrap
             'if the material is redirected. put it in the new scrap record
