@@ -159,7 +159,7 @@ Public Class SolidCIMHost
 
     Private CallbackCommands As IWCFSolidCimCallbacks
 
-    Public Event StartSCIMCommand(ByVal p1 As String)
+    Public Event StartSCIMCommand(ByVal psFileName As String)
     Public Event SendCommandtoACAD(command As String)
     Public Event NotifySCIMOfUniqueBehavior(SpecialKey As String)
 
