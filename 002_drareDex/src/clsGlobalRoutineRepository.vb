@@ -319,7 +319,7 @@ Public Class clsGlobalRoutineRepository
             Next
 
             'load the UNC path of the Pathfile if it is Remote
-            If DriveType = 4 Then
+            If DriveType = IO.DriveType.Network Then
                 ' Only DriveType 4 (DriveType.Network) gets here. WNetGetConnection takes the
                 ' drive as "Z:" without the backslash.
                 Dim sFilePathLetter As String = sFilePath.Substring(0, 2)
