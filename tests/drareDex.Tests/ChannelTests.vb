@@ -213,8 +213,8 @@ Public Class ChannelTests
 
     <Fact>
     Public Sub CimWinServH_ProductStatisticsOfTheAskedProduct()
-        Dim me_ As String = Process.GetCurrentProcess().ProcessName
-        Dim monitor As New BraviNorMonitor.BraviNorMonitor(New Dictionary(Of String, String) From {{"AutoCIM", me_}})
+        Dim ownProcessName As String = Process.GetCurrentProcess().ProcessName
+        Dim monitor As New BraviNorMonitor.BraviNorMonitor(New Dictionary(Of String, String) From {{"AutoCIM", ownProcessName}})
         Dim host As New CimWinServHHost(monitor, "net.pipe://localhost/CimWinServH/T7")
         host.StartWCFTransmitter()
         Dim client As New CimWinServHClient("net.pipe://localhost/CimWinServH/T7")
