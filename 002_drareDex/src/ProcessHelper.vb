@@ -8,12 +8,12 @@ Public Module ProcessHelper
         Dim sInfoText As String = String.Concat(GetCurrentMethod().Name, ":", GetCurrentMethod().Module.Name.ToString)
 
 
-        Dim IsDead As Boolean = True
+        Dim keepTrying As Boolean = True
         Dim myLoopCounter As Integer = 50
 
         ' Retries only when an exception is thrown, up to 50 times 200 ms apart. An id that is not
         ' found ends after one pass.
-        Do While (IsDead)
+        Do While (keepTrying)
             Try
                 Dim myProcesses() As Process = Process.GetProcesses()
 
@@ -24,11 +24,11 @@ Public Module ProcessHelper
 
                     End If
                 Next
-                IsDead = False
+                keepTrying = False
             Catch ex As Exception
                 myLoopCounter = myLoopCounter - 1
                 If myLoopCounter = 0 Then
-                    IsDead = False
+                    keepTrying = False
                 Else
                     System.Threading.Thread.Sleep(200)
                 End If

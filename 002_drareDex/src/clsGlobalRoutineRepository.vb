@@ -22,12 +22,12 @@ Public Class clsGlobalRoutineRepository
     ''' </summary>
     Public Sub KillAcadByProcessID(ByVal nProcessID As Integer, ByVal bSpawned As Boolean)
         'Note this is where we will kill a process and then the Parent program will spawn another if it is paried with one
-        Dim IsDead As Boolean = True
+        Dim keepTrying As Boolean = True
         ' Allows up to 50 attempts 200 ms apart, about 10 seconds, but only while enumerating or
         ' killing throws.
         Dim myLoopCounter As Integer = 50
 
-        Do While (IsDead)
+        Do While (keepTrying)
             Try
                 Dim myProcesses() As Process = Process.GetProcesses()
 
@@ -52,13 +52,13 @@ Public Class clsGlobalRoutineRepository
                 Next
                 ' Reached after one full pass, whether or not a process matched, so a pass that
                 ' finds nothing to kill also ends the loop.
-                IsDead = False
+                keepTrying = False
             Catch ex As Exception
                 ' Any exception, such as a process that exited between enumeration and Kill,
                 ' repeats the whole scan.
                 myLoopCounter = myLoopCounter - 1
                 If myLoopCounter = 0 Then
-                    IsDead = False
+                    keepTrying = False
                 Else
                     Threading.Thread.Sleep(200)
                 End If
