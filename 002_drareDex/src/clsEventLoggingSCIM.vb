@@ -36,7 +36,7 @@ Public Class clsEventLoggingSCIM
 
             ' An unregistered source makes EventLog try to create it, which needs administrative
             ' rights. Failures are swallowed below, so a failed write is silent.
-            oEventLog.WriteEntry((Convert.ToString(SourceName.ToString()) & (Convert.ToString(psMessage))), psMessageType)
+            oEventLog.WriteEntry(SourceName.ToString() & psMessage, psMessageType)
         Catch ex As Exception
 
         Finally
