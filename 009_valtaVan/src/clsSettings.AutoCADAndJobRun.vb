@@ -756,15 +756,15 @@ Implements INotifyPropertyChanged
             ' This property is kept in the WCFHostStartDelay value. 0 means not loaded, so a
             ' stored 0 is read again on every get. The default is "1000" when the value is
             ' missing.
-            If _getIntevalTimer = 0 Then
-                _getIntevalTimer = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", "1000")
+            If _getIntervalTimer = 0 Then
+                _getIntervalTimer = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", "1000")
             End If
 
-            Return _getIntevalTimer
+            Return _getIntervalTimer
         End Get
         Set(value As Integer)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", value)
-            _getIntevalTimer = value
+            _getIntervalTimer = value
         End Set
     End Property
 

@@ -64,7 +64,7 @@ Public Class clsSettingsLM
     ''' <summary>
     ''' 0 means not yet read; GetIntervalTimer fills it from WCFHostStartDelay.
     ''' </summary>
-    Private _getIntevalTimer As Integer = 0
+    Private _getIntervalTimer As Integer = 0
     Private _LspQuitDelay As Integer = CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "LspQuitDelay", "5000"))
     ''' <summary>
     ''' 0 means not yet read; AutoCADWaitTillKillTimer fills it on the first get.
@@ -1397,14 +1397,14 @@ Public Class clsSettingsLM
     ''' </summary>
     Public Property GetIntervalTimer() As Integer
         Get
-            If _getIntevalTimer = 0 Then
-                _getIntevalTimer = CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", "1000"))
+            If _getIntervalTimer = 0 Then
+                _getIntervalTimer = CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", "1000"))
             End If
-            Return _getIntevalTimer
+            Return _getIntervalTimer
         End Get
         Set(ByVal value As Integer)
             Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", value)
-            _getIntevalTimer = value
+            _getIntervalTimer = value
         End Set
     End Property
 

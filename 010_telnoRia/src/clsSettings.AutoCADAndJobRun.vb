@@ -643,14 +643,14 @@ Partial Public Class clsSettings
         Get
             ' This is stored under the name WCFHostStartDelay, not the property name. 0 means not
             ' yet read, with "1000" used when the value is missing.
-            If _getIntevalTimer = 0 Then
-                _getIntevalTimer = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", "1000")
+            If _getIntervalTimer = 0 Then
+                _getIntervalTimer = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", "1000")
             End If
-            Return _getIntevalTimer
+            Return _getIntervalTimer
         End Get
         Set(value As Integer)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WCFHostStartDelay", value)
-            _getIntevalTimer = value
+            _getIntervalTimer = value
         End Set
     End Property
     Public Property FirstTimeStartingUp() As Boolean

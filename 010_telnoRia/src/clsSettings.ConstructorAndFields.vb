@@ -79,7 +79,7 @@ Partial Public Class clsSettings
     Private _ZALRELIOWork As String = ""
 
     Private _LastPAGImportLocation As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:  \zalrelio_work"))
-    Private _getIntevalTimer As Integer = 0
+    Private _getIntervalTimer As Integer = 0
     ''' <summary>
     ''' CInt accepts a DWORD or a numeric string. A non-numeric string throws InvalidCastException,
     ''' and because this is a field initializer the object is never constructed. With the Router-CIM
