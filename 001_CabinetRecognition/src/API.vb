@@ -237,7 +237,7 @@ Public Class CabAssembly
     Sub Move(ByVal FromIndex As Integer, ByVal ToIndex As Integer)
         Dim Part As CabPart = Me(FromIndex)
         Remove(FromIndex)
-        If FromIndex > ToIndex Then
+        If FromIndex >= ToIndex Then
             Insert(ToIndex, Part)
         Else
             Insert(ToIndex - 1, Part)
@@ -343,7 +343,7 @@ Public Class CabMaterials
     Public Sub Move(ByVal FromIndex As Integer, ByVal ToIndex As Integer)
         Dim Material As CabMaterial = Me(FromIndex)
         Remove(FromIndex)
-        If FromIndex > ToIndex Then
+        If FromIndex >= ToIndex Then
             Insert(ToIndex, Material)
         Else
             Insert(ToIndex - 1, Material)
