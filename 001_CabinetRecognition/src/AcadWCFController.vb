@@ -239,7 +239,8 @@ Public Class AcadWCFController
         Dim CurMethod = MethodBase.GetCurrentMethod().Name.ToString()
 
         ' Pumps messages until AutoCAD is quiescent or the counter reaches 5000. The counter is a
-        ' field that is not reset here, so the cap is shared across calls.
+        ' field that is reset at the start of each call, so each call gets the full cap.
+        nNotQuiescent = 0
         While Not (bIsQuiescent Or (nNotQuiescent = 5000))
             Try
                 System.Windows.Forms.Application.DoEvents()
