@@ -209,15 +209,15 @@ Public Class AngledOrCurved_Corner_Cutout
                         End If
                         ' The first pair that passes picks the edge that is not in the pair as the
                         ' line to draw.
-                        If ang12 - Math.PI / 2 < 0.01 * Units Then
+                        If Math.Abs(ang12 - Math.PI / 2) < 0.01 * Units Then
                             ns = New Polyline()
                             ns.AddVertexAt(0, New Point2d(otherEdge2.Vertex1.Point.X, otherEdge2.Vertex1.Point.Y), 0, 0, 0)
                             ns.AddVertexAt(1, New Point2d(otherEdge2.Vertex2.Point.X, otherEdge2.Vertex2.Point.Y), 0, 0, 0)
-                        ElseIf ang13 - Math.PI / 2 < 0.01 * Units Then
+                        ElseIf Math.Abs(ang13 - Math.PI / 2) < 0.01 * Units Then
                             ns = New Polyline()
                             ns.AddVertexAt(0, New Point2d(otherEdge.Vertex1.Point.X, otherEdge.Vertex1.Point.Y), 0, 0, 0)
                             ns.AddVertexAt(1, New Point2d(otherEdge.Vertex2.Point.X, otherEdge.Vertex2.Point.Y), 0, 0, 0)
-                        ElseIf ang23 - Math.PI / 2 < 0.01 * Units Then
+                        ElseIf Math.Abs(ang23 - Math.PI / 2) < 0.01 * Units Then
                             ns = New Polyline()
                             ns.AddVertexAt(0, New Point2d(angledEdge.Vertex1.Point.X, angledEdge.Vertex1.Point.Y), 0, 0, 0)
                             ns.AddVertexAt(1, New Point2d(angledEdge.Vertex2.Point.X, angledEdge.Vertex2.Point.Y), 0, 0, 0)
@@ -232,6 +232,7 @@ Public Class AngledOrCurved_Corner_Cutout
                         ' nearest the outline. The line is then reversed so it starts at that
                         ' vertex.
                         Dim sideString As String = FindAngledFeatureSide(newEnt, ns, reversePoly)
+                        newEnt.Dispose()
                         If reversePoly Then
                             ns.ReverseCurve()
                         End If

@@ -1018,6 +1018,7 @@ Partial Public Class CabRec
                                                                             firstFeature = CType(CType(Features(1), Entity).Clone, Polyline)
                                                                             firstFeature.TransformBy(mat.Inverse())
                                                                             angledSide = FindAngledFeatureSide(firstFeature, tf, ReverseSide)
+                                                                            firstFeature.Dispose()
                                                                             If ReverseSide Then
                                                                                 tf.ReverseCurve()
                                                                             End If
@@ -1286,15 +1287,15 @@ Partial Public Class CabRec
                                                                         If angle1 > PI Then angle1 -= PI
                                                                         If angle2 > PI Then angle2 -= PI
                                                                         If angle3 > PI Then angle3 -= PI
-                                                                        If angle1 - PI / 2 < 0.01 Then
+                                                                        If Abs(angle1 - PI / 2) < 0.01 Then
                                                                             tf = New Polyline
                                                                             tf.AddVertexAt(0, New Point2d(edge3.Vertex1.Point.X, edge3.Vertex1.Point.Y), 0, 0, 0)
                                                                             tf.AddVertexAt(1, New Point2d(edge3.Vertex2.Point.X, edge3.Vertex2.Point.Y), 0, 0, 0)
-                                                                        ElseIf angle2 - PI / 2 < 0.01 Then
+                                                                        ElseIf Abs(angle2 - PI / 2) < 0.01 Then
                                                                             tf = New Polyline
                                                                             tf.AddVertexAt(0, New Point2d(edge2.Vertex1.Point.X, edge2.Vertex1.Point.Y), 0, 0, 0)
                                                                             tf.AddVertexAt(1, New Point2d(edge2.Vertex2.Point.X, edge2.Vertex2.Point.Y), 0, 0, 0)
-                                                                        ElseIf angle3 - PI / 2 < 0.01 Then
+                                                                        ElseIf Abs(angle3 - PI / 2) < 0.01 Then
                                                                             tf = New Polyline
                                                                             tf.AddVertexAt(0, New Point2d(edB.Vertex1.Point.X, edB.Vertex1.Point.Y), 0, 0, 0)
                                                                             tf.AddVertexAt(1, New Point2d(edB.Vertex2.Point.X, edB.Vertex2.Point.Y), 0, 0, 0)
@@ -1302,6 +1303,7 @@ Partial Public Class CabRec
                                                                         firstFeature = CType(CType(Features(1), Entity).Clone, Polyline)
                                                                         firstFeature.TransformBy(mat.Inverse())
                                                                         angledSide = FindAngledFeatureSide(firstFeature, tf, ReverseSide)
+                                                                        firstFeature.Dispose()
                                                                         If ReverseSide Then
                                                                             tf.ReverseCurve()
                                                                         End If

@@ -376,15 +376,15 @@ Select4:
                         ' The outline is the edge opposite the corner where the other two edges
                         ' meet at a right angle. For example, if ed0 and ed2 are perpendicular,
                         ' the cut line is ed3.
-                        If (ang1 - (Math.PI / 2)) < 0.01 Then
+                        If Math.Abs(ang1 - (Math.PI / 2)) < 0.01 Then
                             lnD = New Polyline()
                             lnD.AddVertexAt(0, New Point2d(ed3.Vertex1.Point.X, ed3.Vertex1.Point.Y), 0, 0, 0)
                             lnD.AddVertexAt(1, New Point2d(ed3.Vertex2.Point.X, ed3.Vertex2.Point.Y), 0, 0, 0)
-                        ElseIf (ang2 - (Math.PI / 2)) < 0.01 Then
+                        ElseIf Math.Abs(ang2 - (Math.PI / 2)) < 0.01 Then
                             lnD = New Polyline()
                             lnD.AddVertexAt(0, New Point2d(ed2.Vertex1.Point.X, ed2.Vertex1.Point.Y), 0, 0, 0)
                             lnD.AddVertexAt(1, New Point2d(ed2.Vertex2.Point.X, ed2.Vertex2.Point.Y), 0, 0, 0)
-                        ElseIf (ang3 - (Math.PI / 2)) < 0.01 Then
+                        ElseIf Math.Abs(ang3 - (Math.PI / 2)) < 0.01 Then
                             lnD = New Polyline()
                             lnD.AddVertexAt(0, New Point2d(ed0.Vertex1.Point.X, ed0.Vertex1.Point.Y), 0, 0, 0)
                             lnD.AddVertexAt(1, New Point2d(ed0.Vertex2.Point.X, ed0.Vertex2.Point.Y), 0, 0, 0)
@@ -397,6 +397,7 @@ Select4:
                         ' matchtk is returned through the call, and when it is True the line's
                         ' direction is reversed.
                         angled = FindAngledFeatureSide(cfnt, lnD, matchtk)
+                        cfnt.Dispose()
                         If matchtk = True Then
                             lnD.ReverseCurve()
                         End If
