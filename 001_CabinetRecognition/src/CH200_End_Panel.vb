@@ -173,7 +173,7 @@ Nextf:
                 Dim fce1 As Autodesk.AutoCAD.BoundaryRepresentation.Face = brp.Faces(m)
                 Using fce1
                     Dim lp As BoundaryLoop = fce1.Loops(0)
-                    Height = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                    Height = Math.Abs(topZ - botZ)
                     ptStart = New Point3d(ptStart.X, ptStart.Y, topZ)
                     nrm = New Vector3d(0, 0, 1)
                     ' The plane sits at topZ with a +Z normal. ptStart still has X and Y of 0, so

@@ -185,10 +185,10 @@ Partial Public Class SpecialFeatures
                     bface = sBrep.Faces(loopnr)
                     Using (bface)
                         bloop = bface.Loops(0)   ' Exterior loop
-                        ' This is the cutout depth taken from the absolute Z values. For example,
+                        ' This is the cutout depth from botZ to topZ. For example,
                         ' topZ = 18 and botZ = 6 give 12. It also gives the layer suffix and the
                         ' thickness.
-                        size = Abs(Abs(topZ) - Abs(botZ))
+                        size = Abs(topZ - botZ)
                         bloopcentercord = New Geometry.Point3d(bloopcentercord.X, bloopcentercord.Y, topZ)
                         tvector = New Geometry.Vector3d(0.0, 0.0, 1.0)
                         ' The conversion plane passes through (0, 0, topZ) with a +Z normal, so
@@ -415,7 +415,7 @@ Partial Public Class SpecialFeatures
                     bface = sBrep.Faces(loopnr)
                     Using (bface)
                         bloop = bface.Loops(0)   ' Exterior loop
-                        size = Abs(Abs(topZ) - Abs(botZ))
+                        size = Abs(topZ - botZ)
                         bloopcentercord = New Geometry.Point3d(bloopcentercord.X, bloopcentercord.Y, topZ)
                         tvector = New Geometry.Vector3d(0.0, 0.0, 1.0)
                         tplane = New Geometry.Plane(bloopcentercord, tvector)

@@ -187,7 +187,7 @@ Partial Public Class SpecialFeatures
                     Using solidFace
                         Dim thickness As Double
                         Dim loop1 As BoundaryLoop = solidFace.Loops(0)
-                        thickness = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        thickness = Math.Abs(topZ - botZ)
                         Dim centerPt As Point3d = Nothing
                         ' For each closed edge on the face, extract the loops
                         centerPt = New Point3d(centerPt.X, centerPt.Y, topZ)
@@ -421,7 +421,7 @@ Partial Public Class SpecialFeatures
                     Using solidFace
                         Dim thickness As Double
                         Dim loop1 As BoundaryLoop = solidFace.Loops(0)
-                        thickness = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        thickness = Math.Abs(topZ - botZ)
                         Dim centerPt As Point3d = Nothing
                         ' For each closed edge on the face, extract the loops
                         centerPt = New Point3d(centerPt.X, centerPt.Y, topZ)

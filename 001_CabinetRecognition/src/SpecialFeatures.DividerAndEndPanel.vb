@@ -164,9 +164,8 @@ Partial Public Class SpecialFeatures
                 Using tempface
                     Dim lp As BoundaryLoop = tempface.Loops(0)
                     Dim leng As Double
-                    ' This equals the size of topZ - botZ only when both lie on the same side of
-                    ' zero. For example, topZ 0.75 and botZ 0.25 give 0.5.
-                    leng = Abs(Abs(topZ) - Abs(botZ))
+                    ' The span from botZ to topZ. For example, topZ 0.75 and botZ 0.25 give 0.5.
+                    leng = Abs(topZ - botZ)
                     ' The profile plane passes through topZ with its normal along +Z. X and Y of
                     ' PLStart stay at zero because only the plane's height matters.
                     PLStart = New Point3d(PLStart.X, PLStart.Y, topZ)
@@ -407,7 +406,7 @@ Partial Public Class SpecialFeatures
                 Using tempface
                     Dim lp As BoundaryLoop = tempface.Loops(0)
                     Dim leng As Double
-                    leng = Abs(Abs(topZ) - Abs(botZ))
+                    leng = Abs(topZ - botZ)
                     PLStart = New Point3d(PLStart.X, PLStart.Y, topZ)
                     FaceNormal = New Vector3d(0, 0, 1)
                     myplane = New Plane(PLStart, FaceNormal)

@@ -220,8 +220,8 @@ endloop:
                     planeface = face.Loops(0)
 
                     Dim thickness As Double
-                    ' Thickness from magnitudes, e.g. topZ 18 and botZ 2 give 16.
-                    thickness = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                    ' Thickness as the span from botZ to topZ, e.g. topZ 18 and botZ 2 give 16.
+                    thickness = Math.Abs(topZ - botZ)
 
                     'plain geometry
                     Dim planeGeo As Autodesk.AutoCAD.DatabaseServices.Entity = Nothing

@@ -191,11 +191,9 @@ Partial Public Class SpecialFeatures
                     Dim acFace As Autodesk.AutoCAD.BoundaryRepresentation.Face = brp.Faces(accres)
                     Using acFace
                         loop0 = acFace.Loops(0)
-                        ' This is not the same as depth when topZ and botZ have opposite signs:
-                        ' topZ 0.4 and botZ -0.35 give 0.05 here but 0.75 for depth. The depth
-                        ' checks above use depth, while the layer name and thickness use this
-                        ' value.
-                        Dim layerDepth As Double = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        ' The span from botZ to topZ: topZ 0.4 and botZ -0.35 give 0.75. The
+                        ' layer name and thickness use this value.
+                        Dim layerDepth As Double = Math.Abs(topZ - botZ)
                         Dim fixedPoint As New Point3d
                         ' The sketch plane sits at topZ with a +Z normal, so the outline is drawn
                         ' on the top face.

@@ -130,9 +130,8 @@ Select2:
                     Dim ccface As Autodesk.AutoCAD.BoundaryRepresentation.Face = brp.Faces(scIndex)
                     Using ccface
                         loop1 = ccface.Loops(0)
-                        ' This depth is the difference of the absolute Z values, not the absolute
-                        ' difference used for thkfr.
-                        ccx = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        ' This depth is the span from botZ to topZ, like thkfr.
+                        ccx = Math.Abs(topZ - botZ)
                         ' orig starts at (0,0,0), so the plane passes through (0,0,topZ) with a +Z
                         ' normal.
                         orig = New Point3d(orig.X, orig.Y, topZ)

@@ -285,7 +285,7 @@ Partial Public Class SpecialFeatures
                 If completed Then
                     Using fa As Autodesk.AutoCAD.BoundaryRepresentation.Face = brep.Faces(index)
                         boundloop = fa.Loops(0)
-                        distZ = Abs(Abs(topZ) - Abs(botZ))
+                        distZ = Abs(topZ - botZ)
                         pt1 = New Point3d(pt1.X, pt1.Y, topZ)
                         Dim vec As Vector3d = New Vector3d(0.0, 0.0, 1.0)
                         Dim plane As New Plane(pt1, vec)

@@ -160,7 +160,7 @@ Partial Public Class SpecialFeatures
                     Using face
                         boundLoop = face.Loops.ElementAtOrDefault(0)
                         ' Example: topZ 1.2 and botZ 0.0 give a depth of 1.2.
-                        depth = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        depth = Math.Abs(topZ - botZ)
                         ' origin starts at (0,0,0), so the outline is drawn in a horizontal
                         ' plane at topZ.
                         origin = New Point3d(origin.X, origin.Y, topZ)

@@ -261,7 +261,7 @@ Partial Public Class SpecialFeatures
                         faceLoop = nobface.Loops(0)
                         ' With topZ = 0.75 and botZ = 0, this gives 0.75. The value sets both the
                         ' layer name and the extrusion depth.
-                        jthick = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        jthick = Math.Abs(topZ - botZ)
                         ' polpt is still the origin, so the plane passes through (0, 0, topZ) with
                         ' normal +Z.
                         polpt = New Point3d(polpt.X, polpt.Y, topZ)

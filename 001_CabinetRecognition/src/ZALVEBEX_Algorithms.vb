@@ -199,7 +199,7 @@ Public Class Tiger_Notch
                     FFace = brp.Faces.ElementAt(FaceIndex)
                     Using (FFace)
                         BoundLoop = FFace.Loops.ElementAt(0)
-                        plylinethickness = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        plylinethickness = Math.Abs(topZ - botZ)
                         ' centerpt is still the origin here, so the plane is Z = topZ with a
                         ' +Z normal. Only its height matters.
                         centerpt = New Point3d(centerpt.X, centerpt.Y, topZ)

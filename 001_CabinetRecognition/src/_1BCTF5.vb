@@ -265,7 +265,7 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
                     Using F
                         bl = F.Loops(0)
                         ' Example: topZ 18 and botZ 2 give a depth of 16.
-                        Depth = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        Depth = Math.Abs(topZ - botZ)
 
                         ' tmppnt is still the origin here, so the plane passes through (0, 0,
                         ' topZ) with a +Z normal, level with the top face.

@@ -265,7 +265,7 @@ Public Class _1BGMVM : Implements IFeatureAlgorithm
                     Using F
                         bl = F.Loops(0)
                         ' Example: topZ 12 and botZ 10 give a depth of 2.
-                        Depth = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        Depth = Math.Abs(topZ - botZ)
 
                         ' tmppnt is still the origin here, so the plane runs through (0, 0, topZ)
                         ' facing +Z.

@@ -227,9 +227,9 @@ Public Class _43426_Series
                 solFace = solBrep.Faces(faceToProcess)
                 Using solFace
                     faceLoop = solFace.Loops(0)
-                    ' This is the height when topZ and botZ share a sign. For example, topZ 0 and
-                    ' botZ -0.75 give 0.75.
-                    fullLength = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                    ' This is the height from botZ to topZ. For example, topZ 0 and botZ -0.75
+                    ' give 0.75.
+                    fullLength = Math.Abs(topZ - botZ)
                     selPoint = New Point3d(selPoint.X, selPoint.Y, topZ)
                     Dim vct As New Vector3d(0, 0, 1)
                     Dim pln As New Plane(selPoint, vct)
