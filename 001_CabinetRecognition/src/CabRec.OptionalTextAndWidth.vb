@@ -65,10 +65,15 @@ Partial Public Class CabRec
 
             'Make the TextStyle Current
             DB.Textstyle = TextStyleTr.ObjectId
+        Else
+            'Make the TextStyle Current
+            TextStyleId = ST(LayoutTextStyle)
+            TextStyleTr = TextStyleId.GetObject(OpenMode.ForRead)
+            DB.Textstyle = TextStyleTr.ObjectId
         End If
-        ' The style is copied into the output's text style table only when it lacks it. Replace
-        ' overwrites any same-named record there.
-        If Not newTST.Has(LayoutTextStyle) Then
+        ' The style is copied into the output's text style table only when it lacks it and this
+        ' drawing has it. Replace overwrites any same-named record there.
+        If Not newTST.Has(LayoutTextStyle) AndAlso ST.Has(LayoutTextStyle) Then
             Dim sourceDB As Database = DB
             Dim mapping As Autodesk.AutoCAD.DatabaseServices.IdMapping = New IdMapping
             Dim AddedIds As ObjectIdCollection = New ObjectIdCollection
