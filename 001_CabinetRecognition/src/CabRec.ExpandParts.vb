@@ -29,7 +29,7 @@ Partial Public Class CabRec
         Dim filter As New Autodesk.AutoCAD.EditorInput.SelectionFilter(filterValues)
         Dim promptOptions As Autodesk.AutoCAD.EditorInput.PromptStringOptions = Nothing
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         PSR = ED.SelectAll(filter)
@@ -105,6 +105,7 @@ Partial Public Class CabRec
             End Select
             Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("SDI", 0)
         End If
+        End Using
     End Sub
 
     Public Sub GetSymbolSettings()

@@ -33,7 +33,7 @@ Partial Public Class CabRec
         If IsNothing(CabAsmbly) OrElse CabAsmbly.Count = 0 Then Return ""
 
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
 
@@ -194,6 +194,7 @@ Partial Public Class CabRec
         Catch ex As System.Exception
         End Try
         Return DirName & JobName
+        End Using
     End Function
 
     ''' <summary>

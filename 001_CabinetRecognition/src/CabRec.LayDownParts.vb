@@ -84,11 +84,12 @@ Partial Public Class CabRec
         ' Comment: Selecting all parts before flattening the model
         If CStr(AcadApp.GetSystemVariable("USERS1")).Trim.ToUpper = "ASSEMBLY IS LAYING DOWN" And Settings.ReverseCutSide = False Then Exit Sub
         DWG = AcadApp.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         PSR = ED.SelectAll(Sf)
         Trans = DB.TransactionManager.StartTransaction()
+        Try
         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
@@ -104,6 +105,7 @@ Partial Public Class CabRec
             AcadApp.SetSystemVariable("UCSICON", 0)
             NavCube = CInt(AcadApp.GetSystemVariable("NAVVCUBEDISPLAY"))
             AcadApp.SetSystemVariable("NAVVCUBEDISPLAY", 0)
+            Try
             For I = 1 To PSR.Value.Count
                 SelectedObject = PSR.Value.Item(I - 1)
                 Solid3D1 = Trans.GetObject(SelectedObject.ObjectId, OpenMode.ForRead)
@@ -130,9 +132,11 @@ Partial Public Class CabRec
                 End If
                 Solid3D1.Dispose()
             Next I
+            Finally
             ' Restores the values saved before the flattening loop.
             AcadApp.SetSystemVariable("UCSICON", ucsicon)
             AcadApp.SetSystemVariable("NAVVCUBEDISPLAY", NavCube)
+            End Try
             For I = 1 To TempAsmCollection.Count
                 CabPart = TempAsmCollection.Item(I)
                 K = CabPart.GroupNumber
@@ -183,13 +187,13 @@ Partial Public Class CabRec
                                 ' the entity keeps its own layer.
                                 If NewLay <> "" Then
                                     If Entity1.Layer.ToUpper.Contains("BACK_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("BACK_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "BACK_", NewLay, 1, -1, CompareMethod.Text)
                                     ElseIf Entity1.Layer.ToUpper.Contains("FRONT_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("FRONT_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "FRONT_", NewLay, 1, -1, CompareMethod.Text)
                                     ElseIf Entity1.Layer.ToUpper.Contains("LEFT_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("LEFT_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "LEFT_", NewLay, 1, -1, CompareMethod.Text)
                                     ElseIf Entity1.Layer.ToUpper.Contains("RIGHT_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("RIGHT_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "RIGHT_", NewLay, 1, -1, CompareMethod.Text)
                                     End If
                                 End If
 
@@ -234,13 +238,13 @@ Partial Public Class CabRec
 
                                 If NewLay <> "" Then
                                     If Entity1.Layer.ToUpper.Contains("BACK_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("BACK_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "BACK_", NewLay, 1, -1, CompareMethod.Text)
                                     ElseIf Entity1.Layer.ToUpper.Contains("FRONT_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("FRONT_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "FRONT_", NewLay, 1, -1, CompareMethod.Text)
                                     ElseIf Entity1.Layer.ToUpper.Contains("LEFT_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("LEFT_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "LEFT_", NewLay, 1, -1, CompareMethod.Text)
                                     ElseIf Entity1.Layer.ToUpper.Contains("RIGHT_") = True Then
-                                        NewLayer = Entity1.Layer.Replace("RIGHT_", NewLay)
+                                        NewLayer = Strings.Replace(Entity1.Layer, "RIGHT_", NewLay, 1, -1, CompareMethod.Text)
                                     End If
                                 End If
 
@@ -297,7 +301,7 @@ Partial Public Class CabRec
                 R = CInt(Fix((UBound(LayoutspacingArry) + 1) / RowMatrix))
             End While
             ' Walks the sorted areas backwards, so the largest parts are placed first.
-            For I = UBound(LayoutspacingArry) To 0 Step -1
+            For I = TempAsmCollection.Count - 1 To 0 Step -1
                 K = LayoutIndex(I)
                 CabPart = TempAsmCollection.Item(K)
                 K = CabPart.GroupNumber
@@ -337,6 +341,7 @@ Partial Public Class CabRec
                 End If
             Next I
         End If
+        If TempAsmCollection.Count > 0 Then
         View = New ViewTableRecord()
         ' The view spans the laid-out parts with a margin of 1 unit. Example: MaxX 2000 and
         ' MaxY 900 give a 2003 by 903 window centered at (1000.5, 450.5).
@@ -348,11 +353,15 @@ Partial Public Class CabRec
         View.ViewDirection = New Vector3d(0, 0, 1)
         ED.SetCurrentView(View)
         View.Dispose()
+        End If
         ' This marker is checked at the start of the routine, so a second run exits early
         ' unless Settings.ReverseCutSide is set.
         AcadApp.SetSystemVariable("USERS1", "ASSEMBLY IS LAYING DOWN")
         Trans.Commit()
+        Finally
         Trans.Dispose()
+        End Try
+        End Using
     End Sub
 
     ''' <summary>
@@ -368,7 +377,7 @@ Partial Public Class CabRec
         Dim LayS As LayerState
         Dim Lay As LayerTableRecord
         DWG = AcadApp.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         AcadApp.SetSystemVariable("LWDISPLAY", LWDisplay)
@@ -427,6 +436,7 @@ Partial Public Class CabRec
         Next
         Trans.Commit()
         Trans.Dispose()
+        End Using
     End Sub
 #End Region
 

@@ -222,7 +222,7 @@ Partial Public Class SpecialFeatures
                         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                         ' The document is locked before the transaction so that writing to the
                         ' layer table and model space is allowed from this context.
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -263,6 +263,7 @@ Partial Public Class SpecialFeatures
                         ' the code fails before this point.
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                     End Using
                 End If
             End Using
@@ -443,7 +444,7 @@ Partial Public Class SpecialFeatures
 
 
                         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -484,6 +485,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                     End Using
                 End If
             End Using

@@ -221,7 +221,7 @@ Partial Public Class SpecialFeatures
 
 
                         DWG = AcApp.DocumentManager.MdiActiveDocument
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
                         LT = Trans.GetObject(DB.LayerTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
@@ -269,6 +269,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                     End Using
                 End If
             End Using
@@ -454,7 +455,7 @@ Partial Public Class SpecialFeatures
 
 
                         DWG = AcApp.DocumentManager.MdiActiveDocument
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
                         LT = Trans.GetObject(DB.LayerTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
@@ -493,6 +494,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                     End Using
                 End If
             End Using

@@ -302,7 +302,7 @@ Partial Public Class SpecialFeatures
                 'Insert polyline
                 'Create the transaction manager
                 DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                DWG.LockDocument(DocumentLockMode.ExclusiveWrite, Nothing, Nothing, True)
+                Using DWG.LockDocument(DocumentLockMode.ExclusiveWrite, Nothing, Nothing, True)
 
                 DB = DWG.Database
 
@@ -497,6 +497,7 @@ Partial Public Class SpecialFeatures
                 completed = True
                 Trans.Commit()
                 Trans.Dispose()
+                End Using
             End If
         End Using
 

@@ -203,7 +203,7 @@ Partial Public Class SpecialFeatures
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                     ' The document is locked so that the layer table and model space can be
                     ' written while this runs.
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
 
                     ' Start a transaction and switch tp
@@ -244,6 +244,7 @@ Partial Public Class SpecialFeatures
                     completed = True
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
 
                     ' Trimming runs when OA is within 0.001 of 0.75 or 3.5, or lies outside that
                     ' range. Any OA strictly between them skips it.
@@ -434,7 +435,7 @@ Partial Public Class SpecialFeatures
                     Next
 
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
 
                     ' Start a transaction and switch tp
@@ -464,6 +465,7 @@ Partial Public Class SpecialFeatures
                     completed = True
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
 
                 End Using
             End If

@@ -271,7 +271,7 @@ endloop:
 
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                     ' The document is locked before the database is written.
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
                     Trans = DB.TransactionManager.StartTransaction
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -325,6 +325,7 @@ endloop:
 
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
                 End Using
 
             End If

@@ -232,7 +232,7 @@ Partial Public Class SpecialFeatures
                         Next
 
                         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                        DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -273,6 +273,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                     End Using
                 End If
             End If

@@ -315,7 +315,7 @@ Partial Public Class SpecialFeatures
                                                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                                                     ' The document is locked before its database is
                                                     ' written to.
-                                                    DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, vbNullString, vbNullString, True)
+                                                    Using DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, vbNullString, vbNullString, True)
                                                     DB = DWG.Database
 
                                                     Trans = DB.TransactionManager.StartTransaction
@@ -353,6 +353,7 @@ Partial Public Class SpecialFeatures
                                                     ' reports a glove box.
                                                     Trans.Commit()
                                                     Trans.Dispose()
+                                                    End Using
                                                     Exit Sub
                                                 End If
 

@@ -186,7 +186,7 @@ Partial Public Class SpecialFeatures
 
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                     ' The document is locked before the database writes below.
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
 
                     'creates the layer if it does not exist
@@ -229,6 +229,7 @@ Partial Public Class SpecialFeatures
                     completed = True
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
                 End Using
             End If
         End Using
@@ -397,7 +398,7 @@ Partial Public Class SpecialFeatures
                     Next
 
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
 
                     'creates the layer if it does not exist
@@ -450,6 +451,7 @@ Partial Public Class SpecialFeatures
                     completed = True
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
                 End Using
             End If
         End Using

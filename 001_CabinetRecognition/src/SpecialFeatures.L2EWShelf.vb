@@ -246,7 +246,7 @@ Partial Public Class SpecialFeatures
                                     DWG = Application.DocumentManager.MdiActiveDocument
                                     ' The document must be locked before its database is written
                                     ' from outside a command context.
-                                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                                     DB = DWG.Database
                                     Trans = DB.TransactionManager.StartTransaction()
 
@@ -394,6 +394,7 @@ Partial Public Class SpecialFeatures
                                     ' and completed and hasToeKick are set only here.
                                     Trans.Commit()
                                     Trans.Dispose()
+                                    End Using
                                 End If
 
                                 edge2.Dispose()

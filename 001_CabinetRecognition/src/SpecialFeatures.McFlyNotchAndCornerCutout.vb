@@ -165,7 +165,7 @@ Select2:
                         Next
                         '#####################################################################################################
                         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction()
                         LT = DirectCast(Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite), LayerTable)
@@ -215,6 +215,7 @@ Select2:
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                         '#####################################################################################################
                     End Using
                 End If
@@ -404,7 +405,7 @@ Select4:
                     End If
                     '#####################################################################################################
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
                     Trans = DB.TransactionManager.StartTransaction()
                     LT = DirectCast(Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite), LayerTable)
@@ -431,6 +432,7 @@ Select4:
                     completed = True
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
                     '#####################################################################################################
                     ''''''''''''''''''''''''''''''
                 End If

@@ -13,7 +13,7 @@ Partial Public Class SpecialFeatures
     ''' </summary>
     Private Sub CreateZALVEBEXNarniaNotch(ByRef Features As Collection, ByRef solt As Solid3d, topZ As Double, botZ As Double, maxPt As Point3d, minPt As Point3d, solextents As Extents3d, mat As Matrix3d, ByRef completed As Boolean)
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         Trans = DB.TransactionManager.StartTransaction
         Try
@@ -29,6 +29,7 @@ Partial Public Class SpecialFeatures
         Finally
             Trans.Dispose()
         End Try
+        End Using
     End Sub
 
 End Class

@@ -331,7 +331,7 @@ Partial Public Class SpecialFeatures
 
                         DWG = DocumentManager.MdiActiveDocument
                         ' Changes to the drawing database need the document locked.
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction()
 
@@ -370,6 +370,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
 
                     End Using
                 End If

@@ -290,7 +290,7 @@ Partial Public Class SpecialFeatures
                                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
                                     ' The document must be locked before writing to its database
                                     ' from outside a command context.
-                                    DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                                    Using DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                                     DB = DWG.Database
 
                                     Trans = DB.TransactionManager.StartTransaction
@@ -335,6 +335,7 @@ Partial Public Class SpecialFeatures
                                     completed = True
                                     Trans.Commit()
                                     Trans.Dispose()
+                                    End Using
                                 End If
                             Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
                             End Try

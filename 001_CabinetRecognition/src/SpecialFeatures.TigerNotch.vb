@@ -196,7 +196,7 @@ Partial Public Class SpecialFeatures
 
                         DWG = Application.DocumentManager.MdiActiveDocument
                         ' The document is locked before model space is opened for write.
-                        DWG.LockDocument(DocumentLockMode.ExclusiveWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ExclusiveWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction()
                         LT = CType(Trans.GetObject(DB.LayerTableId, OpenMode.ForRead), LayerTable)
@@ -251,6 +251,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                         Exit Sub
                     End Using
                 End If

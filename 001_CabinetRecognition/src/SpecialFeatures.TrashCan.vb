@@ -263,7 +263,7 @@ Partial Public Class SpecialFeatures
                                             SupportFunctions.NewStartPoint(pline, Point1)
 
                                             DWG = Core.Application.DocumentManager.MdiActiveDocument
-                                            DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                                            Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                                             DB = DWG.Database
 
                                             Trans = DB.TransactionManager.StartTransaction
@@ -303,6 +303,7 @@ Partial Public Class SpecialFeatures
                                             completed = True
                                             Trans.Commit()
                                             Trans.Dispose()
+                                            End Using
 
                                         End If
                                     End If

@@ -254,7 +254,7 @@ Partial Public Class SpecialFeatures
                     SupportFunctions.NewStartPoint(pline, pnt)
 
                     DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-                    DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                    Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
                     Trans = DB.TransactionManager.StartTransaction
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -282,6 +282,7 @@ Partial Public Class SpecialFeatures
 
                     Trans.Commit()
                     Trans.Dispose()
+                    End Using
 
                   End If
                 End If

@@ -297,7 +297,7 @@ Partial Public Class SpecialFeatures
                         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
 
                         ' Writing to the drawing requires the active document to be locked.
-                        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+                        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
 
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
@@ -337,6 +337,7 @@ Partial Public Class SpecialFeatures
                         completed = True
                         Trans.Commit()
                         Trans.Dispose()
+                        End Using
                     End Using
                 End If
             End Using

@@ -427,7 +427,7 @@ Partial Module SupportFunctions
         Dim acdoc As Autodesk.AutoCAD.ApplicationServices.Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
         Dim db As Autodesk.AutoCAD.DatabaseServices.Database = acdoc.Database
 
-        acdoc.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using acdoc.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         Dim acdoctrans As Autodesk.AutoCAD.DatabaseServices.Transaction = _
                             db.TransactionManager.StartTransaction()
 
@@ -485,6 +485,7 @@ Partial Module SupportFunctions
 
         acdoctrans.Commit()
         acdoctrans.Dispose()
+        End Using
 
     End Sub
 

@@ -123,7 +123,7 @@ Partial Module SupportFunctions
         Dim pntCollSp As New Point3dCollection()
         Dim doc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
 
-        doc.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using doc.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
 
         db = doc.Database
         t = db.TransactionManager.StartTransaction()
@@ -211,6 +211,7 @@ Partial Module SupportFunctions
 
         t.Commit()
         t.Dispose()
+        End Using
         Return bReturn
 
     End Function
@@ -240,7 +241,7 @@ Partial Module SupportFunctions
         Dim pntCollSp As New Point3dCollection()
         Dim doc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
 
-        doc.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using doc.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
 
         db = doc.Database
         t = db.TransactionManager.StartTransaction()
@@ -316,6 +317,7 @@ Partial Module SupportFunctions
 
         t.Commit()
         t.Dispose()
+        End Using
         Return bReturn
 
     End Function

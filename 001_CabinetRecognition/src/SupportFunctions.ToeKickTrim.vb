@@ -45,7 +45,7 @@ Partial Module SupportFunctions
 
         Dim acDoc As Document = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
 
-        acDoc.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using acDoc.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
 
         Dim acCurDb As Database = acDoc.Database
         Dim acTrans As Transaction = acCurDb.TransactionManager.StartTransaction()
@@ -396,6 +396,7 @@ Partial Module SupportFunctions
 
         acTrans.Commit()
         acTrans.Dispose()
+        End Using
 
 
     End Sub

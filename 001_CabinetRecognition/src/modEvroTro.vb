@@ -41,7 +41,7 @@ Module modEvroTro
         'Get the current document and database, and start a transaction.
         DWG = Core.Application.DocumentManager.MdiActiveDocument
         ' Writing to the active document from outside a command context needs a document lock.
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         Trans = DB.TransactionManager.StartTransaction()
 
@@ -438,6 +438,7 @@ Module modEvroTro
         ' commit.
         Trans.Commit()
         Trans.Dispose()
+        End Using
     End Sub
 
     ''' <summary>
