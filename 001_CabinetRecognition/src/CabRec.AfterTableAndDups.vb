@@ -27,10 +27,11 @@ Partial Public Class CabRec
         DWG = Application.DocumentManager.MdiActiveDocument
         ' Writing to the drawing needs the document locked, so the lock is taken before the
         ' transaction starts.
-        DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As Autodesk.AutoCAD.ApplicationServices.DocumentLock = DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction
+        Try
         BT = CType(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
         BTR = CType(BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
         ' The old table is erased only if it still has a valid id and is not already erased. Both
@@ -53,7 +54,7 @@ Partial Public Class CabRec
                 For Each Obj In _PageCol
                     ' Each page object is reopened for write by its Id. Objects already erased are
                     ' left alone.
-                    Obj = Trans.GetObject(Obj.Id, OpenMode.ForWrite)
+                    Obj = Trans.GetObject(Obj.Id, OpenMode.ForWrite, True)
                     If Not Obj.IsErased Then Obj.Erase()
                 Next
             End If
@@ -76,6 +77,7 @@ Partial Public Class CabRec
             ' GroupNumber. Parts with no such group are skipped.
             If IsDBNull(gps) = False AndAlso gps.Contains("CabRecPart" & Asmbly.GroupNumber) Then
                 gpid = gps.GetAt("CabRecPart" & Asmbly.GroupNumber)
+                s3d = Nothing
                 For Each groupobjid In CType(Trans.GetObject(gpid, OpenMode.ForWrite), Group).GetAllEntityIds
                     Hotspot = Trans.GetObject(groupobjid, OpenMode.ForRead)
                     ' Only the first Solid3d in the group is taken. Its visibility decides whether
@@ -87,7 +89,7 @@ Partial Public Class CabRec
                     Hotspot.Dispose()
                 Next
                 '--------------------------------------------------------
-                If s3d.Visible = True Then
+                If s3d IsNot Nothing AndAlso s3d.Visible = True Then
                     ' HTopHatch holds the hatch handle as hex text, for example "2A3F" gives
                     ' 10815.
                     Dim HandleNumber As Int64 = Convert.ToInt64(Asmbly.HTopHatch, 16)
@@ -98,11 +100,14 @@ Partial Public Class CabRec
                     CType(Hatch, Hatch).Visible = True
                     Hatch.Dispose()
                 End If
-                s3d.Dispose()
+                If s3d IsNot Nothing Then s3d.Dispose()
             End If
         Next
         Trans.Commit()
+        Finally
         Trans.Dispose()
+        DocLock.Dispose()
+        End Try
     End Sub
     '-------------------------------------------------------------------
     Public Sub HideShowDups(IsDupsHidden As Boolean)
@@ -118,9 +123,10 @@ Partial Public Class CabRec
         Dim HexID As Long
         Dim HObjID As ObjectId
         Dim CabAsmblyDups As New Collection
+        Dim DocLock As Autodesk.AutoCAD.ApplicationServices.DocumentLock = Nothing
         Try
             DWG = Application.DocumentManager.MdiActiveDocument
-            DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+            DocLock = DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
             DB = DWG.Database
             ED = DWG.Editor
             Trans = DB.TransactionManager.StartTransaction
@@ -215,11 +221,13 @@ Partial Public Class CabRec
                 Next
             End If
             Trans.Commit()
-            Trans.Dispose()
         Catch ex As System.Exception
             ' Any failure ends here before Commit, so no visibility change from this call is
             ' committed.
             MsgBox("Exception. CabRec.HideShowDups: " & ex.Message, MsgBoxStyle.Critical, "SylaNia 3D")
+        Finally
+            If Trans IsNot Nothing Then Trans.Dispose()
+            If DocLock IsNot Nothing Then DocLock.Dispose()
         End Try
     End Sub
 
