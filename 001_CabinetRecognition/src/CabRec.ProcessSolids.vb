@@ -179,6 +179,7 @@ Partial Public Class CabRec
 
             MultArray = PSR.Value.GetObjectIds
             Trans = DB.TransactionManager.StartTransaction
+            Try
             X = 0
 
             BT = CType(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
@@ -255,6 +256,12 @@ Partial Public Class CabRec
             ' Committing here writes the separated solids to the database before each per-solid
             ' transaction opens them by id.
             Trans.Commit()
+            Catch ex As System.Exception
+                Trans.Dispose()
+                Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("UCSICON", UCSICONR)
+                Autodesk.AutoCAD.ApplicationServices.Core.Application.SetSystemVariable("NAVVCUBEDISPLAY", NAVVCUBEDISPLAYR)
+                Throw
+            End Try
             Trans.Dispose()
 
             For CurrentIndex = 0 To UBound(MultArray)
@@ -271,6 +278,7 @@ Partial Public Class CabRec
                 ' only entities made for this solid.
                 _CurrentHatchEntities = Nothing
                 _CurrentSolidEntities = Nothing
+                bIsReverse = False
                 nSelectedItem = MultArray(CurrentIndex)
                 MSolid = CType(Trans.GetObject(nSelectedItem, OpenMode.ForWrite), Solid3d)
 
@@ -351,7 +359,8 @@ Partial Public Class CabRec
                                     End With
 
                                 Catch ex As System.Exception
-                                    CabFeatures.Result = 0
+                                    CabFeatures = Nothing
+                                    Throw
                                 End Try
                                 ' A result of -1 is folded into 0 here, so it takes the not-a-part
                                 ' path below.
@@ -720,6 +729,10 @@ Partial Public Class CabRec
                                 End If
                             Catch ex As System.Exception
                                 VOK = False
+                                Trans.Abort()
+                                Trans.Dispose()
+                                _CurrentHatchEntities = Nothing
+                                Trans = DB.TransactionManager.StartTransaction
 
                             End Try
 
