@@ -280,7 +280,7 @@ ExitPnt:
         CabMats = New CabMaterials
 
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
 
@@ -332,6 +332,8 @@ ExitPnt:
 
             ' Reset per group. When a group holds several solids, the last one is examined.
             objIdBottom = Nothing
+            TopHatch = Nothing
+            BotHatch = Nothing
 
             For Each ObjId In objId_col
                 dbObj = Trans.GetObject(ObjId, OpenMode.ForWrite)
@@ -516,6 +518,7 @@ ExitPnt:
             UpdatePartNames(False)
         End If
 
+        DocLock.Dispose()
         Return CabAsmbly
     End Function
 
@@ -537,7 +540,7 @@ ExitPnt:
         Dim TmpNm As String
         Dim menuOptions As String = "Select Material ON/OFF Option["
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
 
@@ -566,6 +569,7 @@ ExitPnt:
                 If Not NameColl.Contains(TmpNm.ToUpper) Then
                     'Go through the layers and if layer matches material then get the on or off
                     LayerName = "_CabMaterial_" + CabMat.Name
+                    OnOrOff = ""
 
                     Dim L_Enum As SymbolTableEnumerator
                     L_Enum = LT.GetEnumerator
@@ -611,6 +615,7 @@ ExitPnt:
         ' The transaction only reads layers.
         Trans.Commit()
         Trans.Dispose()
+        DocLock.Dispose()
         Return menuOptions
     End Function
 End Class
