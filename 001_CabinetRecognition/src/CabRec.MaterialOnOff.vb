@@ -45,13 +45,15 @@ Partial Public Class CabRec
                     i += 1
                 End If
             Next
+            If MatString = "" Then Exit Sub
         End If
 
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction
+        Try
 
         'We open the LayerTable for read; each record is upgraded before it is modified
         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -168,7 +170,10 @@ Partial Public Class CabRec
 
         ' Layer changes and visibility changes are committed together.
         Trans.Commit()
+        Finally
         Trans.Dispose()
+        DocLock.Dispose()
+        End Try
     End Sub
 
 End Class
