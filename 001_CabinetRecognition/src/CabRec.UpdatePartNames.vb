@@ -98,7 +98,7 @@ Partial Public Class CabRec
         Dim MatLayerString As String = ""
 
         DWG = AcadApp.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(AcadApp.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As AcadApp.DocumentLock = DWG.LockDocument(AcadApp.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
 
@@ -961,7 +961,10 @@ Partial Public Class CabRec
             Next
 
         Catch ex As Exception
+            If Trans IsNot Nothing AndAlso Not Trans.IsDisposed Then Trans.Dispose()
             MsgBox("Exception. CabRec.UpdatePartNames: " & ex.Message, MsgBoxStyle.Critical, "Solid-CIM 3D")
+        Finally
+            DocLock.Dispose()
         End Try
     End Sub
 
