@@ -56,7 +56,7 @@ Partial Public Class CabRec
 
         DWG = Core.Application.DocumentManager.MdiActiveDocument
         ' Writing to the database needs the document locked when this runs outside a command.
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
 
         DB = DWG.Database
         ED = DWG.Editor
@@ -135,6 +135,7 @@ Partial Public Class CabRec
                     PrtHandle = New Handle(PrtHandleNum)
                     PrtObjId = DB.GetObjectId(False, PrtHandle, 0)
                     PrtSolid01 = Trans.GetObject(PrtObjId, OpenMode.ForWrite)
+                    ApplicationPartRecNm = ""
                     AllBlockEnts = PrtSolid01.GetXDataForApplication(ApplicationName)
                     If Not IsNothing(AllBlockEnts) Then
                         'look at individual block entities.
@@ -205,7 +206,7 @@ Partial Public Class CabRec
                     holeSolid.CreateBox(BoxL, BoxH, BoxW)
                     psolid = holeSolid.MassProperties
                     ExtentsBox = holeSolid.GeometricExtents
-                    If Abs(psolid.Volume - psolid.Volume) / psolid.Volume * 100.0 > 0.005 Then
+                    If Abs(psolid.Volume - PrtSolid02.MassProperties.Volume) / psolid.Volume * 100.0 > 0.005 Then
                         instanceMatrix = Matrix3d.Displacement(Point3d.Origin - New Point3d(ExtentsBox.MinPoint.X, ExtentsBox.MinPoint.Y, ExtentsBox.MaxPoint.Z))
                         holeSolid.TransformBy(instanceMatrix)
                         psolid = holeSolid.MassProperties
@@ -259,7 +260,7 @@ Partial Public Class CabRec
                 BlkName = BlkName.Replace(",", " ")
                 ' When two parts share a name, only the first gets a block. The later entity is
                 ' never added to the database.
-                If BT.Has("_CABRECPART_" & BlkName) = False Then
+                If BT.Has(SymbolUtilityServices.RepairSymbolName("_CABRECPART_" & BlkName, False)) = False Then
                     BTR = New BlockTableRecord
                     BTR.Name = SymbolUtilityServices.RepairSymbolName("_CABRECPART_" & BlkName, False)
                     'The base point of the block is added here.  This is the coordinate of the part.
@@ -285,9 +286,11 @@ Partial Public Class CabRec
             PartsList.Dispose()
         Catch ex As System.Exception
             MsgBox("Exception. CabRec.CreateBlocksForAsmbly: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SylaNia 3D")
+            If Not IsNothing(Trans) AndAlso Not Trans.IsDisposed Then Trans.Dispose()
         End Try
         Core.Application.SetSystemVariable("UCSICON", NrmSysVarUcsIcon)
         Core.Application.SetSystemVariable("NAVVCUBEDISPLAY", NrmSysVarNavVCube)
+        DocLock.Dispose()
     End Sub
 #End Region
     Public Function ValidateCutListTable() As Boolean
@@ -350,7 +353,7 @@ Partial Public Class CabRec
         ' The final row of the table is not checked as a part.
         For Ptr01 = 4 + NumBlnks To CurrentTable.Rows.Count - 2
             Ptr1 += 1
-            VL1 = CurrentTable.Cells(Ptr01, 1).Value
+            VL1 = CStr(CurrentTable.Cells(Ptr01, 1).Value) & ""
             'More stringent, this should help recognize when a person puts in the same dimension, and stops duplicate imaging in cutlist
             PrtVl1 = CurrentTable.Cells(Ptr01, 4).Value
             'Convert to underscore for file name compatibility.
@@ -366,7 +369,11 @@ Partial Public Class CabRec
                 For Ptr02 = 4 + NumBlnks To CurrentTable.Rows.Count - 2
                     Ptr2 += 1
                     If Ptr01 <> Ptr02 Then
-                        VL2 = CurrentTable.Cells(Ptr02, 1).Value
+                        VL2 = CStr(CurrentTable.Cells(Ptr02, 1).Value) & ""
+                        For YY = 0 To UBound(invalids)
+                            VL2 = VL2.Replace(invalids(YY), "_")
+                        Next
+                        VL2 = VL2.Replace(",", "_")
                         PrtVl2 = CurrentTable.Cells(Ptr02, 4).Value
                         ' A pair is a duplicate only when both column 1 and column 4 match,
                         ' ignoring case.

@@ -855,12 +855,12 @@ Partial Public Class CabRec
             objHandle = objHandle.Replace("*", " ")
             objHandle = objHandle.Replace(",", " ")
 
-            If BT.Has("_CABRECPART_" + objHandle) = True Then
+            If BT.Has(SymbolUtilityServices.RepairSymbolName("_CABRECPART_" + objHandle, False)) = True Then
 
                 ent1 = BT.GetEnumerator()
                 While ent1.MoveNext()
                     mblockrec = ent1.Current.GetObject(OpenMode.ForWrite)
-                    If mblockrec.Name.ToUpper = "_CABRECPART_" + objHandle.ToUpper Then
+                    If mblockrec.Name.ToUpper = SymbolUtilityServices.RepairSymbolName("_CABRECPART_" + objHandle, False).ToUpper Then
                         twinNum = mblockrec.Id
                         Exit While
                     End If
