@@ -54,6 +54,7 @@ Partial Public Class CabRec
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
+        Try
         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
 
@@ -158,6 +159,7 @@ Partial Public Class CabRec
 
         For i = CabMats.Count + 4 To CurrentTable.Rows.Count - 2
             Modulecode = CurrentTable.Cells(i, 1).Value
+            If IsNothing(Modulecode) Then Modulecode = ""
             ' Example: "Base/Left,2" becomes "Base_Left_2", since the name must hold no file-name
             ' characters or commas.
             For index = 0 To UBound(invalidChars)
@@ -223,8 +225,9 @@ Partial Public Class CabRec
 
         Trans.Commit()
 
-
+        Finally
         Trans.Dispose()
+        End Try
     End Sub
 
 
