@@ -99,7 +99,8 @@ Partial Public Class CabRec
 
         ' DWG, DB, ED and Trans are class fields that this method sets for the calls it makes.
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Try
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
@@ -179,11 +180,13 @@ Partial Public Class CabRec
                 code = pndw.Code
                 physLen = pndw.Thickness
                 ' Edge-band extents are used only when appearance recognition is on. If a part has
-                ' edge bands but an empty collection, boundaries keeps the previous value.
+                ' edge bands but an empty collection, the plain extents are used.
                 If Settings.AppearanceRec Then
                     If pndw.HasEdgeBands Then
                         If pndw.EdgeBandCol.Count > 0 Then
                             boundaries = DefinePartExtentsUsingEdgeBands(pndw)
+                        Else
+                            boundaries = pndw.Extents
                         End If
                     Else
                         boundaries = pndw.Extents
@@ -307,7 +310,7 @@ Partial Public Class CabRec
                                     ' duplicate's hatch and solid material tried. The first name
                                     ' that qualifies wins.
                                     If UsePaintColor = False Then
-                                        IDHandleAsd = Convert.ToInt64(pndw.HCabAsmSolid, 16)
+                                        IDHandleAsd = Convert.ToInt64(cp.HCabAsmSolid, 16)
                                         HandleIDAsd = New Handle(IDHandleAsd)
                                         IDiD = DB.GetObjectId(False, HandleIDAsd, 0)
                                         Solid2 = Trans.GetObject(IDiD, OpenMode.ForWrite)
@@ -400,7 +403,7 @@ Partial Public Class CabRec
         ' Array.Sort(keys, items) sorts thicknesses in ascending order and carries the 1-based
         ' mCol positions along. The materials loop then walks from UBound down, so the thickest
         ' material is listed first. If mCol is empty, both arrays keep their single zero entry,
-        ' and the loop still visits it.
+        ' and the loop skips it.
         Array.Sort(ThickQty, ThickQtyRow)
 
         Dim CutListColSize As Double = 1
@@ -490,7 +493,7 @@ Partial Public Class CabRec
 
         Dim mPartCount As Integer = 0
 
-        tableIndex = UBound(ThickQty)
+        tableIndex = mCol.Count - 1
         Do While (tableIndex >= 0)
             tableRow = tableRow + 1
             index2 = index2 + 1
@@ -1043,5 +1046,9 @@ Partial Public Class CabRec
         ED.Regen()
         newView.Dispose()
         Return cuview
+        Finally
+            If Trans IsNot Nothing Then Trans.Dispose()
+            docLock.Dispose()
+        End Try
     End Function
 End Class
