@@ -29,11 +29,12 @@ Partial Public Class CabRec
         Dim k As Integer
         Dim BadCharsFile() As Char = Path.GetInvalidPathChars()
         Dim CurrentDrawingName As String
-        Dim rdr As System.IO.StreamReader
+        Dim rdr As System.IO.StreamReader = Nothing
+        Dim DocLock As DocumentLock = Nothing
 
         Try
             DWG = Core.Application.DocumentManager.MdiActiveDocument
-            DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+            DocLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
             DB = DWG.Database
             ED = DWG.Editor
             Trans = DB.TransactionManager.StartTransaction()
@@ -67,6 +68,10 @@ Partial Public Class CabRec
                             ' shifts every later field.
                             AsmData = RawData.Split(",")
                             InvData = New CabRec.InventorData
+                            For k = 0 To UBound(BadCharsFile)
+                                AsmData(0) = AsmData(0).Replace(BadCharsFile(k), "")
+                                AsmData(1) = AsmData(1).Replace(BadCharsFile(k), "_")
+                            Next
                             InvData.AssemblyName = Path.GetFileNameWithoutExtension(AsmData(0)).Trim
                             ' This is set for every record, so the assembly name of the last
                             ' record is the one kept.
@@ -187,10 +192,15 @@ Partial Public Class CabRec
                         LinkBackFromInventor = True
                         Dim LTR As New LayerTableRecord
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
-                        LTR.Name = LayerName
-                        LT.Add(LTR)
-                        Trans.AddNewlyCreatedDBObject(LTR, True)
-                        LTR = Trans.GetObject(LTR.Id, OpenMode.ForWrite)
+                        If LT.Has(LayerName) Then
+                            LTR.Dispose()
+                            LTR = Trans.GetObject(LT(LayerName), OpenMode.ForWrite)
+                        Else
+                            LTR.Name = LayerName
+                            LT.Add(LTR)
+                            Trans.AddNewlyCreatedDBObject(LTR, True)
+                            LTR = Trans.GetObject(LTR.Id, OpenMode.ForWrite)
+                        End If
                         For Each NewText In StringData
                             Dim DBText As New DBText
                             DBText.SetDatabaseDefaults()
@@ -217,7 +227,12 @@ Partial Public Class CabRec
             Trans.Commit()
             Trans.Dispose()
         Catch ex As System.Exception
+            If Not IsNothing(Trans) AndAlso Not Trans.IsDisposed Then Trans.Dispose()
+            InventorDataCol = Nothing
             MsgBox("Exception. CabRec.InventorLink: " + ex.Message, MsgBoxStyle.Critical, "Solid-CIM 3D")
+        Finally
+            If Not IsNothing(rdr) Then rdr.Dispose()
+            If Not IsNothing(DocLock) Then DocLock.Dispose()
         End Try
     End Sub
 
@@ -230,7 +245,7 @@ Partial Public Class CabRec
         'If everything is verified then this function returns true.
         Dim BadData As Boolean = False
         DWG = Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
@@ -309,6 +324,7 @@ Partial Public Class CabRec
 
         Trans.Commit()
         Trans.Dispose()
+        DocLock.Dispose()
         Return Not BadData
     End Function
 
@@ -346,7 +362,7 @@ Partial Public Class CabRec
         Dim PartDim As String
 
         DWG = Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
@@ -508,6 +524,7 @@ Partial Public Class CabRec
         Application.DisplayTextScreen = True
         Trans.Commit()
         Trans.Dispose()
+        DocLock.Dispose()
     End Sub
 
 End Class
