@@ -176,6 +176,7 @@ Partial Public Class CabRec
         'transforming topent to z=0
         TopEnt.TransformBy(thismatrix)
 
+        FlatPoly.Dispose()
         FlatPoly = BotEnt.Clone()
 
         If FlatPoly.Area > MaxFlatArea Then
@@ -188,6 +189,7 @@ Partial Public Class CabRec
         thismatrix = Matrix3d.Displacement(New Vector3d(0, 0, -startingPoint.Z))
         'transforming botent to z=0
         BotEnt.TransformBy(thismatrix)
+        FlatPoly.Dispose()
 
         Try
 
@@ -305,7 +307,7 @@ Partial Public Class CabRec
 
                 Try
 
-                    ' The union changes UsableFlatRem in place. FlatRegion is replaced only when
+                    ' The union changes UsableFlatRem in place. FlatRegion takes the merged result only when
                     ' the merged area exceeds 0.01, and otherwise the region's index is queued for
                     ' a second try.
                     UsableFlatRem.BooleanOperation(BooleanOperationType.BoolUnite, InversedFlatRem)
@@ -330,6 +332,10 @@ Partial Public Class CabRec
                             End If
                         End If
 
+                        UsableFlatRem = FlatRegion.Clone()
+                        BTR.AppendEntity(UsableFlatRem)
+                        Trans.AddNewlyCreatedDBObject(UsableFlatRem, True)
+
                     Else
                         'if nonnew region is created
                         UsableFlatRem.Erase()
@@ -339,6 +345,9 @@ Partial Public Class CabRec
                         Trans.AddNewlyCreatedDBObject(UsableFlatRem, True)
 
                         FlatRegion.Erase()
+                        FlatRegion = UsableFlatRem.Clone()
+                        BTR.AppendEntity(FlatRegion)
+                        Trans.AddNewlyCreatedDBObject(FlatRegion, True)
 
                         If InversedFlatRem.IsDisposed = False Then
                             If InversedFlatRem.IsErased = False Then
@@ -356,6 +365,8 @@ Partial Public Class CabRec
 
                     UsableFlatRem.Erase()
                     UsableFlatRem = FlatRegion.Clone()
+                    BTR.AppendEntity(UsableFlatRem)
+                    Trans.AddNewlyCreatedDBObject(UsableFlatRem, True)
 
                     If InversedFlatRem.IsDisposed = False Then
                         If InversedFlatRem.IsErased = False Then
@@ -368,6 +379,8 @@ Partial Public Class CabRec
                 End Try
 
             Next
+
+            If Not UsableFlatRem.IsErased Then UsableFlatRem.Erase()
 
             If InverseFlatRemRegions.Count > 0 Then
 
@@ -385,7 +398,7 @@ Partial Public Class CabRec
                     BTR.AppendEntity(InversedFlatRem)
                     Trans.AddNewlyCreatedDBObject(InversedFlatRem, True)
 
-                    FlatRem.Erase()
+                    If Not FlatRem.IsErased Then FlatRem.Erase()
 
                     Try
 
@@ -586,6 +599,8 @@ Partial Public Class CabRec
                             End If
 
                             ' returnvalue is never assigned on this path, so this returns Nothing.
+                            If Not newtopent.IsDisposed Then newtopent.Dispose()
+                            If Not newbotent.IsDisposed Then newbotent.Dispose()
                             Return returnvalue
 
                         End If
