@@ -124,6 +124,7 @@ Partial Public Class CabRec
         Part.StockName = StockName
         If Settings.AppearanceRec Then
             Part.GrainDirection = GrainDirection
+            brp.Dispose()
         End If
 
         If Not Settings.AppearanceRec Then
@@ -340,7 +341,7 @@ Partial Public Class CabRec
             RemoveHandler ACAD.PreTranslateMessage, AddressOf ExpandPartsCallBack
         End If
         DWG = ACAD.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
@@ -370,6 +371,7 @@ Partial Public Class CabRec
         Next
         Trans.Commit()
         Trans.Dispose()
+        docLock.Dispose()
         If DRAGGING Then
             AddHandler ACAD.PreTranslateMessage, AddressOf ExpandPartsCallBack
         End If
