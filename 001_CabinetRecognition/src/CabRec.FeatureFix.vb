@@ -31,7 +31,7 @@ Partial Public Class CabRec
         Dim horzpix As Integer
         If _EXPANDED = False Then
             DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-            DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+            Dim docLock As Autodesk.AutoCAD.ApplicationServices.DocumentLock = DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
             DB = DWG.Database
             ED = DWG.Editor
 
@@ -132,7 +132,7 @@ Partial Public Class CabRec
                     Dim centroid As Autodesk.AutoCAD.Geometry.Point3d = massProps.Centroid
 
                     centroid = New Autodesk.AutoCAD.Geometry.Point3d(centroid.X / multipliyer, centroid.Y / multipliyer, centroid.Z / multipliyer)
-                    Dim dist As Double = cen.DistanceTo(massProps.Centroid)
+                    Dim dist As Double = cen.DistanceTo(centroid)
                     Dim vec = cen.GetVectorTo(centroid)
                     _PartsVecCol.Add(vec)
                     _PartsDistCol.Add(dist)
@@ -144,6 +144,7 @@ Partial Public Class CabRec
             ' The Trans field keeps referring to the disposed transaction until it is reassigned.
             Trans.Commit()
             Trans.Dispose()
+            docLock.Dispose()
         End If
     End Sub
     ''' <summary>
@@ -278,7 +279,7 @@ skipThis:
                     isBack = False
                     If cir.ColorIndex = 8 Then isBack = True
                     If Abs(cir.Center.Z - 0.0) > 0.001 And Abs(Abs(cir.Thickness) - thickness) > 0.001 And
-                    (CLng(cir.Normal.Z > 0.0) And Abs(Abs(cir.Center.Z) + Abs(cir.Thickness) - thickness)) < 0.001 Then isBack = True
+                    (cir.Normal.Z > 0.0 And Abs(Abs(cir.Center.Z) + Abs(cir.Thickness) - thickness) < 0.001) Then isBack = True
 
                     If Not Settings.ForceBacksideToBottom Then
                         ' Keeps X,Y, moves the circle to Z 0 with a +Z normal and negative
