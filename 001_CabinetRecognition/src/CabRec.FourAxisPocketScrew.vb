@@ -105,6 +105,7 @@ Partial Public Class CabRec
                                             Dim v2 As acGeo.Vector3d = v.RotateBy(angle:=-90 * Math.PI / 180, axis:=New acGeo.Vector3d(0, 0, 1))
                                             ang = v2.AngleOnPlane(plane:=New acGeo.Plane(cp, New acGeo.Vector3d(0, 0, 1)))
                                             ang *= 180 / Math.PI
+                                            If Math.Round(ang, 1) >= 360 Then ang = 0
                                             top_found = True
                                             front_found = False
                                             back_found = False
@@ -202,13 +203,13 @@ Partial Public Class CabRec
 
                 ' Angles of exactly 0, 90, 180 and 270 map to the same names as the box sides. Any
                 ' other angle is named with its value, so 45 gives "ANGLE_45.0".
-                If FormatNumber(Math.Round(ang, 1), 1, TriState.UseDefault, TriState.UseDefault, TriState.False) = "270.0" Then
+                If Math.Round(ang, 1) = 270 Then
                     CutPlaneLayerName = "FRONT"
-                ElseIf FormatNumber(Math.Round(ang, 1), 1, TriState.UseDefault, TriState.UseDefault, TriState.False) = "90.0" Then
+                ElseIf Math.Round(ang, 1) = 90 Then
                     CutPlaneLayerName = "BACK"
-                ElseIf FormatNumber(Math.Round(ang, 1), 1, TriState.UseDefault, TriState.UseDefault, TriState.False) = "0.0" Then
+                ElseIf Math.Round(ang, 1) = 0 Then
                     CutPlaneLayerName = "RIGHT"
-                ElseIf FormatNumber(Math.Round(ang, 1), 1, TriState.UseDefault, TriState.UseDefault, TriState.False) = "180.0" Then
+                ElseIf Math.Round(ang, 1) = 180 Then
                     CutPlaneLayerName = "LEFT"
                 Else
                     CutPlaneLayerName = "ANGLE_" & FormatNumber(Math.Round(ang, 1), 1, TriState.UseDefault, TriState.UseDefault, TriState.False)

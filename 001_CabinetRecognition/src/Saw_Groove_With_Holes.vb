@@ -310,7 +310,7 @@ Public Class Saw_Groove_With_Holes
         Dim AreEqual As Func(Of Double, Double, Boolean) =
                         Function(a, b) Math.Abs(a - b) <= angletol * (180 / Math.PI)
 
-        If AreEqual(angle, 0) Then
+        If AreEqual(angle, 0) OrElse AreEqual(angle, 360) Then
             Return "RIGHT"
         ElseIf AreEqual(angle, 90) Then
             Return "BACK"

@@ -147,6 +147,7 @@ Partial Module SupportFunctions
                                         ' Radians to degrees, e.g. 1.5708 gives 90.0. AngleOnPlane
                                         ' returns 0 up to 2 pi, so the result is 0 to 360.
                                         sideAngle = sideAngle * 57.29577951308232
+                                        If Math.Round(sideAngle, 1) >= 360 Then sideAngle = 0
 
                                         ' An angled face clears the side flags regardless of area,
                                         ' and a later flat side face clears it again, so face
@@ -277,13 +278,13 @@ Partial Module SupportFunctions
 
                 ' Angles that round to 0, 90, 180 or 270 reuse the side names. Any other angle is
                 ' named from its one-decimal value, e.g. 45.04 gives "ANGLE_45.0".
-                If FormatNumber(Math.Round(sideAngle, 1), 1) = "270.0" Then
+                If Math.Round(sideAngle, 1) = 270 Then
                     CutPlaneLayerName = "FRONT"
-                ElseIf FormatNumber(Math.Round(sideAngle, 1), 1) = "90.0" Then
+                ElseIf Math.Round(sideAngle, 1) = 90 Then
                     CutPlaneLayerName = "BACK"
-                ElseIf FormatNumber(Math.Round(sideAngle, 1), 1) = "0.0" Then
+                ElseIf Math.Round(sideAngle, 1) = 0 Then
                     CutPlaneLayerName = "RIGHT"
-                ElseIf FormatNumber(Math.Round(sideAngle, 1), 1) = "180.0" Then
+                ElseIf Math.Round(sideAngle, 1) = 180 Then
                     CutPlaneLayerName = "LEFT"
                 Else
                     CutPlaneLayerName = "ANGLE_" & FormatNumber(Math.Round(sideAngle, 1), 1)
