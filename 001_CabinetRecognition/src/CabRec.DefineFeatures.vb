@@ -352,7 +352,7 @@ Partial Public Class CabRec
                         ' way its normal faces.
                         normZ = Abs(pline_3d.Normal.Z)
                     Else
-                        normZ = CType(TopEnt, Circle).Normal.Z
+                        normZ = CType(BotEnt, Circle).Normal.Z
                     End If
 
                 End If
@@ -930,7 +930,7 @@ Partial Public Class CabRec
                                 ' map side profiles back.
                                 If Not flag3d And CutPlaneLayerName = "" And Not Is_Miter And Not IsSubFeature AndAlso IsPocketScrew(Features, scol, fsol_top, fsol_bot, proNewMax, proNewMin, ext_sol, mat, False) Then
                                     CutPlaneLayerName = ""
-                                    PocketSide = CInt("")
+                                    PocketSide = -1
                                     MatrixList.Add(mat)
                                     DefineFourAxisForPocketScrewHole(scol, ext_s, sol_L, sol_w, sol_th, sol_top, sol_bot, sol_depth, mat2, ext_sol, fsol_L, fsol_w, fsol_th, fsol_top, fsol_bot, fsol_depth, mat, proNewMax, proNewMin, CutPlaneLayerName, PocketSide)
                                     OnSide = True
@@ -1129,6 +1129,7 @@ Partial Public Class CabRec
                                     If profile_acad_Ent.IsDisposed Then
                                         Features.Remove(i)
                                         ii -= 1
+                                        i -= 1
                                     Else
                                         Select Case profile_acad_Ent.GetType.Name.ToUpper
                                             Case "CIRCLE"
@@ -1276,11 +1277,16 @@ Partial Public Class CabRec
 Finish:
         If LoopError Then
             Trans.Abort()
+            Trans.Dispose()
+            Trans = DB.TransactionManager.StartTransaction()
 
             For i = sol_startCnt To Fsol_cnt - 1
-                scol = CType(Trans.GetObject(sol_handle(i), OpenMode.ForWrite), Solid3d)
-                scol.Erase()
+                If Not sol_handle(i).IsErased Then
+                    scol = CType(Trans.GetObject(sol_handle(i), OpenMode.ForWrite), Solid3d)
+                    scol.Erase()
+                End If
             Next
+            Trans.Commit()
         Else
             ' When panelization is toggled, the bodies not yet processed, from the current index
             ' on, are erased before the commit.
