@@ -37,7 +37,7 @@ Partial Public Class CabRec
             Dim points As New Point3dCollection
             Dim a As IntPtr
             Dim b As IntPtr
-            Analyzing_PL.IntersectWith(CrossCheck_Ent, Intersect.OnBothOperands, points, a, b)
+            Analyzing_PL.IntersectWith(poly, Intersect.OnBothOperands, points, a, b)
             If points.Count > 0 Then
                 If points.Count Mod 2 = 0 Then
                     ' The original entity is split, so the pieces keep its elevation and
