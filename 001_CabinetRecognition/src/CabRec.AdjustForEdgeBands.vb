@@ -153,9 +153,9 @@ Partial Public Class CabRec
             ' Round length is assigned, not added, and is measured on the offset outline, e.g. a
             ' 600 by 400 rectangle offset inward by 1 gives 1992.
             EdgeBandParams.TotalLength = RoundEdgePline.Length
-            ' Remove then Add with Before puts the updated item back at the same position.
-            EdgeBandCol.Remove(RoundEdgeLocation)
+            ' Add with Before, then Remove of the shifted original, puts the updated item back at the same position.
             EdgeBandCol.Add(EdgeBandParams, , RoundEdgeLocation)
+            EdgeBandCol.Remove(RoundEdgeLocation + 1)
 
             If Settings.DisplayText = True Then
                 Dim tempExtents As Extents3d = RoundEdgePline.Bounds.Value

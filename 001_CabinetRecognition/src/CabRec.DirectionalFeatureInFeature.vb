@@ -600,6 +600,7 @@ Partial Public Class CabRec
                     PartSolCollect = PartSolid.Slice(slicePlane, True)
                     ' When AllHolesCheck returns True, the remaining depths are not sliced.
                     If AllHolesCheck(PartSolCollect, NewBoolSolIDs, NewBoolSolCnt) Then
+                        PartSolid.Dispose()
                         Exit For
                     End If
                 Catch ex As System.Exception
@@ -698,6 +699,7 @@ Partial Public Class CabRec
                                                     NewSolCopy.Erase()
                                                 End If
                                             End If
+                                            Exit For
 
                                         Else
 
@@ -727,8 +729,10 @@ Partial Public Class CabRec
         If Not GoodUnion Then
             'Cleanup and exit the sub
             For inx2 = 0 To UBound(NewBoolSolIDs)
-                PartSolid = Trans.GetObject(NewBoolSolIDs(inx2), OpenMode.ForWrite)
-                PartSolid.Erase()
+                If Not NewBoolSolIDs(inx2).IsErased Then
+                    PartSolid = Trans.GetObject(NewBoolSolIDs(inx2), OpenMode.ForWrite)
+                    PartSolid.Erase()
+                End If
             Next
 
             Exit Sub
@@ -847,6 +851,7 @@ Partial Public Class CabRec
             ' repeat only while that call returns True.
             While CheckAll
                 CheckAll = False
+                InxLast = 0
                 For loopInx = 0 To UBound(NewBoolSolIDs)
                     If Not SepSolDict.ContainsValue(NewBoolSolIDs(loopInx)) Then
                         FeatInfoTOP = FeatInFeatTopCol(InxLast + 1)
@@ -857,7 +862,11 @@ Partial Public Class CabRec
                             ' Removing and then inserting before the same 1-based position writes
                             ' the updated FeatureInfo back in place.
                             FeatInFeatTopCol.Remove(InxLast + 1)
-                            FeatInFeatTopCol.Add(FeatInfoTOP, , InxLast + 1)
+                            If InxLast + 1 > FeatInFeatTopCol.Count Then
+                                FeatInFeatTopCol.Add(FeatInfoTOP)
+                            Else
+                                FeatInFeatTopCol.Add(FeatInfoTOP, , InxLast + 1)
+                            End If
                         End If
                         InxLast = InxLast + 1
 
@@ -878,9 +887,9 @@ Partial Public Class CabRec
             solt.CleanBody()
         Else
             ' When only one piece results, nothing is recorded and that piece is erased.
-            solt = Trans.GetObject(NewBoolSolIDs(0), OpenMode.ForWrite)
-            solt.Erase()
-            solt.Dispose()
+            PartSolid = Trans.GetObject(NewBoolSolIDs(0), OpenMode.ForWrite)
+            PartSolid.Erase()
+            PartSolid.Dispose()
             Exit Sub
         End If
     End Sub

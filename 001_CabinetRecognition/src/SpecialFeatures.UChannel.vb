@@ -133,8 +133,8 @@ Partial Public Class SpecialFeatures
                         ' level. Only the larger face is kept, so each level appears once.
                         If Abs(FaceZ - NextZ) < 0.01 * Units Then
                           If facebxtop.Area > FaceBxNext.Area Then
-                            FaceBoxes.Remove(c1)
                             FaceBoxes.Add(facebxtop, , c1)
+                            FaceBoxes.Remove(c1 + 1)
                           End If
 
                           Added = False

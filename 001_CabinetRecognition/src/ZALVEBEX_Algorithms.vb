@@ -396,8 +396,8 @@ Public Class Trash_Can
                                             ' index, which keeps the order.
                                             If Math.Abs(facez - facez2) < 0.01 * Units Then
                                                 If faceinfo1.Area > faceinfo2.Area Then
-                                                    FacesCollection.Remove(i)
                                                     FacesCollection.Add(faceinfo1, , i)
+                                                    FacesCollection.Remove(i + 1)
                                                 End If
                                                 findupperface = False
                                                 Exit For

@@ -333,10 +333,10 @@ Public Class frmSymSet
         EB = CType(EdgeBandCol.Item(j), EdgeBand)
         EB.Appearance = Name
         ' EdgeBand is a structure, so EB is an unboxed copy and changing it leaves the stored item
-        ' as it was. The item is removed and the edited copy is re-added before position j, which
+        ' as it was. The edited copy is added before position j and the original removed, which
         ' keeps the list order that SetSymbolSettings writes out.
-        EdgeBandCol.Remove(j)
         EdgeBandCol.Add(EB, , j)
+        EdgeBandCol.Remove(j + 1)
 
     End Sub
 
@@ -360,8 +360,8 @@ Public Class frmSymSet
 
         EB = CType(EdgeBandCol.Item(j), EdgeBand)
         EB.Description = Desc
-        EdgeBandCol.Remove(j)
         EdgeBandCol.Add(EB, , j)
+        EdgeBandCol.Remove(j + 1)
 
     End Sub
 
@@ -396,7 +396,7 @@ Public Class frmSymSet
         Else
             EB.Offset = Offset
         End If
-        EdgeBandCol.Remove(j)
         EdgeBandCol.Add(EB, , j)
+        EdgeBandCol.Remove(j + 1)
     End Sub
 End Class
