@@ -59,6 +59,7 @@ Partial Public Class CabRec
                         If Abs(solBig.GeometricExtents.MaxPoint.Z - sol.GeometricExtents.MinPoint.Z) < 0.001 Then
                             If SupportFunctions.IsFeatureContainedInFeature(solBig, sol, sol.GeometricExtents.MaxPoint.Z) Then
                                 Info.TouchesBottom = True
+                                Exit For
                             Else
                                 Info.TouchesBottom = False
                             End If
@@ -327,6 +328,7 @@ Partial Public Class CabRec
                     cSol = Trans.GetObject(TempList(i), OpenMode.ForWrite)
                     '*** Create a union between the solids
                     copySol.BooleanOperation(BooleanOperationType.BoolUnite, cSol)
+                    cSol.Erase()
                 Next
             Else
                 '*** There was only one solid, so get it from the version in the drawing
