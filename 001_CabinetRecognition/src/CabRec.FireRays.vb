@@ -295,10 +295,9 @@ Partial Public Class CabRec
                                 ' are then counted, so the result is False.
                                 Exit For
                             ElseIf ebs.IsPlane = True Then
-                                planeCount += 1
                                 If face1.Loops.Count = 1 Then
                                     If face1.Loops(0).Edges.Count = 1 Then
-
+                                        planeCount += 1
                                     Else
                                         Exit For
                                     End If
