@@ -395,7 +395,7 @@ Partial Public Class CabRec
                 entInfo = CircleCol(1)
                 entInfo.HoleType = "CBore"
                 CircleCol.Remove(1)
-                CircleCol.Add(entInfo)
+                CircleCol.Add(entInfo, , 1)
                 TouchesBottom = entInfo.TouchesBottom
                 TouchesTop = entInfo.TouchesTop
             Else
