@@ -60,7 +60,7 @@ Partial Public Class CabRec
         Dim xdAppCode As Integer = 1001
         Dim xdStringCode As Integer = 1000
         DWG = AcApp.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         PSO = New PromptSelectionOptions()
@@ -181,7 +181,7 @@ Partial Public Class CabRec
                         part = CabAsmbly(CurrentPartAsmIndex)
                         partThickness = part.Thickness
                         materialIndex = part.MaterialIndex
-                        materialInUse = False
+                        materialInUse = True
                         matIdx = 0
                         For Each mat As CabMaterial In CabMats
                             matIdx += 1
@@ -191,9 +191,10 @@ Partial Public Class CabRec
                             ' under the same rule. For example, index 3 at 18.0 and index 3 at
                             ' 18.00005 count as the same material.
                             If matIdx = materialIndex And Math.Abs(matThickness - partThickness) < 0.0001 Then
+                                materialInUse = False
                                 asmIdx = 0
-                                For Each part In CabAsmbly
-                                    If CurrentPartAsmIndex <> asmIdx AndAlso (matIdx = part.MaterialIndex And Math.Abs(part.Thickness - matThickness) < 0.0001) Then
+                                For Each otherPart As CabPart In CabAsmbly
+                                    If CurrentPartAsmIndex <> asmIdx AndAlso (matIdx = otherPart.MaterialIndex And Math.Abs(otherPart.Thickness - matThickness) < 0.0001) Then
                                         materialInUse = True
                                         Exit For
                                     End If
@@ -244,7 +245,7 @@ Partial Public Class CabRec
         End Try
         ' When the last part is removed, both the assembly and the materials are reset to Nothing,
         ' and callers receive Nothing.
-        If CabAsmbly.Count = 0 Then
+        If CabAsmbly IsNot Nothing AndAlso CabAsmbly.Count = 0 Then
             CabAsmbly = Nothing
             CabMats = Nothing
         End If
@@ -257,6 +258,7 @@ Partial Public Class CabRec
         Catch ex As System.Exception
             MsgBox("Exception. CabRec.RemoveParts.UpdatePartNames: " & ex.Message, MsgBoxStyle.Critical, "SylaNia 3D")
         End Try
+        docLock.Dispose()
         Return CabAsmbly
     End Function
 
@@ -282,7 +284,7 @@ Partial Public Class CabRec
         Dim solidId As ObjectId
         Dim solidList As New Microsoft.VisualBasic.Collection
         DWG = AcApp.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         PSO = New PromptSelectionOptions()
@@ -296,6 +298,7 @@ Partial Public Class CabRec
         Dim newLayer As LayerTableRecord
         If Not IsNothing(PSR.Value) Then
             Trans = DB.TransactionManager.StartTransaction()
+            Try
             BT = CType(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
             BTR = CType(BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
             ' Only a single pick looks for duplicates. A multiple selection takes just the picked
@@ -437,7 +440,13 @@ Partial Public Class CabRec
             If PSR.Value IsNot Nothing Then
                 PSR.Value.Dispose()
             End If
+            Finally
+                If Trans IsNot Nothing AndAlso Not Trans.IsDisposed Then
+                    Trans.Dispose()
+                End If
+            End Try
         End If
+        docLock.Dispose()
         Return CabAsmbly
     End Function
 
@@ -448,7 +457,7 @@ Partial Public Class CabRec
     Public Function AutoReverse() As CabAssembly
         Dim idx As Integer = 0
         DWG = AcApp.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim docLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
@@ -484,6 +493,7 @@ Partial Public Class CabRec
         If PSR.Value IsNot Nothing Then
             PSR.Value.Dispose()
         End If
+        docLock.Dispose()
         Return CabAsmbly
     End Function
 End Class
