@@ -107,6 +107,7 @@ Partial Public Class CabRec
         If FeatInFeat Then
             If FeatureInFeatureInfo.TouchesTop Then
                 topFace = True
+                botface = False
                 tempdiff = Math.Abs(maxpoint1 - solextents.MaxPoint.Z)
             ElseIf FeatureInFeatureInfo.TouchesBottom Then
                 botface = True
