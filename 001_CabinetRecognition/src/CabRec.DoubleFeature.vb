@@ -369,6 +369,7 @@ Partial Public Class CabRec
                 End Using
             End If
 
+            bRep1.Dispose()
             If WasSliced = True Then
                 Dim bol As Boolean = True
 
@@ -380,6 +381,13 @@ Partial Public Class CabRec
                     End If
                     If bol = True AndAlso LastSolid.MassProperties.Volume < 0.000001 Then
                         bol = False
+                    End If
+                    If bol = False Then
+                        solid1.Dispose()
+                        CutOutSolid.Dispose()
+                        LastSolid.Dispose()
+                        completed = False
+                        Exit Sub
                     End If
 
                     ' Pieces are added to the drawing so that each gets an ObjectId and can be
@@ -395,6 +403,7 @@ Partial Public Class CabRec
                     ' More than one complex means solid1 now holds disjoint bodies. solid1 is
                     ' appended, and so is each body that SeparateBody returns.
                     Dim numCompRep As Integer = bRep.Complexes.Count ' Get the number of complexes in the brep
+                    bRep.Dispose()
                     If numCompRep > 1 Then ' numCompRep >1 that means there are cut solids.
                         BTR.AppendEntity(solid1)
                         Trans.AddNewlyCreatedDBObject(solid1, True)
@@ -436,6 +445,8 @@ Partial Public Class CabRec
                 End Try
 
             Else
+                solid1.Dispose()
+                If CutOutSolid IsNot Nothing Then CutOutSolid.Dispose()
                 completed = False
                 Exit Sub
             End If
@@ -446,7 +457,7 @@ Partial Public Class CabRec
             For Each sol As Autodesk.AutoCAD.DatabaseServices.ObjectId In solids
                 solid1 = Trans.GetObject(sol, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
                 bRep = New Brep(solid1)
-                Dim entityOutside As Autodesk.AutoCAD.DatabaseServices.Entity
+                Dim entityOutside As Autodesk.AutoCAD.DatabaseServices.Entity = Nothing
                 onTop = False
                 onBottom = False
                 Dim HoleType As String = ""
@@ -639,7 +650,9 @@ Partial Public Class CabRec
                         ' The entity kind is read from the runtime type name. Only the class names
                         ' Polyline and Circle are matched, and Continue For moves on to the next
                         ' piece.
-                        If (entityOutside.GetType.Name.ToUpper = "POLYLINE") Then
+                        If entityOutside Is Nothing Then
+                            Continue For
+                        ElseIf (entityOutside.GetType.Name.ToUpper = "POLYLINE") Then
                             poly = entityOutside
                             Dim info As New EntityInfo
                             info.TouchesBottom = onBottom
@@ -725,7 +738,9 @@ Partial Public Class CabRec
                             End If
                         Next
 
-                        If (entityOutside.GetType.Name.ToUpper = "POLYLINE") Then
+                        If entityOutside Is Nothing Then
+                            Continue For
+                        ElseIf (entityOutside.GetType.Name.ToUpper = "POLYLINE") Then
                             poly = entityOutside
                             Dim info As New EntityInfo
                             info.TouchesBottom = onBottom
@@ -866,6 +881,8 @@ Partial Public Class CabRec
                     End If
                 Next
             ElseIf countPoly = 2 Then
+                top = entitiesinfolist(1).SolidExtents.MaxPoint.Z
+                bottom = entitiesinfolist(2).SolidExtents.MinPoint.Z
 
 
                 For i = 1 To entitiesinfolist.Count
@@ -990,9 +1007,7 @@ Partial Public Class CabRec
                             index1 = index1 + 1
                         ElseIf entinfo.EntityType = "CIRCLE" Then
                             circle = ent
-                            ' top and bottom are assigned only after entries 1 and 2. A circle
-                            ' reaching here as the first or second entry gets its depth from their
-                            ' starting values of 0.
+                            ' top and bottom are taken from entries 1 and 2 before the loop starts.
                             entinfo.Depth = Abs(top - bottom)
                             FirstFeature = True
                             circle.Thickness = -entinfo.Depth
