@@ -400,6 +400,7 @@ Partial Public Class CabRec
                     For Each countlp In minmaxcolfirst_p1
 
                         Dim lp As BoundaryLoop = brepfaces.Loops.ElementAtOrDefault(countlp)
+                        zface = currfc.FaceZ
                         Dim _lp = lp
                         Try
 
@@ -964,8 +965,8 @@ Partial Public Class CabRec
                                                                 If typeholedetected.ToUpper <> "CSINK" And typeholedetected.ToUpper <> "CBORE" Then
                                                                     newloop.depth = depth
                                                                     newloop.DepthDir = -1
-                                                                    ' zface is shared by all loops of the current face,
-                                                                    ' so later loops of this face also see 0.
+                                                                    ' zface is set again from currfc.FaceZ for each loop
+                                                                    ' of the current face.
                                                                     zface = 0
                                                                     savelength = -depth
                                                                     newloop.ToolDir = 1
@@ -1093,8 +1094,8 @@ Partial Public Class CabRec
         For Each newloop In totdrill
 
             numlp = numlp + 1
-            ' BuildFeatureInFeature returns Nothing when no outline is made, and nothing is
-            ' added to the outline list in that case.
+            ' BuildFeatureInFeature returns Nothing when no outline is made, and a blank entry
+            ' is added to the outline list in that case so both lists keep the same positions.
             Dim feat As Object = BuildFeatureInFeature(solt, newloop, depth, solextents, mat, Features, HMIApp)
             If Not (IsNothing(feat)) Then
                 polyFace = DirectCast(feat, Polyline)
@@ -1156,13 +1157,14 @@ Partial Public Class CabRec
                                             End If
                                             If stroverlap Then
                                                 ' The primary is renamed only while its stored entry
-                                                ' is not yet a pocket. Remove followed by Add before
-                                                ' overlapindex keeps it at the same position.
+                                                ' is not yet a pocket. Add before overlapindex followed
+                                                ' by Remove of the shifted entry keeps it at the same
+                                                ' position.
                                                 If Not DirectCast(totdrillinvolumewall.Item(overlapindex), Polyline).Layer.ToUpper.StartsWith("POCKET") Then
 
                                                     polyFaceF.Layer = depthlow
-                                                    totdrillinvolumewall.Remove(overlapindex)
-                                                    totdrillinvolumewall.Add(polyFaceF, overlapindex)
+                                                    totdrillinvolumewall.Add(polyFaceF, , overlapindex)
+                                                    totdrillinvolumewall.Remove(overlapindex + 1)
 
                                                 End If
                                             End If
@@ -1203,6 +1205,8 @@ Partial Public Class CabRec
 
                 ' Every built outline is kept in order, whether renamed or not.
                 totdrillinvolumewall.Add(polyFace)
+            Else
+                totdrillinvolumewall.Add(Nothing)
             End If
         Next
 
@@ -1288,7 +1292,7 @@ Partial Public Class CabRec
                         ' A candidate is grouped with the base when it is a copy or stacked,
                         ' or when both Z ranges match within thou. It is also grouped when
                         ' area and elevation match within thou together with the third Z test.
-                        If basexyx Or (Math.Abs(_zface1 - _zface2) < thou And Math.Abs(_zval1 - _zval2) < thou) Or (Math.Abs(totarea1 - totarea2) < thou And Math.Abs(totelev - totelev2) < thou And Math.Abs((baseyz.MaxPoint.Z - baseyz.MinPoint.Z) - (bx1.MaxPoint.Z - baseyz.MinPoint.Z)) < thou) Then
+                        If basexyx Or (Math.Abs(_zface1 - _zface2) < thou And Math.Abs(_zval1 - _zval2) < thou) Or (Math.Abs(totarea1 - totarea2) < thou And Math.Abs(totelev - totelev2) < thou And Math.Abs((baseyz.MaxPoint.Z - baseyz.MinPoint.Z) - (bx1.MaxPoint.Z - bx1.MinPoint.Z)) < thou) Then
                             If basexx Then
                                 ' In the stacked case, the candidate replaces the first group
                                 ' member unless it is taller than the base.
@@ -1347,13 +1351,13 @@ Partial Public Class CabRec
                                 polyFace = DirectCast(totdrillinvolumewall.Item(numlp1 + 1), Polyline)
                                 polyFace.Dispose()
                                 totdrillinvolumewall.Remove(numlp1 + 1)
-                                isStroverlap = True
                                 ' The base survives this removal and is queued into the output
-                                ' here, once per discarded member.
-                                If Not IsNothing(totdrillinvolumewall.Item(numlp)) Then
+                                ' here, once for the whole group.
+                                If Not isStroverlap And Not IsNothing(totdrillinvolumewall.Item(numlp)) Then
                                     tdriwallinvvolume.Add(totdrillinvolumewall.Item(numlp))
                                     totdrillinvolumewalla.Add(totdrill.Item(numlp))
                                 End If
+                                isStroverlap = True
                             End If
                         End If
                     Next
@@ -1394,7 +1398,7 @@ Partial Public Class CabRec
 
             polyFace = DirectCast(totdrillinvolumewall.Item(numlp), Polyline)
 
-            If polyFace.Layer.ToUpper.StartsWith("PKTCUTOUT") Then
+            If Not IsNothing(polyFace) AndAlso polyFace.Layer.ToUpper.StartsWith("PKTCUTOUT") Then
 
                 'between pockets and below pockets create a cutout layer
                 If (numlp - 1 >= 1 And 1 + numlp <= totdrillinvolumewall.Count) Then
