@@ -237,11 +237,11 @@ Partial Public Class CabRec
 
                                         Dim RotAng As Double
                                         ' GetAngleTo gives an unsigned angle from 0 to PI. It is
-                                        ' negated only when the edge points into the first
-                                        ' quadrant, e.g. (0.6, 0.8) gives -53.13 degrees.
+                                        ' negated when the edge points below the X axis,
+                                        ' e.g. (0.6, -0.8) gives -53.13 degrees.
                                         RotAng = zv.GetAngleTo(xyVec)
 
-                                        If xyVec.Y > 0.0 And Abs(xyVec.Y) > 0.0001 And xyVec.X > 0.0 And Abs(xyVec.X) > 0.0001 Then
+                                        If xyVec.Y < 0.0 Then
                                             RotAng = -RotAng
                                         End If
 
@@ -344,6 +344,7 @@ Partial Public Class CabRec
                                         Norm = New Vector3d(0.0, 0.0, outwarddirection)
                                         ' A plane through the world origin facing the outward
                                         ' direction, used to flatten the end points.
+                                        plane.Dispose()
                                         plane = New Plane(New Point3d(0, 0, 0), Norm)
 
                                         'create  a new polyline under the desired bevel name and add it to the model space'
