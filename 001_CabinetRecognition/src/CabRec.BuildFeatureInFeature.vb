@@ -127,8 +127,7 @@ Partial Public Class CabRec
 
                     'collect the edge curves of the loop
                     Try
-                        ' If a BR exception occurs, the curves gathered so far are still
-                        ' converted.
+                        ' If a BR exception occurs, the loop is dropped.
                         For Each EdgeOfLoop In LoopOfIdx.Edges
                             Using EdgeOfLoop
                                 Using EdgeCurve As Curve3d = EdgeOfLoop.Curve
@@ -143,6 +142,12 @@ Partial Public Class CabRec
                             End Using
                         Next
                     Catch ex As BR.Exception
+                        FacePlane.Dispose()
+                        For Each EdgeCrv As Curve3d In CurveLst
+                            EdgeCrv.Dispose()
+                        Next
+                        CurveLst.Clear()
+                        Return Nothing
                     End Try
 
                     IsHoleLoop = LoopFeature.isHole
@@ -278,6 +283,7 @@ Partial Public Class CabRec
                     ' A depth that rounds to zero at Settings.Decs decimals after ConvertToMeasure
                     ' drops the feature. For example, 0.004 with two decimals formats as 0.00.
                     If CDbl(FormatNumber(SupportFunctions.ConvertToMeasure(cuttingDepth), Settings.Decs)) = 0 Then
+                        If keepFeature Then Profil.Dispose()
                         keepFeature = False
                     End If
 
@@ -519,6 +525,7 @@ Partial Public Class CabRec
                                     'make it a through hole
                                     Dim UsPos As Integer = Profil.Layer.IndexOf("_")
                                     UsPos = Profil.Layer.IndexOf("_", UsPos + 1)
+                                    If UsPos < 0 Then UsPos = Profil.Layer.IndexOf("_")
                                     LayName = Profil.Layer.Substring(0, UsPos)
                                     LayName &= "_Thru"
                                     If Not LT.Has(LayName) Then
