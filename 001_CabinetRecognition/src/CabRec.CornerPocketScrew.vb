@@ -101,6 +101,10 @@ Partial Public Class CabRec
             For Each brepFace In nBRep.Faces
                 Dim CylinderExists As Boolean = False
                 Dim LineSegmentFound As Boolean = False
+                CirCounter = 0
+                LineCounter = 0
+                PScrewLst.Clear()
+                pscrewLst1.Clear()
                 Using brepFace
                     Try
                         Dim BB As BoundBlock3d = brepFace.BoundBlock
@@ -260,16 +264,26 @@ Partial Public Class CabRec
                                     YDim = PScrew.YD
                                     Center = PScrew.Pt
 
+                                    Dim BestJ As Integer = 0
+                                    Dim BestDist As Double = Double.MaxValue
+                                    For k As Integer = 1 To pscrewLst1.Count
+                                        Dim CandScrew As PocketScrew = pscrewLst1(k)
+                                        If Math.Abs(TmpLen - CandScrew.Len) < MinElementsDistance And Math.Abs(XDim - CandScrew.XD) < MinElementsDistance And Math.Abs(YDim - CandScrew.YD) < MinElementsDistance AndAlso Center.DistanceTo(CandScrew.Pt) < BestDist Then
+                                            BestDist = Center.DistanceTo(CandScrew.Pt)
+                                            BestJ = k
+                                        End If
+                                    Next
+
                                     For j As Integer = 1 To pscrewLst1.Count
                                         PScrew = pscrewLst1(j)
                                         PolyLen = PScrew.Len
                                         XDim1 = PScrew.XD
                                         YDim1 = PScrew.YD
                                         Center1 = PScrew.Pt
-                                        ' Every arc is paired with every matching edge on length
-                                        ' and X/Y spans. With the example above, the bore runs
-                                        ' from (5,30) to (5,0).
-                                        If Math.Abs(TmpLen - PolyLen) < MinElementsDistance And Math.Abs(XDim - XDim1) < MinElementsDistance And Math.Abs(YDim - YDim1) < MinElementsDistance Then
+                                        ' Every arc is paired with the nearest edge matching on
+                                        ' length and X/Y spans. With the example above, the bore
+                                        ' runs from (5,30) to (5,0).
+                                        If j = BestJ And Math.Abs(TmpLen - PolyLen) < MinElementsDistance And Math.Abs(XDim - XDim1) < MinElementsDistance And Math.Abs(YDim - YDim1) < MinElementsDistance Then
                                             Dim AcceptableLen As Double = TmpLen
                                             Dim AcceptableThickness As Double = Math.Abs(maxPt.Z - minPt.Z)
                                             pline = New Polyline

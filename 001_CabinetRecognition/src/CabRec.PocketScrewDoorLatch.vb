@@ -41,6 +41,8 @@ Partial Public Class CabRec
             For Each FAC As BR.Face In BRP.Faces
                 Dim lineMatch As Boolean = False
                 Dim arcMatch As Boolean = False
+                ARCcount = 0
+                LINcount = 0
                 Using FACButt As BR.Face = FAC
                     Try
                         Dim pt1 As Point3d
@@ -138,9 +140,8 @@ Partial Public Class CabRec
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
                     End Try
 
-                    ' ARCcount and LINcount are never reset between faces, so this passes only
-                    ' while exactly one half-circle face has been seen and that face had three
-                    ' straight edges.
+                    ' ARCcount and LINcount are reset for each face, so this passes when this
+                    ' face has exactly one half-circle edge and three straight edges.
                     If ARCcount = 1 And LINcount = 3 And arcMatch And lineMatch Then
 
                         CYLfound = False
