@@ -405,9 +405,8 @@ CPSCont:
                                         Dim minPnt As Point3d
                                         Dim maxPnt As Point3d
                                         SupportFunctions.GetMinMaxOfLoop(firstLoop, minPnt, maxPnt)
-                                        ' The loop must reach the face's Z level, checked against
-                                        ' either end of the face's bound box.
-                                        If Math.Abs(maxPt.Z - maxPnt.Z) < GenTol Or Math.Abs(minPt.Z - maxPnt.Z) < GenTol Then
+                                        ' The loop must lie at the panel's top or bottom Z.
+                                        If Math.Abs(topZ - maxPnt.Z) < GenTol Or Math.Abs(botZ - maxPnt.Z) < GenTol Then
                                             ' The loop must have the edge count set in
                                             ' _StartPointAppearance. A flat face with the wrong
                                             ' count, or with more than one loop, ends the search

@@ -45,9 +45,9 @@ Partial Public Class CabRec
                                             GetMinMaxOfLoop(lp, pt, mxpt)
 
                                             ' Accepts the face only when its loop's highest
-                                            ' point lies on the face's own Z range.
-                                            If Math.Abs(pmax.Z - mxpt.Z) < 0.001 * Units _
-                                            Or Math.Abs(pmin.Z - mxpt.Z) < 0.001 * Units Then 'Label Direction face is at the top
+                                            ' point lies at the panel's top or bottom elevation.
+                                            If Math.Abs(topZ - mxpt.Z) < 0.001 * Units _
+                                            Or Math.Abs(botZ - mxpt.Z) < 0.001 * Units Then 'Label Direction face is at the top
 
                                                 If lp.Edges.Count = _LabelAppearance.SymElementCnt Then
 
