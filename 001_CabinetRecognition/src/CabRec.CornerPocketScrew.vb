@@ -225,9 +225,9 @@ Partial Public Class CabRec
                     ' SOLID FOUND WITH HOLE POCKETS DIMENSIONS
                     '========================================================
                     If CirCounter = 2 And LineCounter = 10 And CylinderExists And LineSegmentFound Then
-                        ' Besides the loop counts, a non-flat face lying strictly between the
-                        ' solid's bottom and top Z must have a cylindrical surface before the
-                        ' solid is accepted.
+                        ' Besides the loop counts, a non-flat face lying between the solid's
+                        ' bottom and top Z, within tolerance, must have a cylindrical surface
+                        ' before the solid is accepted.
                         FoundSolid = False
                         For Each witemface2 In nBRep.Faces
                             Using witemface2
@@ -235,7 +235,7 @@ Partial Public Class CabRec
                                 BBminPt = BB2.GetMinimumPoint()
                                 BBmaxPt = BB2.GetMaximumPoint()
 
-                                If Math.Abs(BBminPt.Z - BBmaxPt.Z) > MinElementsDistance And BBmaxPt.Z < maxPt.Z And BBminPt.Z > minPt.Z Then
+                                If Math.Abs(BBminPt.Z - BBmaxPt.Z) > MinElementsDistance And BBmaxPt.Z < maxPt.Z + MinElementsDistance And BBminPt.Z > minPt.Z - MinElementsDistance Then
                                     exb = witemface2.Surface.Clone
                                     Using exb
                                         If exb.IsCylinder Then

@@ -153,9 +153,9 @@ Partial Public Class CabRec
                                     ptn1 = .GetMinimumPoint
                                     ptn2 = .GetMaximumPoint
                                 End With
-                                ' Only faces with real height that lie strictly between the
-                                ' solid's top and bottom Z are tested as the cylindrical wall.
-                                If Math.Abs(ptn1.Z - ptn2.Z) > TOLERmin And ptn2.Z < maxPt.Z And ptn1.Z > minPt.Z Then
+                                ' Only faces with real height that lie between the solid's top
+                                ' and bottom Z, within tolerance, are tested as the cylindrical wall.
+                                If Math.Abs(ptn1.Z - ptn2.Z) > TOLERmin And ptn2.Z < maxPt.Z + TOLERmin And ptn1.Z > minPt.Z - TOLERmin Then
                                     Using ex3d As ExternalBoundedSurface = Bface.Surface.Clone()
                                         If ex3d.IsCylinder Then
                                             CYLinder = True
