@@ -122,6 +122,11 @@ Partial Public Class CabRec
                             End If
                         End If
                     Catch exbr As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                    Finally
+                        If Not IsNothing(boundblock) Then
+                            boundblock.Dispose()
+                            boundblock = Nothing
+                        End If
                     End Try
                 End Using
                 ' The counter advances outside the Try, so it stays equal to the face's position
@@ -178,6 +183,7 @@ Partial Public Class CabRec
                             End If
 
 
+                            If Not IsNothing(boundblock) Then boundblock.Dispose()
                             boundblock = fc.BoundBlock
                             z = boundblock.GetMaximumPoint.Z
                             bmin = boundblock.GetMinimumPoint.Z
@@ -370,6 +376,7 @@ Partial Public Class CabRec
                 brp = New Brep(solt)
                 Using brp
                     fc = brp.Faces(CInt(zcoll(1)))
+                    Using fc
                     boundblock = fc.BoundBlock
                     pt = boundblock.GetMinimumPoint
                     bmin = pt.Z
@@ -379,6 +386,7 @@ Partial Public Class CabRec
                         'Cylinder cutout below
                         Return False
                     End If
+                    End Using
 
                 End Using
             ElseIf Not (zcoll.Count = 0 And IsBeveledCutOut(solt, topZ, botZ)) Then
