@@ -85,11 +85,13 @@ Partial Public Class CabRec
         extendedPt2d = extendedPt3D_2.Convert2d(pln2)
         If Not SupportFunctions.IsPointInside(plProfile, New Point3d(extendedPt2d.X, extendedPt2d.Y, 0)) Then
           pline.RemoveVertexAt(pline.NumberOfVertices - 1)
+          pline.SetBulgeAt(pline.NumberOfVertices - 1, 0)
           pline.AddVertexAt(pline.NumberOfVertices, extendedPt2d, 0, 0, 0)
         End If
       End If
       ISExtended = True
     End If
+    If plProfile IsNot _CurrentProfileEnt Then plProfile.Dispose()
     Return ISExtended
   End Function
 
