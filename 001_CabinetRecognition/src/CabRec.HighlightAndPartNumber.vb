@@ -75,7 +75,8 @@ Partial Public Class CabRec
         DWG = Acad.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
         ' The document must be locked before the transaction below opens hatches and block
         ' references for write.
-        DWG.LockDocument(Acad.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As Acad.ApplicationServices.DocumentLock = DWG.LockDocument(Acad.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Try
         DB = DWG.Database
         ED = DWG.Editor
 
@@ -90,7 +91,7 @@ Partial Public Class CabRec
             ' other entry leaves PartName empty and PartNumber at 0.
             Option1 = ED.GetString(PSO).StringResult.ToUpper
             Select Case Option1
-                Case "N", "NAME"
+                Case "N", "NAME", ""
                     PSO = New Acad.EditorInput.PromptStringOptions("Enter Part Name: ")
                     PSO.AllowSpaces = False
                     ' Because spaces are not allowed, the name ends at the first space. It is
@@ -101,6 +102,7 @@ Partial Public Class CabRec
             End Select
 
             Trans = DB.TransactionManager.StartTransaction()
+            Try
             BT = Trans.GetObject(DB.BlockTableId, Acad.DatabaseServices.OpenMode.ForRead)
             BTR = BT(Autodesk.AutoCAD.DatabaseServices.BlockTableRecord.ModelSpace).GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite)
 
@@ -161,8 +163,8 @@ Partial Public Class CabRec
                     ResultsBuffer.Dispose()
                 End If
 
-                ' Or evaluates both sides, and a part matches on either the number or the name.
-                If OldPartNumber = CStr(PartNumber) Or DoorStyle.ToUpper = PartName Then
+                ' A part matches on the number or on the name, whichever option was chosen.
+                If ((Option1 = "U" OrElse Option1 = "NUMBER") AndAlso OldPartNumber = CStr(PartNumber)) OrElse ((Option1 = "N" OrElse Option1 = "NAME" OrElse Option1 = "") AndAlso DoorStyle.ToUpper = PartName) Then
                     'Highlight Object
                     LongHandle = Convert.ToInt64(Part.HBottomHatch, 16)
                     PartHandle = New Handle(LongHandle)
@@ -187,8 +189,13 @@ Partial Public Class CabRec
             ' The commit is reached only when the selection returned solids, matching the
             ' transaction started inside the same If.
             Trans.Commit()
+            Finally
             Trans.Dispose()
+            End Try
         End If
+        Finally
+        DocLock.Dispose()
+        End Try
 
     End Sub
 
@@ -273,7 +280,7 @@ Partial Public Class CabRec
 
         ' Get the current document and database
         DWG = Acad.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(Acad.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As Acad.ApplicationServices.DocumentLock = DWG.LockDocument(Acad.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         ' The transaction is started before the pick. It is committed at the end whether or not a
@@ -495,7 +502,7 @@ Partial Public Class CabRec
                         If PartObject.GetType().Name.ToUpper = "BLOCKREFERENCE" Then
                             Attributes = CType(PartObject, AutoCAD.DatabaseServices.BlockReference).AttributeCollection
                             For Each objTblId In Attributes
-                                Att = Trans.GetObject(objTblId, AutoCAD.DatabaseServices.OpenMode.ForWrite)
+                                Att = Trans.GetObject(objTblId, AutoCAD.DatabaseServices.OpenMode.ForRead)
                                 Att.UpgradeOpen()
                                 If ModifiedPartNumLoc = True Then
                                     ' ScrIndex is not reset for each block reference. Only the
@@ -537,6 +544,7 @@ Partial Public Class CabRec
         End If
         Trans.Commit()
         Trans.Dispose()
+        DocLock.Dispose()
 
     End Sub
 
