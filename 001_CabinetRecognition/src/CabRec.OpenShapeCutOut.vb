@@ -112,12 +112,15 @@ Partial Public Class CabRec
         ans = False : Touched = False : IsTouch = False : ending = False : Counter = 0
 
         Dim PlineCopy As Polyline = Nothing
+        Dim TmpPline As Polyline = Nothing
+        Dim plineColl As DBObjectCollection = Nothing
         ' ent must be a Polyline here; any other type throws before the Try and reaches the
         ' caller.
         Dim mPoly As Polyline = ent
 
         ' Near-zero length, or a closed shape with near-zero area, returns Nothing.
         If mPoly.Length < 0.001 Or (mPoly.Closed = True And mPoly.Area < 0.001) Then
+            If NeedToRemoveTmpPolyline Then tmpPoly.Dispose()
             Return Nothing
         End If
 
@@ -299,7 +302,6 @@ Partial Public Class CabRec
             Dim TmpPlineNew As Polyline = Nothing
             Dim TmpPlineJoin As Polyline = Nothing
             Dim tmpMidPoint As Point3d
-            Dim TmpPline As Polyline
             Dim dist As Double
 
             Dim tmpRes As New Collection
@@ -308,7 +310,7 @@ Partial Public Class CabRec
             CurvePoints = New Point3dCollection
             CurvePointsBulge = New DoubleCollection
 
-            Dim plineColl, tmpPcurve As DBObjectCollection
+            Dim tmpPcurve As DBObjectCollection
 
             For j = 0 To mPoly.NumberOfVertices - 1
                 tmpMidPoint = mPoly.GetPoint3dAt(j)
@@ -525,12 +527,12 @@ Partial Public Class CabRec
                             If TmpPlineNew.EndPoint.DistanceTo(TmpPlineJoin.StartPoint) < 0.001 Then
 
                                 SupportFunctions.PolylineJoin2D(TmpPlineNew, TmpPlineJoin)
-                                i = i + 1
+                                plineColl.RemoveAt(plineColl.Count - 1)
+                                TmpPlineJoin.Dispose()
 
                             End If
 
 
-                            TmpPlineJoin.Dispose()
                         End If
 
                         ' The side of the offset follows the curve direction fixed above and the
@@ -642,6 +644,17 @@ Partial Public Class CabRec
 
         Catch ex As System.Exception
             ent = Nothing
+            If Settings.CutOutExtension < 0 Then Settings.CutOutExtension = -Settings.CutOutExtension
+            If tmpPoly IsNot Nothing AndAlso Not tmpPoly.IsDisposed Then tmpPoly.Dispose()
+            If TmpPline IsNot Nothing AndAlso Not TmpPline.IsDisposed Then TmpPline.Dispose()
+            If PlineCopy IsNot Nothing AndAlso Not PlineCopy.IsDisposed Then PlineCopy.Dispose()
+            If plineColl IsNot Nothing Then
+                For Each obj As DBObject In plineColl
+                    If Not obj.IsDisposed Then obj.Dispose()
+                Next
+                plineColl.Clear()
+                plineColl.Dispose()
+            End If
         End Try
         Return ent
     End Function
