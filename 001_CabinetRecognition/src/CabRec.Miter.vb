@@ -176,23 +176,24 @@ Partial Public Class CabRec
 
                 'Check if here's a miter angle
                 If (Math.Abs(fInfo.Face1_Normal.Z) > 0.001 And Math.Abs(fInfo.Face1_Normal.Z) < 0.999) Then
-                    ' Acos gives 0 to 180 degrees, and anything over 90 is reduced by 90. Example:
-                    ' Z = 0.5 gives 60 degrees, while Z = -0.5 gives 120 and then 30. Near-flat
+                    ' Acos of |Z| gives 0 to 90 degrees, and its complement is the face's tilt
+                    ' from vertical. Example: Z = 0.5 or -0.5 gives 60 and then 30. Near-flat
                     ' and near-vertical normals skip this, leaving Angle at 0 and the width below
                     ' at 0.
-                    Angle = Math.Abs(Math.Acos(fInfo.Face1_Normal.Z))
+                    Angle = Math.Abs(Math.Acos(Math.Abs(fInfo.Face1_Normal.Z)))
                     If (Angle > (Math.PI / 2)) Then
                         Angle = Angle - (Math.PI / 2)
                     End If
+                    Angle = (Math.PI / 2) - Angle
                     Angle = Angle * (180 / Math.PI)
                 End If
 
                 Dim taperInfo As New TaperData()
 
                 If lineDir = 1 Then
-                    taperInfo.depth = Math.Abs(maxPt1.Z - fInfo.BottomEdge_Pt1.Z)
+                    taperInfo.depth = Math.Abs(maxPt.Z - fInfo.BottomEdge_Pt1.Z)
                 Else
-                    taperInfo.depth = Math.Abs(minPt1.Z - fInfo.BottomEdge_Pt1.Z)
+                    taperInfo.depth = Math.Abs(minPt.Z - fInfo.BottomEdge_Pt1.Z)
                 End If
 
                 taperInfo.elev = loopElev
@@ -434,7 +435,10 @@ Partial Public Class CabRec
                                                                 ' miterLines, which is also the matching position in
                                                                 ' lineNorms.
                                                                 taperCnt += 1
-                                                                If eachEdgeFace.Equals(br.Faces(tpIdx)) Then 'Most relevant face
+                                                                Dim tpFace As BRP.Face = br.Faces(tpIdx)
+                                                                Dim tpMatch As Boolean = eachEdgeFace.Equals(tpFace)
+                                                                tpFace.Dispose()
+                                                                If tpMatch Then 'Most relevant face
                                                                     Dim taperInfo As New TaperData
                                                                     taperInfo.pln = startPlane.Clone
                                                                     taperInfo.elev = loopElev
