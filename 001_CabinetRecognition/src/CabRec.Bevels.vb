@@ -142,6 +142,9 @@ Partial Public Class CabRec
             For Each face In br.Faces
                 fcnt = fcnt + 1
                 Using face
+                    If Not IsNothing(box) Then
+                        box.Dispose()
+                    End If
                     box = face.BoundBlock
                     lowpt = box.GetMinimumPoint()
                     highpt = box.GetMaximumPoint()
@@ -410,8 +413,7 @@ Partial Public Class CabRec
                                                                 If bevelFace.Equals(br.Faces(fcnt)) Then
                                                                     bevtest = New TaperData
                                                                     ' Each segment keeps its own copy of the plane. pln
-                                                                    ' is replaced in the side-face search and disposed
-                                                                    ' after the loops.
+                                                                    ' is disposed after the loops.
                                                                     bevtest.pln = pln.Clone
                                                                     bevtest.elev = elev
                                                                     norm = cim_bg_bevFaceNormCol.Item(fin)
@@ -627,14 +629,15 @@ Partial Public Class CabRec
                                                                                 End If
 
                                                                                 If norm.Equals(vecToFace) Then
-                                                                                    pln = New Plane(f.Loops(0).Vertices(0).Point, norm)
+                                                                                    Dim sidePln As New Plane(f.Loops(0).Vertices(0).Point, norm)
                                                                                     vecTocalcPt = f.Loops(0).Vertices(0).Point.GetVectorTo(orig1)
-                                                                                    If pln.DistanceTo(orig1) > Math.Abs(newext) Then
-                                                                                        newext = pln.DistanceTo(orig1)
+                                                                                    If sidePln.DistanceTo(orig1) > Math.Abs(newext) Then
+                                                                                        newext = sidePln.DistanceTo(orig1)
                                                                                         If vecTocalcPt.X < 0 Or vecTocalcPt.Y < 0 Then
                                                                                             newext = -newext
                                                                                         End If
                                                                                     End If
+                                                                                    sidePln.Dispose()
                                                                                 End If
                                                                             Next
                                                                             ' Used only when the side distance exceeds the
@@ -774,8 +777,8 @@ Partial Public Class CabRec
         End Using
 
         ' Merges single-segment chains into longer chains whose ends touch within 0.001. Merged
-        ' segments are always appended at the end, and their angle, depth and width are not
-        ' compared.
+        ' segments are appended at the end, or placed first when they lead into the chain, and
+        ' their angle, depth and width are not compared.
         joinDone = False
         fcnt2 = 0
         If masterBevelCol.Count > 1 Then
@@ -802,7 +805,7 @@ Partial Public Class CabRec
                                         ElseIf masterBevelCol.Item(jj)(1).pt2.DistanceTo(bevtest1.pt1) < 0.001 Then
                                             bevCol = New VB.Collection
                                             bevCol = masterBevelCol.Item(bl)
-                                            bevCol.Add(masterBevelCol.Item(jj)(1), , , bevCol.Count)
+                                            bevCol.Add(masterBevelCol.Item(jj)(1), , 1)
                                             removeIdx = jj
                                             dup = True
                                             Exit For
@@ -968,6 +971,7 @@ Partial Public Class CabRec
                             MakePlineInCCWDir(pline, tempCenter)
                         End If
                     End If
+                    drawnSolid.Dispose()
                 End If
             End If
 
@@ -999,6 +1003,9 @@ Partial Public Class CabRec
                     If offsetCurves.Count > 0 Then
                         pline.Dispose()
                         pline = CType(offsetCurves.Item(0).Clone, Polyline)
+                        For Each offObj As DBObject In offsetCurves
+                            offObj.Dispose()
+                        Next
                     End If
                 End If
             End If
