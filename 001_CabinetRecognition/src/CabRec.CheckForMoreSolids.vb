@@ -27,11 +27,13 @@ Partial Public Class CabRec
                 sopts.CheckSweepCurve(srftSlice, False)
 
                 ' The vector points down the Z axis, so the surface hangs below the polyline.
-                esurf.CreateExtrudedSurface(srftSlice, New Vector3d(0, 0, -1), sopts)
+                srftSlice.Elevation = topZ
+                esurf.CreateExtrudedSurface(srftSlice, New Vector3d(0, 0, botZ - topZ), sopts)
                 ' Appended to model space before the transaction registers it as new.
                 BTR.AppendEntity(esurf)
                 Trans.AddNewlyCreatedDBObject(esurf, True)
             End If
+            srftSlice.Dispose()
 
         End If
 
