@@ -64,9 +64,11 @@ Partial Public Class CabRec
             End If
 
         Catch ex As Exception
+            solt.Dispose()
             Return False
         End Try
 
+        solt.Dispose()
         Return False
     End Function
     ''' <summary>
@@ -107,9 +109,11 @@ Partial Public Class CabRec
             End If
 
         Catch ex As Exception
+            solt.Dispose()
             Return False
         End Try
 
+        solt.Dispose()
         Return False
     End Function
 
@@ -130,6 +134,7 @@ Partial Public Class CabRec
             Dim fPath As New FullSubentityPath
             Dim ss(0) As SubentityId
             Dim passed As Boolean = False
+            Dim removeIds As New List(Of SubentityId)
             Dim ext As Autodesk.AutoCAD.DatabaseServices.Extents3d
             ext = sol.GeometricExtents
             Dim ids(0) As ObjectId
@@ -157,17 +162,11 @@ Partial Public Class CabRec
                         End Using
 
                         For Each current In Normals
-                            ' Only the Value of each pair is compared. A face is removed once for
-                            ' every matching entry, and a failed removal is ignored.
+                            ' Only the Value of each pair is compared. A matching face is removed
+                            ' once, after every face has been read, and a failed removal is ignored.
                             If current.Value.Equals(normal) Then
-                                Try
-                                    ss(0) = brepFace.SubentityPath.SubentId
-                                    sol.RemoveFaces(ss)
-                                    passed = True
-                                Catch ex As Exception
-                                End Try
-
-
+                                removeIds.Add(brepFace.SubentityPath.SubentId)
+                                Exit For
                             End If
                         Next
 
@@ -176,6 +175,13 @@ Partial Public Class CabRec
                 Next
             End Using
             bn.Dispose()
+            If removeIds.Count > 0 Then
+                Try
+                    sol.RemoveFaces(removeIds.ToArray())
+                    passed = True
+                Catch ex As Exception
+                End Try
+            End If
 
             ' Returns True when at least one face was removed. An error in the outer block falls
             ' through to the end, so the function then returns False.
@@ -209,7 +215,7 @@ Partial Public Class CabRec
                 If Abs(val.X - val1.X) < 0.01 Then
                     src = 2
                     valcnt += 1
-                ElseIf Abs(val.X) - Abs(val1.X) < 0.01 Then
+                ElseIf Abs(Abs(val.X) - Abs(val1.X)) < 0.01 Then
                     src = 1
                     cnt += 1
                 End If
@@ -217,7 +223,7 @@ Partial Public Class CabRec
                 If Abs(val.Y - val1.Y) < 0.01 Then
                     src += 2
                     valcnt += 1
-                ElseIf Abs(val.Y) - Abs(val1.Y) < 0.01 Then
+                ElseIf Abs(Abs(val.Y) - Abs(val1.Y)) < 0.01 Then
                     src += 1
                     cnt += 1
                 End If
@@ -225,7 +231,7 @@ Partial Public Class CabRec
                 If Abs(val.Z - val1.Z) < 0.01 Then
                     src += 2
                     valcnt += 1
-                ElseIf Abs(val.Z) - Abs(val1.Z) < 0.01 Then
+                ElseIf Abs(Abs(val.Z) - Abs(val1.Z)) < 0.01 Then
                     src += 1
                     cnt += 1
                 End If
@@ -279,9 +285,9 @@ Partial Public Class CabRec
         Dim c1, c2 As Point2d
         Dim slotwidth As Double = 999999999
         Dim sw As Double
-        ' The loop stops at NumberOfVertices - 2, so the closing segment of a closed polyline is
-        ' not counted.
-        For i = 0 To pl.NumberOfVertices - 2
+        ' The loop runs to NumberOfVertices - 1 for a closed polyline, so its closing segment is
+        ' counted too.
+        For i = 0 To If(pl.Closed, pl.NumberOfVertices - 1, pl.NumberOfVertices - 2)
             bul = pl.GetBulgeAt(i)
             ' A bulge of plus or minus 1 is a half circle, and its chord is the slot width.
             ' Example: a half circle from (0,0) to (10,0) gives a width of 10 and a centre of
