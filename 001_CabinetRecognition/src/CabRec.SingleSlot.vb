@@ -66,6 +66,7 @@ Partial Public Class CabRec
 
                     Try
                         Using fc
+                            If Not IsNothing(BoundBlock) Then BoundBlock.Dispose()
                             BoundBlock = fc.BoundBlock
                             minpoint = BoundBlock.GetMinimumPoint
                             maxpoint = BoundBlock.GetMaximumPoint
@@ -211,6 +212,7 @@ Partial Public Class CabRec
                     dCircleRadius = 0
                     fc = obr.Faces(maxFace)
 
+                    If Not IsNothing(BoundBlock) Then BoundBlock.Dispose()
                     BoundBlock = fc.BoundBlock
                     minpoint = BoundBlock.GetMinimumPoint
                     maxpoint = BoundBlock.GetMaximumPoint
@@ -298,6 +300,7 @@ Partial Public Class CabRec
                     dCircleRadius = 0
                     fc = obr.Faces(maxFace)
 
+                    If Not IsNothing(BoundBlock) Then BoundBlock.Dispose()
                     BoundBlock = fc.BoundBlock
                     minpoint = BoundBlock.GetMinimumPoint
                     maxpoint = BoundBlock.GetMaximumPoint
@@ -602,6 +605,7 @@ LINE0:
                         Using fc
 
                             Try
+                                If Not IsNothing(BoundBlock) Then BoundBlock.Dispose()
                                 BoundBlock = fc.BoundBlock
                                 minpoint = BoundBlock.GetMinimumPoint
                                 maxpoint = BoundBlock.GetMaximumPoint
@@ -747,6 +751,7 @@ pl2:
                         dCircleRadius = 0
                         fc = obr.Faces(maxFace)
 
+                        If Not IsNothing(BoundBlock) Then BoundBlock.Dispose()
                         BoundBlock = fc.BoundBlock
                         minpoint = BoundBlock.GetMinimumPoint
                         maxpoint = BoundBlock.GetMaximumPoint
@@ -795,6 +800,7 @@ pl2:
 
                         fc = obr.Faces(maxFace)
 
+                        If Not IsNothing(BoundBlock) Then BoundBlock.Dispose()
                         BoundBlock = fc.BoundBlock
                         minpoint = BoundBlock.GetMinimumPoint
                         maxpoint = BoundBlock.GetMaximumPoint
