@@ -126,7 +126,7 @@ Partial Public Class CabRec
                 Dim sourceDb As Database = DWG.Database
                 Dim xlateAp As New IdMapping
                 sourceDb.WblockCloneObjects(colID, sourceDb.BlockTableId, xlateAp, DuplicateRecordCloning.Ignore, False)
-                sourceDb.Dispose()
+                xlateAp.Dispose()
                 blkName = scaledBlkName
 
             Else
@@ -300,7 +300,7 @@ Partial Public Class CabRec
             ' fillLayerName is set only inside the loop. When PathsNum is 0, pts stays empty and no fill path
             ' is added.
             fillLayerName = "501_450_TLTL_" & CStr(LayerColor - 1) & _HMIFeatureSuffix
-            offsetmp = -0.2 * x
+            offsetmp = -0.2 * x * Units
             colPl = pl.GetOffsetCurves(offsetmp)
             If colPl.Count > 0 Then
                 plmp = CType(colPl(0), Polyline)
