@@ -163,7 +163,7 @@ Partial Public Class CabRec
 
             'get offset edge
 
-            maxDepth = -0.25 * i
+            maxDepth = -0.25 * Units * i
 
             Dim offsetCurves As Autodesk.AutoCAD.DatabaseServices.DBObjectCollection
 
