@@ -25,7 +25,7 @@ Partial Public Class CabRec
         filterValues(0) = New Autodesk.AutoCAD.DatabaseServices.TypedValue(0, "3DSOLID")
         ' Code 0 limits the selection to 3DSOLID entities, and code 330 (owner) limits it to the
         ' current space.
-        filterValues(1) = New Autodesk.AutoCAD.DatabaseServices.TypedValue(330, DB.CurrentSpaceId)
+        filterValues(1) = New Autodesk.AutoCAD.DatabaseServices.TypedValue(330, Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database.CurrentSpaceId)
         Dim filter As New Autodesk.AutoCAD.EditorInput.SelectionFilter(filterValues)
         Dim promptOptions As Autodesk.AutoCAD.EditorInput.PromptStringOptions = Nothing
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument

@@ -43,7 +43,7 @@ Partial Public Class CabRec
         Types(0) = New Acad.DatabaseServices.TypedValue(Acad.DatabaseServices.DxfCode.Start, "3DSOLID")
         ' SoftPointerId matches the owning space, which limits the selection to solids in the
         ' current space.
-        Types(1) = New Acad.DatabaseServices.TypedValue(Acad.DatabaseServices.DxfCode.SoftPointerId, Me.DB.CurrentSpaceId)
+        Types(1) = New Acad.DatabaseServices.TypedValue(Acad.DatabaseServices.DxfCode.SoftPointerId, Acad.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database.CurrentSpaceId)
         Dim Filter As New Acad.EditorInput.SelectionFilter(Types)
         Dim PSO As Acad.EditorInput.PromptStringOptions = Nothing
         Dim PartName As String = ""

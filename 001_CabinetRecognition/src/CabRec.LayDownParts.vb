@@ -30,7 +30,7 @@ Partial Public Class CabRec
         Dim SelectedObject As SelectedObject
         Dim Tvs(1) As TypedValue
         Tvs(0) = New TypedValue(0, "3DSOLID")
-        Tvs(1) = New TypedValue(330, DB.CurrentSpaceId)
+        Tvs(1) = New TypedValue(330, AcadApp.DocumentManager.MdiActiveDocument.Database.CurrentSpaceId)
         Dim Sf As New SelectionFilter(Tvs)
         Dim I As Integer
         Dim K As Integer

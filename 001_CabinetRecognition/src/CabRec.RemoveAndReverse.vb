@@ -47,7 +47,7 @@ Partial Public Class CabRec
         Dim selObj As SelectedObject
         Dim filterValues(1) As TypedValue
         filterValues(0) = New TypedValue(0, "3DSOLID")
-        filterValues(1) = New TypedValue(330, DB.CurrentSpaceId)
+        filterValues(1) = New TypedValue(330, AcApp.DocumentManager.MdiActiveDocument.Database.CurrentSpaceId)
         Dim selFilter As New SelectionFilter(filterValues)
         Dim idx, asmIdx As Integer
         Dim part As CabPart = Nothing
@@ -275,7 +275,7 @@ Partial Public Class CabRec
         Dim selObj As SelectedObject
         Dim filterValues(1) As TypedValue
         filterValues(0) = New TypedValue(0, "3DSOLID")
-        filterValues(1) = New TypedValue(330, DB.CurrentSpaceId)
+        filterValues(1) = New TypedValue(330, AcApp.DocumentManager.MdiActiveDocument.Database.CurrentSpaceId)
         Dim selFilter As New SelectionFilter(filterValues)
         Dim idx As Integer
         Dim selPart, otherPart As CabPart
