@@ -113,7 +113,7 @@ Partial Public Class CabRec
             ' "-" binds tighter than "&", so this yields the "_6" layer. layName is only read at
             ' the pocket path when at least one pass was collected.
             layName = "501_450_TLTL_" & cnntrmax - 1 & _HMIFeatureSuffix
-            divlen = -0.25 * j
+            divlen = -0.25 * Units * j
 
             Dim objs = Polyline.GetOffsetCurves(divlen)
             If objs.Count > 0 Then
@@ -363,7 +363,7 @@ Partial Public Class CabRec
 
         For j = 1 To CNTr
             layName = "501_450_TLTL_" & "6" & _HMIFeatureSuffix
-            longsize = -0.25 * j
+            longsize = -0.25 * Units * j
 
             Dim objs = Polyline.GetOffsetCurves(longsize)
 
@@ -414,6 +414,7 @@ Partial Public Class CabRec
 
         Dim vp0, vpl, vr, vm As Point2d
         ' Extends the pocket path by 0.3 opposite the start-to-p0 direction.
+        If coords2d.Count > 0 Then
         vpl = New Point2d(PL.EndPoint.X + v2d.X, PL.EndPoint.Y + v2d.Y)
 
         PL.AddVertexAt(PL.NumberOfVertices, vpl, 0, 0, 0)
@@ -422,6 +423,7 @@ Partial Public Class CabRec
 
         PL.Thickness = -anc
         AddHMIToolPath(PL, layName, BTR2, newDB, newBTR, newLT)
+        End If
 
 
         v3d = newPoly0.StartPoint.GetVectorTo(p0)
