@@ -20,7 +20,7 @@ Partial Public Class CabRec
         ' A name that starts with an underscore is rejected.
         If s(0) = "" Then Return False
         If s(0).ToUpper.Contains("BOTTOM") Then
-            newlayer = "BACK" & s(0).Replace("BOTTOM", "")
+            newlayer = "BACK" & Replace(s(0), "BOTTOM", "", 1, -1, CompareMethod.Text)
         Else
             newlayer = s(0)
         End If
@@ -91,7 +91,7 @@ Partial Public Class CabRec
                         LayerName = s(0)
                 End Select
             Case "HOLE"
-                LayerName = s(0) & "_" & s(1)
+                If s.Count > 1 Then LayerName = s(0) & "_" & s(1)
             Case Else
                 ' CABMATERIAL layers keep their full name.
                 If Not LayerName.ToUpper.Contains("CABMATERIAL") Then LayerName = s(0)
@@ -167,14 +167,15 @@ Partial Public Class CabRec
         Dim closestPt As Point3d
         Dim rotAngle As Double
         ' 0.5 is used when the value name is missing under the key.
-        Dim BDtextHeight As Double = CDbl(Microsoft.Win32.Registry.GetValue(
-            "HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "BDTextHeight", 0.5))
+        Dim BDtextHeight As Double = CDbl(If(Microsoft.Win32.Registry.GetValue(
+            "HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "BDTextHeight", 0.5), 0.5))
         Dim dbtext As New DBText
         Dim midPt As Point3d
         Select Case ent.GetType.Name.ToUpper
             Case "LINE"
 
                 Line2D = ent
+                If Line2D.XData IsNot Nothing Then
                 For Each t As TypedValue In Line2D.XData
                     ' 12 and 11 are the lengths of the "BEND_RADIUS:" and "BEND_ANGLE:" prefixes,
                     ' so only the number is parsed.
@@ -189,6 +190,7 @@ Partial Public Class CabRec
                     End If
 
                 Next
+                End If
 
                 ' A label is made only when both the radius and the angle were found.
                 If BDesc <> "" And Adesc <> "" Then
@@ -311,6 +313,8 @@ Partial Public Class CabRec
                     End If
                 End If
         End Select
+        ln.Dispose()
+        If dbtext.ObjectId.IsNull Then dbtext.Dispose()
     End Sub
 #End Region
 #End Region
