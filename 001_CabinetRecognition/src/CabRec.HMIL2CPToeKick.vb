@@ -130,7 +130,7 @@ Partial Public Class CabRec
         If Abs(Abs(TotalToolsArraySize) - 0.25) < 0.001 * Units Or Abs(TotalToolsArraySize) < 0.25 Then
             NumberOfToolPaths = 0
         Else
-            NumberOfToolPaths = CInt(Fix(BBoxWidth / (ToolSeparation * Units)))
+            NumberOfToolPaths = CInt(Fix(BBoxWidth / ToolSeparation))
 
             ' Caps the pass count at MaxNumToolPaths - 1, which is 7.
             If NumberOfToolPaths > MaxNumToolPaths - 1 Then NumberOfToolPaths = MaxNumToolPaths - 1
@@ -392,6 +392,7 @@ Partial Public Class CabRec
         InteriorPl.AddVertexAt(InteriorPl.NumberOfVertices, StartPt2d, 0, 0, 0)
 
         InteriorPl.ReverseCurve()
+        InteriorPl.Thickness = -ThickZ 'this is hmi2cp
 
         AddHMIToolPath(InteriorPl, CurrentPlName, BTR2, newDB, newBTR, newLT)
 

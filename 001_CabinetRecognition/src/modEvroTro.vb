@@ -2028,7 +2028,7 @@ Module modEvroTro
         If Abs(Abs(minw) - 0.25) < 0.001 * Settings.Units Or Abs(minw) < 0.25 Then
             iteration = 0
         Else
-            iteration = CInt(Fix(wVal / (radius * Settings.Units)))
+            iteration = CInt(Fix(wVal / radius))
             If iteration > (Rds - 1) Then
                 iteration = Rds - 1
             End If
@@ -2239,6 +2239,7 @@ Module modEvroTro
         newpoint = New Point2d(newpoint.X + p.X, newpoint.Y + p.Y)
         Pline3.AddVertexAt(Pline3.NumberOfVertices, newpoint, 0, 0, 0)
         Pline3.ReverseCurve()
+        Pline3.Thickness = -zT
         AddZALVEBEXToolPath(Pline3, LayerName, BTR2, newDB, newBTR, newLT)
 
 
