@@ -151,7 +151,7 @@ Partial Public Class CabRec
         If System.Math.Abs(System.Math.Abs(ToolSize_Int_Padded) - 0.25) < (0.001 * Units) Or System.Math.Abs(ToolSize_Int_Padded) < 0.25 Then
             NumberOfPasses = 0
         Else
-            NumberOfPasses = CInt(Math.Truncate(MinDist / (ToolSize_Int * Units)))
+            NumberOfPasses = CInt(Math.Truncate(MinDist / ToolSize_Int))
 
             If NumberOfPasses > (NumTools - 1) Then NumberOfPasses = (NumTools - 1)
         End If
@@ -441,7 +441,7 @@ Partial Public Class CabRec
                 End If
 
                 If ExternalLayer = True Then
-                    TK_EndPoint = MainPath.GetPointAtDist(Line1.Length)
+                    TK_EndPoint = TK_MainPath_2.GetPointAtDist(Line2.Length)
                 End If
                 'Add Padding to last edge length
                 TK_SubPolyLen = TK_SubPolyLen + ToeKickOffsetinDistance
@@ -467,7 +467,7 @@ Partial Public Class CabRec
                 End If
 
                 If ExternalLayer = True Then
-                    TK_EndPoint = MainPath.GetPointAtDist(Line1.Length)
+                    TK_EndPoint = TK_MainPath_2.GetPointAtDist(Line2.Length)
                 End If
 
                 'Add Padding to last edge length
@@ -512,6 +512,8 @@ Partial Public Class CabRec
         ToeKickPath.AddVertexAt(ToeKickPath.NumberOfVertices, TK_LinePt2, 0, 0, 0)
 
         ToeKickPath.ReverseCurve()
+
+        ToeKickPath.Thickness = -PPH
 
         AddHMIToolPath(ToeKickPath, layername, BTR2, newDB, newBTR, newLT)
 

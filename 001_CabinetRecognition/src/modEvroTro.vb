@@ -2342,7 +2342,7 @@ Module modEvroTro
         If Abs(Abs(minw) - 0.25) < 0.001 * Settings.Units Or Abs(minw) < 0.25 Then
             iteration = 0
         Else
-            iteration = CInt(Fix(wVal / (radius * Settings.Units)))
+            iteration = CInt(Fix(wVal / radius))
             If iteration > (Rds - 1) Then
                 iteration = Rds - 1
             End If
@@ -2524,7 +2524,7 @@ Module modEvroTro
                     offset = xdelta
                 End If
                 If isNarrow Then
-                    p2 = retPline.GetPointAtDist(lsegStart.Length)
+                    p2 = Pline2.GetPointAtDist(lsegEnd.Length)
                 End If
                 offset = offset + slotoffset
             End If
@@ -2545,7 +2545,7 @@ Module modEvroTro
                     offset = xdelta
                 End If
                 If isNarrow Then
-                    p2 = retPline.GetPointAtDist(lsegStart.Length)
+                    p2 = Pline2.GetPointAtDist(lsegEnd.Length)
                 End If
                 offset = offset + slotoffset
             End If
@@ -2574,6 +2574,7 @@ Module modEvroTro
         newpoint = New Point2d(newpoint.X + p.X, newpoint.Y + p.Y)
         Pline3.AddVertexAt(Pline3.NumberOfVertices, newpoint, 0, 0, 0)
         Pline3.ReverseCurve()
+        Pline3.Thickness = -zT
         AddZALVEBEXToolPath(Pline3, LayerName, BTR2, newDB, newBTR, newLT)
     End Sub
 End Module
