@@ -621,7 +621,7 @@ Partial Public Class CabRec
                                       PocketLine = "Hole" & CutPlaneLayerName & "_" & FormatNumber(SupportFunctions.ConvertToMeasure(cbDiameter), Settings.Decs, , , TriState.False) & "_Thru"
                                     End If
                                   ElseIf cbDiameter > Settings.MaxDrillDiameter Then
-                                    PocketLine = "PktCutOut" & CutPlaneLayerName & "_" & FormatNumber(SupportFunctions.ConvertToMeasure(drillDiameter), Settings.Decs, , , TriState.False) & "_" &
+                                    PocketLine = "PktCutOut" & CutPlaneLayerName & "_" & FormatNumber(SupportFunctions.ConvertToMeasure(cbDiameter), Settings.Decs, , , TriState.False) & "_" &
                                                 FormatNumber(SupportFunctions.ConvertToMeasure(cbDepth), Settings.Decs)
                                   Else
                                     PocketLine = "Hole" & CutPlaneLayerName & "_" & FormatNumber(SupportFunctions.ConvertToMeasure(cbDiameter), Settings.Decs, , , TriState.False) & "_" &
