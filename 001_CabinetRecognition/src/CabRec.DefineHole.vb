@@ -154,8 +154,9 @@ Partial Public Class CabRec
                                                     cls = True
                                                     'Check if bound arcs are lines, i.e. other curve is degree = 1
                                                     For Each ed As Br.Edge In lp2.Edges
-                                                        spln = ed.GetCurveAsNurb()
-                                                        dgn = spln.Degree
+                                                        Using crv As NurbCurve3d = ed.GetCurveAsNurb()
+                                                            dgn = crv.Degree
+                                                        End Using
                                                         If dgn = 1 Then
                                                             cls = False
                                                             Exit For
