@@ -186,10 +186,11 @@ Partial Public Class CabRec
                                                                                         doubleCol.Add(CDbl(knot))
                                                                                     Next
                                                                                 End Using
-                                                                                ' The spline is rebuilt from the edge's control
-                                                                                ' points and degree so that it can be turned into a
-                                                                                ' polyline and measured.
-                                                                                spl = New Spline(nurbData1.ControlPoints, nurbData1.Degree, 0.001)
+                                                                                ' The spline is rebuilt from the edge's degree,
+                                                                                ' control points, knots and weights so that it can be
+                                                                                ' turned into a polyline and measured.
+                                                                                spl = New Spline(nurbData1.Degree, nurbData1.Rational, curveAsNurb.IsClosed(), nurbData1.Periodic, nurbData1.ControlPoints, doubleCol, nurbData1.Weights, 0.0, 0.0)
+                                                                                Using spl
                                                                                 Dim Poly3d As Polyline3d = Nothing
                                                                                 ' If the conversion throws, or its result is not a
                                                                                 ' Polyline3d, Poly3d stays Nothing and the edge
@@ -198,10 +199,12 @@ Partial Public Class CabRec
                                                                                     Poly3d = Nothing
                                                                                     Dim TempPoly As Curve = spl.ToPolylineWithPrecision(0)
                                                                                     TempPoly.ColorIndex = 2
-                                                                                    Poly3d = TempPoly
+                                                                                    Poly3d = TryCast(TempPoly, Polyline3d)
+                                                                                    If Poly3d Is Nothing Then TempPoly.Dispose()
                                                                                 Catch ex As Exception
 
                                                                                 End Try
+                                                                                Using Poly3d
                                                                                 If Poly3d IsNot Nothing Then
                                                                                     Dim StartPt As Point3d = Poly3d.StartPoint
                                                                                     Dim MidPt As Point3d = Poly3d.GetPointAtDist(Poly3d.Length / 2)
@@ -261,6 +264,8 @@ Partial Public Class CabRec
                                                                                 Else
                                                                                     found = False
                                                                                 End If
+                                                                                End Using
+                                                                                End Using
                                                                             Else
                                                                                 found = False
                                                                             End If
