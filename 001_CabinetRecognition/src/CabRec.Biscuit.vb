@@ -201,7 +201,7 @@ Partial Public Class CabRec
                             ' This is the depth written into the layer name. When both Z values
                             ' have the same sign it equals SlotDepth; for example topZ 19 and botZ
                             ' 12 give 7.
-                            LayerDepth = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                            LayerDepth = Math.Abs(topZ - botZ)
 
                             testpt = New Point3d(testpt.X, testpt.Y, topZ)
                             Dim NormVector As New Geometry.Vector3d(0, 0, 1)
@@ -306,6 +306,7 @@ Partial Public Class CabRec
 
         End Using
 
+        solid3.Dispose()
 
     End Sub
 
