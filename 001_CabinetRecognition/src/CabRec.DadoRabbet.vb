@@ -150,13 +150,13 @@ Partial Public Class CabRec
 									If Math.Abs(faceNorm.Z) > 0.001 And Math.Abs(faceNorm.Z) < 0.999 Then
 										' Angle of the face normal from the Z axis, folded into 0
 										' to 90 degrees. Normal Z = 0.5 gives 60 degrees, and Z =
-										' -0.5 gives 120, which folds to 30. Faces within 0.001 of
+										' -0.5 gives 120, which folds to 60. Faces within 0.001 of
 										' horizontal or vertical are skipped above. anglechk keeps
 										' the value of the last slanted face and is reused in the
 										' dovetail layer names.
 										anglechk = Math.Abs(Math.Acos(faceNorm.Z))
 										If anglechk > 1.5707963267948966 Then
-											anglechk -= 1.5707963267948966
+											anglechk = 3.141592653589793 - anglechk
 										End If
 										anglechk *= 57.29577951308232
 										' A slant of 10 to 80 degrees counts as a dovetail wall
@@ -373,6 +373,7 @@ Partial Public Class CabRec
 											If eeSt And IsDadoEnd(gEdge, plmidptX, tlerc, usedEdges, lp.Edges.Count, twofacetopbot) Then
 												j2 = 0
 												TwoEdgOnProf = False
+												lpDone = False
 												Do While j2 <= lp.Edges.Count - 1
 													If Not j2 = tlerc Then
 														If Not usedEdges.Contains(CStr(j2)) Then
@@ -905,6 +906,7 @@ Partial Public Class CabRec
 																			EdgeComp = False
 																			completed = False
 																			lpDone = True
+																			LargePline.Dispose()
 																		End If
 																		' Both edges are marked used so neither can be
 																		' paired again. Setting j2 past the count ends the
