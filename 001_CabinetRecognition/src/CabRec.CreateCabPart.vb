@@ -496,7 +496,7 @@ Partial Public Class CabRec
                 'open the Layer Table for write
                 LT = Trans.GetObject(Db.LayerTableId, OpenMode.ForWrite)
                 ltr.Name = CABMatLayerName
-                ltr.Color = Autodesk.AutoCAD.Colors.Color.FromColorIndex(Autodesk.AutoCAD.Colors.ColorMethod.ByLayer, 7)
+                ltr.Color = Autodesk.AutoCAD.Colors.Color.FromColorIndex(Autodesk.AutoCAD.Colors.ColorMethod.ByAci, 7)
                 ltr.IsOff = False
                 LT.Add(ltr)
                 ' add it to the Layer Table

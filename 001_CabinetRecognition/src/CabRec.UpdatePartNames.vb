@@ -273,7 +273,7 @@ Partial Public Class CabRec
                             Dim NewLTR As New LayerTableRecord
                             LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
                             NewLTR.Name = MatLayerString
-                            NewLTR.Color = Color.FromColorIndex(ColorMethod.ByLayer, 7)
+                            NewLTR.Color = Color.FromColorIndex(ColorMethod.ByAci, 7)
                             NewLTR.IsOff = False
                             LT.Add(NewLTR)
                             Trans.AddNewlyCreatedDBObject(NewLTR, True)
@@ -355,7 +355,7 @@ Partial Public Class CabRec
                                     Dim NewLTR As New LayerTableRecord
                                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
                                     NewLTR.Name = MatLayerString
-                                    NewLTR.Color = Color.FromColorIndex(ColorMethod.ByLayer, 7)
+                                    NewLTR.Color = Color.FromColorIndex(ColorMethod.ByAci, 7)
                                     NewLTR.IsOff = False
                                     LT.Add(NewLTR)
                                     Trans.AddNewlyCreatedDBObject(NewLTR, True)

@@ -144,7 +144,7 @@ Partial Public Class CabRec
                 If newLayerRec.Color.ColorIndex = 7 Then
                   ' Colour 7 marks a layer as unassigned, so only those layers get the user colour
                   ' and set colours are kept.
-                  newLayerRec.Color = Autodesk.AutoCAD.Colors.Color.FromColorIndex(Autodesk.AutoCAD.Colors.ColorMethod.ByLayer, CShort(NameAndColorStruc.USER_ColorIndex))
+                  newLayerRec.Color = Autodesk.AutoCAD.Colors.Color.FromColorIndex(Autodesk.AutoCAD.Colors.ColorMethod.ByAci, CShort(NameAndColorStruc.USER_ColorIndex))
                 End If
                 'changing the layer name and color is done, so we can now set the color for this entity
                 brc.Layer = LayerWOperText
@@ -175,12 +175,15 @@ Partial Public Class CabRec
     newBtrobjEnum.Dispose()
     'purge all unused layers
     newDB.Purge(myNewlayers)
+    For Each purgeId As Autodesk.AutoCAD.DatabaseServices.ObjectId In myNewlayers
+      purgeId.GetObject(Autodesk.AutoCAD.DatabaseServices.OpenMode.ForWrite).Erase(True)
+    Next
 
     If Settings.ThermwoodLayers Then
       ' Only the Thermwood branch fills tempLayerCollection, so the erase runs only then.
       Dim layerTrans = newDBtransmgr.StartTransaction
       For Each LayerItem As Autodesk.AutoCAD.DatabaseServices.LayerTableRecord In tempLayerCollection
-        LayerItem.Erase(True)
+        If Not LayerItem.IsErased Then LayerItem.Erase(True)
       Next
       layerTrans.Commit()
       layerTrans.Dispose()
