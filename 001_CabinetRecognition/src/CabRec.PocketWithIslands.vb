@@ -99,7 +99,7 @@ Partial Public Class CabRec
                                     ' solid's extents.
                                     If pocketdepth < 0.001 * Units Then
                                         pocketdepth = Abs(maxPt.Z - minPt.Z)
-                                        islandDepth = pocketdepth
+                                        If islandDepth >= Abs(topZ - botZ) Then islandDepth = pocketdepth
                                     End If
                                 Next
                                 For Each faceloop As BoundaryLoop In face.Loops
@@ -107,13 +107,14 @@ Partial Public Class CabRec
                                     ' Reset to the full height before each call, so the previous
                                     ' loop's result does not carry into this one.
                                     pocketdepth = Abs(topZ - botZ)
+                                    layername = ""
                                     GetDepthCornerRadiusChamferAngleWidth(faceloop, pocketdepth, cr, vec, cham, chamh, facv, False, offsethl)
                                     If pocketdepth > 0 And pocketdepth < islandDepth Then
                                         'If this pocket has a depth greater than zero but less than the hight of the cabinet then this pocket depth becomes the island depth so allof the pockets can be catagorized properly
                                         islandDepth = pocketdepth
                                     ElseIf pocketdepth < 0.001 * Units Then
                                         pocketdepth = Abs(maxPt.Z - minPt.Z)
-                                        islandDepth = pocketdepth
+                                        If islandDepth >= Abs(topZ - botZ) Then islandDepth = pocketdepth
                                     End If
                                     If pocketdepth > 0 Then
                                         ' Disposing face1 also ends faceloop, so its LoopType has
@@ -252,6 +253,7 @@ Partial Public Class CabRec
                                             ' or removed.
                                             For j = 2 To Features.Count
                                                 Dim ptin As Entity
+                                                If j > Features.Count Then Exit For
                                                 ptin = Features.Item(j)
                                                 If ptin.IsDisposed Then
                                                     Features.Remove(j)
