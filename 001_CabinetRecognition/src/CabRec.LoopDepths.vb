@@ -243,7 +243,7 @@ Partial Public Class CabRec
                                     Dim pt2d1 As New Point2d(endpt.X, endpt.Y)
                                     xarc = DirectCast(nextedg.Curve, ExternalCurve3d)
                                     Using xarc
-                                        If (xarc.IsCircularArc Or xarc.IsEllipticalArc) Then
+                                        If xarc.IsCircularArc Then
                                             arc = xarc.NativeCurve
                                             Using arc
                                                 ' This builds the arc's full circle in plan, so
@@ -421,9 +421,9 @@ Partial Public Class CabRec
                                                                             'if face is horizontal or vertical don't bother
                                                                             ang1 = Abs(Acos(vec.Z)) 'in radians
                                                                             ' A downward-facing normal gives an angle above 90
-                                                                            ' degrees; 90 is taken off, so Z -0.7071 (135) also
+                                                                            ' degrees; it is taken from 180, so Z -0.7071 (135) also
                                                                             ' yields 45.
-                                                                            If ang1 > PI / 2 Then ang1 = ang1 - (PI / 2)
+                                                                            If ang1 > PI / 2 Then ang1 = PI - ang1
                                                                             ' Width uses the depth passed in, not the depth
                                                                             ' found here. Example: normal Z 0.7071 gives 45
                                                                             ' degrees, and depth 10 gives width 10.
