@@ -361,6 +361,8 @@ Partial Public Class CabRec
             Dim nam2 As String = oldmaterialName.Substring(0, pos1)
             If nam1.ToUpper <> nam2.ToUpper Then
                 newmaterialName = nam1 & "_" & FormatNumber(_thickness, Settings.Decs)
+            Else
+                newmaterialName = materialName
             End If
         Else
             newmaterialName = materialName
@@ -395,6 +397,7 @@ Partial Public Class CabRec
 
             End If
         End If
+        resmatid = sol.MaterialId
         If sol.Material.ToUpper <> "BYLAYER" And sol.Material.ToUpper <> "BYBLOCK" And sol.Material.ToUpper <> "GLOBAL" And resmatid.Handle.Value <> 0 Then
             Part.MaterialID = sol.MaterialId
 
