@@ -82,6 +82,7 @@ Partial Public Class CabRec
             ' it; reusing it would stack one face's mapper on the next.
             Dim comp1 As New Vector3d(1, 0, 0)
             Dim MatHorizontalCorrected As Boolean = False
+            Dim BotTopMatToggled As Boolean = False
             Dim fpath(0) As ObjectId
             fpath(0) = sol.ObjectId
             Dim ffid As New SubentityId(SubentityType.Null, IntPtr.Zero)
@@ -89,6 +90,7 @@ Partial Public Class CabRec
 
             brep = New Brep(fullSubentPath)
             face = brep.Faces.ElementAtOrDefault(index)
+            Try
 
 
             Dim s As Autodesk.AutoCAD.BoundaryRepresentation.BrepEntity
@@ -288,7 +290,7 @@ Partial Public Class CabRec
 
                             ' A loop that is not the top marker still flips Reversed when the
                             ' bottom face already carries the top appearance under the same
-                            ' wildcard rule. This runs once for each such loop of the face.
+                            ' wildcard rule. This runs at most once per face.
                             If IsMatSet = True Then
                                 Dim mat1 As Autodesk.AutoCAD.DatabaseServices.Material = DirectCast( _
                        Trans.GetObject(matId, OpenMode.ForRead), Autodesk.AutoCAD.DatabaseServices.Material)
@@ -303,8 +305,9 @@ Partial Public Class CabRec
                                 End If
 
                                 If matId = CType(matDic(newXAxis), ObjectId) Then
-                                    If index = BotFceIndex Then
+                                    If index = BotFceIndex And BotTopMatToggled = False Then
                                         Reversed = Not Reversed
+                                        BotTopMatToggled = True
                                     End If
                                 End If
                             End If
@@ -370,7 +373,9 @@ Partial Public Class CabRec
                                         sy = srfDomain(1).LowerBound + srfDomain(1).Length / 2
                                         param2d = New Point2d(sx, sy)
                                         ptOnSrf = New PointOnSurface(s1, param2d)
-                                        Pt = ptOnSrf.GetPoint()
+                                        Using ptOnSrf
+                                            Pt = ptOnSrf.GetPoint()
+                                        End Using
                                     End Using
 
                                     ' Appearance keeps the setting as written, including any "*".
@@ -441,7 +446,9 @@ Partial Public Class CabRec
                                                 sy = srfDomain(1).LowerBound + srfDomain(1).Length / 2
                                                 param2d = New Point2d(sx, sy)
                                                 ptOnSrf = New PointOnSurface(s1, param2d)
-                                                Pt = ptOnSrf.GetPoint()
+                                                Using ptOnSrf
+                                                    Pt = ptOnSrf.GetPoint()
+                                                End Using
                                             End Using
 
                                             eb.Type = App.SymType
@@ -475,7 +482,7 @@ Partial Public Class CabRec
             ' After all loops, in HMI, a label and an x-axis marker on the same face are handled
             ' like the non-HMI x-axis marker. Both indices hold the last face where each was seen,
             ' and -1 means never seen.
-            If HasXAxisSymbol = False And TopFceLabelInd = TopFceSymbolInd And TopFceLabelInd <> -1 Then
+            If HasXAxisSymbol = False And TopFceLabelInd = TopFceSymbolInd And TopFceLabelInd <> -1 And TopFceLabelInd = index Then
 
                 If index = TopFceIndex Or index = BotFceIndex Then
                     HasXAxisSymbol = True
@@ -536,10 +543,12 @@ Partial Public Class CabRec
                 End If
 
             End If
+            Finally
             ' Face and Brep are released on every pass, since a new Brep is opened for the next
             ' index.
             face.Dispose()
             brep.Dispose()
+            End Try
         Next
 
 
