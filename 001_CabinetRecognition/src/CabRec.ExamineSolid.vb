@@ -75,7 +75,7 @@ Partial Public Class CabRec
         Dim foundByAppearance As Boolean
         Dim lngSideVector As Vector3d
         Dim fPlane As Plane = Nothing
-        Dim OriginToFlatMat As Matrix3d
+        Dim OriginToFlatMat As Matrix3d = Matrix3d.Identity
         Dim Flipped As Boolean
         '
         Dim rotFceplane As Plane = Nothing
@@ -201,6 +201,7 @@ Partial Public Class CabRec
                     ' while their outlines are read, and then the old value is put back.
                     If Rounded Then Settings.SuppressPanels = True
 
+                    Try
                     TopFace = brepEnt.Faces(TopFceIndex)
 
                     Using (TopFace)
@@ -230,7 +231,9 @@ Partial Public Class CabRec
 
                     End Using
 
-                    Settings.SuppressPanels = suppressPanelsTemp
+                    Finally
+                        Settings.SuppressPanels = suppressPanelsTemp
+                    End Try
 
                     ' This runs after the restore, so with either open-shape setting on,
                     ' SuppressPanels is left False beyond this call.
@@ -272,11 +275,16 @@ Partial Public Class CabRec
 
                     ReturnFeatures.FlattenedWithXAxisSymbol = FlatWithXAxis
 
+                Else
+                    ReturnFeatures = New CabFeatures()
+                    ReturnFeatures.OriginToFlatMat = OriginToFlatMat
+                    ReturnFeatures.Result = 0
                 End If
             End Using
 
         Catch ex As System.Exception
             ReturnFeatures = New CabFeatures()
+            ReturnFeatures.OriginToFlatMat = OriginToFlatMat
             ReturnFeatures.Result = 0
         End Try
 
@@ -373,7 +381,7 @@ Partial Public Class CabRec
             ' Calculate the GetPerpendicularVector, from the CrossProduct of pNorm and the GetPerpendicularVector (this is so the 
             ' X + Y axes + origin followed the right hand rule).
             ucsXaxisVec = pNorm.GetPerpendicularVector
-            ucsYaxisVec = ucsXaxisVec.CrossProduct(pNorm)
+            ucsYaxisVec = pNorm.CrossProduct(ucsXaxisVec)
 
             ' Only the axes change here. The origin stays at the world origin until the
             ' displacement to the fPlane point below.
@@ -789,6 +797,8 @@ Partial Public Class CabRec
             ED.CurrentUserCoordinateSystem = Matrix3d.Identity
 
         Catch ex As System.Exception
+            OriginToFlatMat = Matrix3d.Identity
+            ED.CurrentUserCoordinateSystem = Matrix3d.Identity
             MsgBox("Exception. CabRec.FlattenSolid: " & ex.Message, MsgBoxStyle.Critical, "Solid-CIM 3D")
         End Try
 
