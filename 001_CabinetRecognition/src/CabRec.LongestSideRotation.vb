@@ -117,11 +117,11 @@ Partial Public Class CabRec
                                             matname = _TopAppearance.SymAppearance
                                             matname = matname.Replace("*", "")
                                             If mat.Name.ToUpper.StartsWith(matname.ToUpper) Then
-                                                matId = CType(app.Item(matname), ObjectId)
+                                                If app.Contains(matname) Then matId = CType(app.Item(matname), ObjectId)
                                                 foundByAppearance = True
                                             End If
                                         Else
-                                            If matId = CType(app.Item(_TopAppearance.SymAppearance), ObjectId) Then
+                                            If app.Contains(_TopAppearance.SymAppearance) AndAlso matId = CType(app.Item(_TopAppearance.SymAppearance), ObjectId) Then
                                                 foundByAppearance = True
                                             End If
                                         End If
