@@ -77,6 +77,9 @@ Partial Public Class CabRec
                 For Each fce In brp.Faces
                     Using fce
                         Try
+                            If Not IsNothing(bb) Then
+                                bb.Dispose()
+                            End If
                             bb = fce.BoundBlock
                             fceMaxZ = bb.GetMaximumPoint().Z
                             fceMinZ = bb.GetMinimumPoint().Z
@@ -196,6 +199,9 @@ Partial Public Class CabRec
             For Each fce In brp.Faces
                 Using fce
                     Try
+                        If Not IsNothing(bb) Then
+                            bb.Dispose()
+                        End If
                         bb = fce.BoundBlock
                         fceMaxZ = bb.GetMaximumPoint().Z
                         fceMinZ = bb.GetMinimumPoint().Z
@@ -310,6 +316,9 @@ Partial Public Class CabRec
             For Each fce In brp.Faces
                 Using fce
                     Try
+                        If Not IsNothing(bb) Then
+                            bb.Dispose()
+                        End If
                         bb = fce.BoundBlock
                         fceMaxZ = bb.GetMaximumPoint().Z
                         fceMinZ = bb.GetMinimumPoint().Z
