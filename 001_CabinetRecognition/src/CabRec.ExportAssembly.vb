@@ -43,11 +43,15 @@ Partial Public Class CabRec
         ElseIf Not (Settings.OneButton Or IsInScimConnect) Then
             Dim PLO As PromptStringOptions = New PromptStringOptions("Enter Directory Name<" + JOBDirectory + ">[X to Exit]: ")
             PLO.AllowSpaces = False
-            DirName = ED.GetString(PLO).StringResult
+            Dim PR As PromptResult = ED.GetString(PLO)
+            If PR.Status <> PromptStatus.OK Then Return ""
+            DirName = PR.StringResult
             If DirName.ToUpper = "X" Then Return ""
             PLO = New PromptStringOptions("Enter Job Name<" + CabAsmbly.AssemblyName + ">[X to Exit]: ")
             PLO.AllowSpaces = False
-            JobName = ED.GetString(PLO).StringResult
+            PR = ED.GetString(PLO)
+            If PR.Status <> PromptStatus.OK Then Return ""
+            JobName = PR.StringResult
             If JobName.ToUpper = "X" Then Return ""
         End If
         If DirName = "" Then DirName = JOBDirectory

@@ -45,16 +45,19 @@ Partial Public Class CabRec
         Dim FeatInfo As New ReportingData
 
         DWG = acadApp.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Using DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
+        Try
 
         ' An empty answer falls back to JOBDirectory. Spaces are not allowed, so a space ends the
         ' input.
         Dim PLO As PromptStringOptions = New PromptStringOptions("Enter Directory Name<" + JOBDirectory + ">[X to Exit]: ")
         PLO.AllowSpaces = False
-        DirName = ED.GetString(PLO).StringResult
+        Dim PR As PromptResult = ED.GetString(PLO)
+        If PR.Status <> PromptStatus.OK OrElse PR.StringResult.ToUpper = "X" Then Exit Sub
+        DirName = PR.StringResult
         If DirName = "" Then
             DirName = JOBDirectory
         End If
@@ -69,7 +72,9 @@ Partial Public Class CabRec
 
         PLO = New PromptStringOptions("Enter Job Name<" + CabAsmbly.AssemblyName + ">[X to Exit]: ")
         PLO.AllowSpaces = False
-        JobName = ED.GetString(PLO).StringResult
+        PR = ED.GetString(PLO)
+        If PR.Status <> PromptStatus.OK OrElse PR.StringResult.ToUpper = "X" Then Exit Sub
+        JobName = PR.StringResult
         If JobName = "" Then
             JobName = CabAsmbly.AssemblyName
         End If
@@ -126,6 +131,7 @@ Partial Public Class CabRec
 
             Dim GPDICT As DBDictionary = Trans.GetObject(DB.GroupDictionaryId, OpenMode.ForRead)
 
+            FeatList = New Collection
             'Retrieve entities in feature from nested group dictionary
             If IsDBNull(GPDICT) = False Then
                 If GPDICT.Contains("CabRecPart" & p.GroupNumber) Then
@@ -358,7 +364,10 @@ Partial Public Class CabRec
 
         'Commit transaction
         Trans.Commit()
+        Finally
         Trans.Dispose()
+        End Try
+        End Using
     End Sub
 
     ''' <summary>
@@ -374,6 +383,7 @@ Partial Public Class CabRec
         Dim MatDefinition As Material
         Dim MatName As String
         Dim Pass As Boolean
+        Dim IsMatch As Boolean
         Dim Face As Autodesk.AutoCAD.BoundaryRepresentation.Face
         Dim AppInfo As Appearance
         'Get Material for Face
@@ -406,13 +416,12 @@ Partial Public Class CabRec
                                 If AppInfo.SymAppearance.ToUpper.Contains("*") Then
                                     MatName = AppInfo.SymAppearance
                                     MatName = MatName.Replace("*", "")
-                                    If MatDefinition.Name.ToUpper.StartsWith(MatName.ToUpper) Then
-                                        TmpMatID = AppearDictID.Item(MatName)
-                                    End If
+                                    IsMatch = MatDefinition.Name.ToUpper.StartsWith(MatName.ToUpper)
                                 Else
                                     MatName = AppInfo.SymAppearance
+                                    IsMatch = AppearDictID.Contains(MatName) AndAlso TmpMatID = AppearDictID.GetAt(MatName)
                                 End If
-                                If TmpMatID = AppearDictID.Item(MatName) Then
+                                If IsMatch Then
                                     EBInfo = New CabRec_EdgeBand
                                     Dim EBSurf As Autodesk.AutoCAD.Geometry.Surface = Face.Surface
                                     Using surf As Autodesk.AutoCAD.Geometry.Surface = EBSurf
