@@ -158,7 +158,7 @@ Partial Public Class CabRec
                                         ' moves too. For example, a block at (1,0,0) with a 2 m
                                         ' edge ends up at (39.3701,0,0) with an edge of 78.7402.
                                         blkref.TransformBy(Matrix3d.Scaling(39.3701, New Point3d(0, 0, 0)))
-                                    ElseIf vFactor = 3 Then
+                                    ElseIf vFactor = 4 Then
                                         blkref.TransformBy(Matrix3d.Scaling(1000, New Point3d(0, 0, 0)))
                                     End If
 
@@ -193,7 +193,7 @@ Partial Public Class CabRec
                                             ent.Erase()
 
                                             'reopen modelspace
-                                            blocktr = loopTrans.GetObject(DB.CurrentSpaceId, OpenMode.ForWrite)
+                                            blocktr = loopTrans.GetObject(blkref.OwnerId, OpenMode.ForWrite)
 
                                             'for each item in block append to model space
                                             it = 0
@@ -240,8 +240,7 @@ Partial Public Class CabRec
                                         Catch ex As Exception
 
                                             'erase the block because it could not be exploded, most likely a text att block
-
-                                            ent.Erase()
+                                            If Not blkref.IsErased Then blkref.Erase()
 
                                         End Try 'to erase all other stuff
 
