@@ -521,6 +521,8 @@ Partial Public Class CabRec
 
                     loopEdgeItmIndex = -1
 
+                    controlCounter = 0
+
                     goAhead = False
 
                     exitWhileLoop = True
@@ -558,7 +560,7 @@ Partial Public Class CabRec
 
                                             taperDataStart = prevBevels(loopIndex)
 
-                                            taperDataStart.Add(prevBevels(loopIndex2)(1), , , controlCounter)
+                                            taperDataStart.Add(prevBevels(loopIndex2)(1), , controlCounter)
 
                                             loopEdgeItmIndex = loopIndex2
 
