@@ -608,10 +608,16 @@ Partial Public Class CabRec
                         ' 3.1416. From here on dblChordLen holds arc length for arcs, to match
                         ' FeatureEntity.Length.
                         dblRadius = ((dblChordLen * (1 + dblBulge * dblBulge)) / 4) / Math.Abs(dblBulge)
-                        dblChordLen = dblRadius * (4 * Math.Atan(dblBulge))
+                        dblChordLen = Math.Abs(dblRadius * (4 * Math.Atan(dblBulge)))
                     Else
                         dblRadius = 0
                     End If
+
+                    ptOrig0 = ptCur
+                    ptOrig1 = ptNext
+                    dblLen = dblChordLen
+                    dblAng = dblAngleBetween
+                    Dim dblOrigRadius As Double = dblRadius
 
                     'entities processing
                     For Each ofOutsideFeature As OutsideFeature In lstOutsideFeatures
@@ -644,13 +650,13 @@ Partial Public Class CabRec
                                     If iIndex = ptCollection.Count Then
                                         ptCur = ptCollection.Item(0)
                                     Else
-                                        ptCur = ptCollection.Item(iIndex)
+                                        ptCur = ptCollection.Item(iIndex Mod ptCollection.Count)
                                     End If
 
                                     If iIndex + 1 = ptCollection.Count Then
                                         ptNext = ptCollection.Item(0)
                                     Else
-                                        ptNext = ptCollection.Item(iIndex + 1)
+                                        ptNext = ptCollection.Item((iIndex + 1) Mod ptCollection.Count)
                                     End If
                                     vecSegment = ptCur.GetVectorTo(ptNext)
 
@@ -659,7 +665,7 @@ Partial Public Class CabRec
                                     ' the turn between consecutive segments.
                                     dblAngleBetween = vecFromNext.GetAngleTo(vecSegment) * (180 / Math.PI)
                                     dblChordLen = Math.Abs(ptCur.DistanceTo(ptNext))
-                                    dblBulge = ptBulges.Item(iIndex)
+                                    dblBulge = ptBulges.Item(iIndex Mod ptCollection.Count)
                                     If dblBulge <> 0 Then
                                         dblRadius = ((dblChordLen * (1 + dblBulge * dblBulge)) / 4) / Math.Abs(dblBulge)
                                         dblChordLen = Math.Abs(dblRadius * (4 * Math.Atan(dblBulge)))
@@ -673,6 +679,11 @@ Partial Public Class CabRec
                                 ' A single mismatch rejects the whole template for this
                                 ' vertex, and the next template is tried from vertex i.
                                 boChanged = False
+                                ptCur = ptOrig0
+                                ptNext = ptOrig1
+                                dblChordLen = dblLen
+                                dblRadius = dblOrigRadius
+                                dblAngleBetween = dblAng
                                 GoTo NextEntity
                             End If
 
