@@ -78,7 +78,7 @@ Partial Public Class CabRec
         ' bands. In that case each side is offset separately, and the round offset fills the sides
         ' without a band. Otherwise a round band, or the absence of offsets, offsets or copies the
         ' whole outline at once.
-        If hasRounded And System.Math.Abs(FirstOffsetValue) > 0 And EdgeBandCol.Count > 1 And Not NoOffsets Then
+        If hasRounded AndAlso System.Math.Abs(FirstOffsetValue) > 0 AndAlso EdgeBandCol.Count > 1 AndAlso Not NoOffsets Then
             GreaterThanOne = True
         End If
         If NoOffsets Then
