@@ -329,7 +329,7 @@ Partial Public Class CabRec
 
                         If currBulgeDir > 360 Then
                             currBulgeDir = currBulgeDir - 360
-                        ElseIf currBulgeDir < -360 Then
+                        ElseIf currBulgeDir < 0 Then
                             currBulgeDir = currBulgeDir + 360
                         End If
 
@@ -347,7 +347,7 @@ Partial Public Class CabRec
                 brandnewcollectSeg = False
 
                 ' For example, directions 0 and 3 go in one group, 0 and 90 do not.
-                If Math.Abs(prevBulgeDir - currBulgeDir) < 5 Then
+                If Math.Abs(prevBulgeDir - currBulgeDir) Mod 360 < 5 Then
                     AddtoSameCol = False
 
 

@@ -178,7 +178,7 @@ Partial Public Class CabRec
                     ' Consecutive segments whose directions differ by less than 5 degrees are
                     ' treated as one side, so a band found on any of them is later applied to all
                     ' of them.
-                    If Math.Abs(lastAngle - currentAngle) < 5 Then
+                    If Math.Abs(lastAngle - currentAngle) Mod 360 < 5 Then
                         Sidedetectionfirstpass = False
                         lineHasBeenAdded = False
                         If foundLine.Count > 0 Then
