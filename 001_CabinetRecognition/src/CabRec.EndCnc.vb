@@ -255,7 +255,7 @@ Partial Public Class CabRec
         Dim dy As Double
         dx = Math.Abs(outerPL01Clone.StartPoint.X - outerPL01Clone.EndPoint.X)
         dy = Math.Abs(outerPL01Clone.StartPoint.Y - outerPL01Clone.EndPoint.Y)
-        Pt = outerPL01Clone.GetPointAtDist(0.205)
+        Pt = outerPL01Clone.GetPointAtDist(0.205 * Units)
         PtCol = New Point3dCollection
         PtCol.Add(Pt) ' tricky, GetSplitCurves doesn't assume direction, so I give it the point nearest the start of the PL I want to return 
         pl = outerPL01Clone.GetSplitCurves(PtCol)(0)

@@ -1553,7 +1553,7 @@ Module modEvroTro
             Next
         End If
 
-        Dim p1 As Point3d = retPline.GetPointAtDist(0.15)
+        Dim p1 As Point3d = retPline.GetPointAtDist(0.15 * Settings.Units)
         Dim lp As Point3dCollection
         lp = New Point3dCollection
         lp.Add(p1)
