@@ -263,7 +263,7 @@ Partial Public Class CabRec
                                                     Using edB
                                                         arcedge = CType(edB.Curve, ExternalCurve3d)
                                                         Using arcedge
-                                                            If arcedge.IsEllipticalArc = True Then
+                                                            If arcedge.IsCircularArc = False And arcedge.IsEllipticalArc = False Then
                                                                 foundcutout = False
                                                             End If
                                                         End Using
@@ -472,8 +472,8 @@ Partial Public Class CabRec
                                                                     End If
                                                                 End If
                                                             ElseIf PartialRound = True Then
-                                                                tf = CType(cu, Polyline)
-                                                                If CutOutAr > tf.Area Then
+                                                                tf = TryCast(cu, Polyline)
+                                                                If tf IsNot Nothing AndAlso CutOutAr > tf.Area Then
                                                                     cutPartner = CType(Features(Features.Count), Entity)
                                                                     If cutPartner.GetType().Name.ToUpper() = "POLYLINE" Then
                                                                         tf = CType(cutPartner, Polyline)
@@ -787,7 +787,7 @@ Partial Public Class CabRec
                                                 Using edB
                                                     arcedge = CType(edB.Curve, ExternalCurve3d)
                                                     Using arcedge
-                                                        If arcedge.IsEllipticalArc = True Then
+                                                        If arcedge.IsCircularArc = False And arcedge.IsEllipticalArc = False Then
                                                             foundcutout = False
                                                         End If
                                                     End Using
@@ -983,8 +983,8 @@ Partial Public Class CabRec
                                                                     Else
                                                                         ' For an HMI application, a three-edge through loop
                                                                         ' is reduced to one straight edge. Angles are folded
-                                                                        ' into 0..PI first. The tests are one-sided, so any
-                                                                        ' angle up to PI/2 + 0.01 passes. The first pair
+                                                                        ' into 0..PI first. Each test accepts an angle
+                                                                        ' within 0.01 of PI/2. The first pair
                                                                         ' that passes selects the edge that does not form
                                                                         ' that angle.
                                                                         If FullCut And Settings.HMIApplication And face.Loops.Count = 1 And lp.Edges.Count = 3 Then
@@ -997,15 +997,15 @@ Partial Public Class CabRec
                                                                             If angle1 > PI Then angle1 -= PI
                                                                             If angle2 > PI Then angle2 -= PI
                                                                             If angle3 > PI Then angle3 -= PI
-                                                                            If angle1 - PI / 2 < 0.01 Then
+                                                                            If Abs(angle1 - PI / 2) < 0.01 Then
                                                                                 tf = New Polyline
                                                                                 tf.AddVertexAt(0, New Point2d(edge3.Vertex1.Point.X, edge3.Vertex1.Point.Y), 0, 0, 0)
                                                                                 tf.AddVertexAt(1, New Point2d(edge3.Vertex2.Point.X, edge3.Vertex2.Point.Y), 0, 0, 0)
-                                                                            ElseIf angle2 - PI / 2 < 0.01 Then
+                                                                            ElseIf Abs(angle2 - PI / 2) < 0.01 Then
                                                                                 tf = New Polyline
                                                                                 tf.AddVertexAt(0, New Point2d(edge2.Vertex1.Point.X, edge2.Vertex1.Point.Y), 0, 0, 0)
                                                                                 tf.AddVertexAt(1, New Point2d(edge2.Vertex2.Point.X, edge2.Vertex2.Point.Y), 0, 0, 0)
-                                                                            ElseIf angle3 - PI / 2 < 0.01 Then
+                                                                            ElseIf Abs(angle3 - PI / 2) < 0.01 Then
                                                                                 tf = New Polyline
                                                                                 tf.AddVertexAt(0, New Point2d(edB.Vertex1.Point.X, edB.Vertex1.Point.Y), 0, 0, 0)
                                                                                 tf.AddVertexAt(1, New Point2d(edB.Vertex2.Point.X, edB.Vertex2.Point.Y), 0, 0, 0)
