@@ -391,6 +391,7 @@ Partial Public Class CabRec
                                             cREP = pln.GetParameterAtDistance(pln.Length / 2.0)
                                             ptsSplit.Add(pln.GetPointAtParameter(cREP))
                                             Dim splitted As DBObjectCollection = pln.GetSplitCurves(ptsSplit)
+                                            pln.Dispose()
                                             pln = CType(splitted.Item(0), Polyline)
                                             ' The name is upper-cased before the replace, so
                                             ' "ToeKick..." becomes "TOEKICK_LEFT...". A ZALVEBEX
