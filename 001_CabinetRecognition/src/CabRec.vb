@@ -503,11 +503,12 @@ Partial Public Class CabRec
         Dim StartIdx, StockIdx, GrainIdx As Integer
         Dim Values() As TypedValue
         Dim SelFilter As SelectionFilter
+        Dim DocLock As DocumentLock = Nothing
         Try
             DWG = Core.Application.DocumentManager.MdiActiveDocument
             ' The document is locked before the transaction starts because the model space record
             ' is opened for write.
-            DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+            DocLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
             DB = DWG.Database
             ED = DWG.Editor
             Trans = DB.TransactionManager.StartTransaction()
@@ -525,10 +526,10 @@ Partial Public Class CabRec
             ' GetObjectIds from being called on Nothing.
             If Not IsNothing(PSR.Value) Then
                 ObjIds = New ObjectIdCollection(PSR.Value.GetObjectIds())
-                ' StockNames is rebuilt only when at least one note is found. With no notes on the
-                ' layer it keeps its previous contents. GrainDirections is not cleared, so grain
-                ' entries from an earlier call are kept.
+                ' StockNames and GrainDirections are rebuilt only when at least one note is found.
+                ' With no notes on the layer they keep their previous contents.
                 StockNames.Clear()
+                GrainDirections.Clear()
                 For Each ID In ObjIds
                     Ent = Trans.GetObject(ID, OpenMode.ForRead)
                     ' The filter already limits the selection to single-line text. This check
@@ -584,6 +585,13 @@ Partial Public Class CabRec
         Catch ex As System.Exception
             ' The message names the failing routine so the user can report where the read stopped.
             MsgBox("Exception. CabRec.SCIMConnect: " & ex.Message, MsgBoxStyle.Exclamation, "Solid-CIM 3D")
+        Finally
+            If Trans IsNot Nothing AndAlso Not Trans.IsDisposed Then
+                Trans.Dispose()
+            End If
+            If DocLock IsNot Nothing Then
+                DocLock.Dispose()
+            End If
         End Try
     End Sub
 
