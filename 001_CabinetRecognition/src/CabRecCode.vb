@@ -22,7 +22,7 @@ Partial Public Class CabRec
         MaxPts(1) = FormatNumber(YAxis.X * Max.X + YAxis.Y * Max.Y + YAxis.Z * Max.Z, 6, , TriState.False)
         MaxPts(2) = FormatNumber(ZAxis.X * Max.X + ZAxis.Y * Max.Y + ZAxis.Z * Max.Z, 6, , TriState.False)
 
-        Return Chr(34) & MinPts(0) & "," & MinPts(1) & Chr(34) & "," & Chr(34) & MaxPts(0) & "," & MaxPts(1) & Chr(34)
+        Return Chr(34) & MinPts(0).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & MinPts(1).ToString(System.Globalization.CultureInfo.InvariantCulture) & Chr(34) & "," & Chr(34) & MaxPts(0).ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & MaxPts(1).ToString(System.Globalization.CultureInfo.InvariantCulture) & Chr(34)
 
     End Function
     ''' <summary>
@@ -218,7 +218,7 @@ Partial Public Class CabRec
         ' These shared fields are also used by other members. AssignMaterial depends on Trans and
         ' on BTR, which is model space opened for write.
         DWG = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
+        Dim DocLock As DocumentLock = DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction()
@@ -227,6 +227,7 @@ Partial Public Class CabRec
 
         Dim ocm As ObjectContextManager = DB.ObjectContextManager
         Dim contextColl As ObjectContextCollection = ocm.GetContextCollection("ACDB_ANNOTATIONSCALES")
+        Try
         DupIndices = PartR.DupIndices
         DupIndices.Add(PartR.Index)
         Dim GroupDict As DBDictionary = CType(Trans.GetObject(DB.GroupDictionaryId, OpenMode.ForRead), DBDictionary)
@@ -280,9 +281,12 @@ Partial Public Class CabRec
         End If
 
         Trans.Commit()
-        Trans.Dispose()
-        contextColl.Dispose()
-        ocm.Dispose()
+        Finally
+            Trans.Dispose()
+            contextColl.Dispose()
+            ocm.Dispose()
+            DocLock.Dispose()
+        End Try
     End Sub
     Private Sub SliceSolid(ByVal sol As Solid3d, resolution As Double)
         Dim i As Integer = 1
