@@ -398,7 +398,7 @@ Public Class CabRecFuncs
         Dim waitTime As Integer = 50
 
         DWG = Application.DocumentManager().MdiActiveDocument
-        DWG.LockDocument()
+        Using dwgLock As DocumentLock = DWG.LockDocument()
         ED = DWG.Editor
 
         PStrO = New PromptStringOptions("File: ")
@@ -442,6 +442,7 @@ Public Class CabRecFuncs
                 LogExit(PROCNAME)
             End If
         End If
+        End Using
 
     End Sub
     <CommandMethod("FV")> Public Sub FV()
@@ -481,6 +482,7 @@ Public Class CabRecFuncs
         Dim PROCNAME As String = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString()
         LogEntry(PROCNAME)
 
+        FeatureLayerNames = New Collection
         FeatureLayerNames.Add("OutSide")
         FeatureLayerNames.Add("Bevel")
         FeatureLayerNames.Add("BevelInside")
@@ -562,7 +564,7 @@ Public Class CabRecFuncs
         LogEntry(PROCNAME)
 
         DWG = Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument()
+        Using dwgLock As DocumentLock = DWG.LockDocument()
         ED = DWG.Editor
 
         If Not IsNothing(CabAsmbly) Then
@@ -609,6 +611,7 @@ Public Class CabRecFuncs
             ED.Regen()
         End If
 
+        End Using
         LogExit(PROCNAME)
 
     End Sub
@@ -725,7 +728,7 @@ Public Class CabRecFuncs
         End If
 
         DWG = Application.DocumentManager.MdiActiveDocument
-        DWG.LockDocument()
+        Using dwgLock As DocumentLock = DWG.LockDocument()
         DB = DWG.Database
         ED = DWG.Editor
 
@@ -1169,7 +1172,7 @@ Public Class CabRecFuncs
                         Dim IgnoredLayer As New LayerTableRecord
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
                         IgnoredLayer.Name = "_CabzIgnoredParts"
-                        IgnoredLayer.Color = Color.FromColorIndex(ColorMethod.ByLayer, CShort(Settings.IgnoreColorIndex))
+                        IgnoredLayer.Color = Color.FromColorIndex(ColorMethod.ByAci, CShort(Settings.IgnoreColorIndex))
                         LT.Add(IgnoredLayer)
                         Trans.AddNewlyCreatedDBObject(IgnoredLayer, True)
                     End If
@@ -1179,7 +1182,7 @@ Public Class CabRecFuncs
                         Dim HatchLayer As New LayerTableRecord
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
                         HatchLayer.Name = "_CabzzHatch"
-                        HatchLayer.Color = Color.FromColorIndex(ColorMethod.ByLayer, CShort(Settings.HatchColorIndex))
+                        HatchLayer.Color = Color.FromColorIndex(ColorMethod.ByAci, CShort(Settings.HatchColorIndex))
                         LT.Add(HatchLayer)
                         Trans.AddNewlyCreatedDBObject(HatchLayer, True)
                     End If
@@ -1202,6 +1205,7 @@ Public Class CabRecFuncs
                         Trans.AddNewlyCreatedDBObject(ReverseLayer, True)
                     End If
 
+                    Dim HasConnectData As Boolean = LT.Has("zzSCIMConnectData")
                     Trans.Commit()
                     Trans.Dispose()
 
@@ -1213,7 +1217,7 @@ Public Class CabRecFuncs
                         CabRecognition.CabAsmbly.AssemblyName = Path.GetFileNameWithoutExtension(DWG.Name)
                     End If
 
-                    If LT.Has("zzSCIMConnectData") Then
+                    If HasConnectData Then
                         If Not IsInScimConnect Then
                             CabRecognition.SCIMConnectPersist()
                         End If
@@ -1362,8 +1366,10 @@ Public Class CabRecFuncs
                                 If outputfilename <> "" Then
                                     If CabRecognition.MergeExportFiles = True Then
                                         Dim Marker As Integer = 1
+                                        Dim baseOutputName As String = outputfilename
                                         Do While File.Exists(outputfilename & ".pdf")
-                                            outputfilename = outputfilename & "_" & Marker
+                                            outputfilename = baseOutputName & "_" & Marker
+                                            Marker += 1
                                         Loop
                                     End If
 
@@ -1484,6 +1490,7 @@ Public Class CabRecFuncs
 
             End Try
         End If
+        End Using
 
 
         LogExit(PROCNAME)
@@ -1709,7 +1716,10 @@ Public Class CabRecFuncs
             Application.SetSystemVariable("USERS5", ForgeFile)
             Application.SetSystemVariable("FILEDIA", 0)
             ACADFILEDIA = Application.GetSystemVariable("MEASUREMENT")
-            Dim forgeline() As String = New StreamReader(ForgeFile).ReadLine.Split("#")
+            Dim forgeline() As String
+            Using forgeReader As New StreamReader(ForgeFile)
+                forgeline = forgeReader.ReadLine.Split("#")
+            End Using
             If forgeline.Length > 1 Then
                 unitstr = forgeline(1)
             Else
@@ -2366,6 +2376,8 @@ Public Class CabRecFuncs
                 If pageCount > 1 Then
                     pageSuffix = "_" & pageNum
                 End If
+                deleteTries = 0
+                bPdfDeleted = False
                 Do While deleteTries < maxDeleteTries And Not bPdfDeleted
                     Try
                         If File.Exists(jobname & pageSuffix & ".pdf") Then
@@ -2646,9 +2658,10 @@ Public Class CabRecFuncs
                         If File.Exists(SwPartFile) Then
 
                             Dim dwgcnstmp As Long = ConnectionFile.ReadLine.Trim
-                            Dim dwgcnstmp2 As Long = ((Date.Now.Year) & (Date.Now.Month) & (Date.Now.Day) & (Date.Now.Hour) & (Date.Now.Minute))
+                            Dim stampNow As Date = Date.Now
+                            Dim dwgcnstmp2 As Long = ConnectStamp(stampNow)
 
-                            If Math.Abs(dwgcnstmp - dwgcnstmp2) < 2 Then
+                            If dwgcnstmp = dwgcnstmp2 OrElse dwgcnstmp = ConnectStamp(stampNow.AddMinutes(-1)) OrElse dwgcnstmp = ConnectStamp(stampNow.AddMinutes(1)) Then
 
                                 SwTreeConnected = True
 
@@ -2717,7 +2730,7 @@ Public Class CabRecFuncs
 
 
             DWG = Application.DocumentManager.MdiActiveDocument
-            DWG.LockDocument()
+            Using dwgLock As DocumentLock = DWG.LockDocument()
             DB = DWG.Database
             ED = DWG.Editor
             Dim iplus As Integer
@@ -2839,6 +2852,7 @@ Public Class CabRecFuncs
             End If
 
             Application.SetSystemVariable("FILEDIA", 1)
+            End Using
 
         Catch ex As System.Exception
             MsgBox("Exception. SCIMCONNECT: " & ex.Message, MsgBoxStyle.Critical, "Solid-CIM 3D")
@@ -2846,6 +2860,10 @@ Public Class CabRecFuncs
         LogExit(PROCNAME)
 
     End Sub
+    Private Function ConnectStamp(ByVal stampTime As Date) As Long
+        Return CLng(stampTime.Year & stampTime.Month & stampTime.Day & stampTime.Hour & stampTime.Minute)
+    End Function
+
     <CommandMethod("SCIMEX")> Public Sub SCIMEX()
         Dim PROCNAME As String = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString()
         LogEntry(PROCNAME)
