@@ -362,12 +362,14 @@ Partial Public Class CabRec
 
                 'Insert symbol database into current drawing
                 symDB = New Database(False, True)
-
-                symDB.ReadDwgFile(obj, FileShare.Read, False, "")
-                ' The block takes the file name without extension. BT must already be the current
-                ' drawing's block table for the lookup below.
-                DWG.Database.Insert(symName, symDB, False)
-                symDB.Dispose()
+                Try
+                    symDB.ReadDwgFile(obj, FileShare.Read, False, "")
+                    ' The block takes the file name without extension. BT must already be the current
+                    ' drawing's block table for the lookup below.
+                    DWG.Database.Insert(symName, symDB, False)
+                Finally
+                    symDB.Dispose()
+                End Try
 
                 symBTR = BT(symName).GetObject(OpenMode.ForRead)
 
@@ -555,6 +557,7 @@ Partial Public Class CabRec
 
         Dim sr As System.IO.StreamReader
         sr = New System.IO.StreamReader(SymbolQualifiedFileName)
+        Try
 
         Dim s As String
         Dim st As String
@@ -655,9 +658,11 @@ Partial Public Class CabRec
             End While
         End If
 
-        sr.Close()
-        sr.Dispose()
-        sr = Nothing
+        Finally
+            sr.Close()
+            sr.Dispose()
+            sr = Nothing
+        End Try
 
     End Sub
 
