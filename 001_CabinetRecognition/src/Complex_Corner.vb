@@ -58,6 +58,7 @@ Public Class Complex_Corner
         Dim maxLinePt As Point3d
         Dim TotalFaces As Integer
         Dim LineVec As Vector3d
+        Dim CandVec As Vector3d
         Dim CircleTest As Integer
         Dim LineTest As Integer
         Dim InnerFaceIndex As Integer
@@ -129,7 +130,7 @@ Public Class Complex_Corner
             For Each cf In ccFeatures
                 ' Either orientation is accepted: length along Y with width along X, or length
                 ' along X with width along Y.
-                If (Abs(CCDimY - cf.Length) < Roundoff And Abs(CCDimX - cf.Width) < Roundoff) Or
+                If (Abs(CCDimY - cf.Length) < Roundoff And Abs(CCDimX - cf.Width) < Roundoff And TotalFaces = cf.FaceCount) Or
                 (Abs(CCDimX - cf.Length) < Roundoff And Abs(CCDimY - cf.Width) < Roundoff And TotalFaces = cf.FaceCount) Then
                     CornerFound = False
                     Dim FaceCount = 0
@@ -243,7 +244,7 @@ Public Class Complex_Corner
                                                                             If Abs(e2.Vertex1.Point.Z - e2.Vertex2.Point.Z) < 0.001 * Units Then
                                                                                 LineMidX = e2.Vertex2.Point.X + (e2.Vertex1.Point.X - e2.Vertex2.Point.X) / 2
                                                                                 LineMidY = e2.Vertex2.Point.Y + (e2.Vertex1.Point.Y - e2.Vertex2.Point.Y) / 2
-                                                                                LineVec = e2.Vertex1.Point.GetVectorTo(e2.Vertex2.Point)
+                                                                                CandVec = e2.Vertex1.Point.GetVectorTo(e2.Vertex2.Point)
                                                                             End If
                                                                         Case 2
                                                                             Using ecv As ExternalCurve3d = e2.Curve
@@ -258,6 +259,7 @@ Public Class Complex_Corner
                                                         If brplp.Edges.Count = 4 And LineTest = 3 And CircleTest = 1 Or
                                                            brplp.Edges.Count = 6 And LineTest = 5 And CircleTest = 1 Then
                                                             InnerFaceIndex = FaceCount
+                                                            LineVec = CandVec
                                                             ' The midpoint is dropped to Z 0, and the later
                                                             ' rotation axis passes through this point.
                                                             NewSP = New Point3d(LineMidX, LineMidY, 0)
@@ -338,6 +340,7 @@ BRPfound:               If CornerFound Then Exit For
                 ' The marker runs from the arc's midpoint along its length to NewSP, so its
                 ' direction shows which way the corner faces.
                 Dim MidPt As Point3d = plent.GetPointAtDist(plent.Length / 2)
+                plent.Dispose()
                 plent = New Polyline
                 plent.AddVertexAt(0, New Point2d(MidPt.X, MidPt.Y), 0, 0, 0)
                 plent.AddVertexAt(1, New Point2d(NewSP.X, NewSP.Y), 0, 0, 0)

@@ -40,7 +40,7 @@ Partial Public Class SpecialFeatures
         Dim tolop As Boolean
         Dim IsoLoopCt, n4 As Integer
         Dim P1 As Point3d
-        Dim vect As Vector3d
+        Dim vect, candVect As Vector3d
         Dim midX, midY As Double
         Dim planePt As Point3d = New Point3d()
         Dim CCFeatures As New Collection
@@ -101,8 +101,8 @@ Partial Public Class SpecialFeatures
             ' Whichever face turns up second sets foundit.
             For Each feat In CCFeatures
                 ' The panel must match the pattern's size with its length along Y and width along
-                ' X, or the other way round. The face count is tested only in the second case.
-                If (Abs(l - feat.Length) < n And Abs(w - feat.Width) < n) Or (Abs(w - feat.Length) < n And Abs(l - feat.Width) < n And numfaces = feat.FaceCount) Then
+                ' X, or the other way round. The face count is tested in both cases.
+                If (Abs(l - feat.Length) < n And Abs(w - feat.Width) < n And numfaces = feat.FaceCount) Or (Abs(w - feat.Length) < n And Abs(l - feat.Width) < n And numfaces = feat.FaceCount) Then
                     tolop = False
 
                     ' n4 is the index of the current face in brp.Faces. It has to count every
@@ -246,7 +246,7 @@ Partial Public Class SpecialFeatures
                                                                     If Abs(loopEdge.Vertex1.Point.Z - loopEdge.Vertex2.Point.Z) < 0.001 Then
                                                                         midX = loopEdge.Vertex2.Point.X + (loopEdge.Vertex1.Point.X - loopEdge.Vertex2.Point.X) / 2
                                                                         midY = loopEdge.Vertex2.Point.Y + (loopEdge.Vertex1.Point.Y - loopEdge.Vertex2.Point.Y) / 2
-                                                                        vect = loopEdge.Vertex1.Point.GetVectorTo(loopEdge.Vertex2.Point)
+                                                                        candVect = loopEdge.Vertex1.Point.GetVectorTo(loopEdge.Vertex2.Point)
                                                                     End If
 
                                                                 ElseIf degree = 2 Then
@@ -266,6 +266,7 @@ Partial Public Class SpecialFeatures
                                                     ' 3 lines, 1 arc) or (6 edges, 5 lines, 1 arc).
                                                     If loopR.Edges.Count = 4 And ln = 3 And ar = 1 Or loopR.Edges.Count = 6 And ln = 5 And ar = 1 Then
                                                         ieindex1 = n4
+                                                        vect = candVect
 
                                                         ' P1 is the edge midpoint dropped to Z = 0. It is
                                                         ' both the rotation centre and the end of the
@@ -413,6 +414,7 @@ Partial Public Class SpecialFeatures
                 ' The middle of the arc by length. For example, a length of 2.0 gives the point at
                 ' distance 1.0.
                 Dim pt As Point3d = PL.GetPointAtDist(PL.Length / 2)
+                PL.Dispose()
 
                 ' The converted arc polyline is only used to find that point. The entity that gets
                 ' drawn is a new two-point line from the arc middle to P1.
