@@ -346,16 +346,15 @@ Partial Public Class CabRec
                                                             ' the solid's top face, and the depth runs from
                                                             ' there to the far side of the machined part.
                                                             ' Example: solid top at Z 18 and botZ 6 give m = |18
-                                                            ' - 6| = 12. Both Z values go through Abs before the
-                                                            ' difference.
-                                                            m = Abs(Abs(solextents.MaxPoint.Z) - Abs(botZ))
+                                                            ' - 6| = 12.
+                                                            m = Abs(solextents.MaxPoint.Z - botZ)
                                                             plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MaxPoint.Z)
                                                             vec = New Vector3d(0, 0, 1)
                                                             pln = New Plane(plineptTF, vec)
                                                         Else
                                                             ' This is the mirror case on the solid's bottom
                                                             ' face, with a downward normal.
-                                                            m = Abs(Abs(solextents.MinPoint.Z) - Abs(topZ))
+                                                            m = Abs(solextents.MinPoint.Z - topZ)
                                                             plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MinPoint.Z)
                                                             vec = New Vector3d(0, 0, -1)
                                                             pln = New Plane(plineptTF, vec)
@@ -866,12 +865,12 @@ Partial Public Class CabRec
                                                         pln = New Plane(plineptTF, vec)
                                                         If FeatInFeat = True Then
                                                             If ConsTopFace = True Then
-                                                                m = Abs(Abs(solextents.MaxPoint.Z) - Abs(botZ))
+                                                                m = Abs(solextents.MaxPoint.Z - botZ)
                                                                 plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MaxPoint.Z)
                                                                 vec = New Vector3d(0, 0, 1)
                                                                 pln = New Plane(plineptTF, vec)
                                                             Else
-                                                                m = Abs(Abs(solextents.MinPoint.Z) - Abs(topZ))
+                                                                m = Abs(solextents.MinPoint.Z - topZ)
                                                                 plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MinPoint.Z)
                                                                 vec = New Vector3d(0, 0, -1)
                                                                 pln = New Plane(plineptTF, vec)
@@ -1495,17 +1494,17 @@ Partial Public Class CabRec
                                                         ' 18. Otherwise the depth runs from the chosen solid
                                                         ' face to the far side of the machined part.
                                                         If Info.TouchesTop And Info.TouchesBottom Then
-                                                            m = Abs(Abs(solextents.MinPoint.Z) - Abs(solextents.MaxPoint.Z))
+                                                            m = Abs(solextents.MinPoint.Z - solextents.MaxPoint.Z)
                                                             plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MaxPoint.Z)
                                                             vec = New Vector3d(0, 0, 1)
                                                             pln = New Plane(plineptTF, vec)
                                                         ElseIf ConsTopFace = True Then
-                                                            m = Abs(Abs(solextents.MaxPoint.Z) - Abs(botZ))
+                                                            m = Abs(solextents.MaxPoint.Z - botZ)
                                                             plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MaxPoint.Z)
                                                             vec = New Vector3d(0, 0, 1)
                                                             pln = New Plane(plineptTF, vec)
                                                         Else
-                                                            m = Abs(Abs(solextents.MinPoint.Z) - Abs(topZ))
+                                                            m = Abs(solextents.MinPoint.Z - topZ)
                                                             plineptTF = New Point3d(plineptTF.X, plineptTF.Y, solextents.MinPoint.Z)
                                                             vec = New Vector3d(0, 0, -1)
                                                             pln = New Plane(plineptTF, vec)

@@ -232,9 +232,9 @@ Public Class Dog_Bone
                 Using brepface
 
                     bplline = brepface.Loops(0)
-                    ' Height is the difference of the absolute Z values. For example, topZ 18 and
+                    ' Height is the absolute difference of the Z values. For example, topZ 18 and
                     ' botZ 0 give 18.
-                    height = Abs(Abs(topZ) - Abs(botZ))
+                    height = Abs(topZ - botZ)
                     ' pmax is still the default origin, so the plane passes through (0, 0, topZ)
                     ' with a +Z normal.
                     pmax = New Point3d(pmax.X, pmax.Y, topZ)
@@ -242,8 +242,8 @@ Public Class Dog_Bone
                     pln = New Plane(pmax, normal)
 
                     osloop = New Collection
-                    ' A boundary-representation exception stops collecting edges without an error.
-                    ' Curves gathered before it are still converted.
+                    ' A boundary-representation exception abandons the feature. The plane and the
+                    ' curves gathered before it are disposed and nothing is converted.
                     Try
                         For Each ledgeinfo In bplline.Edges
                             Using ledgeinfo
@@ -260,6 +260,11 @@ Public Class Dog_Bone
                             End Using
                         Next
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                        pln.Dispose()
+                        For Each myc1 As Curve3d In osloop
+                            myc1.Dispose()
+                        Next
+                        Return
                     End Try
                     adrill = SupportFunctions.ConvertLoopToEntity(osloop, pln, False)
                     pln.Dispose()

@@ -258,7 +258,11 @@ endloop:
                             End Using
                         Next
                     Catch ex1 As Autodesk.AutoCAD.BoundaryRepresentation.Exception
-
+                        PlanG.Dispose()
+                        For Each entity As Autodesk.AutoCAD.Geometry.Curve3d In LoopCurves
+                            entity.Dispose()
+                        Next
+                        Return
                     End Try
 
                     planeGeo = SupportFunctions.ConvertLoopToEntity(LoopCurves, PlanG, False)
