@@ -208,6 +208,10 @@ Public Class DoubleDrill
                         End Using
                     Next
 
+                Else
+                    For Each unusedCircle As Circle In circles2
+                        unusedCircle.Dispose()
+                    Next
                 End If
 
             End If
