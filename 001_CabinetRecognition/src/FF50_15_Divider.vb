@@ -212,8 +212,8 @@ Public Class FF50_15_Divider
 
                     Using fc
                         lp = fc.Loops(0)
-                        ' Depth from the absolute Z values, e.g. topZ=0.75 and botZ=0 give 0.75.
-                        ln = Abs(Abs(topZ) - Abs(botZ))
+                        ' Depth from the difference of the Z values, e.g. topZ=0.75 and botZ=0 give 0.75.
+                        ln = Abs(topZ - botZ)
 
                         ' pnt is not set earlier, so the plane passes through X=0, Y=0 at topZ;
                         ' with a +Z normal only its Z matters.
