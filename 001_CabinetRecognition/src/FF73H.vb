@@ -197,6 +197,7 @@ Public Class FF73H
                     dSum1 = faceF.BoundBlock.Direction1
                     maxLengthBase = dSum1.Length
                 End If
+                faceF.Dispose()
 
                 Dim rules = GetRules()
                 Dim featureName As String = ""
@@ -230,7 +231,7 @@ Public Class FF73H
 
                         Dim ZtopMaxZ As Double
                         ' With topZ 0.75 and botZ 0 this gives 0.75.
-                        ZtopMaxZ = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                        ZtopMaxZ = Math.Abs(topZ - botZ)
 
                         ' pnt starts at the origin, so the plane passes through (0, 0, topZ) with
                         ' a +Z normal.

@@ -152,6 +152,7 @@ Partial Public Class SpecialFeatures
                     Else
                         profileLength = acface.BoundBlock.Direction1.Length
                     End If
+                    acface.Dispose()
 
                     If Math.Abs(profileLength - 4.872) < 0.01 Then
                         ' The depth must fall in 0.7 to 0.8 inclusive, with a slack of 0.001 on
@@ -173,6 +174,7 @@ Partial Public Class SpecialFeatures
                     Else
                         profileLength = acface.BoundBlock.Direction1.Length
                     End If
+                    acface.Dispose()
 
                     If Math.Abs(profileLength - 4.622) < 0.01 Then
                         If depth + depthTolerance >= 0.7000 And depth - depthTolerance <= 0.8000 Then
