@@ -183,9 +183,9 @@ Public Class Feature_Tabbing
                                                                                 Dim ar As CircularArc3d = xpe.NativeCurve 'Check if arc has correct radius
                                                                                 Using ar
                                                                                     ' fndFacNum here counts arc edges whose radius
-                                                                                    ' differs from defTab by more than x1; arcs of
-                                                                                    ' radius defTab are not counted.
-                                                                                    If Abs(ar.Radius - defTab) > x1 Then
+                                                                                    ' is within x1 of defTab; arcs of other
+                                                                                    ' radii are not counted.
+                                                                                    If Abs(ar.Radius - defTab) < x1 Then
                                                                                         fndFacNum += 1
                                                                                     End If
                                                                                 End Using
@@ -229,8 +229,8 @@ Public Class Feature_Tabbing
                     Using fc
 
                         lp = fc.Loops(0)
-                        ' Depth from the absolute Z values, e.g. topZ=0.75 and botZ=0 give 0.75.
-                        ln = Abs(Abs(topZ) - Abs(botZ))
+                        ' Depth from topZ to botZ, e.g. topZ=0.75 and botZ=0 give 0.75.
+                        ln = Abs(topZ - botZ)
                         ' epnt is not set earlier in this method, so the plane passes through X=0,
                         ' Y=0 at topZ; with a +Z normal only its Z matters.
                         epnt = New Point3d(epnt.X, epnt.Y, topZ)

@@ -216,11 +216,10 @@ Partial Public Class SpecialFeatures
                                                                                 Dim ccur As CircularArc3d = ec3.NativeCurve
 
                                                                                 Using ccur
-                                                                                    ' Only arcs whose radius differs from 0.125 by more
-                                                                                    ' than ed are counted. Arcs of radius 0.125, and
-                                                                                    ' non-circular degree-2 edges, leave the totals
-                                                                                    ' short.
-                                                                                    If Math.Abs(ccur.Radius - radius1) > ed Then
+                                                                                    ' Only arcs whose radius is within ed of 0.125 are
+                                                                                    ' counted. Arcs of other radii, and non-circular
+                                                                                    ' degree-2 edges, leave the totals short.
+                                                                                    If Math.Abs(ccur.Radius - radius1) < ed Then
                                                                                         arccount += 1
                                                                                     End If
                                                                                 End Using
