@@ -496,10 +496,12 @@ Public Class FindLocation
                     End If
                     '______________________________________
                     Rotation = (ReturnPline.GetPoint3dAt(1) - ReturnPline.GetPoint3dAt(0)).AngleOnPlane(New Plane(Point3d.Origin, Vector3d.ZAxis))
+                    If ReturnPline.ObjectId.IsNull Then ReturnPline.Dispose()
 
                     Return PointToAdd
 
                 Else
+                    ReturnPline.Dispose()
                     LoopCount += 1
                     If LoopCount > MaxLoopCount Or MaxLoopCount = 1 Then LoopCount = 1
                 End If
@@ -579,10 +581,9 @@ Public Class FindLocation
         '-----------------------------------------------
 
         Dim mpoly As New MPolygon
+        Dim bnd As Polyline = Nothing
 
         Try
-
-            Dim bnd As Polyline
 
             If ent.GetType.Name.ToUpper() = "CIRCLE" Then
                 bnd = ConvertCircleToPline(ent)
@@ -620,6 +621,9 @@ Public Class FindLocation
 
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
             Return False
+        Finally
+            mpoly.Dispose()
+            If bnd IsNot Nothing AndAlso bnd IsNot ent Then bnd.Dispose()
         End Try
 
     End Function
@@ -691,8 +695,13 @@ Public Class FindLocation
         DB = DWG.Database
         ED = DWG.Editor
         Trans = DB.TransactionManager.StartTransaction
-        BT = DirectCast(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
-        BTR = DirectCast(BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
+        Try
+            BT = DirectCast(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
+            BTR = DirectCast(BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
+        Catch ex As System.Exception
+            Trans.Dispose()
+            Throw
+        End Try
 
         Select Case CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT"))
             Case 0 'Imperial (inches)
@@ -727,7 +736,14 @@ Public Class FindLocation
 
                         dbobjcoll.Add(OutsideEntity)
 
-                        tempCenterPoint = DirectCast(Region.CreateFromCurves(dbobjcoll)(0), Region).AreaProperties(ORIGIN, XAX, YAX).Centroid
+                        Dim regions As DBObjectCollection = Region.CreateFromCurves(dbobjcoll)
+                        Try
+                            tempCenterPoint = DirectCast(regions(0), Region).AreaProperties(ORIGIN, XAX, YAX).Centroid
+                        Finally
+                            For Each regionObj As DBObject In regions
+                                regionObj.Dispose()
+                            Next
+                        End Try
                         CenterPoint = New Point3d(tempCenterPoint.X, tempCenterPoint.Y, 0)
 
                     Catch ex As Autodesk.AutoCAD.Runtime.Exception
@@ -749,7 +765,7 @@ Public Class FindLocation
                 ' ReDim Preserve builds a new array one longer, with the boundary's id at the end,
                 ' so every candidate is also checked for crossing the boundary. The caller's array
                 ' is unchanged because it is passed ByVal.
-                ReDim Preserve FeatureIDs(FeatureIDs.Length)
+                ReDim Preserve FeatureIDs(If(FeatureIDs Is Nothing, 0, FeatureIDs.Length))
                 FeatureIDs(FeatureIDs.Length - 1) = OutsideEntity.Id
 
                 ' A centroid can fall outside a non-convex boundary. Rays are then shot with
@@ -858,6 +874,9 @@ Public Class FindLocation
             End If
 
         Catch ex As Autodesk.AutoCAD.Runtime.Exception
+        Catch ex As System.Exception
+            Trans.Dispose()
+            Throw
         End Try
 
 
