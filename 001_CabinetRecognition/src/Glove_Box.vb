@@ -142,11 +142,11 @@ Public Class Glove_Box
                                             currentfaceZ = listedFaceInfo.FaceZ
                                             If Math.Abs(currentZ - currentfaceZ) < 0.01 * Units Then
                                                 If FaceInfo.Area > listedFaceInfo.Area Then
-                                                    ' Removing at j and inserting before j puts the
-                                                    ' larger face in the same slot, so the descending
-                                                    ' order is kept.
-                                                    clsfaces1.Remove(j)
+                                                    ' Inserting before j and then removing the old
+                                                    ' entry, now at j + 1, puts the larger face in the
+                                                    ' same slot, so the descending order is kept.
                                                     clsfaces1.Add(FaceInfo, Before:=j)
+                                                    clsfaces1.Remove(j + 1)
                                                 End If
                                                 use = False
                                                 Exit For

@@ -158,12 +158,12 @@ Partial Public Class SpecialFeatures
                                                 ' 23 oct 2017 #1 end
                                                 'largest face will come first
                                                 If facei.Area > facej.Area Then
-                                                    ' Collection is 1-based. Removing and then adding
-                                                    ' before the same index swaps in the larger face at
-                                                    ' the same place.
-                                                    ifaceZ.Remove(inx)
+                                                    ' Collection is 1-based. Adding before the index and
+                                                    ' then removing the old entry, now one further on,
+                                                    ' swaps in the larger face at the same place.
                                                     'face with lower index and largest area will come 1st
                                                     ifaceZ.Add(facei, , inx)
+                                                    ifaceZ.Remove(inx + 1)
                                                 End If
                                                 doInsert = False
                                                 Exit For

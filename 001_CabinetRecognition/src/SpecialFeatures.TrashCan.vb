@@ -132,8 +132,8 @@ Partial Public Class SpecialFeatures
                                             ' that level's face in the same position.
                                             If Math.Abs(FaceZ - FaceZ1) < 0.01 * Units Then
                                                 If FaceZEval.Area > FaceZEval11.Area Then
-                                                    FaceInxZAll.Remove(inx)
                                                     FaceInxZAll.Add(FaceZEval, Before:=inx)
+                                                    FaceInxZAll.Remove(inx + 1)
                                                 End If
                                                 isGoodArea = False
                                                 Exit For
