@@ -252,6 +252,7 @@ Public Class L2EW_Shelf
                             Curve = TargetEdge1.Curve
                             Point1 = Curve.StartPoint
                             Point2 = Curve.EndPoint
+                            Curve.Dispose()
                             ExtCurve = TargetEdge2.Curve
                             Using ExtCurve
                                 ' The middle of three sample points lies on the arc between its

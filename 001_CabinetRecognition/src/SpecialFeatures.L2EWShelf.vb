@@ -273,6 +273,7 @@ Partial Public Class SpecialFeatures
                                     Icurve = edge2.Curve
                                     StartPt = Icurve.StartPoint
                                     EndPt = Icurve.EndPoint
+                                    Icurve.Dispose()
 
                                     exCurve = edge1.Curve
                                     Using exCurve
