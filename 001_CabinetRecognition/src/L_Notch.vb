@@ -158,7 +158,7 @@ Public Class L_Notch
                 Using fc
                     lp = fc.Loops(0)
                     ' Example: topZ 0.75 and botZ 0 give a depth of 0.75.
-                    Dim dcHalvesZ As Double = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                    Dim dcHalvesZ As Double = Math.Abs(topZ - botZ)
                     ptCenter = New Point3d(ptCenter.X, ptCenter.Y, topZ)
                     vDirection = New Vector3d(0, 0, 1)
                     plnPlane = New Plane(ptCenter, vDirection)

@@ -146,9 +146,9 @@ Partial Public Class SpecialFeatures
                 Dim Facee As Face = Brp.Faces(ndx)
                 Using Facee
                     Dim BrpLoop As BoundaryLoop = Facee.Loops(0)
-                    ' Depth is taken from the magnitudes of the two Z levels. For example, topZ =
+                    ' Depth is the span between the two Z levels. For example, topZ =
                     ' 0.75 and botZ = 0.25 give 0.5.
-                    Dim thick As Double = System.Math.Abs(System.Math.Abs(topZ) - System.Math.Abs(botZ))
+                    Dim thick As Double = System.Math.Abs(topZ - botZ)
                     ' midpoint is still the default origin, so the plane passes through (0, 0,
                     ' topZ) with a +Z normal, level with the top face.
                     midpoint = New Point3d(midpoint.X, midpoint.Y, topZ)
