@@ -107,6 +107,7 @@ Public Class MVTools
 
         If (System.IO.File.Exists(_MVToolTablePath & _MVToolTableName & ".csv") = True) Then
             Dim sr As New StreamReader(_MVToolTablePath & _MVToolTableName & ".csv")
+            Try
             ' The first line holds column headers and is discarded. An empty file throws here.
             sr.ReadLine.Trim() 'Column headers
             While sr.EndOfStream = False
@@ -131,18 +132,22 @@ Public Class MVTools
                 Tool.ToolType = Type
                 _MVToolTable.Add(Tool)
 
-                ' A table is taken to be in inches when any tool diameter is below 1.0. Only when
-                ' none is, and the drawing is in inches, are all sizes divided by 25.4, so 6.35
-                ' becomes 0.25.
+                ' A table is taken to be in inches when any tool diameter is below 1.0. When none
+                ' is and the drawing is in inches, all sizes are divided by 25.4, so 6.35 becomes
+                ' 0.25. When one is and the drawing is metric, all sizes are multiplied by 25.4.
                 If Diameter < 1.0 Then SwitchReadCsv = True
 
             End While
-            sr.Close()
+            Finally
+                sr.Close()
+            End Try
         End If
 
-        If SwitchReadCsv = False And units = 1 Then
-            'This happens when the csv conatins metric values and units is inches
+        If (SwitchReadCsv = False And units = 1) Or (SwitchReadCsv = True And units <> 1) Then
+            'This happens when the csv conatins metric values and units is inches, or inch values and units is mm
             Dim n As Integer = _MVToolTable.Count
+            Dim Scale As Double = 1 / 25.4
+            If SwitchReadCsv = True Then Scale = 25.4
             ' Converted copies are appended after the n originals. Removing item 1 n times then
             ' drops the originals and keeps file order. MV_Tool is a Structure, so each copy needs
             ' its own instance.
@@ -151,8 +156,8 @@ Public Class MVTools
                 Tool = CType(_MVToolTable(t), CabinetRecognition.MVTools.MV_Tool)
                 ConvertedTool.ToolName = Tool.ToolName
                 ConvertedTool.ToolNumber = Tool.ToolNumber
-                ConvertedTool.ToolDiameter = Tool.ToolDiameter / 25.4
-                ConvertedTool.ToolRadius = Tool.ToolRadius / 25.4
+                ConvertedTool.ToolDiameter = Tool.ToolDiameter * Scale
+                ConvertedTool.ToolRadius = Tool.ToolRadius * Scale
                 ConvertedTool.ToolType = Tool.ToolType
                 _MVToolTable.Add(ConvertedTool)
             Next
@@ -586,6 +591,7 @@ Public Class MVTools
             ThisProject.ToXMLFile(DirName & JobName & ".xml", False)
 
         Catch ex As Exception
+            If Trans IsNot Nothing AndAlso Not Trans.IsDisposed Then Trans.Dispose()
             MsgBox("Exception. CabRec.MV_ExportToXML: " & ex.Message, MsgBoxStyle.Critical, "SylaNia 3D")
         End Try
     End Sub
@@ -1115,20 +1121,20 @@ Public Class MVTools
         NoSwitches(0) = "0"c
 
         sBasePoint = CStr(mBasePoint)
-        ' FormatNumber uses the current culture, including digit grouping. Trailing zeros and a
-        ' bare decimal point are then removed, so "12.50000000" becomes "12.5" and "3.00000000"
-        ' becomes "3".
-        sXOrigin = FormatNumber(X, 8)
+        ' FormatNumber uses the current culture; the origins are written without digit grouping.
+        ' Trailing zeros and a bare decimal point are then removed, so "12.50000000" becomes
+        ' "12.5" and "3.00000000" becomes "3".
+        sXOrigin = FormatNumber(X, 8, , , TriState.False)
         sXOrigin = sXOrigin.TrimEnd(NoSwitches)
         If sXOrigin.EndsWith(".") Then
             sXOrigin = sXOrigin.Replace(".", "")
         End If
-        sYOrigin = FormatNumber(Y, 8)
+        sYOrigin = FormatNumber(Y, 8, , , TriState.False)
         sYOrigin = sYOrigin.TrimEnd(NoSwitches)
         If sYOrigin.EndsWith(".") Then
             sYOrigin = sYOrigin.Replace(".", "")
         End If
-        sZOrigin = FormatNumber(Z, 8)
+        sZOrigin = FormatNumber(Z, 8, , , TriState.False)
         sZOrigin = sZOrigin.TrimEnd(NoSwitches)
         If sZOrigin.EndsWith(".") Then
             sZOrigin = sZOrigin.Replace(".", "")
@@ -1412,6 +1418,9 @@ Public Class MVTools
                     ' stays.
                     poly = CType(OffsetCurves.Item(0), Autodesk.AutoCAD.DatabaseServices.Polyline)
                 End If
+                For k As Integer = 1 To OffsetCurves.Count - 1
+                    OffsetCurves.Item(k).Dispose()
+                Next
                 OffsetCurves.Clear()
             End If
         End If
@@ -1458,7 +1467,7 @@ Public Class MVTools
         Else
             DepthOfCut = Math.Round(Math.Abs(CirZ) + Math.Abs(Thickness), 12)
         End If
-        sd = FormatNumber(DepthOfCut, 12)
+        sd = FormatNumber(DepthOfCut, 12, , , TriState.False)
         sd = sd.TrimEnd(NoSwitches)
         If sd.EndsWith(".") Then
             sd = sd.Replace(".", "")
@@ -1469,13 +1478,13 @@ Public Class MVTools
             If VectorLocations <> "" Then
                 VectorLocations = VectorLocations & "|"
             End If
-            sx = FormatNumber(Math.Round(TwoDPt.X, 12), 12)
+            sx = FormatNumber(Math.Round(TwoDPt.X, 12), 12, , , TriState.False)
             sx = sx.TrimEnd(NoSwitches)
             If sx.EndsWith(".") Then
                 sx = sx.Replace(".", "")
             End If
 
-            sy = FormatNumber(Math.Round(TwoDPt.Y, 12), 12)
+            sy = FormatNumber(Math.Round(TwoDPt.Y, 12), 12, , , TriState.False)
             sy = sy.TrimEnd(NoSwitches)
             If sy.EndsWith(".") Then
                 sy = sy.Replace(".", "")
@@ -1499,6 +1508,7 @@ Public Class MVTools
             End If
             BulgeList = BulgeList & s
         Next
+        If poly IsNot ent Then poly.Dispose()
         Name = "PLINE" & CStr(FaceNumber)
     End Sub
 
