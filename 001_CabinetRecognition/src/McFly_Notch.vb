@@ -182,7 +182,7 @@ Public Class McFly_Notch
                     bl = face.Loops(0)
 
                     ' Example: topZ = 0.75 and botZ = 0 give 0.75.
-                    Dim topThickness = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                    Dim topThickness = Math.Abs(topZ - botZ)
 
                     ' mpt3d is still the origin, so the plane passes through (0, 0, topZ) with
                     ' a +Z normal, at the level of the top face.
@@ -208,6 +208,7 @@ Public Class McFly_Notch
                         Next
                     Catch exp As Autodesk.AutoCAD.BoundaryRepresentation.Exception
                     End Try
+                    bl.Dispose()
 
                     entloop = SupportFunctions.ConvertLoopToEntity(dbObjs, mPln, False)
                     mPln.Dispose()

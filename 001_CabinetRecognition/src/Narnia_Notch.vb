@@ -218,6 +218,7 @@ Public Class Narnia_Notch
                         Next
                     Catch exp As Autodesk.AutoCAD.BoundaryRepresentation.Exception
                     End Try
+                    bl.Dispose()
 
                     entloop = SupportFunctions.ConvertLoopToEntity(dbObjs, mPln, False)
                     mPln.Dispose()

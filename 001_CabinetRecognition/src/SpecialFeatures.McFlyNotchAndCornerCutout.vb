@@ -156,6 +156,7 @@ Select2:
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
                         End Try
+                        loop1.Dispose()
                         ' A boundary-representation error during edge collection is swallowed, so
                         ' the conversion may receive only the curves gathered before the error.
                         curEnt = SupportFunctions.ConvertLoopToEntity(loopCurves, pl, False)
