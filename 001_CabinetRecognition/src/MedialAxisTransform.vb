@@ -118,7 +118,7 @@ Public Class MedialAxisTransform
 
     ''' <summary>
     ''' Reads VroniMA.dat from Output_Location and returns the smallest radius that exceeds MinRad
-    ''' by more than 0.0001·units, or 0 if there is none. The file is deleted after a full read, so
+    ''' by more than 0.0001·units, or 0 if there is none. The file is deleted after it is read, so
     ''' each result is used once.
     ''' </summary>
     Public Function MinimallyInscribedCircle(ByRef BTR As BlockTableRecord,
@@ -138,6 +138,7 @@ Public Class MedialAxisTransform
 
                 Dim reader As New StreamReader(Output_Location & "VroniMA.dat")
                 Dim s As String = ""
+                Try
                 Do While reader.EndOfStream = False
                     s = reader.ReadLine().Trim()
                     If s <> "" Then
@@ -164,9 +165,10 @@ Public Class MedialAxisTransform
 
                     End If
                 Loop
-
+                Finally
                 reader.Close()
                 File.Delete(Output_Location & "VroniMA.dat")
+                End Try
 
             End If
         Catch ex As Exception
@@ -768,6 +770,8 @@ Public Class MedialAxisTransform
                    MsgBoxStyle.Critical, "Solid-CIM 3D")
             OutputPolylineData = False
             Exit Function
+        Finally
+            pc.Dispose()
         End Try
         OutputPolylineData = True
 
