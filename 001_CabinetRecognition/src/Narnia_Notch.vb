@@ -192,7 +192,7 @@ Public Class Narnia_Notch
                     bl = face.Loops(0)
 
                     ' Example: topZ = 0.75 and botZ = 0 give 0.75.
-                    Dim topThickness = Math.Abs(Math.Abs(topZ) - Math.Abs(botZ))
+                    Dim topThickness = Math.Abs(topZ - botZ)
 
                     ' mpt3d is still the origin, so the plane passes through (0, 0, topZ) with
                     ' a +Z normal.

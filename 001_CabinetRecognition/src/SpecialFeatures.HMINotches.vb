@@ -364,9 +364,9 @@ Partial Public Class SpecialFeatures
                 Dim Facee As Face = Brp.Faces(ndx)
                 Using Facee
                     Dim BrpLoop As BoundaryLoop = Facee.Loops(0)
-                    ' Depth comes from the magnitudes of the two Z levels. For example, 0.75 and
+                    ' Depth is the span between the two Z levels. For example, 0.75 and
                     ' 0.25 give 0.5.
-                    Dim thick As Double = System.Math.Abs(System.Math.Abs(topZ) - System.Math.Abs(botZ))
+                    Dim thick As Double = System.Math.Abs(topZ - botZ)
                     midpoint = New Point3d(midpoint.X, midpoint.Y, topZ)
                     unitvec = New Vector3d(0, 0, 1)
                     tmpplane = New Plane(midpoint, unitvec)
