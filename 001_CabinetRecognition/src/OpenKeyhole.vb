@@ -113,6 +113,7 @@ Public Class OpenKeyhole
                                                     b = 0
 
                                                     c = 0
+                                                    sideEdge = False
                                                     For Each edge2 In pre.Edges
 
                                                         Using edge2
@@ -143,6 +144,7 @@ Public Class OpenKeyhole
                                                                             ' The arc must match Size1 in diameter within 0.01 *
                                                                             ' Units.
                                                                             If Math.Abs(extC2.Radius * 2 - Size1) < 0.01 * Units Then  'require this diameter
+                                                                                If Cir IsNot Nothing Then Cir.Dispose()
                                                                                 Cir = New Circle(extC2.Center, New Vector3d(0, 0, 1), extC2.Radius)
                                                                                 c += 1
                                                                             End If
@@ -209,7 +211,7 @@ endLoop:
                         ' is below the threshold, so the hole gets a Hole_ name.
                         D = Cir.Diameter - Settings.MaxDrillDiameter
 
-                        If D < 0.01 * Units Then 'cut Cylinder 
+                        If Cir.Diameter > 0 Then 'cut Cylinder 
 
                             If D > 0.01 * Units Then
                                 pltline = "PktCutOut_" & FormatNumber(ConvertToMeasure(Cir.Diameter), Settings.Decs, , , False) & "_" & FormatNumber(ConvertToMeasure(thick), Settings.Decs)
@@ -247,12 +249,15 @@ endLoop:
                         ' The keyhole circle is added, and completed is set, only when the slot
                         ' path is also created.
                         _acad.AddEntity(Cir, pltline, False)
+                        Cir = Nothing
                         completed = True
                     End If
 
                 End If
             End Using
         End If
+        If Cir IsNot Nothing Then Cir.Dispose()
+        solc2.Dispose()
 
     End Sub
 
