@@ -135,6 +135,7 @@ Public Class Race_Profile
         ' the highest to the lowest such level.
         Dim planlist = flatFaces.Where(Function(kvp) kvp.Value.Count > 2) _
                 .OrderByDescending(Function(kvp) kvp.Key).ToList()
+        If planlist.Count = 0 Then Return False
         Dim height As Double = Math.Abs(planlist.First.Key - planlist.Last.Key)
         Dim stitchedPolys As New List(Of Autodesk.AutoCAD.DatabaseServices.Polyline)
         For Each itm As Integer In planlist.First.Value
@@ -224,9 +225,13 @@ Public Class Race_Profile
                                                                             Return startPt.DistanceTo(midpt) + endPt.DistanceTo(midpt)
                                                                         End Function).FirstOrDefault()
 
-                        stitchedPolys.Add(closestLongPolyline)
+                        If closestLongPolyline IsNot Nothing Then stitchedPolys.Add(closestLongPolyline)
+                        For Each seg As Autodesk.AutoCAD.DatabaseServices.DBObject In cSegments
+                            If seg IsNot closestLongPolyline Then seg.Dispose()
+                        Next
 
                     End If
+                    topPoly.Dispose()
 
                 End Using
 
@@ -245,8 +250,10 @@ Public Class Race_Profile
             stitched.Elevation = 0
             stitched.Closed = True
             DrawRaceProfileLine(stitched, depth, mat)
+            stitched.Dispose()
             created = True
         End If
+        stitchedPolys.ForEach(Sub(p) p.Dispose())
 
         Return created
 
@@ -261,7 +268,7 @@ Public Class Race_Profile
         angleDeg = (angleDeg + 360) Mod 360
         Dim AlmostEqual = Function(a As Double, b As Double) Math.Abs(a - b) <= Tol * (180.0 / Math.PI)
 
-        If AlmostEqual(angleDeg, 0) Then
+        If AlmostEqual(angleDeg, 0) OrElse AlmostEqual(angleDeg, 360) Then
             Return "RIGHT"
         ElseIf AlmostEqual(angleDeg, 90) Then
             Return "BACK"
@@ -481,6 +488,8 @@ Public Class Race_Profile
 
             ' 2. If nothing is close enough, give up and return nothing
             If bestIdx = -1 OrElse bestDist > maxGap Then
+                current.Dispose()
+                allPolys.ForEach(Sub(p) p.Dispose())
                 current = Nothing
                 Exit While
             End If
@@ -490,7 +499,9 @@ Public Class Race_Profile
             allPolys.RemoveAt(bestIdx)
 
             If reverse Then
-                toAppend = ReversePolylineWithBulge(toAppend)
+                Dim original = toAppend
+                toAppend = ReversePolylineWithBulge(original)
+                original.Dispose()
             End If
 
             ' 4. Steal vertices and bulges
@@ -511,6 +522,7 @@ Public Class Race_Profile
                 current.SetBulgeAt(startIndex - 1 + j, toAppend.GetBulgeAt(j))
             Next
 
+            toAppend.Dispose()
             lastPt = current.EndPoint
         End While
 
