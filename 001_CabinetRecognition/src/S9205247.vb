@@ -178,9 +178,9 @@ Public Class S9205247
 
                         cline = brepface1.Loops(0)
 
-                        ' Depth is the difference of the absolute Z values, e.g. topZ = 18 and
+                        ' Depth is the span between the Z values, e.g. topZ = 18 and
                         ' botZ = 0 give 18.
-                        Depth = Abs(Abs(topZ) - Abs(botZ))
+                        Depth = Abs(topZ - botZ)
 
                         ' CenterPoint is the default origin, so the plane passes through
                         ' (0,0,topZ).
