@@ -39,12 +39,12 @@ Module SCIMSET_StandAlone
             ' in the first branch.
             Call READSCIMSETTINGS(AppSettingsFolder & "Settings.scim")
             Dim SCIMSettings As New CabinetRecognition.SCIMSettings
-            Call GenerateXML(SCIMSettings)
+            Call GenerateXML(SCIMSettings, LengthMultiplier())
         ElseIf File.Exists("C:\Router-CIM\Solid-CIM3D\Settings.scim") Then
             ' Convert to XML
             READSCIMSETTINGS("C:\Router-CIM\Solid-CIM3D\Settings.scim")
             Dim SCIMSettings As New CabinetRecognition.SCIMSettings
-            Call GenerateXML(SCIMSettings)
+            Call GenerateXML(SCIMSettings, LengthMultiplier())
         Else
             ' Import all Defaults
             Dim SCIMSettings As New CabinetRecognition.SCIMSettings
@@ -158,6 +158,7 @@ Module SCIMSET_StandAlone
 
 
         ' Populate Layer & Color Collection
+        If Settings.LayerNamesAndColorsCol Is Nothing Then Settings.LayerNamesAndColorsCol = New Collection
         Settings.LayerNamesAndColorsCol.Clear()
 
         ' The stored RGB is matched to the nearest AutoCAD Color Index, and that index is what the
@@ -245,27 +246,28 @@ Module SCIMSET_StandAlone
     End Sub
     ''' <summary>
     ''' Copies the current Settings into SCIM_Settings and saves it as Settings.xml in
-    ''' AppSettingsFolder. Values are written as Settings holds them. Fields not assigned here keep
-    ''' whatever SCIM_Settings already holds.
+    ''' AppSettingsFolder. The lengths READSCIMSETTINGS scales are divided by dMultiplier, the
+    ''' factor it scaled them by, back to inches; other values are written as Settings holds them.
+    ''' Fields not assigned here keep whatever SCIM_Settings already holds.
     ''' </summary>
-    Private Sub GenerateXML(ByRef SCIM_Settings As SCIMSettings)
+    Private Sub GenerateXML(ByRef SCIM_Settings As SCIMSettings, Optional dMultiplier As Double = 1)
         Dim SerializerController As New SettingsSerializer
         Dim LayerNameAndColor As SCIMSettings.LayerNameAndColor
         Dim Symbol As SCIMSettings.Symbol
 
 
-        SCIM_Settings.CubeLimit = Settings.CubeLimit
-        SCIM_Settings.MaxThickness = Settings.Maxthickness
-        SCIM_Settings.MinThickness = Settings.Minthickness
+        SCIM_Settings.CubeLimit = Settings.CubeLimit / dMultiplier
+        SCIM_Settings.MaxThickness = Settings.Maxthickness / dMultiplier
+        SCIM_Settings.MinThickness = Settings.Minthickness / dMultiplier
         SCIM_Settings.DadoRectangle = Settings.DadoRectangle
-        SCIM_Settings.DadoMaxWidth = Settings.DadoMaxWidth
-        SCIM_Settings.DadoExtension = Settings.DadoExtension
+        SCIM_Settings.DadoMaxWidth = Settings.DadoMaxWidth / dMultiplier
+        SCIM_Settings.DadoExtension = Settings.DadoExtension / dMultiplier
         SCIM_Settings.RabbetRectangle = Settings.RabbetRectangle
-        SCIM_Settings.RabbetMaxWidth = Settings.RabbetMaxWidth
-        SCIM_Settings.RabbetExtension = Settings.RabbetExtension
-        SCIM_Settings.SlotMaxWidth = Settings.SlotMaxWidth
-        SCIM_Settings.SlotExtension = Settings.SlotExtension
-        SCIM_Settings.MaxHoleDiameter = Settings.MaxDrillDiameter
+        SCIM_Settings.RabbetMaxWidth = Settings.RabbetMaxWidth / dMultiplier
+        SCIM_Settings.RabbetExtension = Settings.RabbetExtension / dMultiplier
+        SCIM_Settings.SlotMaxWidth = Settings.SlotMaxWidth / dMultiplier
+        SCIM_Settings.SlotExtension = Settings.SlotExtension / dMultiplier
+        SCIM_Settings.MaxHoleDiameter = Settings.MaxDrillDiameter / dMultiplier
         SCIM_Settings.HoleLayer = Settings.HoleLayer
         SCIM_Settings.DimIncrementInch = Settings.DimIncrementInch
         SCIM_Settings.DimIncrementMetric = Settings.DimIncrementMetric
@@ -285,7 +287,7 @@ Module SCIMSET_StandAlone
         SCIM_Settings.OutSideClosedShape = Settings.OutSideClosedShape
         SCIM_Settings.OutSideOpenShape = Settings.OutSideOpenShape
         SCIM_Settings.OutSideSplitOpenShape = Settings.OutSideSplitOpenShape
-        SCIM_Settings.CutOutExtension = Settings.CutOutExtension
+        SCIM_Settings.CutOutExtension = Settings.CutOutExtension / dMultiplier
         SCIM_Settings.CutoutWidth = Settings.CutoutWidth
         SCIM_Settings.MinRadius = Settings.MinRadius
         SCIM_Settings.BackSideFileSuffix = Settings.BackSideFileSuffix
@@ -414,6 +416,7 @@ Module SCIMSET_StandAlone
         If File.Exists(CurrentSymbolSettingsFileName) Then
             Dim objStreamReader As StreamReader
             objStreamReader = New StreamReader(CurrentSymbolSettingsFileName)
+            Try
 
             ' Replaced only when the file exists; otherwise the existing collection stays.
             Settings.CurrentSymbolSettings = New Collection
@@ -507,8 +510,10 @@ Module SCIMSET_StandAlone
                 End If
 
             End While
+            Finally
             objStreamReader.Close()
             objStreamReader.Dispose()
+            End Try
         End If
     End Sub
 
@@ -689,16 +694,17 @@ Module SCIMSET_StandAlone
 
         Dim objStreamReader As StreamReader
         objStreamReader = New StreamReader(FileName)
+        Try
 
         Line = objStreamReader.ReadLine
-        ' A file without the header text is deleted and rewritten by WRITESCIMSETTINGS from the
-        ' values now held in Settings. FileName is then opened again with its header line skipped,
-        ' so the reads below see the freshly written lines.
+        ' A file without the header text is deleted, and WRITESCIMSETTINGS writes Settings.scim in
+        ' AppSettingsFolder from the values now held in Settings. That file is then opened with its
+        ' header line skipped, so the reads below see the freshly written lines.
         If Line.Contains("Solid-CIM 3D Settings File") = False Then
             objStreamReader.Close()
             File.Delete(FileName)
             Call WRITESCIMSETTINGS()
-            objStreamReader = New StreamReader(FileName)
+            objStreamReader = New StreamReader(AppSettingsFolder & "Settings.scim")
             'remove the first line
             objStreamReader.ReadLine()
 
@@ -1296,8 +1302,17 @@ Module SCIMSET_StandAlone
             End While 'not objStreamReader.EndOfStream
         End If
 
+        Finally
         objStreamReader.Close()
+        End Try
     End Sub
+
+    Private Function LengthMultiplier() As Double
+        If CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")) = 1 Then
+            Return 25.4
+        End If
+        Return 1
+    End Function
 
     ''' <summary>
     ''' Writes a Boolean as "Yes" or "No", the spellings EvaluateRead turns back into True and
