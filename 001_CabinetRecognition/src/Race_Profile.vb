@@ -413,6 +413,9 @@ Public Class Race_Profile
                 End Using
             Next
         Next
+        For Each cc In circlefaces
+            cc.Dispose()
+        Next
 
         ' Check differences
         CurvedFaces.Clear()

@@ -112,9 +112,10 @@ Public Class Saw_Groove_With_Gap
 
         Dim zKeysDescending As List(Of KeyValuePair(Of Double, List(Of Integer))) = flatFaces.OrderByDescending(Function(kvp) kvp.Key).ToList()
 
-        ' Only heights shared by two or more flat faces count as groove levels; First() throws if
-        ' no height has more than one face.
+        ' Only heights shared by two or more flat faces count as groove levels; if no height has
+        ' more than one face, no groove is drawn.
         Dim grOnlyFlatFaces = flatFaces.Where(Function(kvp) kvp.Value.Count > 1).OrderByDescending(Function(kvp) kvp.Key).ToList()
+        If grOnlyFlatFaces.Count = 0 Then Return False
 
         Dim topZ As Double = grOnlyFlatFaces.First().Key
         Dim bottomZ As Double = grOnlyFlatFaces.Last().Key
@@ -209,7 +210,7 @@ Public Class Saw_Groove_With_Gap
 
         ' The tolerance is 0.001745 rad in degrees, about 0.1, so 89.95 gives BACK while 90.2
         ' gives ANGLE_90.2.
-        If Compare(cwAngleDeg, 0) Then
+        If Compare(cwAngleDeg, 0) OrElse Compare(cwAngleDeg, 360) Then
             Return "RIGHT"
         ElseIf Compare(cwAngleDeg, 90) Then
             Return "BACK"
@@ -328,6 +329,9 @@ Public Class Saw_Groove_With_Gap
                     End If
                 End Using
             Next
+        Next
+        For Each circ In circles
+            circ.Dispose()
         Next
         ' From here on curvedFaces holds only cylinder groups whose axis passes through a circle
         ' center; cylinders with no matching circle are dropped.
