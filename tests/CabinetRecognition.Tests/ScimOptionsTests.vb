@@ -45,6 +45,22 @@ Public Class ScimOptionsTests
     End Sub
 
     <Fact>
+    Public Sub LeavingTheCutListWithAPartNameClearedKeepsThePartsName()
+        Dim rec = Recognize(Box(24, 30, 0.75, 0, 0, 0), Box(22, 12, 0.75, 30, 0, 0))
+        rec.CreateBlocksForAsmbly()
+        rec.BeforeTableShow()
+        rec.CreateCutListTable(New Collection, New Collection, Nothing)
+        Dim t As Table = rec.CurrentTable
+        Dim partRows = Enumerable.Range(rec.CabMats.Count + 4, t.NumRows - rec.CabMats.Count - 5).ToList()
+        Dim names = rec.CabAsmbly.Cast(Of CabPart)().Select(Function(p) p.Name).ToList()
+
+        t.Cells(partRows(0), 1).TextString = ""   ' the name deleted in the table
+        Assert.True(rec.ValidateCutListTable())
+        rec.UpdateAsmbyFromCutList()
+        Assert.Equal(names, rec.CabAsmbly.Cast(Of CabPart)().Select(Function(p) p.Name).ToList())
+    End Sub
+
+    <Fact>
     Public Sub FeatureListNamesThePickedPartsFeatures()
         Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(24, 0.75, 0.25, 0, 10, 0.5))
         Dim rec = Recognize(panel, Box(22, 12, 0.75, 30, 0, 0))
