@@ -27,6 +27,26 @@ Public Class ScimOptionsTests
     End Sub
 
     <Fact>
+    Public Sub CutListBlockOfACutPartHoldsTheCutOut()
+        Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(2, 2, 0.75, 5, 5, 0))
+        Dim rec = Recognize(panel, Box(22, 12, 0.75, 30, 0, 0))
+        Dim name = rec.CabAsmbly.Cast(Of CabPart)().Single(Function(p) p.HCabAsmSolid = panel.Handle.ToString()).Name
+
+        rec.CreateBlocksForAsmbly()
+
+        Dim db = panel.Database
+        Using tr = db.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForRead)
+            Dim block As BlockTableRecord = tr.GetObject(bt("_CABRECPART_" & name), OpenMode.ForRead)
+            Dim volumes = block.Cast(Of ObjectId)().Select(Function(id) CType(tr.GetObject(id, OpenMode.ForRead), Solid3d).MassProperties.Volume).OrderBy(Function(v) v).ToList()
+            ' the panel, and the cut-out drawn as its own solid in the image
+            Assert.Equal(2, volumes.Count)
+            Assert.Equal(3, volumes(0), 4)
+            Assert.Equal(24 * 30 * 0.75 - 3, volumes(1), 4)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LeavingTheCutListTakesItsEditedPartName()
         Dim rec = Recognize(Box(24, 30, 0.75, 0, 0, 0), Box(22, 12, 0.75, 30, 0, 0))
         rec.CreateBlocksForAsmbly()
