@@ -36,8 +36,8 @@ Public Class RecognitionRulesTests
     End Sub
 
     ''' <summary>A hole as the host's CIRCLE and EXTRUDE make it: a circle at z extruded by h.</summary>
-    Private Shared Function Drill(x As Double, y As Double, z As Double, h As Double) As Solid3d
-        Dim reg = CType(Region.CreateFromCurves(New DBObjectCollection From {New Circle(New Point3d(x, y, z), Vector3d.ZAxis, 0.125)})(0), Region)
+    Private Shared Function Drill(x As Double, y As Double, z As Double, h As Double, Optional r As Double = 0.125) As Solid3d
+        Dim reg = CType(Region.CreateFromCurves(New DBObjectCollection From {New Circle(New Point3d(x, y, z), Vector3d.ZAxis, r)})(0), Region)
         Dim s As New Solid3d()
         s.Extrude(reg, h, 0)
         Return s
@@ -55,6 +55,21 @@ Public Class RecognitionRulesTests
         ' each hole's circle extrudes into the panel, down to the hole's floor
         Dim floors = ModelSpace(Of Circle)("Hole_").Select(Function(c) Math.Round(c.Center.Z + c.Normal.Z * c.Thickness, 4)).OrderBy(Function(z) z)
         Assert.Equal({0.25, 0.25, 0.5}, floors)
+    End Sub
+
+    <Fact>
+    Public Sub ACounterboredHoleInAPocketFloorReachesItsOwnFloor()
+        ' a pocket 0.25 deep, in its floor a counterbore 0.15 deep and below that a hole 0.2 deep
+        Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(8, 8, 0.25, 8, 8, 0.5), Drill(12, 12, 0.35, 0.15, 0.5), Drill(12, 12, 0.15, 0.2))
+
+        Recognize(panel)
+
+        ' the hole's circle starts on the top face and extrudes down through the pocket and the
+        ' counterbore to the hole's floor
+        Dim hole = ModelSpace(Of Circle)("Hole_").Single()
+        Assert.Equal(0.125, hole.Radius, 4)
+        Assert.Equal(0.15, hole.Center.Z + hole.Normal.Z * hole.Thickness, 4)
+        Assert.Single(ModelSpace(Of Circle)("CBore_"))
     End Sub
 
     <Fact>
