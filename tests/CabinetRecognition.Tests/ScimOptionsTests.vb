@@ -188,6 +188,21 @@ Public Class ScimOptionsTests
     End Sub
 
     <Fact>
+    Public Sub HighlightAsksForTheNameByDefaultAndMarksThatPart()
+        Dim side = Box(24, 30, 0.75, 0, 0, 0)
+        Dim shelf = Box(22, 12, 0.75, 30, 0, 0)
+        Dim rec = Recognize(side, shelf)
+        Dim partOf = Function(s As Solid3d) rec.CabAsmbly.Cast(Of CabPart)().Single(Function(p) p.HCabAsmSolid = s.Handle.ToString())
+        Dim hatchColours = Function(p As CabPart) ModelSpace(Of Hatch)().Where(Function(h) h.Handle.ToString() = p.HTopHatch OrElse h.Handle.ToString() = p.HBottomHatch).Select(Function(h) h.ColorIndex).ToList()
+
+        Answer("", partOf(shelf).Name)   ' Enter takes the default, Name
+        rec.HighLightPart()
+
+        Assert.Equal({6, 6}, hatchColours(partOf(shelf)))
+        Assert.DoesNotContain(6, hatchColours(partOf(side)))
+    End Sub
+
+    <Fact>
     Public Sub ModifyPartNumberGivesThePartANewPrefix()
         Dim shelf = Box(22, 12, 0.75, 30, 0, 0)
         Dim rec = Recognize(Box(24, 30, 0.75, 0, 0, 0), shelf)
