@@ -95,6 +95,43 @@ Public Class ProcessSolidsTests
         Return s
     End Function
 
+    Private Shared Function CirclesOf(file As String) As List(Of Circle)
+        Using db As New Database(False, True)
+            db.ReadDwgFile(file, IO.FileShare.Read, True, "")
+            Using tr As Transaction = db.TransactionManager.StartTransaction()
+                Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
+                Return ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of Circle)().ToList()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>Twice the signed area of the triangle of the circles' centres, seen from the side their normal points to.</summary>
+    Private Shared Function Turn(a As Circle, b As Circle, c As Circle) As Double
+        Return (b.Center - a.Center).CrossProduct(c.Center - a.Center).DotProduct(a.Normal)
+    End Function
+
+    <Fact>
+    Public Sub ExportedPartIsTurnedOverNotMirrored()
+        ' three blind holes of three sizes drilled from the top, in an L that reads one way round
+        Dim panel = Box(30, 24, 0.75, New Vector3d(15, 12, 0.375))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.125, 1, New Vector3d(2, 2, 0.75)))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.1875, 1, New Vector3d(2, 10, 0.75)))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.25, 1, New Vector3d(20, 2, 0.75)))
+        Dim rec = RecognizeInNewDrawing(panel)
+        Dim bySize = Function(cs As IEnumerable(Of Circle)) cs.OrderBy(Function(c) c.Radius).ToList()
+        Dim drawn = bySize(ScimDrawing.ModelSpace(Of Circle)("Hole"))
+        Dim outDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cabrec-turn-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        rec.ExportArgs = New Collection From {outDir, "JOB"}
+
+        rec.ExportAssembly()
+
+        Dim exported = bySize(CirclesOf(outDir & rec.CabAsmbly(0).Name & ".dwg"))
+        Assert.Equal(3, exported.Count)
+        ' laid flat, the part is only moved and turned: seen from the drilled face the holes go round the same way
+        Assert.Equal(Turn(drawn(0), drawn(1), drawn(2)), Turn(exported(0), exported(1), exported(2)), 4)
+        IO.Directory.Delete(outDir, True)
+    End Sub
+
     <Fact>
     Public Sub BackSideHoleGoesToItsOwnFile()
         Dim panel = Box(24, 30, 0.75, New Vector3d(12, 15, 0.375))
