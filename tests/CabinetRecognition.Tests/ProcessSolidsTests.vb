@@ -133,6 +133,40 @@ Public Class ProcessSolidsTests
     End Sub
 
     <Fact>
+    Public Sub ExportNamesAndColoursLayersAsTheUserMappedThem()
+        Dim panel = Box(30, 24, 0.75, New Vector3d(15, 12, 0.375))
+        panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.125, 1, New Vector3d(2, 2, 0.75)))
+        Dim rec = RecognizeInNewDrawing(panel)
+        ' the settings' layer list: holes go to the user's layer "Drill" in red (the other layers keep their names, white)
+        Dim mapping = Settings.LayerNamesAndColorsCol
+        For i = 1 To mapping.Count
+            Dim m As CabRecFuncs.LayerNameAndColorStruc = mapping(i)
+            If m.SCIM_LayerName = "Hole" Then
+                m.USER_LayerName = "Drill" : m.USER_ColorIndex = 1
+                mapping.Remove(i)
+                mapping.Add(m, , i)
+            End If
+        Next
+        Dim outDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cabrec-layers-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        rec.ExportArgs = New Collection From {outDir, "JOB"}
+        Try
+            rec.ExportAssembly()
+        Finally
+            ScimDrawing.LoadSettings()
+        End Try
+
+        Using db As New Database(False, True)
+            db.ReadDwgFile(outDir & rec.CabAsmbly(0).Name & ".dwg", IO.FileShare.Read, True, "")
+            Using tr As Transaction = db.TransactionManager.StartTransaction()
+                Dim layers = CType(tr.GetObject(db.LayerTableId, OpenMode.ForRead), LayerTable).Cast(Of ObjectId).Select(Function(id) CType(tr.GetObject(id, OpenMode.ForRead), LayerTableRecord)).ToList()
+                Assert.Equal(1, CInt(layers.Single(Function(l) l.Name = "Drill_0.2500_0.5000").Color.ColorIndex))
+                Assert.Equal(7, CInt(layers.Single(Function(l) l.Name = "OutSide_0.7500").Color.ColorIndex))
+            End Using
+        End Using
+        IO.Directory.Delete(outDir, True)
+    End Sub
+
+    <Fact>
     Public Sub BackSideHoleGoesToItsOwnFile()
         Dim panel = Box(24, 30, 0.75, New Vector3d(12, 15, 0.375))
         panel.BooleanOperation(BooleanOperationType.BoolSubtract, Drill(0.25, 1, New Vector3d(6, 6, 0.75)))
