@@ -187,4 +187,36 @@ Public Class ProcessSolidsTests
         IO.Directory.Delete(outDir, True)
     End Sub
 
+    ' A SolidWorks assembly comes in as blocks drawn in metres; in a millimetre drawing (INSUNITS 4) the exploded
+    ' solids are scaled by 1000 to the drawing's units.
+    <Fact>
+    Public Sub MetreBlocksAreScaledToAMillimetreDrawing()
+        Dim doc As Document = Core.Application.DocumentManager.Add("")
+        Dim db = doc.Database
+        Core.Application.SetSystemVariable("INSUNITS", 4)
+        Using tr As Transaction = db.TransactionManager.StartTransaction()
+            Dim bt As BlockTable = tr.GetObject(db.BlockTableId, OpenMode.ForWrite)
+            Dim blk As New BlockTableRecord With {.Name = "Side", .Units = UnitsValue.Meters}
+            Dim blkId = bt.Add(blk)
+            tr.AddNewlyCreatedDBObject(blk, True)
+            Dim panel = Box(0.6, 0.4, 0.018, New Vector3d(0.3, 0.2, 0.009))
+            blk.AppendEntity(panel)
+            tr.AddNewlyCreatedDBObject(panel, True)
+            Dim ms As BlockTableRecord = tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
+            Dim ref As New BlockReference(Point3d.Origin, blkId)
+            ms.AppendEntity(ref)
+            tr.AddNewlyCreatedDBObject(ref, True)
+            tr.Commit()
+        End Using
+
+        Dim converted As Boolean = New CabRec().SolidWorksExplodeBlocks()
+
+        Assert.True(converted)
+        Assert.Empty(ModelSpace(Of BlockReference)())
+        Dim ext = ModelSpace(Of Solid3d)().Single().GeometricExtents
+        Assert.Equal(600, ext.MaxPoint.X - ext.MinPoint.X, 3)
+        Assert.Equal(400, ext.MaxPoint.Y - ext.MinPoint.Y, 3)
+        Assert.Equal(18, ext.MaxPoint.Z - ext.MinPoint.Z, 3)
+    End Sub
+
 End Class
