@@ -93,6 +93,24 @@ Public Class ScimOptionsTests
         Assert.Contains("Total Features:  2", out.ToString())
     End Sub
 
+    ' FEXP asks for the folder of the feature files with "[X to Exit]": X leaves without writing any file.
+    <Fact>
+    Public Sub FeatureListExportAnsweredXWritesNoFile()
+        Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(24, 0.75, 0.25, 0, 10, 0.5))
+        Dim rec = Recognize(panel)
+        Dim dir = HostRun.NewFolder()
+        Dim cwd = IO.Directory.GetCurrentDirectory()
+        IO.Directory.SetCurrentDirectory(dir)
+        Try
+            Answer("X")
+            rec.BuildFeatureListForExport()
+        Finally
+            IO.Directory.SetCurrentDirectory(cwd)
+        End Try
+
+        Assert.Empty(IO.Directory.GetFileSystemEntries(dir))
+    End Sub
+
     <Fact>
     Public Sub ReverseCutSideTurnsTheTopFeaturesToTheBack()
         Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Box(24, 0.75, 0.25, 0, 10, 0.5))
