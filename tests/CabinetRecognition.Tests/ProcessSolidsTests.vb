@@ -78,6 +78,29 @@ Public Class ProcessSolidsTests
         IO.Directory.Delete(outDir, True)
     End Sub
 
+    <Fact>
+    Public Sub MetricJobXmlWritesCoordinatesOver1000WithoutDigitGrouping()
+        ScimDrawing.Measurement = 1
+        Dim rec As CabRec
+        Try
+            rec = RecognizeInNewDrawing(Cut(ScimDrawing.Box(1200, 600, 18, 0, 0, 0), ScimDrawing.Box(100, 200, 18, 1050, 200, 0)),
+                                        ScimDrawing.Box(560, 300, 18, 1500, 0, 0))
+        Finally
+            ScimDrawing.Measurement = 0
+        End Try
+        Dim outDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cabrec-metric-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        rec.ExportArgs = New Collection From {outDir, "JOB"}
+
+        rec.ExportAssembly()
+
+        Dim xml = XDocument.Load(outDir & "JOB.xml")
+        Dim cutout As String = xml.Descendants("PolylineToken").Single().Attribute("VectorLocations").Value
+        Assert.Contains("1150;400;18", cutout)
+        Assert.DoesNotContain(",", cutout)
+        Assert.Contains(xml.Descendants("Part"), Function(p) Val(p.Attribute("XOrigin").Value) >= 1000)   ' 1500, not 1,500
+        IO.Directory.Delete(outDir, True)
+    End Sub
+
     Private Shared Function CirclesIn(file As String) As Integer
         Using db As New Database(False, True)
             db.ReadDwgFile(file, IO.FileShare.Read, True, "")

@@ -65,13 +65,17 @@ Public Module ScimDrawing
         Return w
     End Function
 
+    ''' <summary>The drawing's MEASUREMENT for the next Recognize calls: 0 inches, 1 millimetres.</summary>
+    Public Property Measurement As Integer = 0
+
     Public Function Recognize(ParamArray solids() As Solid3d) As CabRec
         CommandLine.Input = New IO.StringReader("")
         CommandLine.Output = IO.TextWriter.Null
+        Dim doc As Document = Core.Application.DocumentManager.Add("")
+        Core.Application.SetSystemVariable("MEASUREMENT", Measurement)
         LoadSettings()
         Settings.Decs = 4
         Settings.SuppressPartRec = False   ' PartRecognition on in the settings: duplicates share a code
-        Dim doc As Document = Core.Application.DocumentManager.Add("")
         Using tr As Transaction = doc.Database.TransactionManager.StartTransaction()
             Dim bt As BlockTable = tr.GetObject(doc.Database.BlockTableId, OpenMode.ForRead)
             Dim ms As BlockTableRecord = tr.GetObject(bt(BlockTableRecord.ModelSpace), OpenMode.ForWrite)
