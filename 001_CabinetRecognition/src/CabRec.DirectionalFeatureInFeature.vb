@@ -859,14 +859,10 @@ Partial Public Class CabRec
 
                         If FeatInfoTOP.TouchesBottom = False Or FeatInfoTOP.TouchesTop = False Then
                             CheckAll = FeatureInfoCheck(TOPDepth, BOTDepth, PartSolid, FeatInfoTOP, SepSolColDictZatTop, SepSolColDictZatBot, SepSolColDictZatAtBoth)
-                            ' Removing and then inserting before the same 1-based position writes
-                            ' the updated FeatureInfo back in place.
-                            FeatInFeatTopCol.Remove(InxLast + 1)
-                            If InxLast + 1 > FeatInFeatTopCol.Count Then
-                                FeatInFeatTopCol.Add(FeatInfoTOP)
-                            Else
-                                FeatInFeatTopCol.Add(FeatInfoTOP, , InxLast + 1)
-                            End If
+                            ' Inserting before the same 1-based position and then removing the old
+                            ' entry, now one further on, writes the updated FeatureInfo back in place.
+                            FeatInFeatTopCol.Add(FeatInfoTOP, , InxLast + 1)
+                            FeatInFeatTopCol.Remove(InxLast + 2)
                         End If
                         InxLast = InxLast + 1
 
