@@ -101,16 +101,6 @@ Public Class ProcessSolidsTests
         IO.Directory.Delete(outDir, True)
     End Sub
 
-    Private Shared Function CirclesIn(file As String) As Integer
-        Using db As New Database(False, True)
-            db.ReadDwgFile(file, IO.FileShare.Read, True, "")
-            Using tr As Transaction = db.TransactionManager.StartTransaction()
-                Dim ms As BlockTableRecord = tr.GetObject(CType(tr.GetObject(db.BlockTableId, OpenMode.ForRead), BlockTable)(BlockTableRecord.ModelSpace), OpenMode.ForRead)
-                Return ms.Cast(Of ObjectId).Select(Function(id) tr.GetObject(id, OpenMode.ForRead)).OfType(Of Circle)().Count()
-            End Using
-        End Using
-    End Function
-
     Private Shared Function Drill(radius As Double, depth As Double, at As Vector3d) As Solid3d
         Dim s As New Solid3d()
         s.CreateFrustum(depth, radius, radius, radius)
@@ -166,8 +156,8 @@ Public Class ProcessSolidsTests
             Dim m As CabRecFuncs.LayerNameAndColorStruc = mapping(i)
             If m.SCIM_LayerName = "Hole" Then
                 m.USER_LayerName = "Drill" : m.USER_ColorIndex = 1
-                mapping.Remove(i)
                 mapping.Add(m, , i)
+                mapping.Remove(i + 1)
             End If
         Next
         Dim outDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "cabrec-layers-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
@@ -205,8 +195,8 @@ Public Class ProcessSolidsTests
         End Try
 
         Dim name As String = rec.CabAsmbly(0).Name
-        Assert.Equal(1, CirclesIn(outDir & name & ".dwg"))
-        Assert.Equal(1, CirclesIn(outDir & name & Settings.BackSideFileSuffix & ".dwg"))
+        Assert.Equal(1, CirclesOf(outDir & name & ".dwg").Count)
+        Assert.Equal(1, CirclesOf(outDir & name & Settings.BackSideFileSuffix & ".dwg").Count)
         IO.Directory.Delete(outDir, True)
     End Sub
 
