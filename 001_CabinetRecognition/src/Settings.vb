@@ -204,10 +204,11 @@ Public Class SettingsSerializer
 
             If File.Exists(sfile) Then
                 Dim xmlSerializer As XmlSerializer = New XmlSerializer(GetType(SCIMSettings))
-                Dim textWriter As TextWriter = New StreamWriter(sfile)
-                xmlSerializer.Serialize(textWriter, template)
-                textWriter.Close()
-                textWriter.Dispose()
+                Using textWriter As TextWriter = New StreamWriter(sfile)
+                    xmlSerializer.Serialize(textWriter, template)
+                    textWriter.Close()
+                    textWriter.Dispose()
+                End Using
             End If
         Catch ex As Exception
 
@@ -228,10 +229,11 @@ Public Class SettingsSerializer
                 ' accepted.
                 If Path.GetExtension(lfile).ToUpper = ".XML" Then
                     Dim xmlSerializer As XmlSerializer = New XmlSerializer(GetType(SCIMSettings))
-                    Dim textReader As TextReader = New StreamReader(lfile)
-                    temp = CType(xmlSerializer.Deserialize(textReader), SCIMSettings)
-                    textReader.Close()
-                    textReader.Dispose()
+                    Using textReader As TextReader = New StreamReader(lfile)
+                        temp = CType(xmlSerializer.Deserialize(textReader), SCIMSettings)
+                        textReader.Close()
+                        textReader.Dispose()
+                    End Using
                 End If
             Catch ex As Exception
 

@@ -19,8 +19,11 @@ Public Class SettingsSerializer
         serializer = New XmlSerializer(GetType(Old_CommonClasses.SCIMSettings))
         WRITER = New StreamWriter(sfile)
 
-        serializer.Serialize(WRITER, template)
-        WRITER.Close()
+        Try
+            serializer.Serialize(WRITER, template)
+        Finally
+            WRITER.Close()
+        End Try
     End Sub
 
 

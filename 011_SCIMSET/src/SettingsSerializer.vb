@@ -19,10 +19,11 @@ Public Class SettingsSerializer
             End If
             If File.Exists(sfile) Then
                 Dim serializer As New XmlSerializer(GetType(SCIMSettings))
-                Dim writer As TextWriter = New StreamWriter(sfile)
-                serializer.Serialize(writer, template)
-                writer.Close()
-                writer.Dispose()
+                Using writer As TextWriter = New StreamWriter(sfile)
+                    serializer.Serialize(writer, template)
+                    writer.Close()
+                    writer.Dispose()
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -41,10 +42,11 @@ Public Class SettingsSerializer
             Try
                 If Path.GetExtension(lfile).ToUpper = ".XML" Then
                     Dim deserializer As New XmlSerializer(GetType(SCIMSettings))
-                    Dim reader As TextReader = New StreamReader(lfile)
-                    Settings = DirectCast(deserializer.Deserialize(reader), SCIMSettings)
-                    reader.Close()
-                    reader.Dispose()
+                    Using reader As TextReader = New StreamReader(lfile)
+                        Settings = DirectCast(deserializer.Deserialize(reader), SCIMSettings)
+                        reader.Close()
+                        reader.Dispose()
+                    End Using
                 End If
 
             Catch ex As Exception

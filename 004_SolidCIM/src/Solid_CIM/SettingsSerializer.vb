@@ -29,12 +29,13 @@ Public Class SettingsSerializer
                         Dim xs As New XmlSerializer(GetType(SCIMSettings))
 
                         ' StreamWriter replaces the whole existing content of the file.
-                        Dim writer As TextWriter = New StreamWriter(sfile)
+                        Using writer As TextWriter = New StreamWriter(sfile)
 
                         xs.Serialize(writer, template)
 
                         writer.Close()
                         writer.Dispose()
+                        End Using
 
                     End If
 
