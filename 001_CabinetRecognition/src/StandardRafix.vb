@@ -126,6 +126,7 @@ Public Class StandardRafix
                                                                                         ' the circle normal is forced to +Z. A later arc
                                                                                         ' would replace an earlier one.
                                                                                         arcsegm = exedge.NativeCurve
+                                                                                        If Not IsNothing(acircle1) Then acircle1.Dispose()
                                                                                         acircle1 = New Circle(arcsegm.Center, New Vector3d(0, 0, 1), arcsegm.Radius)
                                                                                         nedg += 1
                                                                                     End If
@@ -194,12 +195,14 @@ Public Class StandardRafix
                             acircle1.Thickness = -htNew
                             acircle1.TransformBy(mat)
                             _acad.AddEntity(acircle1, outLayerName, False)
+                            acircle1 = Nothing
                             Features = _acad.Features 'aggiorno la collezione remota al client
                             completed = True
                         End If
                     End Using
                 End If
             End If
+            If Not IsNothing(acircle1) Then acircle1.Dispose()
         End Using
     End Sub
 End Class
