@@ -14,7 +14,7 @@ Friend NotInheritable Class StringHash
 
             For i As Int32 = 0 To s.Length - 1 Step 1
                 ' Each UTF-16 code unit is XORed in before multiplying, as FNV-1a requires.
-                FNV1A = (CUInt(AscW(s(i))) Xor FNV1A) * 16777619UI
+                FNV1A = CUInt((CULng(CUInt(AscW(s(i))) Xor FNV1A) * 16777619UL) And &HFFFFFFFFUL)
             Next
 
         End If
