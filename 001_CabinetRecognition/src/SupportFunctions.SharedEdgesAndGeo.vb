@@ -167,6 +167,7 @@ Partial Module SupportFunctions
 
                                         End If
 
+                                        ptz = New List(Of Point3d)
                                         ptz.Add(pt1)
                                         ptz.Add(pt2)
 
@@ -213,6 +214,7 @@ Partial Module SupportFunctions
 
 
                                                 If Math.Abs(ed1.Vertex1.BoundBlock.basepoint.Z - ed1.Vertex2.BoundBlock.basepoint.Z) < 0.01 Or AnyEdge Then
+                                                    ptz = New List(Of Point3d)
                                                     ptz.Add(New Point3d(ed1.Vertex1.BoundBlock.basepoint.X, ed1.Vertex1.BoundBlock.basepoint.Y, ed1.Vertex1.BoundBlock.basepoint.Z))
                                                     ptz.Add(New Point3d(ed1.Vertex2.BoundBlock.basepoint.X, ed1.Vertex2.BoundBlock.basepoint.Y, ed1.Vertex2.BoundBlock.basepoint.Z))
                                                     BaseEdges.Add(ptz)
@@ -245,6 +247,7 @@ Partial Module SupportFunctions
 
 
                                                 If Math.Abs(ed1.Vertex1.BoundBlock.basepoint.Z - ed1.Vertex2.BoundBlock.basepoint.Z) < 0.01 Or AnyEdge Then
+                                                    ptz = New List(Of Point3d)
                                                     ptz.Add(New Point3d(ed1.Vertex1.BoundBlock.basepoint.X, ed1.Vertex1.BoundBlock.basepoint.Y, ed1.Vertex1.BoundBlock.basepoint.Z))
                                                     ptz.Add(New Point3d(ed1.Vertex2.BoundBlock.basepoint.X, ed1.Vertex2.BoundBlock.basepoint.Y, ed1.Vertex2.BoundBlock.basepoint.Z))
                                                     BaseEdges.Add(ptz)
