@@ -33,7 +33,7 @@ Partial Public Class CabRec
       pt3d = New Point3d(Circ.Center.X, Circ.Center.Y - Circ.Radius, Circ.Center.Z)
       pt2d = pt3d.Convert2d(pln)
       plProfile.AddVertexAt(plProfile.NumberOfVertices, pt2d, bulge, 0, 0)
-      plProfile.Elevation = Math.Abs(Circ.Center.Z)
+      plProfile.Elevation = Circ.Center.GetAsVector().DotProduct(Circ.Normal)
       plProfile.Thickness = Circ.Thickness
       plProfile.Closed = True
       Circ.Dispose()

@@ -94,7 +94,7 @@ Partial Public Class CabRec
             tmpPoint2d = tmpPoint3d.Convert2d(jigPlane)
             tmpPoly.AddVertexAt(tmpPoly.NumberOfVertices, tmpPoint2d, _bulge, 0, 0)
 
-            tmpPoly.Elevation = System.Math.Abs(tmpCircle.Center.Z)
+            tmpPoly.Elevation = tmpCircle.Center.GetAsVector().DotProduct(tmpCircle.Normal)
             tmpPoly.Thickness = tmpCircle.Thickness
             tmpPoly.Closed = True
 

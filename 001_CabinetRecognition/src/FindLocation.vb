@@ -651,7 +651,7 @@ Public Class FindLocation
         pnt2d = pnt.Convert2d(plane)
         pline.AddVertexAt(pline.NumberOfVertices, pnt2d, bulge, 0, 0)
 
-        pline.Elevation = Math.Abs(circ.Center.Z)
+        pline.Elevation = circ.Center.GetAsVector().DotProduct(circ.Normal)
         pline.Thickness = circ.Thickness
         pline.Layer = circ.Layer
 

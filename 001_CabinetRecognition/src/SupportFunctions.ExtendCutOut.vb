@@ -44,7 +44,7 @@ Partial Module SupportFunctions
             ppp = New Point3d(circ.Center.X, circ.Center.Y - circ.Radius, circ.Center.Z)
             ppp2d = ppp.Convert2d(plan)
             pln.AddVertexAt(pln.NumberOfVertices, ppp2d, nST, 0, 0)
-            pln.Elevation = Abs(circ.Center.Z)
+            pln.Elevation = circ.Center.GetAsVector().DotProduct(circ.Normal)
             pln.Thickness = circ.Thickness
             pln.Closed = True
             circ.Dispose()

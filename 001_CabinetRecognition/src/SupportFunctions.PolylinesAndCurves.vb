@@ -391,7 +391,7 @@ Partial Module SupportFunctions
         tmppt2d = tmppt3d.Convert2d(tmpplane)
         pline.AddVertexAt(pline.NumberOfVertices, tmppt2d, tmpbulge, 0, 0)
 
-        pline.Elevation = Math.Abs(circ.Center.Z)
+        pline.Elevation = circ.Center.GetAsVector().DotProduct(circ.Normal)
         pline.Thickness = circ.Thickness
         pline.Layer = circ.Layer
         ' Closing makes the fourth vertex's bulge draw the arc back to the first.
@@ -522,6 +522,7 @@ Partial Module SupportFunctions
                                                 End Using
                                             Next
                                         Catch ex As BoundaryRepresentation.Exception
+                                            Throw
                                         End Try
                                         TPlane = New Plane(New Point3d(0, 0, 0), New Vector3d(0, 0, 1))
                                         thisfeature = ConvertLoopToEntity(Loop1, TPlane, False)
@@ -569,6 +570,7 @@ Partial Module SupportFunctions
                                                 End Using
                                             Next
                                         Catch ex As BoundaryRepresentation.Exception
+                                            Throw
                                         End Try
                                         TPlane = New Plane(New Point3d(0, 0, 0), New Vector3d(0, 0, 1))
                                         thisfeature = ConvertLoopToEntity(Loop1, TPlane, False)
