@@ -77,9 +77,9 @@ Partial Module SupportFunctions
                 pt1 = pline.GetPoint3dAt(i)
                 ' Z is forced to the profile's first-vertex Z, so closest-point distances compare
                 ' plan positions only.
+                dist1 = pline.GetDistAtPoint(pt1)
                 pt1 = New Point3d(pt1.X, pt1.Y, zAxe)
 
-                dist1 = pline.GetDistAtPoint(pt1)
                 SPoint = ProfilePL.GetClosestPointTo(pt1, False)
 
                 ' A closed outline wraps its last segment back to vertex 0. An open one stops at
@@ -93,12 +93,12 @@ Partial Module SupportFunctions
                         last = True
                     End If
                 End If
+                ' Get distance to pt2
+                dist2 = pline.GetDistAtPoint(pt2)
                 pt2 = New Point3d(pt2.X, pt2.Y, zAxe)
 
                 ' Zero-length segments are skipped.
                 If pt1.DistanceTo(pt2) > 0.001 Then
-                    ' Get distance to pt2
-                    dist2 = pline.GetDistAtPoint(pt2)
                     ' On the closing segment of a closed outline, vertex 0 sits at distance 0, so
                     ' the outline length is used instead. For example, dist1 90 and length 100
                     ' give a midpoint at 95 rather than 45.
@@ -144,7 +144,7 @@ Partial Module SupportFunctions
             End If
         Catch ex As System.Exception
             MsgBox("Exception. CabRec.IsCoincident: " & ex.Message, vbMB.Critical, "Solid-CIM 3D")
-
+            Return False
         End Try
         Return True
     End Function
