@@ -482,11 +482,14 @@ Partial Module SupportFunctions
                                 ' If the offset comes out shorter than the piece, it is redone in
                                 ' five equal steps, e.g. extension 10 → five offsets of 2.
                                 If RectangularProfile3.Length < newpolyline.Length Then
+                                    RectangularProfile3.Dispose()
                                     RectangularProfile3 = newpolyline.Clone
                                     For counter1 = 1 To 5
+                                        Dim prevProfile As Polyline = RectangularProfile3
                                         dbCollection = RectangularProfile3.GetOffsetCurves(Settings.CutOutExtension / 5)
                                         If dbCollection.Count > 0 Then
                                             RectangularProfile3 = dbCollection.Item(0) 'Input Polyline
+                                            prevProfile.Dispose()
                                         End If
                                     Next
                                 End If
@@ -561,6 +564,7 @@ Partial Module SupportFunctions
             If closeval = True And Abs(offsetval) = 0 Then
                 newpline.Closed = True
             End If
+            If newpline Is Nothing Then newpline = newcurve.Clone
             newcurve.Dispose()
             ent = newpline.Clone
             ' Item 0 is taken each pass because RemoveAt shifts the rest down.
@@ -582,6 +586,8 @@ Partial Module SupportFunctions
             If Settings.CutOutExtension < 0 Then
                 Settings.CutOutExtension = -Settings.CutOutExtension
             End If
+            If newpline IsNot Nothing AndAlso Not newpline.IsDisposed Then newpline.Dispose()
+            If pln IsNot Nothing AndAlso Not pln.IsDisposed Then pln.Dispose()
             Return ent
         End Try
         Return ent
