@@ -637,12 +637,12 @@ Partial Public Class CabRec
                     ' edge.
                     For ii2 = 0 To plBulg.NumberOfVertices - 2
                         TempPt = plBulg.GetPoint3dAt(ii2)
-                        TempPt = TempPt.TransformBy(Pline.Ecs)
+                        TempPt = TempPt.TransformBy(Pline.Ecs.Inverse())
                         NewPtsCol.Add(New Point3d(TempPt.X, TempPt.Y, 0))
                         NewBulgeCol.Add(plBulg.GetBulgeAt(ii2))
                     Next
                     TempPt = plBulg.GetPoint3dAt(plBulg.NumberOfVertices - 1)
-                    TempPt = TempPt.TransformBy(Pline.Ecs)
+                    TempPt = TempPt.TransformBy(Pline.Ecs.Inverse())
                     plBulg.Dispose()
                 End If
             Next

@@ -473,7 +473,7 @@ Partial Module SupportFunctions
                     VrtX = PlOMy.GetPoint3dAt(newVertC)
 
                     'transform in regards to the UCS
-                    VrtX = VrtX.TransformBy(Pline.Ecs)
+                    VrtX = VrtX.TransformBy(Pline.Ecs.Inverse())
                     VertsColl.Add(New Point3d(VrtX.x, VrtX.y, 0.0))
 
                     'is added with transformation to the NULL coordinate system
@@ -481,7 +481,7 @@ Partial Module SupportFunctions
                 Next
 
                 LocPoint3D = PlOMy.GetPoint3dAt(PlOMy.NumberOfVertices - 1)
-                LocPoint3D = LocPoint3D.TransformBy(Pline.Ecs)
+                LocPoint3D = LocPoint3D.TransformBy(Pline.Ecs.Inverse())
 
                 PlOMy.Dispose()
             Next
