@@ -237,6 +237,12 @@ Public Class ZR0ZBGX
                                                     End Using
                                                 Next
                                             Catch solex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                                                ' An incomplete edge list gives no outline.
+                                                loopPlane.Dispose()
+                                                For Each cur As Curve3d In loopColl
+                                                    cur.Dispose()
+                                                Next
+                                                Return
                                             End Try
                                             nw = ConvertLoopToEntity(loopColl, loopPlane, False)
                                             loopPlane.Dispose()
