@@ -158,7 +158,7 @@ Module bsWCF
             End If
             ' The field changes before the write. If SetValue throws, memory and registry disagree
             ' until the next load.
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "DebugStatus", _DebugStatus)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "DebugStatus", _DebugStatus)
         End Set
     End Property
 
@@ -228,7 +228,7 @@ Module bsWCF
             Else
                 _scim_PublishMessages = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_PublishMessages", _scim_PublishMessages)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_PublishMessages", _scim_PublishMessages)
         End Set
     End Property
 
@@ -249,7 +249,7 @@ Module bsWCF
             Else
                 _scim_TerminateOnAnomaly = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_TerminateOnAnomaly", _scim_TerminateOnAnomaly)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_TerminateOnAnomaly", _scim_TerminateOnAnomaly)
         End Set
     End Property
 
@@ -270,7 +270,7 @@ Module bsWCF
             Else
                 _scim_RestartAfterTermination = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_RestartAfterTermination", _scim_RestartAfterTermination)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_RestartAfterTermination", _scim_RestartAfterTermination)
         End Set
     End Property
 
@@ -293,7 +293,7 @@ Module bsWCF
             _scim_PulseReadInterval = value
             ' Passing an Integer makes SetValue store a DWORD, while the default read above is a
             ' string. Both forms convert back to Integer on load.
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_PulseReadInterval", value)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_PulseReadInterval", value)
         End Set
     End Property
 
@@ -306,7 +306,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_NoContactThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_NoContactThreshold", value)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_NoContactThreshold", value)
         End Set
     End Property
 
@@ -319,7 +319,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_Pulse = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_Pulse", value)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_Pulse", value)
         End Set
     End Property
 
@@ -345,7 +345,7 @@ Module bsWCF
             Else
                 _scim_ShutDownAutomationOnJobFail = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_ShutDownAutomationOnJobFail", _scim_ShutDownAutomationOnJobFail)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_ShutDownAutomationOnJobFail", _scim_ShutDownAutomationOnJobFail)
         End Set
     End Property
 
@@ -366,7 +366,7 @@ Module bsWCF
             Else
                 _scim_KillBatchOnJobFail = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_KillBatchOnJobFail", _scim_KillBatchOnJobFail)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_KillBatchOnJobFail", _scim_KillBatchOnJobFail)
         End Set
     End Property
 
@@ -387,7 +387,7 @@ Module bsWCF
             Else
                 _scim_SubscribeToMessages = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_SubscribeToMessages", _scim_SubscribeToMessages)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_SubscribeToMessages", _scim_SubscribeToMessages)
         End Set
     End Property
 
@@ -409,11 +409,11 @@ Module bsWCF
 
 
     ''' <summary>
-    ''' The default path is used only when the value name is missing under an existing key.
+    ''' The default path is used when the value name or the key is missing.
     ''' </summary>
-    Private _scim_MonitorFolder As String = Registry.GetValue(
+    Private _scim_MonitorFolder As String = If(Registry.GetValue(
                         "HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter",
-                        "MonitorFolder", "c:\Router-CIM\MonitorQueue")
+                        "MonitorFolder", "c:\Router-CIM\MonitorQueue"), "c:\Router-CIM\MonitorQueue")
     Public Property scim_MonitorFolder() As String
         Get
             ' Every read creates the folder if it is missing, so callers can write into it
@@ -440,7 +440,7 @@ Module bsWCF
         End Get
         Set(ByVal value As String)
             _scim_ApplicationExecutableLocation = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_ApplicationExecutableLocation", value)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_ApplicationExecutableLocation", value)
         End Set
     End Property
 
@@ -461,7 +461,7 @@ Module bsWCF
             Else
                 _scim_EndAutomationJob = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_EndAutomationJob", _scim_EndAutomationJob)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_EndAutomationJob", _scim_EndAutomationJob)
         End Set
     End Property
 
@@ -482,7 +482,7 @@ Module bsWCF
             Else
                 _scim_MonitorCPU = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_MonitorCPU", _scim_MonitorCPU)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_MonitorCPU", _scim_MonitorCPU)
         End Set
     End Property
 
@@ -499,7 +499,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_CPUPollingInterval = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_CPUPollingInterval", _scim_CPUPollingInterval)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_CPUPollingInterval", _scim_CPUPollingInterval)
         End Set
     End Property
 
@@ -512,7 +512,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_CPUSampling = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_CPUSampling", _scim_CPUSampling)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_CPUSampling", _scim_CPUSampling)
         End Set
     End Property
 
@@ -528,7 +528,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_CPUThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_CPUThreshold", _scim_CPUThreshold)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_CPUThreshold", _scim_CPUThreshold)
         End Set
     End Property
 
@@ -549,7 +549,7 @@ Module bsWCF
             Else
                 _scim_MonitorDisk = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_MonitorDisk", _scim_MonitorDisk)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_MonitorDisk", _scim_MonitorDisk)
         End Set
     End Property
 
@@ -562,7 +562,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_DiskPollingInterval = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_DiskPollingInterval", _scim_DiskPollingInterval)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_DiskPollingInterval", _scim_DiskPollingInterval)
         End Set
     End Property
 
@@ -575,7 +575,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_DiskSampling = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_DiskSampling", _scim_DiskSampling)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_DiskSampling", _scim_DiskSampling)
         End Set
     End Property
 
@@ -588,7 +588,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_DiskThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_DiskThreshold", _scim_DiskThreshold)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_DiskThreshold", _scim_DiskThreshold)
         End Set
     End Property
 
@@ -609,7 +609,7 @@ Module bsWCF
             Else
                 _scim_MonitorMemory = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_MonitorMemory", _scim_MonitorMemory)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_MonitorMemory", _scim_MonitorMemory)
         End Set
     End Property
 
@@ -622,7 +622,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_MemoryPollingInterval = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_MemoryPollingInterval", _scim_MemoryPollingInterval)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_MemoryPollingInterval", _scim_MemoryPollingInterval)
         End Set
     End Property
 
@@ -635,7 +635,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_MemorySampling = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_MemorySampling", _scim_MemorySampling)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_MemorySampling", _scim_MemorySampling)
         End Set
     End Property
 
@@ -648,7 +648,7 @@ Module bsWCF
         End Get
         Set(ByVal value As Integer)
             _scim_MemoryThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Solid-CIM3D", "scim_MemoryThreshold", _scim_MemoryThreshold)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "scim_MemoryThreshold", _scim_MemoryThreshold)
         End Set
     End Property
 

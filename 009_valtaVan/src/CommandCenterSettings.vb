@@ -144,13 +144,12 @@ Public Class CommandCenterSettings
     ''' <summary>
     ''' This is stored under Applications\CommandCenter and shared with acad_MonitorFolder.
     ''' </summary>
-    Private _MonitorFolder As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter", "MonitorFolder", "c:\Router-CIM\MonitorQueue")
+    Private _MonitorFolder As String = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter", "MonitorFolder", "c:\Router-CIM\MonitorQueue"), "c:\Router-CIM\MonitorQueue")
     Public Property MonitorFolder As String
         Get
             ' Every read creates the folder if it does not exist, so the returned path exists at
-            ' the moment it is returned. If the path cannot be created, or is Nothing because the
-            ' key is absent, the exception comes out of this getter rather than out of the
-            ' constructor.
+            ' the moment it is returned. If the path cannot be created, the exception comes out of
+            ' this getter rather than out of the constructor.
             If My.Computer.FileSystem.DirectoryExists(_MonitorFolder) = False Then
                 My.Computer.FileSystem.CreateDirectory(_MonitorFolder)
             End If
@@ -704,7 +703,7 @@ Public Class CommandCenterSettings
     ''' with the general MonitorFolder property. Once either is saved, the two cannot persist
     ''' different folders.
     ''' </summary>
-    Private _acad_MonitorFolder As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter", "MonitorFolder", "c:\Router-CIM\MonitorQueue")
+    Private _acad_MonitorFolder As String = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter", "MonitorFolder", "c:\Router-CIM\MonitorQueue"), "c:\Router-CIM\MonitorQueue")
     Public Property acad_MonitorFolder As String
         Get
             ' As with MonitorFolder, reading creates the folder when it is missing, and any
