@@ -161,7 +161,7 @@ Public Class ACADClient
 
         ' Two minutes and five seconds since the last heartbeat gives 2 * 60 + 5 = 125, which is
         ' above the default of 120 and raises the timeout.
-        Dim LastMinutes As Integer = Now().Subtract(_LastHeartBeatReceived).Minutes
+        Dim LastMinutes As Integer = CInt(Math.Truncate(Now().Subtract(_LastHeartBeatReceived).TotalMinutes))
         Dim LastSeconds As Integer = Now().Subtract(_LastHeartBeatReceived).Seconds
         If LastMinutes * 60 + LastSeconds > HostHeartBeatTimeoutTime Then
             RaiseEvent HostCommunicationTimeoutEvent()

@@ -416,7 +416,7 @@ Public Class ACADManagedAssmClient
         Dim CurrentTimeout As Integer
         ' Elapsed time is rebuilt from the Minutes and Seconds parts of the span. For example, a
         ' last heartbeat 2 min 5 s ago gives 2 * 60 + 5 = 125 seconds.
-        Dim Minutes = Now.Subtract(Me._LastHeartBeatReceived).Minutes
+        Dim Minutes = CInt(Math.Truncate(Now.Subtract(Me._LastHeartBeatReceived).TotalMinutes))
         Dim Seconds = Now.Subtract(Me._LastHeartBeatReceived).Seconds
         CurrentTimeout = (Minutes * 60) + Seconds
         ' The test is strictly greater, so exactly 120 seconds does not raise. Checks run every 10
