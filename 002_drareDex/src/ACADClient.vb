@@ -169,14 +169,14 @@ Public Class ACADClient
 
     End Sub
     ''' <summary>
-    ''' Stopping the timer makes the timeout fire once. The next heartbeat restarts the timer only
-    ''' after FirstHeartBeatReceived has been cleared by CreateChannel, the Closed or Faulted
-    ''' handler, or HostInitiatedShutdown.
+    ''' Stopping the timer makes the timeout fire once. FirstHeartBeatReceived is cleared too, so
+    ''' the next heartbeat restarts the timer.
     ''' </summary>
     Protected Sub HostHeartBeatTimeout() Handles Me.HostCommunicationTimeoutEvent
         If HostManualHeartbeatTimer.Enabled Then
             HostManualHeartbeatTimer.Stop()
         End If
+        _FirstHeartBeatReceived = False
     End Sub
     Private Sub FailHMIJobWithMultipleSheets() Implements IWCFACADCallbacks.FailHMIJobWithMultipleSheets
         RaiseEvent FailHMIJobWithMultipleSheets_Forwarder()

@@ -182,12 +182,16 @@ Public Class ACADManagedAssmClient
     Public Function MinimizeWindow() As Boolean
         If Me.connected And Not Me.Commands Is Nothing AndAlso Not Me.NoWcf Then
             Me.Commands.MinimizeWindow()
+            Return True
         End If
+        Return False
     End Function
     Public Function MaximizeWindow() As Boolean
         If Me.connected And Not Me.Commands Is Nothing AndAlso Not Me.NoWcf Then
             Me.Commands.MaximizeWindow()
+            Return True
         End If
+        Return False
     End Function
 
     Public Function RunJob(ByVal psJobGUID As String, ByVal psFileDia As Integer, ByVal psCmdDia As Integer, Optional ByVal partGUID As String = "")
@@ -428,13 +432,14 @@ Public Class ACADManagedAssmClient
     End Sub
     ''' <summary>
     ''' This class handles its own timeout event by stopping the watchdog, so the event is raised
-    ''' once per outage. Only the first heartbeat starts the timer again, and that happens only
-    ''' after a Closed or Faulted handler has reset _FirstHeartBeatReceived.
+    ''' once per outage. It also resets _FirstHeartBeatReceived, so the next heartbeat starts the
+    ''' timer again.
     ''' </summary>
     Protected Sub HostHeartBeatTimeout() Handles Me.HostCommunicationTimeoutEvent
         If Me.HostManualHeartbeatTimer.Enabled Then
             Me.HostManualHeartbeatTimer.Stop()
         End If
+        Me._FirstHeartBeatReceived = False
     End Sub
     ''' <summary>
     ''' This only sets the flag. Unlike ContactConfirmed, it raises no connection-active event.
