@@ -401,7 +401,7 @@ Public Class AutoCIMHost
             Return CallbackCommands.GetGlobalSettingsFromDatabase()
 
         End If
-        Return New DC_GlobalSettings
+        Throw New CommunicationException("The AutoCIM client is not connected.")
     End Function
 
     Public Function GetLocalNodeGUID() As String

@@ -138,8 +138,9 @@ Public Class AutoCIMServiceClient : Inherits BravinorWCFClient
     ''' Every command method below follows the same pattern. When a proxy exists and the link is up,
     ''' the call is sent. Otherwise the call is dropped, not queued, and the factory is closed, or
     ''' aborted if it is faulted, because Close on a faulted communication object throws. Closing or
-    ''' aborting ends in the factory's Closed event, which drives the restart logic above. Any
-    ''' exception aborts the factory and is swallowed, so callers get no error signal either way.
+    ''' aborting ends in the factory's Closed event, which drives the restart logic above. Unless a
+    ''' method's own notes say otherwise, any exception aborts the factory and is swallowed, so
+    ''' callers get no error signal either way.
     ''' </summary>
     Public Sub AutoCIMIsShuttingDown()
         Try
@@ -341,19 +342,24 @@ Public Class AutoCIMServiceClient : Inherits BravinorWCFClient
 
     ''' <summary>
     ''' JobPass and bInfrastructureFail are passed through separately, so the service can tell a
-    ''' failed job from a failure outside the job itself.
+    ''' failed job from a failure outside the job itself. When the call cannot be delivered, an
+    ''' exception reaches the caller so the outcome is not lost without notice.
     ''' </summary>
     Public Sub JobFinish(ByVal JobPass As Boolean, ByVal JobGUID As String, ByVal EndNotes As String, ByVal QueueGUID As String, ByVal bInfrastructureFail As Boolean)
         Try
             If Commands IsNot Nothing And Connected Then
                 Commands.JobFinish(JobPass, JobGUID, EndNotes, QueueGUID, bInfrastructureFail)
+                Return
             Else
                 If Not channelFactory.State = CommunicationState.Faulted Then channelFactory.Close() Else channelFactory.Abort()
             End If
         Catch ex As Exception
             channelFactory.Abort()
-            Return
+            Throw
         End Try
+        ' Thrown outside the Try: the Close above has already rebuilt the factory through the Closed
+        ' handler, and the Catch would abort the new one.
+        Throw New CommunicationException("The automation service is not connected.")
     End Sub
 
     Public Sub UpdateFailureNotes(ByVal JobGUID As String, ByVal FailureNotes As String)
@@ -735,8 +741,8 @@ Public Class AutoCIMServiceClient : Inherits BravinorWCFClient
     End Sub
 
     ''' <summary>
-    ''' Failure yields a new DC_GlobalSettings, so callers that save these values back could
-    ''' overwrite real settings with defaults.
+    ''' Failure raises an exception rather than returning a new DC_GlobalSettings, so callers never
+    ''' receive defaults that could be saved back over real settings.
     ''' </summary>
     Public Function GetGlobalSettingsFromDatabase() As DC_GlobalSettings
 
@@ -748,8 +754,9 @@ Public Class AutoCIMServiceClient : Inherits BravinorWCFClient
             End If
         Catch ex As Exception
             channelFactory.Abort()
+            Throw
         End Try
-        Return New DC_GlobalSettings
+        Throw New CommunicationException("The automation service is not connected.")
 
     End Function
 
