@@ -66,17 +66,17 @@ Public Class ACADHost
     Protected Overrides Function AttemptContact() As Boolean
         Try
             CallbackCommands = OperationContext.Current.GetCallbackChannel(Of IWCFACADCallbacks)()
+            Connected = True
             Task.Run(Function()
                          Try
                              CallbackCommands.ContactConfirmed(True)
                              CallbackCommands.SendingMessage("ACAD SERVER RESPONSE")
+                             RaiseConnectionActiveEvent()
                          Catch ex As Exception
                              'just assume error is due to client communication not listening
                          End Try
                          Return True
                      End Function)
-            Connected = True
-            RaiseConnectionActiveEvent()
             Return True
         Catch ex As Exception
             Connected = False

@@ -193,12 +193,16 @@ Public Class AutoCIMServiceHost
 
     ''' <summary>
     ''' The client is told about the shutdown before the base stops the host. If
-    ''' HostInitiatedShutdown throws, the exception is not caught here and the base stop is skipped.
+    ''' HostInitiatedShutdown throws, the exception is ignored and the base stop still runs.
     ''' </summary>
     Public Overrides Function StopWCFTransmitter() As Boolean
         If Connected Then
             If CallbackCommands IsNot Nothing Then 'make sure that there is a valid client callback channel defined
-                CallbackCommands.HostInitiatedShutdown()
+                Try
+                    CallbackCommands.HostInitiatedShutdown()
+                Catch ex As Exception
+
+                End Try
             End If
         End If
 
@@ -879,7 +883,6 @@ Public Class AutoCIMServiceHost
                                 End Function)
 
         ' we return now to the calling thread so that the service won't hang up
-        RaiseConnectionActiveEvent()
 
     End Sub
 

@@ -331,19 +331,18 @@ Public Class AutomationHost
         End Sub
         Private Sub InitializeCallBackChannel()
 
+            ' Connected is set even when the confirmation callbacks below throw, so later sends
+            ' are attempted and fail silently inside their own Try blocks.
+            Me.Connected = True
+
             Try
                 Me.CallbackCommands.ContactConfirmed(True)
                 Me.CallbackCommands.SendingMessage("AUTOMATION SERVER RESPONSE")
+                Me.RaiseConnectionActiveEvent()
             Catch ex As Exception
 
 
             End Try
-
-
-            ' Connected is set even when the confirmation callbacks above throw, so later sends
-            ' are attempted and fail silently inside their own Try blocks.
-            Me.Connected = True
-            Me.RaiseConnectionActiveEvent()
 
         End Sub
 
