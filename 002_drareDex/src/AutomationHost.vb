@@ -63,9 +63,13 @@ Public Class AutomationHost
 
             ' The shutdown notice must go out before the base call closes the host and its
             ' channels.
-            If Not Me.CallbackCommands Is Nothing And Me.Connected Then
-                Me.CallbackCommands.HostInitiatedShutdown()
-            End If
+            Try
+                If Not Me.CallbackCommands Is Nothing And Me.Connected Then
+                    Me.CallbackCommands.HostInitiatedShutdown()
+                End If
+            Catch ex As Exception
+
+            End Try
             Return MyBase.StopWCFTransmitter
 
 
@@ -307,14 +311,15 @@ Public Class AutomationHost
                 Next
 
                 ' Any exception, including one thrown by a handler of the forwarded event, is
-                ' swallowed. In that case the "Sent" entry is not logged and the caller gets no
-                ' error.
+                ' reported to the caller as a failed job through AutomationJobFinish: the operation
+                ' is one-way, so a fault could not reach it. In that case the "Sent" entry is not
+                ' logged.
                 ComputerFunctionsHelper.objGlobalEventHandler.EventLog_ACIM_Post_Notification("Sending Automation Jobs to Automation")
                 RaiseEvent RunAutomationJob_Forwarder(CSVFileLocList, impTemplateList, jobTemplateList, DeleteJobsList, NCCodeLocList, DatabaseNameList)
                 ComputerFunctionsHelper.objGlobalEventHandler.EventLog_ACIM_Post_Notification("Sent Automation Jobs to Automation")
 
             Catch ex As Exception
-
+                Me.AutomationJobFinish(False, ex.Message, False)
             End Try
 
 
