@@ -76,6 +76,8 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
   Private _LastHeartBeatReceived As DateTime
   Private firstHeartBeatReceived As Boolean = False
+  Private ReadOnly _heartBeatLock As New Object
+  Private _heartBeatSession As Integer = 0
   ''' <summary>
   ''' 120000 ms is two minutes between heartbeats before the client counts as late.
   ''' </summary>
@@ -237,8 +239,11 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
       _connected = False
       ' These fields are cleared so that the next session's first heartbeat only seeds the timer
       ' and is not judged against this session's last one.
-      _LastHeartBeatReceived = Nothing
-      firstHeartBeatReceived = False
+      SyncLock _heartBeatLock
+        _heartBeatSession += 1
+        _LastHeartBeatReceived = Nothing
+        firstHeartBeatReceived = False
+      End SyncLock
       RaiseEvent ConnectionInactive()
 
     Catch ex As Exception
@@ -272,21 +277,27 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
     ' This writes the field, not Connected, so a heartbeat never writes the trace log for the
     ' parent module.
     _connected = True
+    Dim session As Integer = _heartBeatSession
     ' The check runs on a thread-pool thread and the caller returns at once, so
     ' AutomaticHeartBeatFail and ConnectionInactive handlers run off the caller's thread.
     Task.Run(Sub()
                Try
-                 'check last time message received on heart beat if connected to client...
-                 If firstHeartBeatReceived And Connected Then
-                   ' The gap is measured before the timestamp is overwritten. With the 120000 ms
-                   ' limit, a heartbeat arriving 125 s after the previous one raises
-                   ' AutomaticHeartBeatFail once, and the timer then restarts from this heartbeat.
-                   If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
-                     RaiseEvent AutomaticHeartBeatFail()
+                 Dim heartBeatFailed As Boolean = False
+                 SyncLock _heartBeatLock
+                   If session <> _heartBeatSession Then Return
+                   'check last time message received on heart beat if connected to client...
+                   If firstHeartBeatReceived And Connected Then
+                     ' The gap is measured before the timestamp is overwritten. With the 120000 ms
+                     ' limit, a heartbeat arriving 125 s after the previous one raises
+                     ' AutomaticHeartBeatFail once, and the timer then restarts from this heartbeat.
+                     If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
+                       heartBeatFailed = True
+                     End If
                    End If
-                 End If
-                 _LastHeartBeatReceived = DateTime.Now
-                 If firstHeartBeatReceived = False Then firstHeartBeatReceived = True
+                   _LastHeartBeatReceived = DateTime.Now
+                   If firstHeartBeatReceived = False Then firstHeartBeatReceived = True
+                 End SyncLock
+                 If heartBeatFailed Then RaiseEvent AutomaticHeartBeatFail()
                Catch ex As Exception
                  _connected = False
                  RaiseConnectionInactiveEvent()
