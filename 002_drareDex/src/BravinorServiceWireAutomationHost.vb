@@ -26,6 +26,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
     Public Property DebugTrace As Boolean
         Get
             ' Only "1" turns tracing on. "0" and any other text count as off.
+            _DebugTrace = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0"))
             If _DebugTrace = "0" Then
                 Return False
             ElseIf _DebugTrace = "1" Then
@@ -63,6 +64,8 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
         Private _LastHeartBeatReceived As DateTime
         Private firstHeartBeatReceived As Boolean = False
+        Private ReadOnly _heartBeatLock As New Object
+        Private _heartBeatSession As Integer = 0
         ''' <summary>
         ''' Milliseconds allowed between two heartbeats before one counts as missed: 120000 is two
         ''' minutes.
@@ -235,8 +238,11 @@ Public MustInherit Class BravinorServiceWireAutomationHost
                 _connected = False
                 ' Resets to DateTime.MinValue. Together with the flag below, the next session's
                 ' first beat is not timed against this session's last one.
-                _LastHeartBeatReceived = Nothing
-                firstHeartBeatReceived = False
+                SyncLock _heartBeatLock
+                    _heartBeatSession += 1
+                    _LastHeartBeatReceived = Nothing
+                    firstHeartBeatReceived = False
+                End SyncLock
 
                 ' Handler exceptions come back through RaiseEvent. That is the only way this
                 ' method returns False.
@@ -279,9 +285,13 @@ Public MustInherit Class BravinorServiceWireAutomationHost
         Protected Sub SendHeartBeat(sHostName As String) Implements braviNorwcfRemoteCommAPI.IWCFBase.SendHeartBeat
 
             _connected = True
+            Dim beatSession As Integer = _heartBeatSession
 
             Task.Run(Sub()
                          Try
+                             Dim beatFailed As Boolean = False
+                             SyncLock _heartBeatLock
+                             If beatSession <> _heartBeatSession Then Return
 
                              ' Before the first beat the stored time is MinValue, so the elapsed
                              ' time would be huge. Skipping the check avoids a false failure.
@@ -292,7 +302,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
                                  ' and 10:02:01 are 121000 ms apart, which is over 120000, so the
                                  ' event is raised.
                                  If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
-                                     RaiseEvent AutomaticHeartBeatFail()
+                                     beatFailed = True
                                  End If
 
                              End If
@@ -304,6 +314,11 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
                              If Not firstHeartBeatReceived Then
                                  firstHeartBeatReceived = True
+                             End If
+                             End SyncLock
+
+                             If beatFailed Then
+                                 RaiseEvent AutomaticHeartBeatFail()
                              End If
 
 
