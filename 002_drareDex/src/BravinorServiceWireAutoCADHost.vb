@@ -31,7 +31,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
 
   ''' <summary>
   ''' Only the exact string "1" turns tracing on. The getter uses the value cached at construction
-  ''' and does not reread the registry.
+  ''' or by the setter and does not reread the registry.
   ''' </summary>
   Public Property DebugTrace() As Boolean
     Get
@@ -46,6 +46,7 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
       Else
         Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "0")
       End If
+      _DebugTrace = If(value, "1", "0")
 
     End Set
   End Property

@@ -32,13 +32,15 @@ Public MustInherit Class BravinorServiceWireSCIMHost
     ''' even in derived classes.
     ''' </summary>
     Dim FileName As String = System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name.ToString
-    Dim _DebugTrace As String = "0"
+    Dim _DebugTrace As String = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0"))
     Dim _connected As Boolean = False
     Protected _transmitting As Boolean = False
     Dim _ParentModule As String
     Protected hostServiceChannel As String = ""
     Dim _LastHeartBeatReceived As DateTime
     Dim firstHeartBeatReceived As Boolean = False
+    Private ReadOnly _heartBeatLock As New Object
+    Private _heartBeatSession As Integer = 0
     ''' <summary>
     ''' The dead heartbeat limit is 120000 milliseconds, which is two minutes.
     ''' </summary>
@@ -66,6 +68,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
             Else
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
 
@@ -205,8 +208,11 @@ Public MustInherit Class BravinorServiceWireSCIMHost
             _connected = False
             ' Nothing gives DateTime.MinValue. Together with clearing the first-beat flag, this
             ' makes the next beat start a fresh measurement.
-            _LastHeartBeatReceived = Nothing
-            firstHeartBeatReceived = False
+            SyncLock _heartBeatLock
+                _heartBeatSession += 1
+                _LastHeartBeatReceived = Nothing
+                firstHeartBeatReceived = False
+            End SyncLock
             RaiseEvent ConnectionInactive()
         Catch ex As Exception
             ' RaiseEvent calls handlers synchronously, so False here means a ConnectionInactive
@@ -244,6 +250,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
 
     Protected Sub SendHeartBeat(ByVal sHostName As String) Implements IWCFBase.SendHeartBeat
         _connected = True
+        Dim session As Integer = _heartBeatSession
         ' The task is not awaited, so the caller returns at once, and handlers for
         ' AutomaticHeartBeatFail run on a pool thread. Connected is already True from the line
         ' above.
@@ -252,21 +259,28 @@ Public MustInherit Class BravinorServiceWireSCIMHost
                                              ' The first beat after start or after
                                              ' StopWCFTransmitter only records a timestamp, so no
                                              ' stale gap is measured.
-                                             If firstHeartBeatReceived And Connected Then
-                                                 ' The gap is checked only when a beat arrives, so a
-                                                 ' silence is reported on the next late beat, not
-                                                 ' while beats are missing. The limit must be
-                                                 ' strictly exceeded: a previous beat at 10:00:00 and
-                                                 ' this one at 10:02:01 gives 121000 ms, above
-                                                 ' 120000, so the event fires. A gap of exactly
-                                                 ' 120000 ms does not.
-                                                 If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
-                                                     RaiseEvent AutomaticHeartBeatFail()
+                                             Dim heartBeatFailed As Boolean = False
+                                             SyncLock _heartBeatLock
+                                                 If session <> _heartBeatSession Then Return
+                                                 If firstHeartBeatReceived And Connected Then
+                                                     ' The gap is checked only when a beat arrives, so a
+                                                     ' silence is reported on the next late beat, not
+                                                     ' while beats are missing. The limit must be
+                                                     ' strictly exceeded: a previous beat at 10:00:00 and
+                                                     ' this one at 10:02:01 gives 121000 ms, above
+                                                     ' 120000, so the event fires. A gap of exactly
+                                                     ' 120000 ms does not.
+                                                     If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
+                                                         heartBeatFailed = True
+                                                     End If
                                                  End If
-                                             End If
-                                             _LastHeartBeatReceived = DateTime.Now
-                                             If firstHeartBeatReceived = False Then
-                                                 firstHeartBeatReceived = True
+                                                 _LastHeartBeatReceived = DateTime.Now
+                                                 If firstHeartBeatReceived = False Then
+                                                     firstHeartBeatReceived = True
+                                                 End If
+                                             End SyncLock
+                                             If heartBeatFailed Then
+                                                 RaiseEvent AutomaticHeartBeatFail()
                                              End If
 
                                          Catch ex As Exception

@@ -49,6 +49,7 @@ Public MustInherit Class BravinorWCFHost
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\SAMPLE-VENDOR.EXAMPLE\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
 
