@@ -300,6 +300,8 @@ Public MustInherit Class BravinorServiceWireAutoCADHost
                  End SyncLock
                  If heartBeatFailed Then RaiseEvent AutomaticHeartBeatFail()
                Catch ex As Exception
+                 Dim sErrorInfo As String = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, "SendHeartBeat", FileName)
+                 ComputerFunctionsHelper.objGlobalEventHandler.EventLog_ACIM_General_Exception(ParentModule, "SendHeartBeat", FileName, sErrorInfo)
                  _connected = False
                  RaiseConnectionInactiveEvent()
 

@@ -324,7 +324,9 @@ Public MustInherit Class BravinorServiceWireAutomationHost
 
                          Catch ex As Exception
                              ' Any exception, including one from an AutomaticHeartBeatFail
-                             ' handler, marks the link inactive.
+                             ' handler, is logged and marks the link inactive.
+                             Dim LastError = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, "SendHeartBeat", FileName)
+                             ComputerFunctionsHelper.objGlobalEventHandler.EventLog_ACIM_General_Exception(ParentModule, "SendHeartBeat", FileName, LastError)
                              _connected = False
                              RaiseConnectionInactiveEvent()
                          End Try

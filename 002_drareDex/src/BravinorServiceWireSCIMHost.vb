@@ -284,8 +284,10 @@ Public MustInherit Class BravinorServiceWireSCIMHost
                                              End If
 
                                          Catch ex As Exception
-                                             ' Any failure while checking a beat marks the link
-                                             ' down and reports it as inactive.
+                                             ' Any failure while checking a beat is logged, marks
+                                             ' the link down and reports it as inactive.
+                                             Dim ErrMsg As String = objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, "SendHeartBeat", FileName)
+                                             objGlobalEventHandler.EventLog_ACIM_General_Exception(ParentModule, "SendHeartBeat", FileName, ErrMsg)
                                              _connected = False
                                              RaiseConnectionInactiveEvent()
 

@@ -143,6 +143,10 @@ Public MustInherit Class BravinorWCFHost
 
     Private firstHeartBeatReceived As Boolean = False
 
+    Private ReadOnly heartBeatLock As New Object
+
+    Private heartBeatSession As Integer = 0
+
     '2 minutes in milliseconds
     Private _DeadHeartBeatInterval As Integer = 2 * (1000 * 60)
 
@@ -356,8 +360,8 @@ Public MustInherit Class BravinorWCFHost
 
         Dim CT As New CompositeType
 
-        ' Set before anything is opened. The returned BoolValue is True even when InitializeHost
-        ' or Open fails, because failures go only to the exception log.
+        ' Set before anything is opened. Both are cleared again when InitializeHost or Open fails,
+        ' so the caller and Transmitting report the failed start.
         _transmitting = True
         CT.BoolValue = True
         ' MaxValue disables the open and close timeouts, so Open can wait without limit.
@@ -419,6 +423,9 @@ Public MustInherit Class BravinorWCFHost
 
             ' A faulted host cannot be closed normally, so it is aborted. This catch writes
             ' nothing to the exception log.
+            _transmitting = False
+            CT.BoolValue = False
+
             WCFHost.Abort()
 
         Catch ex As Exception
@@ -426,6 +433,9 @@ Public MustInherit Class BravinorWCFHost
             Dim strError As String = objGlobalEventHandler.RecordExceptionInfo(ex, Me.ParentModule, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
 
             objGlobalEventHandler.EventLog_ACIM_General_Exception(Me.ParentModule, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, strError)
+
+            _transmitting = False
+            CT.BoolValue = False
 
             Try
                 If Me.DebugTrace = True Then Call objGlobalEventHandler.EventLog_ACIM_General_Log(sMethodName, Me.FileName, "On Exception Leaving method " & sMethodName & " in " & Me.FileName & ":" & Me.ParentModule)
@@ -468,8 +478,11 @@ Public MustInherit Class BravinorWCFHost
 
             ' Resetting both values makes the first heartbeat of the next session act as a first
             ' heartbeat again, so it is never measured against the old session's time.
-            _LastHeartBeatReceived = DateTime.MinValue
-            firstHeartBeatReceived = False
+            SyncLock heartBeatLock
+                _LastHeartBeatReceived = DateTime.MinValue
+                firstHeartBeatReceived = False
+                heartBeatSession += 1
+            End SyncLock
 
             ' If this runs before any start, or a second time, WCFHost is Nothing and this line
             ' throws. The outer catch then logs the error and the function returns False without
@@ -609,14 +622,24 @@ Public MustInherit Class BravinorWCFHost
         Try
             _connected = False
 
-            ' StartWCFTransmitter calls InitializeHost again, so on a restart the override runs
-            ' twice and must tolerate that. The faulted host's handlers are not removed before it
-            ' is replaced.
-            InitializeHost()
+            ' The faulted host's handlers are removed and it is aborted before it is replaced.
+            ' StartWCFTransmitter builds the new host itself; otherwise it is built here.
+            RemoveHandler WCFHost.Closed, AddressOf host_Closed
+            RemoveHandler WCFHost.Closing, AddressOf host_Closing
+            RemoveHandler WCFHost.Faulted, AddressOf host_Faulted
+            RemoveHandler WCFHost.Opened, AddressOf host_Opened
+            RemoveHandler WCFHost.Opening, AddressOf host_Opening
+            RemoveHandler WCFHost.UnknownMessageReceived, AddressOf host_UnknownMessageReceived
+
+            WCFHost.Abort()
 
             If Me.Transmitting = True Then
 
                 StartWCFTransmitter()
+
+            Else
+
+                InitializeHost()
 
             End If
 
@@ -784,6 +807,10 @@ Public MustInherit Class BravinorWCFHost
     ''' <remarks></remarks>
     Protected Sub SendHeartBeat(ByVal sHostName As String) Implements IWCFBase.SendHeartBeat
 
+        Dim sMethodName As String = System.Reflection.MethodBase.GetCurrentMethod().Name
+
+        Dim session As Integer = heartBeatSession
+
         ' Written directly to the field, so the Connected setter's per-module log line does not
         ' run. Because of this, the Connected check inside the task is True unless another thread
         ' clears it first.
@@ -796,31 +823,51 @@ Public MustInherit Class BravinorWCFHost
 
                      Try
 
-                         'The client must have been dsconnected previously and now it has come back on line.
-                         If firstHeartBeatReceived = True And Me.Connected = True Then
+                         Dim raiseFail As Boolean = False
 
-                             'Only bring up the warning dialog during connected
-                             If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
+                         SyncLock heartBeatLock
 
-                                 RaiseEvent AutomaticHeartBeatFail()
+                             If session = heartBeatSession Then
+
+                                 'The client must have been dsconnected previously and now it has come back on line.
+                                 If firstHeartBeatReceived = True And Me.Connected = True Then
+
+                                     'Only bring up the warning dialog during connected
+                                     If Now.Subtract(_LastHeartBeatReceived).TotalMilliseconds > _DeadHeartBeatInterval Then
+
+                                         raiseFail = True
+
+                                     End If
+
+                                 End If
+
+                                 ' Refreshed after the comparison; doing it earlier would always give a
+                                 ' gap of about zero.
+                                 _LastHeartBeatReceived = DateTime.Now
+
+                                 ' The first beat after construction or after StopWCFTransmitter only
+                                 ' records the time and is never compared.
+                                 If firstHeartBeatReceived = False Then
+
+                                     firstHeartBeatReceived = True
+
+                                 End If
 
                              End If
 
-                         End If
+                         End SyncLock
 
-                         ' Refreshed after the comparison; doing it earlier would always give a
-                         ' gap of about zero.
-                         _LastHeartBeatReceived = DateTime.Now
+                         If raiseFail = True Then
 
-                         ' The first beat after construction or after StopWCFTransmitter only
-                         ' records the time and is never compared.
-                         If firstHeartBeatReceived = False Then
-
-                             firstHeartBeatReceived = True
+                             RaiseEvent AutomaticHeartBeatFail()
 
                          End If
 
                      Catch ex As Exception
+
+                         Dim strError As String = objGlobalEventHandler.RecordExceptionInfo(ex, Me.ParentModule, sMethodName, Me.FileName)
+
+                         objGlobalEventHandler.EventLog_ACIM_General_Exception(Me.ParentModule, sMethodName, Me.FileName, strError)
 
                          'UI indicated by the bool value going false.
                          _connected = False
