@@ -65,12 +65,13 @@ Public Class ACADHost
 
     Protected Overrides Function AttemptContact() As Boolean
         Try
-            CallbackCommands = OperationContext.Current.GetCallbackChannel(Of IWCFACADCallbacks)()
+            Dim callbacks As IWCFACADCallbacks = OperationContext.Current.GetCallbackChannel(Of IWCFACADCallbacks)()
+            CallbackCommands = callbacks
             Connected = True
             Task.Run(Function()
                          Try
-                             CallbackCommands.ContactConfirmed(True)
-                             CallbackCommands.SendingMessage("ACAD SERVER RESPONSE")
+                             callbacks.ContactConfirmed(True)
+                             callbacks.SendingMessage("ACAD SERVER RESPONSE")
                              RaiseConnectionActiveEvent()
                          Catch ex As Exception
                              'just assume error is due to client communication not listening

@@ -57,12 +57,13 @@ Public Class CimWinServHHost
             MyBase.AttemptContact()
             ' The callback channel exists only inside an operation call. Outside one,
             ' OperationContext.Current is Nothing and the Catch reports failure.
-            CallbackCommands = OperationContext.Current.GetCallbackChannel(Of IWCFCimWinServHCallbacks)()
+            Dim callbacks As IWCFCimWinServHCallbacks = OperationContext.Current.GetCallbackChannel(Of IWCFCimWinServHCallbacks)()
+            CallbackCommands = callbacks
             ' Callbacks hang until delegate task is enqueued, release with Task.Run
             Task.Run(Function()
                          Try
-                             CallbackCommands.ContactConfirmed(True)
-                             CallbackCommands.SendingMessage("CimWinServH SERVER RESPONSE")
+                             callbacks.ContactConfirmed(True)
+                             callbacks.SendingMessage("CimWinServH SERVER RESPONSE")
                              RaiseConnectionActiveEvent()
                          Catch ex As Exception
 

@@ -31,7 +31,7 @@ Public Class CimWinServLHost
     Public Overrides Sub InitializeHost()
         ' Instantiate the WCFHost 
         WCFHost = New ServiceHost(Me, New Uri(hostServiceChannel))
-        Dim binding As New NetNamedPipeBinding(NetNamedPipeSecurityMode.None)
+        Dim binding As New NetNamedPipeBinding(NetNamedPipeSecurityMode.Transport)
         ' 30 minutes each, as in CimWinServHHost.
         binding.OpenTimeout = New TimeSpan(0, 30, 0)
         binding.CloseTimeout = New TimeSpan(0, 30, 0)
@@ -47,21 +47,20 @@ Public Class CimWinServLHost
 
         Try
             ' Unlike CimWinServHHost, the base AttemptContact is not called first.
-            CallbackCommands = OperationContext.Current.GetCallbackChannel(Of IWCFCimWinServLCallbacks)()
+            Dim callbacks As IWCFCimWinServLCallbacks = OperationContext.Current.GetCallbackChannel(Of IWCFCimWinServLCallbacks)()
+            CallbackCommands = callbacks
+            Connected = True
             ' Callbacks hang until delegate task is enqueued, release with Task.Run
             Task.Run(Function()
                          Try
-                             CallbackCommands.ContactConfirmed(True)
-                             CallbackCommands.SendingMessage("CimWinServL SERVER RESPONSE")
+                             callbacks.ContactConfirmed(True)
+                             callbacks.SendingMessage("CimWinServL SERVER RESPONSE")
+                             RaiseConnectionActiveEvent()
                          Catch ex As Exception
 
                          End Try
                          Return True
                      End Function)
-            ' The active event fires before the callbacks run, not inside the task as in
-            ' CimWinServHHost.
-            RaiseConnectionActiveEvent()
-            Connected = True
             Return True
         Catch ex As Exception
             Connected = False
