@@ -23,7 +23,7 @@ Partial Public Class CloudNestHost
         ' InstanceContextMode.Single on the service behavior for this constructor.
         WCFHost = New ServiceHost(Me, New System.Uri() {New Uri(hostServiceChannel)})
 
-        Dim netNamedPipeBinding As New NetNamedPipeBinding(NetNamedPipeSecurityMode.None)
+        Dim netNamedPipeBinding As New NetNamedPipeBinding(NetNamedPipeSecurityMode.Transport)
 
         ' All four timeouts are 30 minutes, so a stalled open, send, close or idle session waits
         ' that long before failing.
