@@ -63,6 +63,16 @@ Public Module ComputerFunctionsHelper
         'This is a dummy declaration needed by several routines.
     End Function
 
+    <DllImport("advapi32.dll", SetLastError:=True, ExactSpelling:=True)>
+    Private Function AdjustTokenPrivileges(ByVal htok As IntPtr, ByVal disall As Boolean,
+                    ByRef newst As TOKEN_PRIVILEGES, ByVal len As Int32,
+                    ByVal prev As IntPtr, ByVal relen As IntPtr) As Boolean
+    End Function
+
+    <DllImport("kernel32.dll", ExactSpelling:=True, SetLastError:=True)>
+    Private Function CloseHandle(ByVal h As IntPtr) As Boolean
+    End Function
+
     <DllImport("user32.dll", ExactSpelling:=True, SetLastError:=True)>
     Private Function ExitWindowsEx(ByVal flg As Int32, ByVal rea As Int32) As Boolean
         'This is a dummy declaration needed by several routines.
@@ -121,7 +131,15 @@ Public Module ComputerFunctionsHelper
         rslt = LookupPrivilegeValue(Nothing, SE_SHUTDOWN_NAME, _
                                     newst)
         ' Enable shutdown privilege in the access token of this process.
-        Call AdjustTokenPrivileges(htok, False, newst, 0, IntPtr.Zero, IntPtr.Zero)
+        Dim tp As TOKEN_PRIVILEGES
+        tp.PrivilegeCount = 1
+        tp.Privileges = New LUID_AND_ATTRIBUTES(0) {}
+        tp.Privileges(0).Luid = newst
+        tp.Privileges(0).Attributes = SE_PRIVILEGE_ENABLED
+        Call AdjustTokenPrivileges(htok, False, tp, 0, IntPtr.Zero, IntPtr.Zero)
+        If htok <> IntPtr.Zero Then
+            CloseHandle(htok)
+        End If
 
         ' Exit Windows with the given flags.
         Call ExitWindowsEx(flg, 0)
