@@ -6,8 +6,8 @@ Public Class ScrapInventoryAdder
     End Sub
 
     ''' <summary>
-    ''' Inserts one scrap record and returns its new ID, or 0 when any step throws, even after
-    ''' the insert has already run.
+    ''' Inserts one scrap record and returns its new ID, or 0 when a step throws. A failure
+    ''' writing the queue line does not change the returned ID.
     ''' </summary>
     Public Function AddScrapToInventory(ByVal inventoryRequest As ScrapInventoryRequest) As Integer
         Dim bScrapDiffMat As Boolean = False
@@ -75,11 +75,15 @@ Public Class ScrapInventoryAdder
             Dim wrkloc As Object = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", "")
             ' The queue line is written only if the folder exists. It carries the pre-redirect
             ' material code.
-            If My.Computer.FileSystem.DirectoryExists(wrkloc & "\Queues\Out") Then
-                Using oSw As New IO.StreamWriter(wrkloc & "\Queues\Out\ScrapCreated.lst", True)
-                    oSw.WriteLine(newScrapId & "," & inventoryRequest.OriginalMatCode & "," & inventoryRequest.SheetIndex.ToString)
-                End Using
-            End If
+            Try
+                If My.Computer.FileSystem.DirectoryExists(wrkloc & "\Queues\Out") Then
+                    Using oSw As New IO.StreamWriter(wrkloc & "\Queues\Out\ScrapCreated.lst", True)
+                        oSw.WriteLine(newScrapId & "," & inventoryRequest.OriginalMatCode & "," & inventoryRequest.SheetIndex.ToString)
+                    End Using
+                End If
+            Catch queueEx As Exception
+                System.Diagnostics.Trace.TraceError("ScrapCreated.lst write failed for scrap " & newScrapId & ": " & queueEx.Message)
+            End Try
 
             Return CInt(newScrapId)
         Catch ex As Exception
