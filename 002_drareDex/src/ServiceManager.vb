@@ -72,6 +72,7 @@ Public Class ServiceManager
                 ' requests, and then nothing happens.
                 If .CanStop Then
                     .Stop()
+                    .WaitForStatus(ServiceControllerStatus.Stopped, New TimeSpan(0, 0, 30))
                 End If
             End With
         Catch ex As Exception
@@ -88,8 +89,9 @@ Public Class ServiceManager
     ''' Running, including StartPending, returns False.
     ''' </summary>
     Public Function IsServiceRunning(ByVal serviceName As String) As Boolean
-        Dim sc As New ServiceController(serviceName)
+        Using sc As New ServiceController(serviceName)
 
-        Return (sc.Status = ServiceControllerStatus.Running)
+            Return (sc.Status = ServiceControllerStatus.Running)
+        End Using
     End Function
 End Class

@@ -60,6 +60,14 @@ Namespace System.ServiceProcess
             File.WriteAllText(StateFile, ServiceControllerStatus.Stopped.ToString())
         End Sub
 
+        Public Sub WaitForStatus(ByVal desiredStatus As ServiceControllerStatus, ByVal timeout As TimeSpan)
+            Dim waited As Stopwatch = Stopwatch.StartNew()
+            While Status <> desiredStatus
+                If waited.Elapsed > timeout Then Throw New TimeoutException("Time out has expired and the operation has not been completed.")
+                Threading.Thread.Sleep(250)
+            End While
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub
 
