@@ -95,7 +95,7 @@ Public Class clsCommonSettings
     Public ReadOnly Property AutocadFileNames() As List(Of String)
         Get
             Dim fileNamesDat As String = CStr(Registry.GetValue(SCIM_KEY, "AutocadFileNames", "0"))
-            If fileNamesDat = "0" Then
+            If fileNamesDat Is Nothing OrElse fileNamesDat = "0" Then
                 Registry.SetValue(SCIM_KEY, "AutocadFileNames", "acad.exe,acadm.exe")
                 fileNamesDat = "acad.exe,acadm.exe"
             End If

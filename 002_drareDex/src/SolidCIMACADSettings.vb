@@ -56,7 +56,7 @@ Public Class SolidCIMACADSettings
             ' A blank value probes two fixed paths in order, and the first that exists is saved to
             ' the registry and cached. If neither exists, the blank value is returned and the
             ' probe repeats on the next read.
-            If _DBSettingsXMLLocation.Trim.Length = 0 Then
+            If String.IsNullOrWhiteSpace(_DBSettingsXMLLocation) Then
                 If My.Computer.FileSystem.FileExists("C:\zalrelio_work\Automation\bin\DBSettings.xml") Then
                     Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "DBSettingsXMLLocation", "C:\zalrelio_work\Automation\bin\DBSettings.xml")
                     _DBSettingsXMLLocation = "C:\zalrelio_work\Automation\bin\DBSettings.xml"
@@ -82,7 +82,7 @@ Public Class SolidCIMACADSettings
     Public Property DBSettingsSchemaLocation() As String
         Get
             ' Same probe and persistence rules as DBSettingsXMLLocation, for the schema file.
-            If _DBSettingsSchemaLocation.Trim.Length = 0 Then
+            If String.IsNullOrWhiteSpace(_DBSettingsSchemaLocation) Then
                 If My.Computer.FileSystem.FileExists("C:\zalrelio_work\Automation\bin\DBSettings.xsd") Then
                     Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "DBSettingsSchemaLocation", "C:\zalrelio_work\Automation\bin\DBSettings.xsd")
                     _DBSettingsSchemaLocation = "C:\zalrelio_work\Automation\bin\DBSettings.xsd"
@@ -194,7 +194,7 @@ Public Class SolidCIMACADSettings
             Dim fileNamesDat As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "AutocadFileNames", "0"))
             ' "0" marks the value as absent. The default list is written and read back, so later
             ' reads find it.
-            If fileNamesDat = "0" Then
+            If fileNamesDat Is Nothing OrElse fileNamesDat = "0" Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "AutocadFileNames", "acad.exe,acadm.exe")
                 fileNamesDat = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "AutocadFileNames", "0"))
             End If

@@ -1637,7 +1637,7 @@ Public Class clsSettingsLM
             Dim sFileNames As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0"))
             ' "0" means the value name was missing. The two default executable names are
             ' persisted, then read back so the list always comes from the registry.
-            If sFileNames = "0" Then
+            If sFileNames Is Nothing OrElse sFileNames = "0" Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "acad.exe,acadm.exe")
                 sFileNames = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0"))
             End If
