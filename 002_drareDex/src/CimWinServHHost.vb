@@ -59,6 +59,9 @@ Public Class CimWinServHHost
             ' OperationContext.Current is Nothing and the Catch reports failure.
             Dim callbacks As IWCFCimWinServHCallbacks = OperationContext.Current.GetCallbackChannel(Of IWCFCimWinServHCallbacks)()
             CallbackCommands = callbacks
+            ' Connected is set without waiting for the task. Exceptions inside the task are
+            ' swallowed, so a failed callback leaves Connected True.
+            Connected = True
             ' Callbacks hang until delegate task is enqueued, release with Task.Run
             Task.Run(Function()
                          Try
@@ -70,9 +73,6 @@ Public Class CimWinServHHost
                          End Try
                          Return True
                      End Function)
-            ' Connected is set without waiting for the task. Exceptions inside the task are
-            ' swallowed, so a failed callback leaves Connected True.
-            Connected = True
             Return True
         Catch ex As Exception
             Connected = False
@@ -83,7 +83,10 @@ Public Class CimWinServHHost
     Public Overrides Function StopWCFTransmitter() As Boolean
         ' The shutdown notice goes out before the base stop, while the channel is still open.
         If CallbackCommands IsNot Nothing And Connected Then
-            CallbackCommands.HostInitiatedShutdown()
+            Try
+                CallbackCommands.HostInitiatedShutdown()
+            Catch ex As Exception
+            End Try
         End If
         Return MyBase.StopWCFTransmitter()
     End Function

@@ -209,8 +209,8 @@ Public Class SolidCIMHost
                          End Try
                          Return True
                      End Function)
-            RaiseConnectionActiveEvent()
             Connected = True
+            RaiseConnectionActiveEvent()
             Return True
         Catch ex As Exception
             Connected = False 'ContactConfirmed was not received by the client
