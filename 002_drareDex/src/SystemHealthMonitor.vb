@@ -164,7 +164,7 @@ Public Class SystemHealthMonitor
 
         ' The trace flag is read from the registry once, here; a missing value name yields "0",
         ' which turns tracing off.
-        _DebugTrace = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\SELTEVIA-TECH.COM\Applications\HMIServices", "DebugTrace", "0"))
+        _DebugTrace = CStr(If(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\SELTEVIA-TECH.COM\Applications\HMIServices", "DebugTrace", "0"), "0"))
 
         ' This check sits outside the Try, so a registry value that CBool cannot convert makes the
         ' constructor itself throw.
@@ -223,6 +223,11 @@ Public Class SystemHealthMonitor
         settings = healthSettings
 
         ' Every timer is stopped before its interval and settings are replaced.
+        Dim restartLow As Boolean = MonitorLowService
+        Dim restartHigh As Boolean = MonitorHighService
+        Dim restartNetwork As Boolean = MonitorNetworkFolders
+        Dim restartFolders As Boolean = MonitorFolders
+        Dim restartUtilization As Boolean = MonitorPercentageUtilization
         LowServiceTimeoutTimer.Stop()
         HighServiceTimeoutTimer.Stop()
         FolderTimer.Stop()
@@ -276,24 +281,24 @@ Public Class SystemHealthMonitor
 
         End Try
 
-        If MonitorLowService Then
+        If restartLow Then
             LowServiceTimeoutTimer.Start()
         End If
 
-        If MonitorHighService Then
+        If restartHigh Then
             HighServiceTimeoutTimer.Start()
         End If
 
-        If MonitorNetworkFolders Then
+        If restartNetwork Then
             NetworkFolderTimer.Start()
         End If
 
 
-        If MonitorFolders Then
+        If restartFolders Then
             FolderTimer.Start()
         End If
 
-        If MonitorPercentageUtilization Then
+        If restartUtilization Then
             PercentageUtilizationTimer.Start()
         End If
 
@@ -617,6 +622,8 @@ Public Class SystemHealthMonitor
                     RaiseEvent CPUUtilizationEvent()
                 End If
 
+            Else
+                HighUsageStart = #12:00:00 AM#
             End If
             Try
 
