@@ -122,7 +122,7 @@ Public Class TNPClient
         End If
         ' Example: a gap of 2 min 15 s gives 2*60+15 = 135 s. That is over 120, so the timeout
         ' is raised.
-        Dim diffMinutes As Integer = Now.Subtract(_LastHeartBeatReceived).Minutes
+        Dim diffMinutes As Integer = CInt(Math.Floor(Now.Subtract(_LastHeartBeatReceived).TotalMinutes))
         Dim diffSeconds As Integer = Now.Subtract(_LastHeartBeatReceived).Seconds
         Dim secDiff As Integer = (diffMinutes * 60) + diffSeconds
         ' The comparison is strictly greater, so a gap of exactly the timeout does not fire.
