@@ -88,7 +88,10 @@ Public Class ACADHost
 
     Public Overrides Function StopWCFTransmitter() As Boolean
         If CallbackCommands IsNot Nothing And Connected Then
-            CallbackCommands.HostInitiatedShutdown()
+            Try
+                CallbackCommands.HostInitiatedShutdown()
+            Catch ex As Exception
+            End Try
         End If
         Return MyBase.StopWCFTransmitter()
     End Function

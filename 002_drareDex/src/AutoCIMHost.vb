@@ -80,11 +80,14 @@ Public Class AutoCIMHost
 
 
         ' The shutdown notice has to go out before the base class stops the host, because the
-        ' channel cannot be used after that. If this callback throws, the exception propagates and
-        ' the base stop is not reached.
+        ' channel cannot be used after that. If this callback throws (the client has gone), the
+        ' exception is ignored and the base stop still runs.
         If CallbackCommands IsNot Nothing And Connected = True Then
 
-            CallbackCommands.HostInitiatedShutdown()
+            Try
+                CallbackCommands.HostInitiatedShutdown()
+            Catch ex As Exception
+            End Try
 
         End If
         Return MyBase.StopWCFTransmitter

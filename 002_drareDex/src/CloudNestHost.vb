@@ -44,7 +44,12 @@ Partial Public Class CloudNestHost
     Public Overrides Function StopWCFTransmitter() As Boolean
         ' The shutdown notice goes out before the base stop runs; with no callback or no
         ' connection it is skipped.
-        If CallbackCommands IsNot Nothing And Me.Connected Then CallbackCommands.HostInitiatedShutdown()
+        If CallbackCommands IsNot Nothing And Me.Connected Then
+            Try
+                CallbackCommands.HostInitiatedShutdown()
+            Catch ex As Exception
+            End Try
+        End If
         Return MyBase.StopWCFTransmitter
     End Function
 

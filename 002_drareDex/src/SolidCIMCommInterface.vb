@@ -221,7 +221,10 @@ Public Class SolidCIMHost
     Public Overrides Function StopWCFTransmitter() As Boolean
         ' Before stopping the transmitter, let the client know
         If CallbackCommands IsNot Nothing And Connected = True Then
-            CallbackCommands.HostInitiatedShutdown()
+            Try
+                CallbackCommands.HostInitiatedShutdown()
+            Catch ex As Exception
+            End Try
         End If
         Return MyBase.StopWCFTransmitter
     End Function

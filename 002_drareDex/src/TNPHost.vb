@@ -71,7 +71,10 @@ Public Class TNPHost
         ' The client is told before the base stops the host, while the callback channel is
         ' still open.
         If CallbackCommands IsNot Nothing And Connected Then
-            CallbackCommands.HostInitiatedShutdown()
+            Try
+                CallbackCommands.HostInitiatedShutdown()
+            Catch ex As Exception
+            End Try
         End If
         Return MyBase.StopWCFTransmitter()
     End Function
