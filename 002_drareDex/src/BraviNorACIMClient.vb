@@ -179,14 +179,14 @@ Public MustInherit Class BravinorACIMClient
             Return bDebugTrace
         End Get
         Set(value As Boolean)
-            ' The setter writes only the registry, so the getter keeps the value read at
-            ' creation until a new instance is made. Writing under HKEY_LOCAL_MACHINE needs
-            ' rights the process may not have, and that exception goes to the caller.
+            ' Writing under HKEY_LOCAL_MACHINE needs rights the process may not have, and that
+            ' exception goes to the caller.
             If value = True Then
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "1")
             Else
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
 

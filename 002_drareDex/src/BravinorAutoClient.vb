@@ -138,14 +138,13 @@ Public MustInherit Class BravinorAutoClient
             Return TraceValue
         End Get
         Set(value As Boolean)
-            ' The setter writes only the registry and does not update _DebugTrace, so the getter
-            ' on this instance keeps returning the value read at construction. Writing under
-            ' HKEY_LOCAL_MACHINE needs administrative rights.
+            ' Writing under HKEY_LOCAL_MACHINE needs administrative rights.
             If value = True Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "1")
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
 

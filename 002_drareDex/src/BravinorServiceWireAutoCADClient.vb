@@ -132,8 +132,7 @@ Public MustInherit Class BravinorServiceWireAutoCADClient
     End Property
     ''' <summary>
     ''' This is read once per instance. Only "1" turns tracing on; "0", any other value or a missing
-    ''' value reads as False. The setter writes the registry but not this field, so the getter keeps
-    ''' returning the value read at construction.
+    ''' value reads as False. The setter writes the registry and this field.
     ''' </summary>
     Private _DebugTrace As String = Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "0")
     Public Property DebugTrace As Boolean
@@ -159,6 +158,7 @@ Public MustInherit Class BravinorServiceWireAutoCADClient
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
 

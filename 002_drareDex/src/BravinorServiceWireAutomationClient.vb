@@ -73,8 +73,7 @@ Public MustInherit Class BravinorServiceWireAutomationClient
 
     ''' <summary>
     ''' Read once when the instance is created. If the value is absent, "0" is used. The DebugTrace
-    ''' setter writes the registry but not this field, so the getter keeps reporting the value read
-    ''' at creation.
+    ''' setter writes the registry and this field.
     ''' </summary>
     Private _DebugTrace As String = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "0")
 
@@ -162,6 +161,7 @@ Public MustInherit Class BravinorServiceWireAutomationClient
             Else
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(bDebugTrace, "1", "0")
 
         End Set
     End Property

@@ -203,8 +203,7 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
     ''' <summary>
     ''' This value is read once, when the instance is created. The getter gives True only for the
     ''' string "1". A missing value, a missing key or any other text gives False. The setter writes
-    ''' the registry but leaves this field unchanged. Writing under HKEY_LOCAL_MACHINE needs
-    ''' administrative rights.
+    ''' the registry and this field. Writing under HKEY_LOCAL_MACHINE needs administrative rights.
     ''' </summary>
     Private _DebugTrace As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0"))
     Public Property DebugTrace As Boolean
@@ -225,6 +224,7 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
 

@@ -649,13 +649,13 @@ Public MustInherit Class BravinorWCFClient
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
     ''' <summary>
     ''' Read once when the instance is created. Field initializers run before the constructor body,
-    ''' so DebugTrace already works inside New. The DebugTrace setter writes only the registry and
-    ''' leaves this field unchanged, so this instance's getter keeps returning the value read at
-    ''' creation.
+    ''' so DebugTrace already works inside New. The DebugTrace setter writes the registry and this
+    ''' field.
     ''' </summary>
     Private _DebugTrace As String = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0"))
     ''' <summary>

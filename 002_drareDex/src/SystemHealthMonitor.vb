@@ -60,8 +60,8 @@ Public Class SystemHealthMonitor
                 Case "1"
             End Select
             ' CBool accepts "1" and "0" as well as other numeric or True/False text; any other
-            ' value throws InvalidCastException. This reads the value cached by the constructor,
-            ' so the setter takes effect only on the next construction.
+            ' value throws InvalidCastException. This reads the value cached by the constructor
+            ' or the setter.
             Return CBool(_DebugTrace)
         End Get
         Set(ByVal value As Boolean)
@@ -72,6 +72,7 @@ Public Class SystemHealthMonitor
             Else
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\SELTEVIA-TECH.COM\Applications\HMIServices", "DebugTrace", "0")
             End If
+            _DebugTrace = If(value, "1", "0")
         End Set
     End Property
     Public Property MonitorFolders() As Boolean

@@ -335,6 +335,7 @@ Public Module bsAppProperties
         End Get
 
         Set(ByVal value As Integer)
+            _ScriptFilePostDelay = value
             Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "ScriptFilePostDelay", value)
         End Set
     End Property
@@ -349,6 +350,7 @@ Public Module bsAppProperties
         End Get
 
         Set(ByVal value As Integer)
+            _PostStartSCIMDelay = value
             Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "PostStartSCIMDelay", value)
         End Set
     End Property
@@ -362,6 +364,7 @@ Public Module bsAppProperties
         End Get
 
         Set(ByVal value As Integer)
+            _PreStartSCIMDelay = value
             Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "PreStartSCIMDelay", value)
         End Set
     End Property
@@ -374,6 +377,7 @@ Public Module bsAppProperties
         End Get
 
         Set(ByVal value As Integer)
+            _PostVPointDelay = value
             Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "PostVPointDelay", value)
         End Set
     End Property
@@ -386,6 +390,7 @@ Public Module bsAppProperties
         End Get
 
         Set(ByVal value As Integer)
+            _PreOutputWatcherDelay = value
             Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "PreOutputWatcherDelay", value)
         End Set
     End Property
@@ -398,6 +403,7 @@ Public Module bsAppProperties
         End Get
 
         Set(ByVal value As Integer)
+            _PreVPointDelay = value
             Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "PreVPointDelay", value)
         End Set
     End Property
@@ -595,7 +601,7 @@ Public Module bsAppProperties
         End Set
     End Property
 
-    Private _MonitorFolder As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter", "MonitorFolder", "c:\MonitorQueue") 'NOSONAR
+    Private _MonitorFolder As String = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\CommandCenter", "MonitorFolder", "c:\MonitorQueue"), "c:\MonitorQueue") 'NOSONAR
     Public Property MonitorFolder As String
         Get
             If Not MyComputer.FileSystem.DirectoryExists(_MonitorFolder) Then
@@ -716,7 +722,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _Pulse = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "Pulse", value)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "Pulse", value)
         End Set
     End Property
 #End Region
@@ -737,7 +743,7 @@ Public Module bsAppProperties
             Else
                 _MonitorCPU = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "MonitorCPU", _MonitorCPU)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "MonitorCPU", _MonitorCPU)
         End Set
     End Property
 #End Region
@@ -750,7 +756,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _CPUPollingInterval = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "CPUPollingInterval", _CPUPollingInterval)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "CPUPollingInterval", _CPUPollingInterval)
         End Set
     End Property
 #End Region
@@ -763,7 +769,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _CPUSampling = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "CPUSampling", _CPUSampling)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "CPUSampling", _CPUSampling)
         End Set
     End Property
 #End Region
@@ -776,7 +782,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _CPUThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "CPUThreshold", _CPUThreshold)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "CPUThreshold", _CPUThreshold)
         End Set
     End Property
 #End Region
@@ -796,7 +802,7 @@ Public Module bsAppProperties
             Else
                 _MonitorDisk = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "MonitorDisk", _MonitorDisk)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "MonitorDisk", _MonitorDisk)
         End Set
     End Property
 #End Region
@@ -808,7 +814,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _DiskPollingInterval = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "DiskPollingInterval", _DiskPollingInterval)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "DiskPollingInterval", _DiskPollingInterval)
         End Set
     End Property
 
@@ -821,7 +827,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _DiskSampling = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "DiskSampling", _DiskSampling)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "DiskSampling", _DiskSampling)
         End Set
     End Property
 #End Region
@@ -834,7 +840,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _DiskThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "DiskThreshold", _DiskThreshold)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "DiskThreshold", _DiskThreshold)
         End Set
     End Property
 #End Region
@@ -855,7 +861,7 @@ Public Module bsAppProperties
             Else
                 _MonitorMemory = "0"
             End If
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "MonitorMemory", _MonitorMemory)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "MonitorMemory", _MonitorMemory)
         End Set
     End Property
 #End Region
@@ -868,7 +874,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _MemoryPollingInterval = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "MemoryPollingInterval", _MemoryPollingInterval)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "MemoryPollingInterval", _MemoryPollingInterval)
         End Set
     End Property
 #End Region
@@ -880,7 +886,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _MemorySampling = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "MemorySampling", _MemorySampling)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "MemorySampling", _MemorySampling)
         End Set
     End Property
 #End Region
@@ -893,7 +899,7 @@ Public Module bsAppProperties
         End Get
         Set(ByVal value As Integer)
             _MemoryThreshold = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Automation", "MemoryThreshold", _MemoryThreshold)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "MemoryThreshold", _MemoryThreshold)
         End Set
     End Property
 #End Region
@@ -1660,8 +1666,10 @@ Public Module bsAppProperties
         End Get
         Set(value As Boolean)
             If value = True Then
+                _DebugTrace = "1"
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "DebugTrace", "1")
             Else
+                _DebugTrace = "0"
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "DebugTrace", "0")
             End If
 
@@ -1777,7 +1785,7 @@ Public Module bsAppProperties
         End Set
     End Property
 
-    Private _Global_AddPostName As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "AddPostName", "0") 'NOSONAR
+    Private _Global_AddPostName As String = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "AddPostName", "0"), "0") 'NOSONAR
     Public Property Global_AddPostName As Boolean
         Get
             If _Global_AddPostName.ToString.ToUpper = "FALSE" Or _Global_AddPostName.ToString.ToUpper = "0" Then
@@ -2088,6 +2096,7 @@ Public Module bsAppProperties
         Try
             Dim MySmtpClient As New SmtpClient()
             Dim MyMailMessage As New MailMessage
+            Try
             MySmtpClient.Credentials = New System.Net.NetworkCredential("appsupport@mail.example", "<SMTP_PASSWORD>")
             MySmtpClient.Port = 587
             MySmtpClient.EnableSsl = True
@@ -2102,6 +2111,10 @@ Public Module bsAppProperties
             MyMailMessage.Body = Message
 
             MySmtpClient.Send(MyMailMessage)
+            Finally
+                MyMailMessage.Dispose()
+                MySmtpClient.Dispose()
+            End Try
         Catch ex As Exception
             ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, "AutoCIMCore", System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
         End Try
