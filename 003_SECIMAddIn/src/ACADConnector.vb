@@ -125,7 +125,7 @@ Public Class ACADConnector
 
         ' This value only decides between Vpoint and -Vpoint below. It defaults to "2015" when
         ' unset.
-        ACADver = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "CurrentAcadPath", "2015")
+        ACADver = CStr(If(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "CurrentAcadPath", "2015"), "2015"))
 
         Dim i As Integer
 
@@ -261,7 +261,7 @@ Public Class ACADConnector
 
 
         ' This value only decides between Vpoint and -Vpoint below. It defaults to "2021" here.
-        ACADver = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "CurrentAcadPath", "2021")
+        ACADver = CStr(If(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "CurrentAcadPath", "2021"), "2021"))
 
 
         exportDir = Dir & "\SCIM\"
