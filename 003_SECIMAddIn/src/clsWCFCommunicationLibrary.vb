@@ -69,16 +69,17 @@ Public Class clsWCFCommunicationLibrary
                     Next
                 Next
 
-                If sCurrentACADFileName.Contains("2025") Then
-                    WCFSettings.ACAD3 = sCurrentACADFileName
-                    WCFSettings.CurrentAcadPath = sCurrentACADFileName
-                ElseIf sCurrentACADFileName.Contains("2024") Then
-                    WCFSettings.ACAD2 = sCurrentACADFileName
-                    WCFSettings.CurrentAcadPath = sCurrentACADFileName
+                If sAutoCADPathList.Count > 0 Then
+                    Dim sFoundPath As String = sAutoCADPathList(0)
+                    If sFoundPath.Contains("2025") Then
+                        WCFSettings.ACAD3 = sFoundPath
+                    ElseIf sFoundPath.Contains("2024") Then
+                        WCFSettings.ACAD2 = sFoundPath
 
-                ElseIf sCurrentACADFileName.Contains("2023") Then
-                    WCFSettings.ACAD1 = sCurrentACADFileName
-                    WCFSettings.CurrentAcadPath = sCurrentACADFileName
+                    ElseIf sFoundPath.Contains("2023") Then
+                        WCFSettings.ACAD1 = sFoundPath
+                    End If
+                    WCFSettings.CurrentAcadPath = sFoundPath
                 End If
             End If
         Catch ex As Exception
@@ -156,8 +157,7 @@ Public Class clsWCFCommunicationLibrary
         End Try
     End Function
     ''' <summary>
-    ''' The result is always "nothing" ("" when NoWCF), whether or not the set worked, and errors
-    ''' are swallowed.
+    ''' The result is always "nothing" ("" when NoWCF), and errors reach the caller.
     ''' </summary>
     Public Function SetVar(ByVal var As String, ByVal val As String) As String
         SetVar = "nothing"
@@ -170,6 +170,7 @@ Public Class clsWCFCommunicationLibrary
             objAutoCADWCFInterface.Proxy.SetVariable(var, val)
 
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
@@ -292,12 +293,23 @@ Public Class clsWCFCommunicationLibrary
 
                 ' A new client is built on every connection attempt, so each retry starts from a
                 ' fresh pipe.
+                Call DisposePipeClient()
                 objAutoCADWCFInterface = New ServiceWire.NamedPipes.NpClient(Of interSCIM__AutoCad_WCF_API)(ep)
             End If
 
         Catch ex As Exception
-            Debug.WriteLine(ex.Message + " " + ex.InnerException.Message)
+            Debug.WriteLine(ex.Message + " " + If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""))
         End Try
+    End Sub
+
+    Private Sub DisposePipeClient()
+        Try
+            If objAutoCADWCFInterface IsNot Nothing Then
+                objAutoCADWCFInterface.Dispose()
+            End If
+        Catch ex As Exception
+        End Try
+        objAutoCADWCFInterface = Nothing
     End Sub
 
     Private Function ConnectToWCFTransmitter() As Boolean
@@ -317,7 +329,7 @@ Public Class clsWCFCommunicationLibrary
             End If
         Catch ex As Exception
             ' Cleared so a failed client is not used. The next pass of the wait loop rebuilds it.
-            objAutoCADWCFInterface = Nothing
+            Call DisposePipeClient()
         End Try
     End Function
 
@@ -388,7 +400,7 @@ Public Class clsWCFCommunicationLibrary
             Try
                 psMessage = psMessage + vbCrLf + psModule + ":" + psProc
                 oLog.Source = TargetSource
-                oLog.WriteEntry(Convert.ToString(SourceName.ToString) + Convert.ToString(psMessage), psMessageType)
+                oLog.WriteEntry(Convert.ToString(SourceName.ToString) + Convert.ToString(psMessage), psMessageType, CInt(psEntryID))
             Catch ex As Exception
 
             End Try
@@ -408,7 +420,7 @@ Public Class clsWCFCommunicationLibrary
     End Sub
 
     Friend Sub LogException(ByVal psProcName As String, ByVal psErrorDescription As String)
-        GenerateEventLogEntry(enumLogSourceTypes.SCIMWCFTransmitter, psProcName, psProcName, vbCr & "Exiting proc " & psProcName, EventLogEntryType.Information, enumDiagnosticRecordType.SCIM_Event_ID.Proc_Exit_Event_ID)
+        GenerateEventLogEntry(enumLogSourceTypes.SCIMWCFTransmitter, psProcName, psProcName, vbCr & "Exception in proc " & psProcName & ": " & psErrorDescription, EventLogEntryType.Error, enumDiagnosticRecordType.SCIM_Event_ID.Proc_Exit_Event_ID)
     End Sub
 
     Friend Sub LogFuncEntry(ByVal psMethodName As String)

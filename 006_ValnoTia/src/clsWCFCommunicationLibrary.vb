@@ -167,7 +167,7 @@ Public Class clsWCFCommunicationLibrary
 
     End Function
     ''' <summary>
-    ''' Returns "" when NoWCF is set and "nothing" otherwise, whether or not the call succeeded.
+    ''' Returns "" when NoWCF is set and "nothing" otherwise; errors reach the caller.
     ''' </summary>
     Public Function SetVar(var As String, val As String) As String
         Dim sReply As String = "nothing"
@@ -178,7 +178,7 @@ Public Class clsWCFCommunicationLibrary
             Try
                 objAutoCADWCFInterface.SetVariable(var, val)
             Catch ex As Exception
-
+                Throw
             End Try
             Return sReply
         End If
@@ -357,7 +357,7 @@ Public Class clsWCFCommunicationLibrary
             ' "clsWCFCommunicationLibrary:LogFuncEntry".
             psMessage = psMessage & vbCrLf & psModule & ":" & psProc
             actlogEntry.Source = (sLogName)
-            actlogEntry.WriteEntry(Convert.ToString(SourceName.ToString) & Convert.ToString(psMessage), psMessageType)
+            actlogEntry.WriteEntry(Convert.ToString(SourceName.ToString) & Convert.ToString(psMessage), psMessageType, CInt(psEntryID))
 
         Catch ex As Exception
 
