@@ -54,7 +54,7 @@ Public Class ACADConnector
             curVer = regSubKey.GetValue("CurVer")
             progID = curVer.Substring(1)
             If progID.EndsWith(".0") Then progID = progID.Substring(0, progID.Length - 2)
-            pID = CDbl(progID)
+            pID = Double.Parse(progID, System.Globalization.CultureInfo.InvariantCulture)
             If pID < 19.0 Then
                 progID = "AutoCAD.Application.19"
                 curVer = "R19.0"

@@ -42,7 +42,7 @@ Public Class ACADConnector
             ' Example: CurVer "R20.0" gives "20" and "AutoCAD.Application.20"; "R19.1" gives
             ' "19.1". Anything below 19 is forced to the R19.0 key.
             If progID.EndsWith(".0") Then progID = progID.Substring(0, progID.Length - 2)
-            pID = CDbl(progID)
+            pID = Double.Parse(progID, System.Globalization.CultureInfo.InvariantCulture)
             If pID < 19.0 Then
                 progID = "AutoCAD.Application.19"
                 curVerStr = "R19.0"
@@ -164,7 +164,7 @@ Public Class ACADConnector
                 objWCF.AcadSendCommand("SCALE" & vbCr & "all" & vbCr & vbCr & "0,0,0 25.4" & vbCr)
             End If
             'Temporary fix for 2014 vpoint bug.
-            If Ver.Contains("2014") Then
+            If Ver IsNot Nothing AndAlso Ver.Contains("2014") Then
                 objWCF.AcadSendCommand("Vpoint" & vbCr & "1,-1,1" & vbCr)
             Else
                 objWCF.AcadSendCommand("-Vpoint" & vbCr & "1,-1,1" & vbCr)
