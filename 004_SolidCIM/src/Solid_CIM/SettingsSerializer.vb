@@ -66,11 +66,12 @@ Public Class SettingsSerializer
                             ' of object that is being deserialized.
                             Dim xs As New XmlSerializer(GetType(SCIMSettings))
                             ' To read the file, create a reader.
-                            Dim myFileStream As TextReader = New StreamReader(lfile)
+                            Using myFileStream As TextReader = New StreamReader(lfile)
                             ' Call the Deserialize method and cast to the object type.
                             ARDConfig = CType(xs.Deserialize(myFileStream), SCIMSettings)
                             myFileStream.Close()
                             myFileStream.Dispose()
+                            End Using
 
                         End If
 
