@@ -278,9 +278,12 @@ Public Class clsWCFCommunicationLibrary
     End Function
 
     ''' <summary>
-    ''' There is no NoWCF check here. Before a connection the client is Nothing and this throws.
+    ''' Does nothing in NoWCF mode or when no client exists. Pipe failures reach the caller.
     ''' </summary>
     Public Sub KillAcad()
+        If WCFSettings.NoWCF OrElse objAutoCADWCFInterface Is Nothing Then
+            Exit Sub
+        End If
         objAutoCADWCFInterface.Proxy.TerminateACAD()
     End Sub
 

@@ -98,20 +98,22 @@ Public Class clsWCFCommunicationLibrary
 
                     ' Checked newest first, so a path containing both "2025" and "2024" is stored
                     ' as ACAD3.
-                    If sFileToRun.Contains("2025") = True Then
-                        WCFSettings.ACAD3 = sFileToRun
-                        WCFSettings.CurrentAcadPath = sFileToRun
+                    For Each sFound As String In arrFound
+                    If sFound.Contains("2025") = True Then
+                        WCFSettings.ACAD3 = sFound
+                        WCFSettings.CurrentAcadPath = sFound
                     Else
-                        If sFileToRun.Contains("2024") = True Then
-                            WCFSettings.ACAD2 = sFileToRun
-                            WCFSettings.CurrentAcadPath = sFileToRun
+                        If sFound.Contains("2024") = True Then
+                            WCFSettings.ACAD2 = sFound
+                            WCFSettings.CurrentAcadPath = sFound
                         Else
-                            If sFileToRun.Contains("2023") = True Then
-                                WCFSettings.ACAD1 = sFileToRun
-                                WCFSettings.CurrentAcadPath = sFileToRun
+                            If sFound.Contains("2023") = True Then
+                                WCFSettings.ACAD1 = sFound
+                                WCFSettings.CurrentAcadPath = sFound
                             End If
                         End If
                     End If
+                    Next
                 End If
             Catch ex As Exception
                 Dim msg As String = ex.Message
@@ -199,8 +201,8 @@ Public Class clsWCFCommunicationLibrary
     End Function
 
     ''' <summary>
-    ''' Returns "" in NoWCF mode and "nothing" otherwise, whether or not the call succeeded.
-    ''' Failures are swallowed.
+    ''' Returns "" in NoWCF mode and "nothing" after a successful call.
+    ''' Failures are passed on to the caller.
     ''' </summary>
     Public Function SetVar(var As String, val As String) As String
         Dim sReturnData As String = "nothing"
@@ -211,7 +213,7 @@ Public Class clsWCFCommunicationLibrary
             Try
                 objAutoCADWCFInterface.Proxy.SetVariable(var, val)
             Catch ex As Exception
-
+                Throw
             End Try
         End If
         Return sReturnData
@@ -318,9 +320,12 @@ Public Class clsWCFCommunicationLibrary
 
 
     ''' <summary>
-    ''' Has no NoWCF check and no handler, so it throws when no client exists.
+    ''' Does nothing in NoWCF mode or when no client exists. Pipe failures reach the caller.
     ''' </summary>
     Public Sub KillAcad()
+        If WCFSettings.NoWCF = True OrElse objAutoCADWCFInterface Is Nothing Then
+            Return
+        End If
         objAutoCADWCFInterface.Proxy.TerminateACAD()
     End Sub
 
@@ -339,11 +344,15 @@ Public Class clsWCFCommunicationLibrary
                 csEndpointName = New NpEndPoint(WCFSettings.SCIMPipeURL, 50000)
 
                 'this is to set up the NamedPipes.NpClient object
+                If objAutoCADWCFInterface IsNot Nothing Then
+                    objAutoCADWCFInterface.Dispose()
+                    objAutoCADWCFInterface = Nothing
+                End If
                 objAutoCADWCFInterface = New NamedPipes.NpClient(Of interSCIM__AutoCad_WCF_API)(csEndpointName, Nothing, Nothing)
 
             End If
         Catch ex As Exception
-            System.Diagnostics.Debug.WriteLine(ex.Message + " " + ex.InnerException.Message)
+            System.Diagnostics.Debug.WriteLine(ex.Message + " " + If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ""))
         End Try
 
     End Sub
@@ -371,6 +380,10 @@ Public Class clsWCFCommunicationLibrary
                     tmHeartBeat.Start()
                 End If
             Catch ex As Exception
+                Try
+                    If objAutoCADWCFInterface IsNot Nothing Then objAutoCADWCFInterface.Dispose()
+                Catch
+                End Try
                 objAutoCADWCFInterface = Nothing
             End Try
 
@@ -462,7 +475,7 @@ Public Class clsWCFCommunicationLibrary
             psMessage = psMessage + vbCrLf + psModule + ":" & psProc
             EventLogInstance.Source = LogName
             ' The source name is prefixed to the message with no separator.
-            EventLogInstance.WriteEntry(Convert.ToString(SourceName.ToString) + (Convert.ToString(psMessage)), psMessageType)
+            EventLogInstance.WriteEntry(Convert.ToString(SourceName.ToString) + (Convert.ToString(psMessage)), psMessageType, CInt(psEntryID))
 
         Catch ex As Exception
 
@@ -489,8 +502,8 @@ Public Class clsWCFCommunicationLibrary
     End Sub
 
     Friend Sub LogException(psProcName As String, psErrorDescription As String)
-        GenerateEventLogEntry(enumLogSourceTypes.SCIMWCFTransmitter, psProcName, psProcName, vbCr & "Exiting proc " & psProcName,
-                              EventLogEntryType.Information, enumDiagnosticRecordType.SCIM_Event_ID.SCIMWCFTransmitter_FunctionEntry)
+        GenerateEventLogEntry(enumLogSourceTypes.SCIMWCFTransmitter, psProcName, psProcName, vbCr & "Error in proc " & psProcName & ": " & psErrorDescription,
+                              EventLogEntryType.Error, enumDiagnosticRecordType.SCIM_Event_ID.SCIMWCFTransmitter_FunctionEntry)
     End Sub
 
     Friend Sub LogFuncEntry(psMethodName As String)
