@@ -185,13 +185,15 @@ Public Class SwSolidSelteviaAddin
             End If
 
         ElseIf args.Name.StartsWith(StrText) Then
-            ' System.Text.Json and System.Memory are looked for only beside the calling assembly,
-            ' with no second folder.
+            ' System.Text.Json and System.Memory are looked for beside the calling assembly,
+            ' then in CommonDependencyFolder.
             Dim thisAssembly1 As String = System.Reflection.Assembly.GetCallingAssembly().Location
             Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly1)
             Dim dependent As String = System.IO.Path.Combine(thisCompany, StrText & ".dll")
             If IO.File.Exists(dependent) Then
                 Return System.Reflection.Assembly.LoadFile(dependent)
+            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrText & ".dll")) Then
+                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrText & ".dll"))
             End If
 
 
@@ -201,6 +203,8 @@ Public Class SwSolidSelteviaAddin
             Dim dependent1 As String = System.IO.Path.Combine(thisCompany, Strmemory & ".dll")
             If IO.File.Exists(dependent1) Then
                 Return System.Reflection.Assembly.LoadFile(dependent1)
+            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, Strmemory & ".dll")) Then
+                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, Strmemory & ".dll"))
             End If
 
 
@@ -316,6 +320,7 @@ Public Class SwSolidSelteviaAddin
 
 
     Public Function DisconnectFromSW() As Boolean Implements SwAddin.DisconnectFromSW
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, New ResolveEventHandler(AddressOf MyResolveEventHandler)
         RemoveCommandMgr()
         ' RemoveCommandMgr must run before this release because it still uses m_CmdMgr.
         Marshal.ReleaseComObject(m_CmdMgr)
