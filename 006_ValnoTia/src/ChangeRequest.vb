@@ -9,7 +9,7 @@ Friend Class ChangeRequest
 
     Private m_changeProcessor As ChangeProcessor = Nothing
 
-    Public Overridable Sub OnExecute(ByVal document As Document, ByVal context As NameValueMap, ByVal succeeded As Boolean)
+    Public Overridable Sub OnExecute(ByVal document As Document, ByVal context As NameValueMap, ByRef succeeded As Boolean)
         'nothing as yet in the base class
     End Sub
 
