@@ -124,7 +124,7 @@ Class SylaNia3DHelp
         EnableInteraction()
 
         ' This needs an open document, because the ActiveDoc setter reads its type.
-        ActiveDoc = PublicFunctions.objInvApp.ActiveDocument
+        If PublicFunctions.objInvApp.ActiveDocument IsNot Nothing Then ActiveDoc = PublicFunctions.objInvApp.ActiveDocument
 
         ExecuteCommand()
 
@@ -283,7 +283,7 @@ Class SylaNia3DSettings
         EnableInteraction()
 
         ' This needs an open document, because the setter reads its type.
-        ActiveDoc = PublicFunctions.objInvApp.ActiveDocument
+        If PublicFunctions.objInvApp.ActiveDocument IsNot Nothing Then ActiveDoc = PublicFunctions.objInvApp.ActiveDocument
 
         ExecuteCommand()
 
