@@ -126,7 +126,7 @@ Module PublicFunctions
         PartInfo.Clear()
 
         If IsAssembly() Then
-            AssemblyProcessAllOcc(PartCnt, True)
+            AssemblyProcessAllOcc(PartCnt, ApplyingChanges)
         Else
             'Not an assembly file, just a single part file
             Dim objPartDocument As Inventor.PartDocument = ActiveDoc
@@ -616,13 +616,13 @@ Module PublicFunctions
         px.Z = 0
         ' Picks the axis with the strictly longest extent as the reference direction. Example: a
         ' body of 60 x 2 x 40 gives dblX = 60, so vecReducer is (1,0,0). When two extents tie for
-        ' longest, no branch runs and vecReducer stays Nothing.
-        If dblX > dblY And dblX > dblZ Then
+        ' longest, the earlier of the tied axes in X, Y, Z order is used.
+        If dblX >= dblY And dblX >= dblZ Then
             py.X = 1
             py.Y = 0
             py.Z = 0
             vecReducer = px.VectorTo(py)
-        ElseIf dblY > dblX And dblY > dblZ Then
+        ElseIf dblY >= dblX And dblY >= dblZ Then
             py.X = 0
             py.Y = 1
             py.Z = 0
