@@ -294,12 +294,13 @@ Public Class SettingsSerializer
                 ' of object that is being serialized. 
                 Dim mySerializer As XmlSerializer = New XmlSerializer(GetType(Global.ValnoTia.SCIMSettings))
                 ' To write to a file, create a StreamWriter object. 
-                Dim myWriter As TextWriter = New StreamWriter(sfile)
-                ' StreamWriter(sfile) truncates the file, so earlier contents are fully
-                ' replaced.
-                mySerializer.Serialize(myWriter, template)
-                myWriter.Close()
-                myWriter.Dispose()
+                Using myWriter As TextWriter = New StreamWriter(sfile)
+                    ' StreamWriter(sfile) truncates the file, so earlier contents are fully
+                    ' replaced.
+                    mySerializer.Serialize(myWriter, template)
+                    myWriter.Close()
+                    myWriter.Dispose()
+                End Using
             End If
         Catch Ex As Exception
 
@@ -319,19 +320,21 @@ Public Class SettingsSerializer
                     ' of object that is being deserialized. 
                     Dim mySerializer As XmlSerializer = New XmlSerializer(GetType(Global.ValnoTia.SCIMSettings))
                     ' To read the file, create a StreamReader. 
-                    Dim myFileStream As TextReader = New StreamReader(lfile)
-                    Dim readerSettings As New XmlReaderSettings()
-                    ' DTDs are prohibited and no resolver is set. A file with a DOCTYPE
-                    ' throws, which is caught here, so Nothing is returned and no external
-                    ' resource is fetched.
-                    readerSettings.DtdProcessing = DtdProcessing.Prohibit
-                    readerSettings.XmlResolver = Nothing
-                    Dim myXmlReader As XmlReader = XmlReader.Create(myFileStream, readerSettings)
-                    ' Call the Deserialize method and cast to the object type.
-                    DeserializeConfiguration = CType(mySerializer.Deserialize(myXmlReader), Global.ValnoTia.SCIMSettings)
-                    myXmlReader.Close()
-                    myFileStream.Close()
-                    myFileStream.Dispose()
+                    Using myFileStream As TextReader = New StreamReader(lfile)
+                        Dim readerSettings As New XmlReaderSettings()
+                        ' DTDs are prohibited and no resolver is set. A file with a DOCTYPE
+                        ' throws, which is caught here, so Nothing is returned and no external
+                        ' resource is fetched.
+                        readerSettings.DtdProcessing = DtdProcessing.Prohibit
+                        readerSettings.XmlResolver = Nothing
+                        Using myXmlReader As XmlReader = XmlReader.Create(myFileStream, readerSettings)
+                            ' Call the Deserialize method and cast to the object type.
+                            DeserializeConfiguration = CType(mySerializer.Deserialize(myXmlReader), Global.ValnoTia.SCIMSettings)
+                            myXmlReader.Close()
+                        End Using
+                        myFileStream.Close()
+                        myFileStream.Dispose()
+                    End Using
                 End If
             Catch Ex As Exception
 
