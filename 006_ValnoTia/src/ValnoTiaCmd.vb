@@ -96,10 +96,10 @@ Partial Friend Class ValnoTiaCmd
             Exit Sub
         End If
 
-        ' A run still in progress is stopped before a new one starts, so two runs never share the
+        ' A click while a run is still in progress is ignored, so two runs never share the
         ' same fields and progress form.
         If m_commandIsRunning Then
-            Me.StopCommand()
+            Exit Sub
         End If
 
         StartCommand()
@@ -285,7 +285,18 @@ Partial Friend Class ValnoTiaCmd
 
         End If
 
-        RunSCIMinACAD(SCIMConnectACIM)
+        Try
+
+            RunSCIMinACAD(SCIMConnectACIM)
+
+        Catch ex As Exception
+
+            MessageBox.Show("Defining Features: " & ex.ToString)
+            frmProgressBar1.Close()
+            frmProgressBar1.Dispose()
+            Exit Sub
+
+        End Try
 
         frmProgressBar1.lblProgress.Text = "Finished all processes."
         frmProgressBar1.Refresh()
