@@ -83,7 +83,15 @@ Public Class clsWCFCommunicationLibrary
                     Next
                 Next
 
-                ' The year is matched against AcadPath, which was read before the fallback above.
+                For Each sYear As String In {"2024", "2023", "2022"}
+                    Dim sFound As String = FileNames.Find(Function(f) f.Contains(sYear))
+                    If sFound IsNot Nothing Then
+                        AcadPath = sFound
+                        Exit For
+                    End If
+                Next
+
+                ' The year is matched against AcadPath, which is the newest file found by the search when there is one.
                 ' 2024 is tested first, so a path containing several years maps to the newest one.
                 If AcadPath.Contains("2024") = True Then
                     WCFSettings.ACAD3 = AcadPath
@@ -237,13 +245,16 @@ Public Class clsWCFCommunicationLibrary
     End Function
 
     Public Sub KillAcad()
-        objAutoCADWCFInterface.TerminateACAD()
+        If WCFSettings.NoWCF = False AndAlso objAutoCADWCFInterface IsNot Nothing Then
+            objAutoCADWCFInterface.TerminateACAD()
+        End If
     End Sub
     Private Sub ReInitPipeFactory()
         If WCFSettings.NoWCF = False Then
             ' WCF treats TimeSpan.MaxValue as no timeout, so every call on the channel waits as
             ' long as AutoCAD takes to answer.
             Dim myInterval As TimeSpan = TimeSpan.MaxValue
+            If pipeFactory IsNot Nothing Then pipeFactory.Abort()
             pipeFactory = Nothing
             ' Because pipeFactory is declared WithEvents, assigning a new factory moves the
             ' Closed, Closing, Faulted, Opened and Opening handlers onto it.
@@ -280,6 +291,7 @@ Public Class clsWCFCommunicationLibrary
             Catch ex As Exception
                 ' The channel is cleared on failure. The next attempt recreates it through
                 ' ReInitPipeFactory.
+                If objAutoCADWCFInterface IsNot Nothing Then CType(objAutoCADWCFInterface, ICommunicationObject).Abort()
                 objAutoCADWCFInterface = Nothing
             End Try
 
@@ -377,7 +389,7 @@ Public Class clsWCFCommunicationLibrary
     End Sub
 
     Friend Sub LogException(ByVal psProcName As String, ByVal psErrorDescription As String)
-        GenerateEventLogEntry(enumLogSourceTypes.SCIMWCFTransmitter, psProcName, psProcName, vbCr & "Exiting proc " & psProcName, EventLogEntryType.Information, enumDiagnosticRecordType.SCIM_Event_ID.ApplicationInfoEntry)
+        GenerateEventLogEntry(enumLogSourceTypes.SCIMWCFTransmitter, psProcName, psProcName, vbCr & "Exception in " & psProcName & ": " & psErrorDescription, EventLogEntryType.Error, enumDiagnosticRecordType.SCIM_Event_ID.ApplicationInfoEntry)
     End Sub
 
     Friend Sub LogFuncEntry(ByVal psMethodName As String)
