@@ -71,7 +71,12 @@ Public Class frmmProperties
             lblPartName.Text = partFileName
             lblPartDesc.Text = ActiveDoc.PropertySets("Design Tracking Properties").Item("Description").Value
             ' Assigning the text raises TextChanged, which changes which buttons are enabled.
+            Dim applyWasEnabled As Boolean = btnApply.Enabled
+            Dim closeWasEnabled As Boolean = btnClose.Enabled
             txtMatCode.Text = ActiveDoc.PropertySets("Design Tracking Properties").Item("Stock Number").Value
+            btnApply.Enabled = applyWasEnabled
+            btnCancel.Enabled = False
+            btnClose.Enabled = closeWasEnabled
             ' Kept so Cancel can restore the box. Edits already applied to documents are not
             ' undone.
             m_OriginalMatCode = txtMatCode.Text
@@ -198,6 +203,8 @@ Public Class frmmProperties
             Dim asmCompDef As ComponentDefinition = ActiveDoc.ComponentDefinition
             Dim matlFilter As String = cboMaterial.Text.ToUpper
             Dim thkFilter As String = cboThickness.Text.ToUpper
+            ' Thickness text that is not a number counts as All, as in the grid filter (btnUpdate).
+            If Not IsNumeric(thkFilter) Then thkFilter = "ALL"
             For Each Occ As ComponentOccurrence In asmCompDef.Occurrences
                 If Not IsNothing(Occ.ReferencedDocumentDescriptor) Then
                     If Not Occ.ReferencedDocumentDescriptor.ReferenceMissing Then
