@@ -98,7 +98,7 @@ Friend Class MfgPropertiesCmd
             'the command is enabled only for part, sheet metal and assembly environments
             Case LCase("AMxAssemblyEnvironment"), _
                  LCase("PMxPartEnvironment"), _
-                 LCase("MBxSheetMetalEnvironmentThen")
+                 LCase("MBxSheetMetalEnvironment")
                 ' Leaves the Select so a matched environment goes on to start the command.
                 Exit Select
             Case Else
@@ -175,6 +175,7 @@ Friend Class MfgPropertiesCmd
                 frmmProperties1 = New frmmProperties
 
                 frmmProperties1.ShowDialog()
+                frmmProperties1.Dispose()
 
                 Exit Sub
 
