@@ -73,6 +73,7 @@ Public Module RunSCIMConnect
                 For Each Part In collector
                     If Not Part.Excluded Then
                         SrcParameter = Part.LookupParameter("Mark")
+                        solid = Nothing
                         solidids = Part.GetMaterialIds(True)
                         ' Paint material first, then the element's own material; only the first id
                         ' is used.
@@ -159,23 +160,28 @@ Public Module RunSCIMConnect
             frmProgressBar1.PrgrsBar.Value = 60
             frmProgressBar1.PrgrsBar.Refresh()
 
-            t.Start()
-            ' Isolation limits the export to the parts listed in ElemId.
-            doc.ActiveView.IsolateElementsTemporary(ElemId)
-            ' The id collection passed to Export holds only the active view.
-            elements.Add(doc.ActiveView.Id)
-            layers = elements
+            Try
+                t.Start()
+                ' Isolation limits the export to the parts listed in ElemId.
+                doc.ActiveView.IsolateElementsTemporary(ElemId)
+                ' The id collection passed to Export holds only the active view.
+                elements.Add(doc.ActiveView.Id)
+                layers = elements
 
-            ' ACIS writes solids as 3D solids rather than meshes.
-            dwgOptions.ExportOfSolids = SolidGeometry.ACIS
+                ' ACIS writes solids as 3D solids rather than meshes.
+                dwgOptions.ExportOfSolids = SolidGeometry.ACIS
 
-            ' export the selection
-            doc.Export("C:\zalrelio_work", doc.Title, layers, dwgOptions)
-
-            RemoveHandler uiapp.DialogBoxShowing, AddressOf AppDialogShowing
-            ' Disposing the uncommitted transaction rolls it back, so the temporary isolation is
-            ' undone after the export.
-            t.Dispose()
+                ' export the selection
+                doc.Export("C:\zalrelio_work", doc.Title, layers, dwgOptions)
+            Catch
+                frmProgressBar1.Close()
+                Throw
+            Finally
+                RemoveHandler uiapp.DialogBoxShowing, AddressOf AppDialogShowing
+                ' Disposing the uncommitted transaction rolls it back, so the temporary isolation is
+                ' undone after the export.
+                t.Dispose()
+            End Try
             frmProgressBar1.lblProgress.Text = "Starting AutoCAD"
             frmProgressBar1.Refresh()
             frmProgressBar1.PrgrsBar.Value = 80
@@ -185,6 +191,7 @@ Public Module RunSCIMConnect
             'Call SCIMConnect in AutoCAD
             RunSCIMinACAD("C:\zalrelio_work\" & doc.Title)
         Else
+            RemoveHandler uiapp.DialogBoxShowing, AddressOf AppDialogShowing
             frmProgressBar1.Close()
         End If
     End Sub
@@ -234,6 +241,8 @@ Public Module RunSCIMConnect
             dMsgBox("Sent")
         Catch exc As Exception
             Dim strExcMsg As String = exc.Message.ToString
+            frmProgressBar1.Close()
+            Exit Sub
         End Try
 
 
