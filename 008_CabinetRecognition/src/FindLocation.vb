@@ -31,12 +31,14 @@ Partial Public Class FindLocation
             Dim RadiusPoint As Point3d = circ.Center.PolarPoint(0, circ.Radius)
             Dim SpecialPoint As Point3d = RadiusPoint
             Dim RadiusLine As New Line(circ.Center, RadiusPoint)
+            RadiusLine.Dispose()
 
             Dim newPoint As Point3d = point
 
             Dim Circle_Vector As Vector3d = Point3d.Subtract(circ.Center, newPoint)
             ' A point exactly at the centre counts as inside without building the polygon.
             If Circle_Vector.IsZeroLength Then Return True
+            If Circle_Vector.Length < circ.Radius Then Return True
 
             Dim encloseArrV2Values As New Point3dCollection
 
@@ -59,9 +61,9 @@ Partial Public Class FindLocation
     End Function
 
     ''' <summary>
-    ''' Vertices are added at consecutive indices 0 to 6 with zero bulge and width, so every edge is
-    ''' straight. Radius 2 at (0,0) gives (-3,0), (-1.5,1.5), (0,2), (1.5,1.5), (3,0), (1.5,-1.5),
-    ''' (0,-2).
+    ''' Vertices are added at consecutive indices 0 to 7 with zero bulge and width, so every edge is
+    ''' straight. Radius 2 at (0,0) gives (-2,0), (-1.5,1.5), (0,2), (1.5,1.5), (2,0), (1.5,-1.5),
+    ''' (0,-2), (-1.5,-1.5).
     ''' </summary>
     Public Function ConvertCircleToPline(ByVal circ As Circle) As Polyline
 
@@ -71,13 +73,14 @@ Partial Public Class FindLocation
         Dim cx As Double = circ.Center.X
         Dim cy As Double = circ.Center.Y
 
-        base_pl.AddVertexAt(0, New Point2d(cx - 1.5 * radius, cy), 0, 0, 0)
+        base_pl.AddVertexAt(0, New Point2d(cx - radius, cy), 0, 0, 0)
         base_pl.AddVertexAt(1, New Point2d(cx - 0.75 * radius, cy + 0.75 * radius), 0, 0, 0)
         base_pl.AddVertexAt(2, New Point2d(cx, cy + radius), 0, 0, 0)
         base_pl.AddVertexAt(3, New Point2d(cx + 0.75 * radius, cy + 0.75 * radius), 0, 0, 0)
-        base_pl.AddVertexAt(4, New Point2d(cx + 1.5 * radius, cy), 0, 0, 0)
+        base_pl.AddVertexAt(4, New Point2d(cx + radius, cy), 0, 0, 0)
         base_pl.AddVertexAt(5, New Point2d(cx + 0.75 * radius, cy - 0.75 * radius), 0, 0, 0)
         base_pl.AddVertexAt(6, New Point2d(cx, cy - radius), 0, 0, 0)
+        base_pl.AddVertexAt(7, New Point2d(cx - 0.75 * radius, cy - 0.75 * radius), 0, 0, 0)
 
         base_pl.Closed = True
         Return base_pl
