@@ -158,9 +158,9 @@ Module SCIMSET_StandAlone
             SplitLine = Line.Split(Chr(13))
             Variable = SplitLine
             For x = 0 To Variable.Count - 1
-                ' Splits at every "=", but only the text between the first and second one is kept.
-                ' For example, "Key = a=b" gives the value "a".
-                LineSplit = Split(Variable(x), "=")
+                ' Splits at the first "=" only, so the value keeps any further "=".
+                ' For example, "Key = a=b" gives the value "a=b".
+                LineSplit = Split(Variable(x), "=", 2)
 
                 command = Trim(LineSplit(0))
 
