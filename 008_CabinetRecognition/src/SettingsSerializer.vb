@@ -39,8 +39,11 @@ Public Class SettingsSerializer
         serializer = New XmlSerializer(GetType(Old_CommonClasses.SCIMSettings))
         READER = New StreamReader(lfile)
         Dim newSettings As Old_CommonClasses.SCIMSettings
-        newSettings = serializer.Deserialize(READER)
-        READER.Close()
+        Try
+            newSettings = serializer.Deserialize(READER)
+        Finally
+            READER.Close()
+        End Try
 
         Return newSettings
     End Function
