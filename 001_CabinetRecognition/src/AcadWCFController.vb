@@ -102,7 +102,7 @@ Public Class AcadWCFController
     Public Sub SetVariable(ByVal [var] As [String], ByVal val As [String])
         Try
             WaitUntilACADQuite()
-            Core.Application.SetSystemVariable([var], val)
+            Core.Application.SetSystemVariable([var], clsSCIM_WCF_Implementation.ConvertToVariableType([var], val))
         Catch ex As Exception
         End Try
     End Sub

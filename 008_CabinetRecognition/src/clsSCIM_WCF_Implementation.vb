@@ -1,6 +1,7 @@
 Imports Autodesk
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.ApplicationServices.Core
+Imports System.Linq
 Imports Application = Autodesk.AutoCAD.ApplicationServices.Application
 Imports drareDex
 Imports scWCFCommonIntf
@@ -25,18 +26,20 @@ Public Class clsSCIM_WCF_Implementation
     End Sub
     Public Sub TerminateACAD() Implements interSCIM__AutoCad_WCF_API.TerminateACAD
 
-        ' Any exception ends the sequence silently, so later steps, including Quit, are skipped
-        ' and the caller is not told.
+        ' An exception ends the sequence, so later steps, including Quit, are skipped; the
+        ' exception is passed on to the caller.
         Try
 
             Dim Docs As DocumentCollection = Application.DocumentManager
-            ' Set before anything else so PreLoaded is already True if a later step throws into
-            ' the empty Catch.
+            ' Set before anything else so PreLoaded is already True if a later step throws.
             bsWCF.PreLoaded = True
-            Docs.MdiActiveDocument = Nothing
+            Try
+                Docs.MdiActiveDocument = Nothing
+            Catch
+            End Try
             bsWCF.PreLoaded = True
             ' Unsaved changes are discarded; no document is saved first.
-            For Each doc As Document In Docs
+            For Each doc As Document In Docs.Cast(Of Document)().ToList()
                 doc.CloseAndDiscard()
             Next
             bsWCF.PreLoaded = True
@@ -44,7 +47,7 @@ Public Class clsSCIM_WCF_Implementation
             bsWCF.PreLoaded = True
         Catch ex As Exception
 
-
+            Throw
 
         End Try
 
@@ -68,10 +71,15 @@ Public Class clsSCIM_WCF_Implementation
         ' cannot tell whether the change took effect.
         bsWCFPublicFunctions.CancelCommands()
         Try
-            Application.SetSystemVariable(var, val)
+            Application.SetSystemVariable(var, ConvertToVariableType(var, val))
         Catch
         End Try
     End Sub
+    Friend Shared Function ConvertToVariableType(var As String, val As String) As Object
+        Dim current As Object = Application.GetSystemVariable(var)
+        If current Is Nothing OrElse TypeOf current Is String Then Return val
+        Return Convert.ChangeType(val, current.GetType())
+    End Function
     Public Function Insert(vals As List(Of String)) As Boolean Implements interSCIM__AutoCad_WCF_API.Insert
         Return False
     End Function
