@@ -28,10 +28,10 @@ Public Class FileAndFolderSettings
     Private _DontPromptToKillExistingAutoCADs As Integer = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DontPromptToKillExistingAutoCADs", -1)
 
     'fields that relate to import wizard options
-    Private _ImportWizardSavedFormatExcel As Object = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatExcel", "SOLID-CIM3D").ToString
-    Private _ImportWizardSavedFormatCSV As Object = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatCSV", "SOLID-CIM3D").ToString
-    Private _ImportWizardSavedFormatSelGo As Object = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatSelGo", "SOLID-CIM3D").ToString
-    Private _ImportWizardTemplateJob As Object = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardTemplateJob", "CABINETS_1").ToString
+    Private _ImportWizardSavedFormatExcel As Object = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatExcel", "SOLID-CIM3D"), "SOLID-CIM3D").ToString
+    Private _ImportWizardSavedFormatCSV As Object = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatCSV", "SOLID-CIM3D"), "SOLID-CIM3D").ToString
+    Private _ImportWizardSavedFormatSelGo As Object = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatSelGo", "SOLID-CIM3D"), "SOLID-CIM3D").ToString
+    Private _ImportWizardTemplateJob As Object = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardTemplateJob", "CABINETS_1"), "CABINETS_1").ToString
 
     'fields that relate to RCCutFiles
     Private _PathToPartLengthLimit As Integer = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "PathToPartLengthLimit", -99)
@@ -527,7 +527,7 @@ Public Class WCFSettings
             ' well. A default is written to the registry and used for this instance.
             If _ZALRELIONamedPipeGateWay = "" Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
-                _ZALRELIONamedPipeGateWay = "net.pipe://localhost"
+                _ZALRELIONamedPipeGateWay = "net.pipe://localhost/zalrelio"
             End If
             Return _ZALRELIONamedPipeGateWay
         End Get

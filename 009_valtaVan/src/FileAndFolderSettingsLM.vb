@@ -45,10 +45,10 @@ Public Class FileAndFolderSettingsLM
     Private _LockedJobQueryInterval As Integer = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "LockedJobQueryInterval", -1)
     Private _DontPromptToKillExistingAutoCADs As Integer = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "DontPromptToKillExistingAutoCADs", -1)
 
-    Private _ImportWizardSavedFormatExcel = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatExcel", "SOLID-CIM3D").ToString
-    Private _ImportWizardSavedFormatCSV = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatCSV", "SOLID-CIM3D").ToString
-    Private _ImportWizardSavedFormatSelGo = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatSelGo", "SOLID-CIM3D").ToString
-    Private _ImportWizardTemplateJob = Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardTemplateJob", "CABINETS_1").ToString
+    Private _ImportWizardSavedFormatExcel = If(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatExcel", "SOLID-CIM3D"), "SOLID-CIM3D").ToString
+    Private _ImportWizardSavedFormatCSV = If(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatCSV", "SOLID-CIM3D"), "SOLID-CIM3D").ToString
+    Private _ImportWizardSavedFormatSelGo = If(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardSavedFormatSelGo", "SOLID-CIM3D"), "SOLID-CIM3D").ToString
+    Private _ImportWizardTemplateJob = If(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ImportWizardTemplateJob", "CABINETS_1"), "CABINETS_1").ToString
 
     ''' <summary>
     ''' -99 is the missing-value sentinel tested in PathToPartLengthLimit, so it must never be used

@@ -234,12 +234,12 @@ Partial Public Class clsSettings
     ''' ToString turns a DWORD value into its text, so the field is always a string whichever
     ''' registry type was stored.
     ''' </summary>
-    Dim _SkipAutoCADWindowSizeCheck As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0").ToString
+    Dim _SkipAutoCADWindowSizeCheck As String = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0"), "0").ToString
     ''' <summary>
     ''' The value passes through ToString and is then converted back to Integer. With no value
     ''' stored, "99" becomes 99.
     ''' </summary>
-    Dim _FirstTimeStartingUp As Integer = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 99).ToString
+    Dim _FirstTimeStartingUp As Integer = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 99), 99).ToString
     Dim _ACAD1 As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ACAD1", "")
     Dim _ACAD2 As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ACAD2", "")
     Dim _ACAD3 As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ACAD3", "")

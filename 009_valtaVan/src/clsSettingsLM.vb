@@ -270,13 +270,13 @@ Public Class clsSettingsLM
     Private _WMFHeight As Single = CSng(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "WMFHeight", "600"))
 
 #Region "SkipAutoCADWindowSizeCheck"
-    Private _SkipAutoCADWindowSizeCheck As String = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0").ToString, String)
+    Private _SkipAutoCADWindowSizeCheck As String = CType(If(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0"), "0").ToString, String)
 #End Region
     ''' <summary>
     ''' The default 99 means never recorded. The value goes through ToString before the Integer
     ''' conversion, so a DWORD and a string are read alike.
     ''' </summary>
-    Private _FirstTimeStartingUp As Integer = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 99).ToString(), Integer)
+    Private _FirstTimeStartingUp As Integer = CType(If(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 99), 99).ToString(), Integer)
 #End Region
 
 #Region "ACAD.exe Fields"

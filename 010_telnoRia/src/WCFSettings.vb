@@ -63,7 +63,7 @@ Public Class WCFSettings
         Get
             If _ZALRELIONamedPipeGateWay = "" Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
-                _ZALRELIONamedPipeGateWay = "net.pipe://localhost"
+                _ZALRELIONamedPipeGateWay = "net.pipe://localhost/zalrelio"
             End If
             Return _ZALRELIONamedPipeGateWay
         End Get

@@ -227,9 +227,9 @@ Partial Public Class clsSettings
     ''' missing. That raises NullReferenceException and construction fails. FirstTimeStartingUp
     ''' below behaves the same.
     ''' </summary>
-    Private _SkipAutoCADWindowSizeCheck As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0").ToString)
+    Private _SkipAutoCADWindowSizeCheck As String = CStr(If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0"), "0").ToString)
 
-    Private _FirstTimeStartingUp As Integer = CInt(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 99).ToString)
+    Private _FirstTimeStartingUp As Integer = CInt(If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 99), 99).ToString)
 
     Private _ACAD1 As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ACAD1", ""))
     Private _ACAD2 As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ACAD2", ""))
