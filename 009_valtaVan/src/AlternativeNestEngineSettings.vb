@@ -225,6 +225,7 @@ Public Class AlternativeNestEngineSettings
         Get
             ' Reading this creates the folder, including missing parents, if it does not exist. An
             ' invalid path or denied access makes the getter throw.
+            If _NestTaskArchiveFolder Is Nothing Then _NestTaskArchiveFolder = "C:\Router-CIM\Task_Archive"
             If My.Computer.FileSystem.DirectoryExists(_NestTaskArchiveFolder) = False Then
                 My.Computer.FileSystem.CreateDirectory(_NestTaskArchiveFolder)
             End If
@@ -238,6 +239,7 @@ Public Class AlternativeNestEngineSettings
     End Property
     Public Property NestPartsArchiveFolder() As String
         Get
+            If _NestPartsArchiveFolder Is Nothing Then _NestPartsArchiveFolder = "C:\Router-CIM\Parts_Archive"
             If My.Computer.FileSystem.DirectoryExists(_NestPartsArchiveFolder) = False Then
                 My.Computer.FileSystem.CreateDirectory(_NestPartsArchiveFolder)
             End If

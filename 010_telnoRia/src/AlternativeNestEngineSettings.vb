@@ -212,6 +212,7 @@ Public Class AlternativeNestEngineSettings
         Get
             ' The folder is created on every read if it is missing. An invalid or inaccessible
             ' path throws here, not at set time.
+            If _NestTaskArchiveFolder Is Nothing Then _NestTaskArchiveFolder = "C:\Router-CIM\Task_Archive"
             If My.Computer.FileSystem.DirectoryExists(_NestTaskArchiveFolder) = False Then
                 My.Computer.FileSystem.CreateDirectory(_NestTaskArchiveFolder)
             End If
@@ -227,6 +228,7 @@ Public Class AlternativeNestEngineSettings
         Get
             ' The folder is created on every read if it is missing. An invalid or inaccessible
             ' path throws here, not at set time.
+            If _NestPartsArchiveFolder Is Nothing Then _NestPartsArchiveFolder = "C:\Router-CIM\Parts_Archive"
             If My.Computer.FileSystem.DirectoryExists(_NestPartsArchiveFolder) = False Then
                 My.Computer.FileSystem.CreateDirectory(_NestPartsArchiveFolder)
             End If
