@@ -328,7 +328,7 @@ Public Class DatabaseSettings
         Get
             ' The value is cached once it is non-empty; an empty result causes a fresh registry
             ' read on the next call.
-            If _sDatabaseManagerLocation.Length = 0 Then
+            If String.IsNullOrEmpty(_sDatabaseManagerLocation) Then
                 _sDatabaseManagerLocation = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager", "AppFolder", "")
 
             End If
