@@ -55,7 +55,7 @@ Public Class WCFSettingsLM
                 ' A missing key yields Nothing, which compares equal to "" here, so it also takes
                 ' this path.
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
-                Me._ZALRELIONamedPipeGateWay = "net.pipe://localhost"
+                Me._ZALRELIONamedPipeGateWay = "net.pipe://localhost/zalrelio"
             End If
             Return Me._ZALRELIONamedPipeGateWay
         End Get

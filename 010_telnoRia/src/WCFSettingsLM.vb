@@ -68,7 +68,7 @@ Public Class WCFSettingsLM
         Get
             If _ZALRELIONamedPipeGateWay = "" Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
-                _ZALRELIONamedPipeGateWay = "net.pipe://localhost"
+                _ZALRELIONamedPipeGateWay = "net.pipe://localhost/zalrelio"
             End If
             Return _ZALRELIONamedPipeGateWay
         End Get
