@@ -82,7 +82,7 @@ Public Class clsEventLogging
     End Sub
 
     Sub LogErrorData(ByVal psErrorData As String)
-        GenerateEventLogEntry(enumLogSourceTypes.RCIMWCFDiagnostics, MODULE_NAME, System.Reflection.MethodBase.GetCurrentMethod.Name, " An error has occured in clsManaged_Wrap_ServiceHost.vb. Error data is: " & psErrorData, EventLogEntryType.Information, ZALRELIO_Event_ID.RCIMMANAGEDNETASSEMINITITIALIZE)
+        GenerateEventLogEntry(enumLogSourceTypes.RCIMWCFDiagnostics, MODULE_NAME, System.Reflection.MethodBase.GetCurrentMethod.Name, " An error has occured in clsManaged_Wrap_ServiceHost.vb. Error data is: " & psErrorData, EventLogEntryType.Error, ZALRELIO_Event_ID.RCIMMANAGEDNETASSEMINITITIALIZE)
     End Sub
 
     Sub LogDiagnosticData(ByVal psDiagData As String)
