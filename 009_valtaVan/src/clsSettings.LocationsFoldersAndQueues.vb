@@ -30,9 +30,9 @@ Partial Public Class clsSettings
 
     Public Property DeveloperAccessCode() As String
         Get
-            ' _DeveloperAccessCode is a String compared with the number -1, so VB converts it for
-            ' the comparison.
-            If _DeveloperAccessCode = -1 Then  ' Code doesn't exist in registry
+            ' The stored code is read first and compared as text with the "-1" read default.
+            _DeveloperAccessCode = CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "-1"), String)
+            If _DeveloperAccessCode = "-1" Then  ' Code doesn't exist in registry
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "0")
                 _DeveloperAccessCode = "0"
             Else
@@ -85,10 +85,9 @@ Partial Public Class clsSettings
             pn_AdditionnalHeadCuttingUnitCost = CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "pn_AdditionnalHeadCuttingUnitCost", 9999), Decimal)
             ' A stored 9999 is treated as missing and replaced, the same as a missing value.
             If pn_AdditionnalHeadCuttingUnitCost = 9999 Then  ' Setting doesn't exist in registry
-                ' The value written here and the value returned differ. The next read returns the
-                ' stored 0.000124, while this first read returns 1.
+                ' The value written here and the value returned are the same 0.000124.
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "pn_AdditionnalHeadCuttingUnitCost", 0.000124)
-                pn_AdditionnalHeadCuttingUnitCost = 1
+                pn_AdditionnalHeadCuttingUnitCost = 0.000124
             End If
             Return pn_AdditionnalHeadCuttingUnitCost
         End Get
@@ -604,17 +603,16 @@ Partial Public Class clsSettings
     End Property
     Public ReadOnly Property ZALRELIOWorkDerived() As String
         Get
-            ' This caches into the same field as ZALRELIOWork without creating any folders.
+            ' This reads the ZALRELIOWork cache without filling it and without creating any folders.
             If _ZALRELIOWork.Length = 0 Then
-                _ZALRELIOWork = CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", ""), String)
-                _ZALRELIOWork = _ZALRELIOWork.Replace("/", "\")
+                Return CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", ""), String).Replace("/", "\")
             End If
             Return _ZALRELIOWork
         End Get
     End Property
     ''' <summary>
-    ''' Shares the _ZALRELIOWork cache with ZALRELIOWorkDerived, so if ZALRELIOWorkDerived is read first, this
-    ''' getter returns the cached path and never runs the folder creation below.
+    ''' Fills the _ZALRELIOWork cache that ZALRELIOWorkDerived reads; ZALRELIOWorkDerived does not fill it, so
+    ''' the folder creation below runs on the first read of this getter.
     ''' </summary>
     Public ReadOnly Property ZALRELIOWork() As String
         Get

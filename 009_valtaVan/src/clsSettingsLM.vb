@@ -349,13 +349,13 @@ Public Class clsSettingsLM
 
 #Region "Myfixtorepharamstonoty"
     ''' <summary>
-    ''' CDbl requires numeric text; a non-numeric value throws InvalidCastException. On the first
-    ''' get, the -1 sentinel is replaced by "0" in both registry and field. Every later get takes
-    ''' the else branch and rereads the registry.
+    ''' The stored code is read first and compared as text with the "-1" read default, which is
+    ''' replaced by "0" in both registry and field.
     ''' </summary>
     Public Property DeveloperAccessCode() As String
         Get
-            If CDbl(_DeveloperAccessCode) = -1 Then
+            _DeveloperAccessCode = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "-1"), String)
+            If _DeveloperAccessCode = "-1" Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "0")
                 _DeveloperAccessCode = "0"
             Else
@@ -763,15 +763,13 @@ Public Class clsSettingsLM
 #End Region '11/15/2007
 
     ''' <summary>
-    ''' Shares the _ZALRELIOWork cache with ZALRELIOWork. If this property is read first, the cache is
-    ''' filled here, and ZALRELIOWork never runs its Queues folder creation for the lifetime of the
-    ''' instance.
+    ''' Reads the _ZALRELIOWork cache of ZALRELIOWork without filling it, so ZALRELIOWork still runs its
+    ''' Queues folder creation on its first read.
     ''' </summary>
     ReadOnly Property ZALRELIOWorkDerived() As String
         Get
             If _ZALRELIOWork.Length = 0 Then
-                _ZALRELIOWork = CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", ""))
-                _ZALRELIOWork = _ZALRELIOWork.Replace("/", "\")
+                Return CStr(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", "")).Replace("/", "\")
             End If
             Return _ZALRELIOWork
         End Get

@@ -33,7 +33,8 @@ Partial Public Class clsSettings
 
     Public Property DeveloperAccessCode As String
         Get
-            If _DeveloperAccessCode = -1 Then
+            _DeveloperAccessCode = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "-1")
+            If _DeveloperAccessCode = "-1" Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "0")
                 _DeveloperAccessCode = "0"
             Else
@@ -95,7 +96,7 @@ Partial Public Class clsSettings
             returnValue = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "pn_AdditionnalHeadCuttingUnitCost", 9999)
             If returnValue = 9999 Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "pn_AdditionnalHeadCuttingUnitCost", 0.000124)
-                returnValue = 1
+                returnValue = 0.000124
             End If
             Return returnValue
         End Get
@@ -594,10 +595,9 @@ Partial Public Class clsSettings
 
     Public ReadOnly Property ZALRELIOWorkDerived As String
         Get
-            ' Reads and caches ZALRELIOWorkLoc without creating any folders.
+            ' Reads ZALRELIOWorkLoc without filling the ZALRELIOWork cache and without creating any folders.
             If _ZALRELIOWork.Length = 0 Then
-                _ZALRELIOWork = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", "")
-                _ZALRELIOWork = _ZALRELIOWork.Replace("/", "\")
+                Return CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIOWorkLoc", "")).Replace("/", "\")
             End If
             Return _ZALRELIOWork
         End Get
