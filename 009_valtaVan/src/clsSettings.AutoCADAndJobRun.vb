@@ -551,9 +551,8 @@ Implements INotifyPropertyChanged
 
     'AcadNoHide
     ''' <summary>
-    ''' The setter writes only the registry and the getter reads only the field. A value set here
-    ''' therefore does not show in the getter until the field is loaded again. An empty field writes
-    ''' the "0" default again on every get, because the field itself stays empty.
+    ''' The setter writes the registry and the field, and the getter reads only the field. An empty
+    ''' field writes the "0" default again on every get, because the field itself stays empty.
     ''' </summary>
     Public Property AcadNoHide() As Boolean
         Get
@@ -572,8 +571,10 @@ Implements INotifyPropertyChanged
         Set(value As Boolean)
             If value = True Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AcadNoHide", "1")
+                _AcadNoHide = "1"
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AcadNoHide", "0")
+                _AcadNoHide = "0"
             End If
         End Set
     End Property
@@ -627,8 +628,8 @@ Implements INotifyPropertyChanged
 
     ''' <summary>
     ''' An empty field makes the getter load AutoKillAutoCAD from the registry once; a missing value
-    ''' reads as True. Only "0" means False; any other text means True. The setter writes only the
-    ''' registry, so once the field holds text, later sets do not change what the getter returns.
+    ''' reads as True. Only "0" means False; any other text means True. The setter writes both the
+    ''' registry and the field, so later sets show in what the getter returns.
     ''' </summary>
     Public Property AutoKillAutoCAD() As Boolean
         Get
@@ -658,8 +659,10 @@ Implements INotifyPropertyChanged
         Set(value As Boolean)
             If value = True Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutoKillAutoCAD", "1")
+                _AutoKillAutoCAD = "1"
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutoKillAutoCAD", "0")
+                _AutoKillAutoCAD = "0"
             End If
 
         End Set
@@ -771,7 +774,7 @@ Implements INotifyPropertyChanged
     ''' <summary>
     ''' 99 marks a first run. The getter writes 1 to the registry, as a DWORD, and reports True, but
     ''' leaves the field at 99, so each get writes again. 1 reads True; 0 and any other number read
-    ''' False. The setter writes only the registry, never the field.
+    ''' False. The setter writes both the registry and the field.
     ''' </summary>
     Public Property FirstTimeStartingUp() As Boolean
         Get
@@ -791,15 +794,16 @@ Implements INotifyPropertyChanged
         Set(value As Boolean)
             If value = True Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 1)
+                _FirstTimeStartingUp = 1
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 0)
+                _FirstTimeStartingUp = 0
             End If
         End Set
     End Property
 
     ''' <summary>
-    ''' The setter writes the registry only. The getter returns the field, which this property never
-    ''' changes.
+    ''' The setter writes the registry and the field. The getter returns the field.
     ''' </summary>
     Public Property JobRunRetriesForLoadDeckQuiescent() As Integer
         Get
@@ -807,6 +811,7 @@ Implements INotifyPropertyChanged
         End Get
         Set(value As Integer)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "JobRunRetriesForLoadDeckQuiescent", value.ToString)
+            _JobRunRetriesForLoadDeckQuiescent = value
         End Set
 
     End Property

@@ -1221,9 +1221,8 @@ Public Class clsSettingsLM
     End Property
 
     ''' <summary>
-    ''' The getter reflects the value read at construction. The setter writes the registry without
-    ''' updating the field, so a change shows only in a new instance. An empty value is rewritten as
-    ''' "0" on every get until then.
+    ''' The getter reflects the field. The setter writes the registry and the field. An empty value
+    ''' is rewritten as "0" on every get until then.
     ''' </summary>
     Public Property AcadNoHide() As Boolean
         Get
@@ -1241,8 +1240,10 @@ Public Class clsSettingsLM
         Set(ByVal value As Boolean)
             If value Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AcadNoHide", "1")
+                _AcadNoHide = "1"
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AcadNoHide", "0")
+                _AcadNoHide = "0"
             End If
         End Set
     End Property
@@ -1286,9 +1287,9 @@ Public Class clsSettingsLM
     End Property
 
     ''' <summary>
-    ''' The registry is read only on the first get, then cached for the instance. Because the setter
-    ''' writes only the registry, later sets are not seen here. An empty or missing value gives
-    ''' True, only "0" gives False, and any other text gives True.
+    ''' The registry is read only on the first get, then cached for the instance. The setter writes
+    ''' the registry and the cache. An empty or missing value gives True, only "0" gives False, and
+    ''' any other text gives True.
     ''' </summary>
     Public Property AutoKillAutoCAD() As Boolean
         Get
@@ -1312,8 +1313,10 @@ Public Class clsSettingsLM
         Set(ByVal value As Boolean)
             If value Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AutoKillAutoCAD", "1")
+                _AutoKillAutoCAD = "1"
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "AutoKillAutoCAD", "0")
+                _AutoKillAutoCAD = "0"
             End If
         End Set
     End Property
@@ -1409,7 +1412,7 @@ Public Class clsSettingsLM
     ''' <summary>
     ''' 99 means the value was never recorded. The first get then stores 1 but leaves the field at
     ''' 99, so this instance keeps returning True. The next instance reads 1 and returns True until
-    ''' False is set. The setter writes only the registry.
+    ''' False is set. The setter writes the registry and the field.
     ''' </summary>
     Public Property FirstTimeStartingUp() As Boolean
         Get
@@ -1429,15 +1432,16 @@ Public Class clsSettingsLM
         Set(ByVal value As Boolean)
             If value Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 1)
+                _FirstTimeStartingUp = 1
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 0)
+                _FirstTimeStartingUp = 0
             End If
         End Set
     End Property
 
     ''' <summary>
-    ''' The setter writes only the registry; the getter keeps returning the value read at
-    ''' construction.
+    ''' The setter writes the registry and the field; the getter returns the field.
     ''' </summary>
     Public Property JobRunRetriesForLoadDeckQuiescent() As Integer
         Get
@@ -1445,6 +1449,7 @@ Public Class clsSettingsLM
         End Get
         Set(ByVal value As Integer)
             Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "JobRunRetriesForLoadDeckQuiescent", value.ToString)
+            _JobRunRetriesForLoadDeckQuiescent = value
         End Set
     End Property
 

@@ -491,8 +491,10 @@ Partial Public Class clsSettings
 
             If value Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AcadNoHide", "1")
+                _AcadNoHide = "1"
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AcadNoHide", "0")
+                _AcadNoHide = "0"
             End If
         End Set
     End Property
@@ -562,8 +564,10 @@ Partial Public Class clsSettings
 
             If value Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutoKillAutoCAD", "1")
+                _AutoKillAutoCAD = "1"
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutoKillAutoCAD", "0")
+                _AutoKillAutoCAD = "0"
             End If
 
         End Set
@@ -673,8 +677,10 @@ Partial Public Class clsSettings
         Set(value As Boolean)
             If value Then
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 1)
+                _FirstTimeStartingUp = 1
             Else
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FirstTimeStartingUp", 0)
+                _FirstTimeStartingUp = 0
             End If
         End Set
     End Property
@@ -684,6 +690,7 @@ Partial Public Class clsSettings
         End Get
         Set(value As Integer)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "JobRunRetriesForLoadDeckQuiescent", value.ToString)
+            _JobRunRetriesForLoadDeckQuiescent = value
         End Set
     End Property
     ''' <summary>
