@@ -612,12 +612,14 @@ Partial Public Class clsSettings
 
         End Get
         Set(ByVal value As Boolean)
-            ' Stored as "0" or "1" under the Router-CIM key. The setter writes only the registry
-            ' and raises no notification.
+            ' Stored as "0" or "1" under the Router-CIM key. The setter writes the registry, then
+            ' the cached field, and raises no notification.
             If value = True Then
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "1")
+                _SuppressErrorDialogs = "1"
             Else
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "0")
+                _SuppressErrorDialogs = "0"
             End If
         End Set
     End Property

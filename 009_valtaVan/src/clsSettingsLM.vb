@@ -2731,8 +2731,8 @@ Public Class clsSettingsLM
     End Property
 
     ''' <summary>
-    ''' Any value other than "0" gives True, including an empty string. The setter writes only the
-    ''' registry, so the field keeps its construction-time value.
+    ''' Any value other than "0" gives True, including an empty string. The setter writes the
+    ''' registry and the field.
     ''' </summary>
     Public Property SuppressErrorDialogs() As Boolean
         Get
@@ -2747,8 +2747,10 @@ Public Class clsSettingsLM
         Set(ByVal value As Boolean)
             If value Then
                 My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "1")
+                _SuppressErrorDialogs = "1"
             Else
                 My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "0")
+                _SuppressErrorDialogs = "0"
             End If
         End Set
     End Property

@@ -626,13 +626,14 @@ Partial Public Class clsSettings
         End Get
 
         Set(value As Boolean)
-            ' The setter writes only the registry, through My.Computer.Registry, to the same
-            ' HKEY_CURRENT_USER path. It does not change the field the getter reads and raises no
-            ' notification.
+            ' The setter writes the registry, through My.Computer.Registry, to the same
+            ' HKEY_CURRENT_USER path, then the field the getter reads, and raises no notification.
             If value = True Then
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "1")
+                _SuppressErrorDialogs = "1"
             Else
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SuppressErrorDialogs", "0")
+                _SuppressErrorDialogs = "0"
             End If
         End Set
     End Property
