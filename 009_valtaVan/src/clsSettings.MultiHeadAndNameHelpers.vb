@@ -511,9 +511,11 @@ Partial Public Class clsSettings
         Dim rkLMwalk As RegistryKey
         '
         rkLMwalk = Registry.CurrentUser.OpenSubKey("SOFTWARE\BRAVINOR.COM\Applications\Router-CIM")
-        PrintKeys(rkLMwalk)
+        If rkLMwalk IsNot Nothing Then
+            PrintKeys(rkLMwalk)
 
-        rkLMwalk.Close()
+            rkLMwalk.Close()
+        End If
     End Sub
     Public Function ReturnGUID() As String
         'This function returns a 38 character GUID string

@@ -441,8 +441,10 @@ Partial Public Class clsSettings
         ' "SOFTWARE" differs in case from "Software" in the properties. Registry names are
         ' case-insensitive, so this opens the same branch, read-only.
         Dim rkey As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\BRAVINOR.COM\Applications\Router-CIM")
-        PrintKeys(rkey)
-        rkey.Close()
+        If rkey IsNot Nothing Then
+            PrintKeys(rkey)
+            rkey.Close()
+        End If
 
     End Sub
     Public Function ReturnGUID() As String
