@@ -416,7 +416,7 @@ Partial Public Class clsSettings
         Dim RegFound As Boolean
         RegFound = False
 
-        Dim Reg_Key As Microsoft.Win32.RegistryKey
+        Dim Reg_Key As Microsoft.Win32.RegistryKey = Nothing
         Try
 
             ' ExecuteKey opens each key read-only. An unlisted hive exits with False. Any
@@ -477,6 +477,8 @@ Partial Public Class clsSettings
                    " has thrown the following error: " & vbCrLf & ex.Message.ToString _
                    & vbCrLf & _
                    vbCrLf & "JalreMex may not operate properly on certain systems. Install will continue, however")
+        Finally
+            If Reg_Key IsNot Nothing Then Reg_Key.Close()
         End Try
 
         Return RegFound
@@ -494,7 +496,7 @@ Partial Public Class clsSettings
     Public Function StartProcess(ByVal sProcName As String, ByVal sArgList As String, ByVal Wait As Boolean) As Boolean
 
         Try
-            Dim myProcess As New Process()
+            Using myProcess As New Process()
             Dim myProcessStartInfo As New ProcessStartInfo(sProcName, sArgList)
 
             myProcess.StartInfo = myProcessStartInfo
@@ -508,6 +510,7 @@ Partial Public Class clsSettings
             ' DoEvents lets queued UI messages run here, so other handlers may execute before this
             ' returns.
             System.Windows.Forms.Application.DoEvents()
+            End Using
             Return True
         Catch ex As Exception
             Return False
@@ -527,7 +530,7 @@ Partial Public Class clsSettings
             vRet = Math.Round(psValue, psPlaces)
 
             'Second, convert the decimal to a string & split it at the decimal point
-            Dim sValues() As String = vRet.ToString.Split(New Char() {"."})
+            Dim sValues() As String = vRet.ToString(System.Globalization.CultureInfo.InvariantCulture).Split(New Char() {"."})
 
             'Third check the length of the returned array
             If sValues.Length = 2 Then
@@ -548,7 +551,7 @@ Partial Public Class clsSettings
                     'The split function.
                     ' We now concatenate the two  sValues() and add in the decimal point.
 
-                    vRet = CDec(sValues(0).Trim & "." & sValues(1).Trim)
+                    vRet = Decimal.Parse(sValues(0).Trim & "." & sValues(1).Trim, System.Globalization.CultureInfo.InvariantCulture)
 
                 End If
 
@@ -560,7 +563,7 @@ Partial Public Class clsSettings
                     sDps &= "0"
                 Loop
 
-                vRet = CDec(sValues(0).Trim & "." & sDps)
+                vRet = Decimal.Parse(sValues(0).Trim & "." & sDps, System.Globalization.CultureInfo.InvariantCulture)
 
             End If
 

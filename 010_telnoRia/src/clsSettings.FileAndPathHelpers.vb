@@ -381,6 +381,7 @@ Partial Public Class clsSettings
         DoesKeyExist = False
 
         Dim regSection As Microsoft.Win32.RegistryKey
+        Dim Reg_Key As Microsoft.Win32.RegistryKey = Nothing
 
         Try
 
@@ -391,7 +392,8 @@ Partial Public Class clsSettings
 
                     ' The key is opened read-only with ExecuteKey rights, so only existence is
                     ' tested and nothing is written.
-                    If regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey) Is Nothing Then
+                    Reg_Key = regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey)
+                    If Reg_Key Is Nothing Then
                         DoesKeyExist = False
                     Else
                         DoesKeyExist = True
@@ -399,7 +401,8 @@ Partial Public Class clsSettings
                 Case bsGlobals.RegType.CURRENTCONFIG
                     regSection = Microsoft.Win32.Registry.CurrentConfig
 
-                    If regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey) Is Nothing Then
+                    Reg_Key = regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey)
+                    If Reg_Key Is Nothing Then
                         DoesKeyExist = False
                     Else
                         DoesKeyExist = True
@@ -408,7 +411,8 @@ Partial Public Class clsSettings
                     regSection = Microsoft.Win32.Registry.CurrentUser
 
 
-                    If regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey) Is Nothing Then
+                    Reg_Key = regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey)
+                    If Reg_Key Is Nothing Then
                         DoesKeyExist = False
                     Else
                         DoesKeyExist = True
@@ -417,7 +421,8 @@ Partial Public Class clsSettings
                     regSection = Microsoft.Win32.Registry.LocalMachine
 
 
-                    If regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey) Is Nothing Then
+                    Reg_Key = regSection.OpenSubKey(psKey, False, System.Security.AccessControl.RegistryRights.ExecuteKey)
+                    If Reg_Key Is Nothing Then
                         DoesKeyExist = False
                     Else
                         DoesKeyExist = True
@@ -429,6 +434,8 @@ Partial Public Class clsSettings
             Dim logError As MsgBoxResult = MsgBox(MethodBase.GetCurrentMethod.Name & " has thrown the following error: " & Environment.NewLine & ex.Message.ToString & Environment.NewLine & Environment.NewLine &
                     "Router-CIM may not operate properly on certain systems. Install will continue, however")
 
+        Finally
+            If Reg_Key IsNot Nothing Then Reg_Key.Close()
         End Try
 
     End Function
@@ -461,7 +468,7 @@ Partial Public Class clsSettings
 
     Public Function StartProcess(ByVal sProcName As String, ByVal sArgList As String, Wait As Boolean) As Boolean
 
-        Dim prcs As System.Diagnostics.Process
+        Dim prcs As System.Diagnostics.Process = Nothing
         Dim prcinfo As ProcessStartInfo
 
         Try
@@ -484,6 +491,8 @@ Partial Public Class clsSettings
             ' A failure to start, such as a missing executable, returns False without a
             ' message.
             Return False
+        Finally
+            If prcs IsNot Nothing Then prcs.Dispose()
         End Try
     End Function
 
@@ -493,7 +502,7 @@ Partial Public Class clsSettings
             ' Math.Round on Decimal rounds halves to even, so 2.345 with 2 places becomes
             ' 2.34.
             value = Math.Round(psValue, psPlaces)
-            Dim decimaParts() As String = value.ToString.Split(".")
+            Dim decimaParts() As String = value.ToString(System.Globalization.CultureInfo.InvariantCulture).Split(".")
 
             ' The result gets zeros added up to psPlaces. For example, 3.1 with 3 gives
             ' "3.100", and 5 with 2 has no "." part and gives "5.00".
@@ -503,7 +512,7 @@ Partial Public Class clsSettings
 
                         decimaParts(1) += "0"
                     Loop
-                    value = decimaParts(0).Trim & "." & decimaParts(1).Trim
+                    value = Decimal.Parse(decimaParts(0).Trim & "." & decimaParts(1).Trim, System.Globalization.CultureInfo.InvariantCulture)
 
                 End If
             Else
@@ -511,7 +520,7 @@ Partial Public Class clsSettings
                 Do While newDecPart.Length <> psPlaces
                     newDecPart += "0"
                 Loop
-                value = decimaParts(0).Trim & "." & newDecPart
+                value = Decimal.Parse(decimaParts(0).Trim & "." & newDecPart, System.Globalization.CultureInfo.InvariantCulture)
             End If
 
         Catch ex As Exception
