@@ -78,7 +78,7 @@ Partial Public Class clsSettings
     Dim _MTNESTROOT As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "MultiThreadNestRoot", "C:\Router-CIM\JITNestEngine")
     Dim _RCIMROOT_Slash As String = ""
     Dim _ZALRELIOWork As String = ""
-    Dim _LastPAGImportLocation As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:  \zalrelio_work")
+    Dim _LastPAGImportLocation As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:\zalrelio_work")
     Dim _getIntervalTimer As Integer = 0
     ''' <summary>
     ''' The string default converts to Integer 5000 through an implicit conversion. A non-numeric

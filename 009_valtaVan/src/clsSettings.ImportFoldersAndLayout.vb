@@ -174,11 +174,11 @@ Partial Public Class clsSettings
     Public Property AutoCADCommandLineBufferLength As Integer
         Get
             ' GetValue returns the "-1" default only when the value name is absent from an
-            ' existing key. Both a missing value and a stored "-1" are written back as "-1" and
+            ' existing key. Both a missing value and a stored "-1" are written back as "128" and
             ' read as 128. Example: a stored "256" reads as 256, and nothing stored reads as 128.
             Dim s = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "-1")
             If s = "-1" Then
-                Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", s.ToString)
+                Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "128")
                 s = "128"
             End If
             Return CInt(s)

@@ -60,7 +60,7 @@ Public Class clsSettingsLM
     Friend _RCIMROOT_Slash As String = ""
     Private _ZALRELIOWork As String = ""
 
-    Private _LastPAGImportLocation As String = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:  \zalrelio_work"), String)
+    Private _LastPAGImportLocation As String = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:\zalrelio_work"), String)
     ''' <summary>
     ''' 0 means not yet read; GetIntervalTimer fills it from WCFHostStartDelay.
     ''' </summary>
@@ -2367,14 +2367,13 @@ Public Class clsSettingsLM
 
     ''' <summary>
     ''' Comparing an Object with a String is late bound and depends on Option Strict being off. When
-    ''' the stored text is the sentinel, "-1" is written back unchanged and 128 is returned. The
-    ''' registry therefore keeps -1, and every read returns 128 until a value is set.
+    ''' the stored text is the sentinel, the default 128 is written back and returned.
     ''' </summary>
     Public Property AutoCADCommandLineBufferLength() As Integer
         Get
             Dim oLength As Object = Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "-1")
             If oLength = "-1" Then
-                Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", oLength.ToString)
+                Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "128")
                 oLength = "128"
             End If
             Return CInt(oLength)

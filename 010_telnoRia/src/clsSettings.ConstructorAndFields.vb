@@ -78,7 +78,7 @@ Partial Public Class clsSettings
     Private _RCIMROOT_Slash As String = ""
     Private _ZALRELIOWork As String = ""
 
-    Private _LastPAGImportLocation As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:  \zalrelio_work"))
+    Private _LastPAGImportLocation As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\FileDiagLocations", "LastPAGImportLocation", "c:\zalrelio_work"))
     Private _getIntervalTimer As Integer = 0
     ''' <summary>
     ''' CInt accepts a DWORD or a numeric string. A non-numeric string throws InvalidCastException,

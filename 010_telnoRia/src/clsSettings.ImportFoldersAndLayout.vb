@@ -179,10 +179,10 @@ Partial Public Class clsSettings
             ' itself is missing. In the second case the comparison fails and CInt(Nothing) gives
             ' 0.
             value = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "-1")
-            ' A missing value writes "-1" back and reads as 128. For example, a fresh profile
+            ' A missing value writes "128" back and reads as 128. For example, a fresh profile
             ' returns 128, and after setting 256 the getter returns 256.
             If value = "-1" Then
-                Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", value.ToString)
+                Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "128")
                 value = "128"
             End If
             ' CInt throws InvalidCastException if the stored text is not numeric.
