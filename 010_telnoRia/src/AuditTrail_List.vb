@@ -1,6 +1,6 @@
 ''' <summary>
 ''' In-memory AuditTrail list whose adds and removes are mirrored into the shared AutomationDB
-''' context.
+''' context when the caller asks for it.
 ''' </summary>
 Public Class AuditTrail_List
     Inherits clsBaseList(Of AuditTrail)
@@ -39,8 +39,10 @@ Public Class AuditTrail_List
 
         MyBase.Add(psEntity)
 
-        ' This only marks the entity Added. SaveChanges on the context writes it.
-        bsGlobals.AutomationDB.AuditTrails.Add(psEntity)
+        If bAddToDB Then
+            ' This only marks the entity Added. SaveChanges on the context writes it.
+            bsGlobals.AutomationDB.AuditTrails.Add(psEntity)
+        End If
 
         Return lrt
 
@@ -55,7 +57,9 @@ Public Class AuditTrail_List
         Dim lrt As New clsReturnValueBase
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.AuditTrails.Remove(objItem)
+        If bDeleteFromDatabase Then
+            bsGlobals.AutomationDB.AuditTrails.Remove(objItem)
+        End If
 
         Return lrt
     End Function

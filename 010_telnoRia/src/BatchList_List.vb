@@ -61,7 +61,7 @@ Public Class BatchList_List
 
         ' Added to the in-memory list first, then marked Added in the context. SaveChanges writes
         ' it.
-        bsGlobals.AutomationDB.BatchLists.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.BatchLists.Add(psEntity)
 
         Return lrt
 
@@ -77,7 +77,7 @@ Public Class BatchList_List
         Dim lrt As New clsReturnValueBase
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.BatchLists.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.BatchLists.Remove(objItem)
 
         Return lrt
     End Function

@@ -43,7 +43,7 @@ Public Class BatchedJob_List
 
         MyBase.Add(psEntity)
 
-        bsGlobals.AutomationDB.BatchedJobs.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.BatchedJobs.Add(psEntity)
 
         Return lrt
 
@@ -60,7 +60,7 @@ Public Class BatchedJob_List
         MyBase.Remove(objItem)
 
         ' Marks the entity Deleted. The row goes once SaveChanges runs.
-        bsGlobals.AutomationDB.BatchedJobs.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.BatchedJobs.Remove(objItem)
 
         Return lrt
     End Function

@@ -49,7 +49,7 @@ Public Class DefaultDynVar_List
 
         MyBase.Add(psEntity)
 
-        bsGlobals.AutomationDB.DefaultDynVars.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.DefaultDynVars.Add(psEntity)
 
         Return lrt
 
@@ -65,7 +65,7 @@ Public Class DefaultDynVar_List
         MyBase.Remove(objItem)
 
         ' Marks the entity Deleted in the context. SaveChanges removes the row.
-        bsGlobals.AutomationDB.DefaultDynVars.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.DefaultDynVars.Remove(objItem)
 
         Return lrt
     End Function

@@ -81,7 +81,7 @@ Public Class DynVar_List
 
         ' Adding to the set only marks the entity for insert. Nothing is written until the context
         ' is saved.
-        bsGlobals.AutomationDB.DynVars.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.DynVars.Add(psEntity)
 
         Return objRet
 
@@ -103,7 +103,7 @@ Public Class DynVar_List
 
         ' The item has already left the in-memory list, so a failure here leaves the list and the
         ' context out of step.
-        bsGlobals.AutomationDB.DynVars.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.DynVars.Remove(objItem)
 
         Return objRet
 

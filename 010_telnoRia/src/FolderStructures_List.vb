@@ -53,7 +53,7 @@ Public Class FolderStructures_List
 
         Me.Add(psEntity) 'Add to the Base List
 
-        bsGlobals.AutomationDB.FolderStructures.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.FolderStructures.Add(psEntity)
 
         Return objRet
 
@@ -75,7 +75,7 @@ Public Class FolderStructures_List
 
         ' The item has already left the in-memory list, so a failure here leaves the two out of
         ' step.
-        bsGlobals.AutomationDB.FolderStructures.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.FolderStructures.Remove(objItem)
 
         Return objRet
 

@@ -45,7 +45,7 @@ Public Class IncLayer_List
         Me.Add(psEntity) 'Add to the Base List
 
         ' Only marks the entity for insert. Nothing is written until the context is saved.
-        bsGlobals.AutomationDB.IncLayers.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.IncLayers.Add(psEntity)
 
         Return objRet
 
@@ -68,7 +68,7 @@ Public Class IncLayer_List
 
         ' The item has already left the in-memory list, so a failure here leaves the two out of
         ' step.
-        bsGlobals.AutomationDB.IncLayers.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.IncLayers.Remove(objItem)
 
         Return objRet
 

@@ -27,7 +27,7 @@ Public Class JobRecord_List
         Me.Add(psEntity) 'Add to the Base List
 
         ' Only marks the job for insert. Nothing is written until the context is saved.
-        bsGlobals.AutomationDB.JobRecords.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.JobRecords.Add(psEntity)
 
         Return objRet
 
@@ -48,7 +48,7 @@ Public Class JobRecord_List
         'Remove from the database.
         Me.Remove(objItem)
 
-        bsGlobals.AutomationDB.JobRecords.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.JobRecords.Remove(objItem)
 
         Return objRet
 

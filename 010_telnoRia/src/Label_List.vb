@@ -83,7 +83,7 @@ Public Class label_list
         ' the list.
         MyBase.Add(psEntity)
 
-        bsGlobals.AutomationDB.Labels.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.Labels.Add(psEntity)
 
         Return rVal
     End Function
@@ -105,7 +105,7 @@ Public Class label_list
         ' still held by the context.
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.Labels.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.Labels.Remove(objItem)
 
         Return rVal
     End Function

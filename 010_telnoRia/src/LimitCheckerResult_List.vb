@@ -64,7 +64,7 @@ Public Class LimitCheckerResult_list
         ' this list.
         MyBase.Add(psEntity)
 
-        bsGlobals.AutomationDB.LimitCheckerResults.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.LimitCheckerResults.Add(psEntity)
 
         Return rVal
     End Function
@@ -85,7 +85,7 @@ Public Class LimitCheckerResult_list
         ' If the context call throws, the result is already gone from this list.
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.LimitCheckerResults.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.LimitCheckerResults.Remove(objItem)
 
         Return rVal
     End Function

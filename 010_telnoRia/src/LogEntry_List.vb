@@ -44,7 +44,7 @@ Public Class LogEntry_List
         ' here.
         MyBase.Add(psEntity)
 
-        bsGlobals.AutomationDB.LogEntries.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.LogEntries.Add(psEntity)
         Return rVal
     End Function
 
@@ -62,7 +62,7 @@ Public Class LogEntry_List
         Dim rVal As New clsReturnValueBase
 
         MyBase.Remove(objItem)
-        bsGlobals.AutomationDB.LogEntries.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.LogEntries.Remove(objItem)
         Return rVal
     End Function
 

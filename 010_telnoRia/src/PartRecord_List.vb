@@ -308,7 +308,7 @@ Public Class PartRecord_List
 
         MyBase.Add(psEntity)
         ' The new part reaches the database only when the shared context is saved elsewhere.
-        bsGlobals.AutomationDB.PartRecords.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.PartRecords.Add(psEntity)
 
         Return loReturn
     End Function
@@ -332,7 +332,7 @@ Public Class PartRecord_List
         Dim loReturn As New clsReturnValueBase
 
         MyBase.Remove(objItem)
-        bsGlobals.AutomationDB.PartRecords.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.PartRecords.Remove(objItem)
 
         Return loReturn
     End Function

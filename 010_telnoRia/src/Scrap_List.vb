@@ -73,7 +73,7 @@ Public Class Scrap_List
 
         ' The scrap goes into the list first and then into the Scraps set of the shared context,
         ' so both hold the same instance.
-        bsGlobals.AutomationDB.Scraps.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.Scraps.Add(psEntity)
 
         ' Listeners get the literal "add" as the property name, overriding CallerMemberName;
         ' handlers must match this exact lowercase text.
@@ -109,7 +109,7 @@ Public Class Scrap_List
         ' A context error, such as for an entity the context does not track, is swallowed so the
         ' list removal and the notice still stand.
         Try
-            bsGlobals.AutomationDB.Scraps.Remove(objItem)
+            If bDeleteFromDatabase Then bsGlobals.AutomationDB.Scraps.Remove(objItem)
         Catch ex As Exception
 
         End Try

@@ -61,7 +61,7 @@ Public Class TagVar_List
         ' context.
         Call MyBase.Add(psEntity)
 
-        bsGlobals.AutomationDB.TagVars.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.TagVars.Add(psEntity)
 
         Return sReturnValue
     End Function
@@ -81,7 +81,7 @@ Public Class TagVar_List
         ' The list removal comes first and is not undone if the context call below throws.
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.TagVars.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.TagVars.Remove(objItem)
 
         Return sReturnValue
     End Function

@@ -82,7 +82,7 @@ Public Class UserButton_List
         Call MyBase.Add(psEntity)
 
         ' Added to the UserButtons set after the list, so both hold the same instance.
-        bsGlobals.AutomationDB.UserButtons.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.UserButtons.Add(psEntity)
 
         Return sReturnValue
     End Function
@@ -102,7 +102,7 @@ Public Class UserButton_List
         ' stays out of the list.
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.UserButtons.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.UserButtons.Remove(objItem)
 
         Return sReturnValue
     End Function

@@ -55,7 +55,7 @@ Public Class WizFormats_List
         Call MyBase.Add(psEntity)
 
         ' Added to the WizFormats set after the list, so both hold the same instance.
-        bsGlobals.AutomationDB.WizFormats.Add(psEntity)
+        If bAddToDB Then bsGlobals.AutomationDB.WizFormats.Add(psEntity)
 
         Return sReturnValue
     End Function
@@ -76,7 +76,7 @@ Public Class WizFormats_List
         ' list only.
         MyBase.Remove(objItem)
 
-        bsGlobals.AutomationDB.WizFormats.Remove(objItem)
+        If bDeleteFromDatabase Then bsGlobals.AutomationDB.WizFormats.Remove(objItem)
 
         Return sReturnValue
     End Function

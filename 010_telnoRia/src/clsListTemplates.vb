@@ -19,7 +19,7 @@ Public Class Material_List
         MyBase.Add(psEntity)
         ' Marks the entity as Added in the context. Nothing is written to the database until the
         ' context saves.
-        AutomationDB.Materials.Add(psEntity)
+        If bAddToDB Then AutomationDB.Materials.Add(psEntity)
 
         Return ltnReturnValue
 
@@ -300,7 +300,7 @@ Public Class MergedJob_List
         ' in this list but untracked.
         MyBase.Add(psEntity)
 
-        AutomationDB.MergedJobs.Add(psEntity)
+        If bAddToDB Then AutomationDB.MergedJobs.Add(psEntity)
 
         Return ltnReturnValue
 
