@@ -509,20 +509,22 @@ Public Class Race_Profile
 
             ' 4. Steal vertices and bulges
             Dim startIndex = current.NumberOfVertices
-            ' Vertex 0 of toAppend is skipped and the chain runs straight from current's end to
-            ' toAppend's vertex 1, so a gap of up to maxGap is bridged by that segment.
-            For j = 1 To toAppend.NumberOfVertices - 1
+            ' Vertex 0 of toAppend is skipped only when it lies on current's end; otherwise it is
+            ' kept and a straight segment bridges the gap of up to maxGap.
+            Dim skip As Integer = If(lastPt.IsEqualTo(toAppend.StartPoint), 1, 0)
+            For j = skip To toAppend.NumberOfVertices - 1
                 Dim pt2d = toAppend.GetPoint2dAt(j)
                 current.AddVertexAt(current.NumberOfVertices, pt2d, 0, 0, 0)
             Next
 
             ' 5. Fix bulges from the appended polyline
+            current.SetBulgeAt(startIndex - 1, 0)
             For j = 0 To toAppend.NumberOfVertices - 2
                 ' Bulges belong to the segment that starts at a vertex, so toAppend's bulge j goes
-                ' on the segment ending at the appended vertex j. Example: current has 3 vertices
-                ' and toAppend has 4, so vertices land at 3, 4 and 5 and bulges 0, 1, 2 go to
-                ' indices 2, 3, 4.
-                current.SetBulgeAt(startIndex - 1 + j, toAppend.GetBulgeAt(j))
+                ' on its vertex j, appended at startIndex - skip + j. Example: current has 3
+                ' vertices and toAppend has 4 starting on current's end, so vertices land at 3, 4
+                ' and 5 and bulges 0, 1, 2 go to indices 2, 3, 4.
+                current.SetBulgeAt(startIndex - skip + j, toAppend.GetBulgeAt(j))
             Next
 
             toAppend.Dispose()

@@ -185,19 +185,27 @@ Public Class Saw_Groove_With_Holes
 
                         ' Pieces no longer than pMaxDist plus tolerance are dropped, which removes
                         ' the matched short edges themselves.
-                        Dim div = groovePl.GetSplitCurves(coupleVertices).OfType(Of Polyline).Where(Function(p) p.Length - pMaxDist > tol * Settings.Units).ToList()
+                        Dim pieces As DBObjectCollection = groovePl.GetSplitCurves(coupleVertices)
+                        Dim div = pieces.OfType(Of Polyline).Where(Function(p) p.Length - pMaxDist > tol * Settings.Units).ToList()
                         ' Of the remaining pieces, the one whose two ends are nearest the part's
                         ' middle is kept.
                         Dim selectedPl As Polyline = (From p In div Order By (p.StartPoint.DistanceTo(midpt) + p.EndPoint.DistanceTo(midpt))).FirstOrDefault()
-                        segments.Add(selectedPl)
+                        If selectedPl IsNot Nothing Then segments.Add(selectedPl)
+                        For Each o As DBObject In pieces
+                            If o IsNot selectedPl Then o.Dispose()
+                        Next
 
                     End If
+                    If groovePl IsNot Nothing Then groovePl.Dispose()
                 End Using
             End Using
         Next
         ' Gaps between groove pieces are bridged when they are up to one hole diameter plus
         ' tolerance wide. For example, MaxRadius 4, tol 0.01 and Units 1 give 8.01.
         Dim segment As Polyline = StitchPolylinesWithBulge(segments, MaxRadius * 2 + tol * Settings.Units)
+        For Each s In segments
+            s.Dispose()
+        Next
         Dim res As Boolean = False
 
         If segment IsNot Nothing Then
@@ -251,6 +259,7 @@ Public Class Saw_Groove_With_Holes
 
             ' B) Se non c’è candidato entro maxGap esci
             If bestIndex < 0 OrElse bestDist > maxGap Then
+                result.Dispose()
                 result = Nothing
                 Exit While
             End If
@@ -259,25 +268,33 @@ Public Class Saw_Groove_With_Holes
             Dim seg As Polyline = pool(bestIndex)
             pool.RemoveAt(bestIndex)
             If bestFlip Then
+                Dim orig As Polyline = seg
                 seg = ReversePolylineWithBulge(seg)
+                orig.Dispose()
             End If
 
-            ' D) Appendi vertici (saltando il primo, gap nullo)
+            ' D) Appendi vertici (saltando il primo se il gap è nullo)
             Dim k0 As Integer = result.NumberOfVertices
-            For j = 1 To seg.NumberOfVertices - 1
+            Dim skip As Integer = If(currentEnd.IsEqualTo(seg.StartPoint), 1, 0)
+            For j = skip To seg.NumberOfVertices - 1
                 Dim p2d = seg.GetPoint2dAt(j)
                 result.AddVertexAt(result.NumberOfVertices, p2d, 0, 0, 0)
             Next
 
             ' E) Recupera i bulges originali e assegnali
+            result.SetBulgeAt(k0 - 1, 0)
             For j = 0 To seg.NumberOfVertices - 2
-                ' out-bulge di seg(j) va su segmento tra k0-1 e k0
-                result.SetBulgeAt(k0 - 1 + j, seg.GetBulgeAt(j))
+                ' out-bulge di seg(j) va sul vertice k0 - skip + j
+                result.SetBulgeAt(k0 - skip + j, seg.GetBulgeAt(j))
             Next
+            seg.Dispose()
 
             ' F) Aggiorna il punto di “cucitura”
             currentEnd = result.EndPoint
         End While
+        For Each p In pool
+            p.Dispose()
+        Next
 
         Return result
     End Function
