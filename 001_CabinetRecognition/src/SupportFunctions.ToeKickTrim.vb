@@ -242,6 +242,7 @@ Partial Module SupportFunctions
                 While bClose = False
 
                     ToeKick = Nothing
+                    Dim bNotchAdded As Boolean = False
 
 
                     For k = 0 To CutLine.Count - 1
@@ -313,15 +314,21 @@ Partial Module SupportFunctions
                             ' cannot match again.
                             ToeKicks.Remove(i)
                             CutLine.RemoveAt(k)
+                            bNotchAdded = True
                             Exit For
                         End If
                     Next
 
+                    If bNotchAdded = False Then
+                        CutLine.Remove(ToeKick)
+                        bClose = True
+                    End If
+
                     ToeKick.Dispose()
 
 
-                    ' Stops once the last notch ends where the first piece began. If that never
-                    ' happens, the loop does not end.
+                    ' Stops once the last notch ends where the first piece began, or once a piece
+                    ' meets no notch.
                     If CutEndPoint.DistanceTo(CutStartPoint) < 0.0001 Then bClose = True
 
                 End While
@@ -389,13 +396,14 @@ Partial Module SupportFunctions
             Next
             CutLine.Dispose()
 
+            acTrans.Commit()
 
         Catch ex As System.Exception
             MsgBox("Exception. CabRec.TrimToeKicksWithOutside: " & ex.Message, CType(MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, MsgBoxStyle), "SylaNia 3D")
+        Finally
+            acTrans.Dispose()
         End Try
 
-        acTrans.Commit()
-        acTrans.Dispose()
         End Using
 
 
@@ -477,9 +485,9 @@ Partial Module SupportFunctions
             upos.Add(1, 1)
 
             For i = 1 To Curves.Count
-                ' The inner search starts at i, so a curve with a lower index is not found in this
-                ' pass.
-                For j As Integer = i To Curves.Count
+                ' The inner search scans every curve, so a curve with a lower index is found as
+                ' well.
+                For j As Integer = 1 To Curves.Count
 
                     ' upos records the curves already used, so none is added twice.
                     If upos.ContainsKey(j) = False Then
