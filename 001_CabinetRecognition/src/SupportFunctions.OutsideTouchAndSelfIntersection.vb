@@ -46,7 +46,7 @@ Partial Module SupportFunctions
             pt2d = pt.Convert2d(Pln)
             vPoly.AddVertexAt(vPoly.NumberOfVertices, pt2d, b, 0, 0)
 
-            vPoly.Elevation = Math.Abs(ctrcir.Center.Z)
+            vPoly.Elevation = ctrcir.Center.GetAsVector().DotProduct(ctrcir.Normal)
             vPoly.Thickness = ctrcir.Thickness
             vPoly.Closed = True
             ctrcir.Dispose()
@@ -297,7 +297,7 @@ Partial Module SupportFunctions
                 Next
 
                 If Not oSplitPline Is Nothing Then
-                    pofsetEnt = pline
+                    pofsetEnt = ofsetENtOrg
                     If Not IsNothing(pofsetEnt) Then
                         pofsetEnt.Erase()
                         If Not pofsetEnt.IsDisposed Then pofsetEnt.Dispose()
