@@ -45,6 +45,7 @@ Public Class frmSymSet
         Dim CurrentItem As Integer
         Dim DefaultSelectedItemIndex As Integer
         Dim StyleName As String
+        Try
 
         ' These are the defaults kept when the file has no section for these settings.
         chkTextureOption.Checked = False
@@ -187,8 +188,10 @@ Public Class frmSymSet
         txtAppearName.Text = EB.Appearance
         txtAppearDesc.Text = EB.Description
         txtOffset.Text = EB.Offset
-        SR.Close()
-        SR.Dispose()
+        Finally
+            SR.Close()
+            SR.Dispose()
+        End Try
     End Sub
 
     Sub SetSymbolSettings()
