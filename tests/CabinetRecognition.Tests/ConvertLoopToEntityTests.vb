@@ -42,4 +42,11 @@ Public Class ConvertLoopToEntityTests
         Assert.Equal(Math.PI * 1.5 * 1.5, outline.Area, 6)
     End Sub
 
+    <Fact>
+    Public Sub CircleBelowZeroBecomesAPolylineAtItsOwnHeight()
+        Dim pline = SupportFunctions.ConvertCircleToPline(New Circle(New Point3d(3, 4, -2), Vector3d.ZAxis, 1.5))
+
+        Assert.Equal(-2, pline.GetPoint3dAt(0).Z, 9)
+    End Sub
+
 End Class
