@@ -49,4 +49,21 @@ Public Class ConvertLoopToEntityTests
         Assert.Equal(-2, pline.GetPoint3dAt(0).Z, 9)
     End Sub
 
+    ' Groove pieces between holes are joined across the hole; a piece that begins with an arc keeps it.
+    <Fact>
+    Public Sub GroovePiecesJoinAcrossAGapKeepingTheirFirstArc()
+        Dim before As New Polyline()
+        before.AddVertexAt(0, New Point2d(0, 0), 0, 0, 0)
+        before.AddVertexAt(1, New Point2d(10, 0), 0, 0, 0)
+        Dim after As New Polyline()
+        after.AddVertexAt(0, New Point2d(12, 0), 1, 0, 0)
+        after.AddVertexAt(1, New Point2d(16, 0), 0, 0, 0)
+        after.AddVertexAt(2, New Point2d(20, 0), 0, 0, 0)
+
+        Dim joined = New Saw_Groove_With_Holes(Nothing).StitchPolylinesWithBulge(New List(Of Polyline) From {before, after}, 3)
+
+        ' 10, the gap of 2, a half circle of radius 2, then 4
+        Assert.Equal(16 + 2 * Math.PI, joined.Length, 6)
+    End Sub
+
 End Class
