@@ -192,8 +192,8 @@ Public Class S9205247
 
                         coll1 = New Collection
 
-                        ' A BRep exception stops edge collection without an error. Curves
-                        ' gathered before it are still converted.
+                        ' A BRep exception abandons the feature. The plane and the curves
+                        ' gathered before it are disposed and nothing is converted.
                         Try
                             For Each edge1 As Edge In cline.Edges
                                 Using edge1
@@ -207,6 +207,11 @@ Public Class S9205247
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            plane1.Dispose()
+                            For Each curve1 As Curve3d In coll1
+                                curve1.Dispose()
+                            Next
+                            Return
                         End Try
 
                         ent = SupportFunctions.ConvertLoopToEntity(coll1, plane1, False)

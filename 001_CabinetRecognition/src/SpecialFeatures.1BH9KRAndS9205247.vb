@@ -211,7 +211,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As BoundaryRepresentation.Exception
-
+                            plane.Dispose()
+                            For Each c As Curve3d In edgeCurves
+                                c.Dispose()
+                            Next
+                            Exit Sub
                         End Try
                         Dim LoopEnt As Entity = SupportFunctions.ConvertLoopToEntity(edgeCurves, plane, False)
                         plane.Dispose()
@@ -224,6 +228,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
+                        Try
                         LT = Trans.GetObject(DB.LayerTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -268,7 +273,9 @@ Partial Public Class SpecialFeatures
                         ' it True.
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                     End Using
                 End If
@@ -445,7 +452,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As BoundaryRepresentation.Exception
-
+                            plane.Dispose()
+                            For Each c As Curve3d In edgeCurves
+                                c.Dispose()
+                            Next
+                            Exit Sub
                         End Try
                         Dim LoopEnt As Entity = SupportFunctions.ConvertLoopToEntity(edgeCurves, plane, False)
                         plane.Dispose()
@@ -458,6 +469,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
+                        Try
                         LT = Trans.GetObject(DB.LayerTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, Autodesk.AutoCAD.DatabaseServices.OpenMode.ForRead)
                         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -493,7 +505,9 @@ Partial Public Class SpecialFeatures
                         Features.Add(ply)
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                     End Using
                 End If
