@@ -167,8 +167,8 @@ Partial Public Class SpecialFeatures
                         normal = New Vector3d(0, 0, 1)
                         plane = New Plane(origin, normal)
                         curves = New Collection
-                        ' A BRep exception stops edge collection. ConvertLoopToEntity then
-                        ' receives only the curves gathered before the failure.
+                        ' A BRep exception abandons the feature. The plane and the curves
+                        ' gathered before it are disposed and nothing is converted.
                         Try
                             For Each edge In boundLoop.Edges
                                 Using edge
@@ -184,6 +184,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            plane.Dispose()
+                            For Each crv As Curve3d In curves
+                                crv.Dispose()
+                            Next
+                            Exit Sub
                         End Try
 
                         ent = SupportFunctions.ConvertLoopToEntity(curves, plane, False)
@@ -199,6 +204,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(DocumentLockMode.ExclusiveWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction()
+                        Try
                         LT = CType(Trans.GetObject(DB.LayerTableId, OpenMode.ForRead), LayerTable)
                         BT = CType(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
                         BTR = CType(BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
@@ -229,6 +235,7 @@ Partial Public Class SpecialFeatures
                         If Not LT.Has(layerName) Then
                             layerRec = New LayerTableRecord
                             layerRec.Name = layerName
+                            LT.UpgradeOpen()
                             LT.Add(layerRec)
                             Trans.AddNewlyCreatedDBObject(layerRec, True)
                         End If
@@ -250,7 +257,9 @@ Partial Public Class SpecialFeatures
                         ' enclosing Using blocks.
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                         Exit Sub
                     End Using

@@ -206,8 +206,8 @@ Public Class Tiger_Notch
                         vect = New Vector3d(0, 0, 1)
                         cutPlane = New Autodesk.AutoCAD.Geometry.Plane(centerpt, vect)
                         edgecoll = New Collection()
-                        ' A boundary exception ends edge collection early. The edges gathered
-                        ' so far are still converted.
+                        ' A boundary exception abandons the feature. The plane and the edges
+                        ' gathered so far are disposed and nothing is converted.
                         Try
                             For Each edg1 In BoundLoop.Edges
                                 Using (edg1)
@@ -224,6 +224,11 @@ Public Class Tiger_Notch
                                 End Using
                             Next
                         Catch bex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            cutPlane.Dispose()
+                            For Each ent In edgecoll
+                                ent.Dispose()
+                            Next
+                            Return
                         End Try
                         ent1 = SupportFunctions.ConvertLoopToEntity(edgecoll, cutPlane, False)
                         cutPlane.Dispose()
