@@ -64,7 +64,7 @@ Public Class AngledOrCurved_Corner_Cutout
 
         ' This is the only place perpenFaces is set; while it stays False the sub draws nothing
         ' and leaves completed unchanged.
-        If Math.Abs(zdiff) - Math.Abs(solextents.MaxPoint.Z - solextents.MinPoint.Z) < 0.001 * Units Then
+        If Math.Abs(Math.Abs(zdiff) - Math.Abs(solextents.MaxPoint.Z - solextents.MinPoint.Z)) < 0.001 * Units Then
             perpenFaces = True
         End If
 

@@ -155,10 +155,16 @@ Select2:
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            loop1.Dispose()
+                            pl.Dispose()
+                            For Each v As Curve3d In loopCurves
+                                v.Dispose()
+                            Next
+                            Exit Sub
                         End Try
                         loop1.Dispose()
-                        ' A boundary-representation error during edge collection is swallowed, so
-                        ' the conversion may receive only the curves gathered before the error.
+                        ' A boundary-representation error during edge collection ends the method
+                        ' without converting or recording the outline.
                         curEnt = SupportFunctions.ConvertLoopToEntity(loopCurves, pl, False)
                         pl.Dispose()
                         For Each v As Curve3d In loopCurves
@@ -169,6 +175,7 @@ Select2:
                         Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction()
+                        Try
                         LT = DirectCast(Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite), LayerTable)
                         BT = DirectCast(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
                         BTR = DirectCast(BT.Item(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
@@ -215,7 +222,9 @@ Select2:
                         ' False from the start of the method.
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                         '#####################################################################################################
                     End Using
@@ -249,7 +258,7 @@ Select2:
         Dim cr13 As Double = 9.385
         thkfr = Math.Abs(topZ - botZ)
         ' This checks that the solid's Z extent agrees with the topZ/botZ thickness.
-        If (Math.Abs(thkfr) - Math.Abs(solextents.MaxPoint.Z - solextents.MinPoint.Z)) < 0.001 Then
+        If Math.Abs(Math.Abs(thkfr) - Math.Abs(solextents.MaxPoint.Z - solextents.MinPoint.Z)) < 0.001 Then
             matchthk = True
         End If
         Dim ccfDec As Double
@@ -409,6 +418,7 @@ Select4:
                     Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
                     Trans = DB.TransactionManager.StartTransaction()
+                    Try
                     LT = DirectCast(Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite), LayerTable)
                     BT = DirectCast(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
                     BTR = DirectCast(BT.Item(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
@@ -432,7 +442,9 @@ Select4:
                     Features.Add(lnD)
                     completed = True
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
                     '#####################################################################################################
                     ''''''''''''''''''''''''''''''
