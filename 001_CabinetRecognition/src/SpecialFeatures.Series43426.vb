@@ -219,6 +219,8 @@ Partial Public Class SpecialFeatures
                                                             If boundloop.Edges.Count = BlockstoCheck.TopEdgeCount Then
                                                                 linecount = 0
                                                                 arccount = 0
+                                                                correctradius = False
+                                                                edgestoskip.Clear()
                                                                 loopcount = 0
                                                                 For Each ed In boundloop.Edges
                                                                     Using ed
@@ -334,6 +336,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction()
+                        Try
 
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
@@ -350,6 +353,7 @@ Partial Public Class SpecialFeatures
                         If Not LT.Has(layname) Then
                             olayres = New LayerTableRecord()
                             olayres.Name = layname
+                            LT.UpgradeOpen()
                             LT.Add(olayres)
                             Trans.AddNewlyCreatedDBObject(olayres, True)
                         End If
@@ -369,7 +373,9 @@ Partial Public Class SpecialFeatures
                         Features.Add(polyline)
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
 
                     End Using
