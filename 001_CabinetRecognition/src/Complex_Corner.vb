@@ -156,6 +156,8 @@ Public Class Complex_Corner
                                                     If brplp.Edges.Count <> cf.TopEdgeCount Then GoTo BRPfound
                                                     LineTest = 0
                                                     CircleTest = 0
+                                                    OuterPoly = False
+                                                    Dim PrevCornerPos As String = CornerPos
                                                     Dim EC As Integer = 0
                                                     For Each e2 As Edge In brplp.Edges
                                                         Using e2
@@ -214,6 +216,7 @@ Public Class Complex_Corner
                                                     ' arc counts match the shape and it touches the
                                                     ' outline.
                                                     If LineTest <> cf.LineCount Or CircleTest <> cf.ArcCount Or Not OuterPoly Then
+                                                        CornerPos = PrevCornerPos
                                                     Else
                                                         OuterFaceIndex = FaceCount
                                                         ' The inner face may come before or after the top

@@ -138,6 +138,9 @@ Partial Public Class SpecialFeatures
                                                         ln = 0
                                                         ar = 0
                                                         IsoLoopCt = 0
+                                                        insert = False
+                                                        Dim prevCorner As String = corner
+
 
                                                         For Each loopEdge In loopR.Edges
                                                             Using loopEdge
@@ -224,6 +227,8 @@ Partial Public Class SpecialFeatures
                                                                 Exit For
                                                             End If
 
+                                                        Else
+                                                            corner = prevCorner
                                                         End If
                                                     End If
                                                 ElseIf loopR.Edges.Count = 4 Or loopR.Edges.Count = 6 Then
@@ -309,6 +314,7 @@ Partial Public Class SpecialFeatures
 
                 ' Start the transaction
                 Trans = DB.TransactionManager.StartTransaction
+                Try
                 LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                 BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                 BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -498,7 +504,9 @@ Partial Public Class SpecialFeatures
                 ' feature is added.
                 completed = True
                 Trans.Commit()
+                Finally
                 Trans.Dispose()
+                End Try
                 End Using
             End If
         End Using
