@@ -278,6 +278,7 @@ endloop:
                     Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
                     Trans = DB.TransactionManager.StartTransaction
+                    Try
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                     BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                     ' Model space is opened for write so the new polyline can be appended.
@@ -328,7 +329,9 @@ endloop:
                     completed = True
 
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
                 End Using
 
