@@ -231,6 +231,8 @@ Partial Public Class SpecialFeatures
                                                             Dim LA = crv2.GetDistanceAtParameter(crv2.EndParam)
                                                             Dim mpt = LH + (LA - LH) / 2
                                                             cntr = crv2.GetPointAtDist(mpt)
+                                                            PLine.Dispose()
+
 
                                                             ' Each circular edge overwrites this point, so only
                                                             ' the last arc in the loop is kept as the marker's
@@ -294,6 +296,7 @@ Partial Public Class SpecialFeatures
                                     DB = DWG.Database
 
                                     Trans = DB.TransactionManager.StartTransaction
+                                    Try
                                     LT = CType(Trans.GetObject(DB.LayerTableId, OpenMode.ForRead), LayerTable)
                                     BT = CType(Trans.GetObject(DB.BlockTableId, OpenMode.ForRead), BlockTable)
                                     BTR = CType(BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite), BlockTableRecord)
@@ -334,7 +337,9 @@ Partial Public Class SpecialFeatures
                                     ' earlier leaves it False and the line is not committed.
                                     completed = True
                                     Trans.Commit()
+                                    Finally
                                     Trans.Dispose()
+                                    End Try
                                     End Using
                                 End If
                             Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
