@@ -251,6 +251,11 @@ Public Class Glove_Box
                                                 End Using
                                             Next
                                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                                            plnPlane.Dispose()
+                                            For Each c As Curve3d In clsCurves
+                                                c.Dispose()
+                                            Next
+                                            Return
                                         End Try
                                         cutoutEntity = ConvertLoopToEntity(clsCurves, plnPlane, False)
                                         plnPlane.Dispose()

@@ -292,7 +292,11 @@ Partial Public Class SpecialFeatures
                                                             End Using
                                                         Next
                                                     Catch ex As AcBr.Exception
-
+                                                        plnHole.Dispose()
+                                                        For Each c As acGe.Curve3d In perimeterCurves
+                                                            c.Dispose()
+                                                        Next
+                                                        Exit Sub
                                                     End Try
 
 
@@ -319,6 +323,7 @@ Partial Public Class SpecialFeatures
                                                     DB = DWG.Database
 
                                                     Trans = DB.TransactionManager.StartTransaction
+                                                    Try
                                                     LT = Trans.GetObject(DB.LayerTableId, AcDb.OpenMode.ForRead)
 
                                                     BT = CType(Trans.GetObject(DB.BlockTableId, AcDb.OpenMode.ForRead), AcDb.BlockTable)
@@ -352,7 +357,9 @@ Partial Public Class SpecialFeatures
                                                     ' Exit Sub makes this the only path that commits and
                                                     ' reports a glove box.
                                                     Trans.Commit()
+                                                    Finally
                                                     Trans.Dispose()
+                                                    End Try
                                                     End Using
                                                     Exit Sub
                                                 End If
