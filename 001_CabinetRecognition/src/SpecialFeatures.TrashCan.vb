@@ -241,6 +241,11 @@ Partial Public Class SpecialFeatures
                                                     End Using
                                                 Next
                                             Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                                                basePlane.Dispose()
+                                                For Each crv As Curve3d In FirstRecBase
+                                                    crv.Dispose()
+                                                Next
+                                                Exit Sub
                                             End Try
 
                                             FirstRec = SupportFunctions.ConvertLoopToEntity(FirstRecBase, basePlane, False)
@@ -267,6 +272,7 @@ Partial Public Class SpecialFeatures
                                             DB = DWG.Database
 
                                             Trans = DB.TransactionManager.StartTransaction
+                                            Try
                                             LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                                             BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                                             BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -302,7 +308,9 @@ Partial Public Class SpecialFeatures
                                             ' entity has been added to Features.
                                             completed = True
                                             Trans.Commit()
+                                            Finally
                                             Trans.Dispose()
+                                            End Try
                                             End Using
 
                                         End If

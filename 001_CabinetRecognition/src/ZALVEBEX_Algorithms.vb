@@ -503,6 +503,11 @@ Public Class Trash_Can
                                                     End Using
                                                 Next
                                             Catch bex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                                                cutPlane.Dispose()
+                                                For Each ent In edgecoll
+                                                    ent.Dispose()
+                                                Next
+                                                Exit Sub
                                             End Try
 
                                             ' The profile is built in the top plane, Z = topZ.
