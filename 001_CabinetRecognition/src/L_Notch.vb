@@ -176,6 +176,11 @@ Public Class L_Notch
                             End Using
                         Next
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                        plnPlane.Dispose()
+                        For Each c As Curve3d In clsCurves
+                            c.Dispose()
+                        Next
+                        Return
                     End Try
 
                     cutoutEntity = ConvertLoopToEntity(clsCurves, plnPlane, False)

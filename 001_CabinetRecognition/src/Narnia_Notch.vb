@@ -200,8 +200,8 @@ Public Class Narnia_Notch
                     Dim normVector = New Vector3d(0, 0, 1)
                     mPln = New Plane(mpt3d, normVector)
                     Dim dbObjs = New Collection()
-                    ' A BRep exception ends the walk early, and curves already cloned are
-                    ' still converted.
+                    ' A BRep exception abandons the notch. The plane and the curves already
+                    ' cloned are disposed and nothing is converted.
                     Try
                         For Each ed In bl.Edges
                             Using ed
@@ -217,6 +217,12 @@ Public Class Narnia_Notch
                             End Using
                         Next
                     Catch exp As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                        bl.Dispose()
+                        mPln.Dispose()
+                        For Each crv As Curve3d In dbObjs
+                            crv.Dispose()
+                        Next
+                        Return
                     End Try
                     bl.Dispose()
 

@@ -156,8 +156,8 @@ Partial Public Class SpecialFeatures
                     tmpplane = New Plane(midpoint, unitvec)
                     'create the outer loop
                     loop_ = New Collection
-                    ' A BRep exception while walking the edges is swallowed, leaving loop_ with
-                    ' only the curves gathered before it.
+                    ' A BRep exception while walking the edges ends the method without adding a
+                    ' feature.
                     Try
                         For Each ed As Edge In BrpLoop.Edges
                             Using ed
@@ -173,7 +173,11 @@ Partial Public Class SpecialFeatures
                             End Using
                         Next
                     Catch Ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
-
+                        tmpplane.Dispose()
+                        For Each crv As Curve3d In loop_
+                            crv.Dispose()
+                        Next
+                        Exit Sub
                     End Try
                     tmpent = ConvertLoopToEntity(loop_, tmpplane, False)
                     tmpplane.Dispose()
@@ -191,6 +195,7 @@ Partial Public Class SpecialFeatures
 
                     'creates the layer if it does not exist
                     Trans = DB.TransactionManager.StartTransaction
+                    Try
                     ' The layer table is opened for read and upgraded only when a new layer has to
                     ' be added.
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -228,7 +233,9 @@ Partial Public Class SpecialFeatures
                     ' completed is only ever set to True here, never reset.
                     completed = True
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
                 End Using
             End If
@@ -372,8 +379,7 @@ Partial Public Class SpecialFeatures
                     tmpplane = New Plane(midpoint, unitvec)
                     'create the outer loop
                     loop_ = New Collection
-                    ' A BRep exception here is swallowed, and the outline is built from whatever
-                    ' curves were collected before it.
+                    ' A BRep exception here ends the method without adding a feature.
                     Try
                         For Each ed As Edge In BrpLoop.Edges
                             Using ed
@@ -387,7 +393,11 @@ Partial Public Class SpecialFeatures
                             End Using
                         Next
                     Catch Ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
-
+                        tmpplane.Dispose()
+                        For Each crv As Curve3d In loop_
+                            crv.Dispose()
+                        Next
+                        Exit Sub
                     End Try
                     tmpent = ConvertLoopToEntity(loop_, tmpplane, False)
                     tmpplane.Dispose()
@@ -403,6 +413,7 @@ Partial Public Class SpecialFeatures
 
                     'creates the layer if it does not exist
                     Trans = DB.TransactionManager.StartTransaction
+                    Try
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                     BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                     BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -450,7 +461,9 @@ Partial Public Class SpecialFeatures
                     ' completed is only ever set to True, never reset.
                     completed = True
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
                 End Using
             End If
