@@ -196,6 +196,11 @@ Nextf:
                             End Using
                         Next
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                        pPlane.Dispose()
+                        For Each crv As Curve3d In cLoop
+                            crv.Dispose()
+                        Next
+                        Return
                     End Try
 
                     ' The result must be a Polyline, because it is assigned to pline below. Any

@@ -241,8 +241,8 @@ Public Class FF73H
 
 
                         EdgeCollection = New Collection
-                        ' A B-rep error stops edge collection and is discarded; edges gathered
-                        ' before it are still converted.
+                        ' A B-rep error abandons the cutout; the plane and the edges gathered
+                        ' before it are disposed and nothing is converted.
                         Try
                             For Each edge In loopL.Edges
                                 Using edge
@@ -259,7 +259,11 @@ Public Class FF73H
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
-
+                            pln2.Dispose()
+                            For Each Cur As Curve3d In EdgeCollection
+                                Cur.Dispose()
+                            Next
+                            Return
                         End Try
 
                         Ent = SupportFunctions.ConvertLoopToEntity(EdgeCollection, pln2, False)

@@ -173,8 +173,7 @@ Partial Public Class SpecialFeatures
                     myplane = New Plane(PLStart, FaceNormal)
                     Dim profilecurvecol As New Collection
 
-                    ' A boundary-representation error is swallowed here. The outline is then built
-                    ' from whatever edges were collected before it.
+                    ' A boundary-representation error ends the routine here without an outline.
                     Try
                         For Each myedge As Edge In lp.Edges
                             Using myedge
@@ -190,6 +189,11 @@ Partial Public Class SpecialFeatures
                             End Using
                         Next
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                        myplane.Dispose()
+                        For Each c As Curve3d In profilecurvecol
+                            c.Dispose()
+                        Next
+                        Exit Sub
                     End Try
 
                     profilepline = ConvertLoopToEntity(profilecurvecol, myplane, False)
@@ -208,6 +212,7 @@ Partial Public Class SpecialFeatures
 
                     ' Start a transaction and switch tp
                     Trans = DB.TransactionManager.StartTransaction
+                    Try
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                     BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                     BTR = BT.Item(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -219,6 +224,7 @@ Partial Public Class SpecialFeatures
                     If LT.Has(LayerName) = False Then
                         NewLayer = New LayerTableRecord
                         NewLayer.Name = LayerName
+                        LT.UpgradeOpen()
                         LT.Add(NewLayer)
                         Trans.AddNewlyCreatedDBObject(NewLayer, True)
                     End If
@@ -243,7 +249,9 @@ Partial Public Class SpecialFeatures
                     Features.Add(pl2)
                     completed = True
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
 
                     ' Trimming runs when OA is within 0.001 of 0.75 or 3.5, or lies outside that
@@ -426,6 +434,11 @@ Partial Public Class SpecialFeatures
                             End Using
                         Next
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                        myplane.Dispose()
+                        For Each c As Curve3d In profilecurvecol
+                            c.Dispose()
+                        Next
+                        Exit Sub
                     End Try
 
                     profilepline = ConvertLoopToEntity(profilecurvecol, myplane, False)
@@ -440,6 +453,7 @@ Partial Public Class SpecialFeatures
 
                     ' Start a transaction and switch tp
                     Trans = DB.TransactionManager.StartTransaction
+                    Try
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                     BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                     BTR = BT.Item(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -449,6 +463,7 @@ Partial Public Class SpecialFeatures
                     If LT.Has(LayerName) = False Then
                         NewLayer = New LayerTableRecord
                         NewLayer.Name = LayerName
+                        LT.UpgradeOpen()
                         LT.Add(NewLayer)
                         Trans.AddNewlyCreatedDBObject(NewLayer, True)
                     End If
@@ -464,7 +479,9 @@ Partial Public Class SpecialFeatures
                     Features.Add(pl2)
                     completed = True
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
 
                 End Using

@@ -204,8 +204,8 @@ Partial Public Class SpecialFeatures
                         Dim pln As New Plane(fixedPoint, direct)
                         Dim coll As New Collection
 
-                        ' A BRep exception stops edge collection. The outline is then built from
-                        ' whichever edges were gathered before it.
+                        ' A BRep exception abandons the cutout. The plane and the edges gathered
+                        ' before it are disposed and nothing is built.
                         Try
                             For Each edg In loop0.Edges
                                 Using edg
@@ -222,7 +222,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
-
+                            pln.Dispose()
+                            For Each curv As Curve3d In coll
+                                curv.Dispose()
+                            Next
+                            Exit Sub
                         End Try
 
                         Dim cutOutPl As Entity = SupportFunctions.ConvertLoopToEntity(coll, pln, False)
@@ -237,6 +241,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(Autodesk.AutoCAD.ApplicationServices.DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
+                        Try
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -250,6 +255,7 @@ Partial Public Class SpecialFeatures
                         If LT.Has(layerSuffix) = False Then
                             Dim TR As New Autodesk.AutoCAD.DatabaseServices.LayerTableRecord
                             TR.Name = layerSuffix
+                            LT.UpgradeOpen()
                             LT.Add(TR)
                             Trans.AddNewlyCreatedDBObject(TR, True)
                         End If
@@ -274,7 +280,9 @@ Partial Public Class SpecialFeatures
                         ' completed is set only after an outline has been added to model space.
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                     End Using
                 End If
