@@ -249,6 +249,7 @@ Partial Public Class SpecialFeatures
                                     Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                                     DB = DWG.Database
                                     Trans = DB.TransactionManager.StartTransaction()
+                                    Try
 
                                     'Open the Layer table and Block Table for Read
                                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
@@ -394,7 +395,9 @@ Partial Public Class SpecialFeatures
                                     ' The transaction is started and committed only on this path,
                                     ' and completed and hasToeKick are set only here.
                                     Trans.Commit()
+                                    Finally
                                     Trans.Dispose()
+                                    End Try
                                     End Using
                                 End If
 
