@@ -208,6 +208,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            tplane.Dispose()
+                            For Each objcur As Geometry.Curve3d In bloopcoll
+                                objcur.Dispose()
+                            Next
+                            Exit Sub
                         End Try
                         loopentity = SupportFunctions.ConvertLoopToEntity(bloopcoll, tplane, False)
                         tplane.Dispose()
@@ -225,6 +230,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
+                        Try
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -262,7 +268,9 @@ Partial Public Class SpecialFeatures
                         ' The layer and the outline are committed together. Nothing is written if
                         ' the code fails before this point.
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                     End Using
                 End If
@@ -434,6 +442,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            tplane.Dispose()
+                            For Each objcur As Geometry.Curve3d In bloopcoll
+                                objcur.Dispose()
+                            Next
+                            Exit Sub
                         End Try
                         loopentity = SupportFunctions.ConvertLoopToEntity(bloopcoll, tplane, False)
                         tplane.Dispose()
@@ -447,6 +460,7 @@ Partial Public Class SpecialFeatures
                         Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
+                        Try
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                         BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -484,7 +498,9 @@ Partial Public Class SpecialFeatures
                         Features.Add(bpoly)
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                     End Using
                 End If

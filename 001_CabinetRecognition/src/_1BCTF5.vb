@@ -275,8 +275,8 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
 
                         CurveCollection = New Microsoft.VisualBasic.Collection
 
-                        ' A boundary-representation exception stops edge collection without an
-                        ' error. Curves gathered before it are still converted.
+                        ' A boundary-representation exception abandons the feature. The plane and
+                        ' the curves gathered before it are disposed and nothing is converted.
                         Try
                             For Each e In bl.Edges
                                 ' Make sure that {e} is the Edge to be using a cast from the BrepEdgeEnumerator
@@ -304,7 +304,11 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
-
+                            inter.Dispose()
+                            For Each curve As Curve3d In CurveCollection
+                                curve.Dispose()
+                            Next
+                            Return
                         End Try
                         blindmilling = SupportFunctions.ConvertLoopToEntity(CurveCollection, inter, False)
                         ' The plane and clones are released only after ConvertLoopToEntity has
