@@ -236,6 +236,11 @@ Partial Public Class SpecialFeatures
                         End Using
                       Next
                     Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                      horzplane.Dispose()
+                      For Each ent5 As Curve3d In loopEnts
+                        ent5.Dispose()
+                      Next
+                      Exit Sub
                     End Try
 
                     ent = SupportFunctions.ConvertLoopToEntity(loopEnts, horzplane, False)
@@ -257,6 +262,7 @@ Partial Public Class SpecialFeatures
                     Using DWG.LockDocument(DocumentLockMode.ProtectedAutoWrite, Nothing, Nothing, True)
                     DB = DWG.Database
                     Trans = DB.TransactionManager.StartTransaction
+                    Try
                     LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                     BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
                     BTR = BT(BlockTableRecord.ModelSpace).GetObject(OpenMode.ForWrite)
@@ -266,6 +272,7 @@ Partial Public Class SpecialFeatures
                     If LT.Has(layer) = False Then
                       Dim lr As New LayerTableRecord
                       lr.Name = layer
+                      LT.UpgradeOpen()
                       LT.Add(lr)
                       Trans.AddNewlyCreatedDBObject(lr, True)
                     End If
@@ -281,7 +288,9 @@ Partial Public Class SpecialFeatures
                     completed = True
 
                     Trans.Commit()
+                    Finally
                     Trans.Dispose()
+                    End Try
                     End Using
 
                   End If
