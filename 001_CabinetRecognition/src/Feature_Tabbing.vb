@@ -255,6 +255,11 @@ Public Class Feature_Tabbing
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            lnpl.Dispose()
+                            For Each cx As Curve3d In linv
+                                cx.Dispose()
+                            Next
+                            Return
                         End Try
                         'Convert loop to entity
                         ame = SupportFunctions.ConvertLoopToEntity(linv, lnpl, False)

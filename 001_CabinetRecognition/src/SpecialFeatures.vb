@@ -268,8 +268,8 @@ Partial Public Class SpecialFeatures
                         eplane = New Plane(polpt, nvec)
                         jlines = New Collection
 
-                        ' A BREP exception ends the edge walk silently. Curves gathered up to that
-                        ' point are still converted.
+                        ' A BREP exception abandons the cut-out. The plane and the curves gathered
+                        ' up to that point are disposed and nothing is converted.
                         Try
                             For Each edge In faceLoop.Edges
                                 Using edge
@@ -285,6 +285,11 @@ Partial Public Class SpecialFeatures
                                 End Using
                             Next
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
+                            eplane.Dispose()
+                            For Each item As Autodesk.AutoCAD.Geometry.Curve3d In jlines
+                                item.Dispose()
+                            Next
+                            Exit Sub
                         End Try
 
                         cornercut = SupportFunctions.ConvertLoopToEntity(jlines, eplane, False)
@@ -300,6 +305,7 @@ Partial Public Class SpecialFeatures
 
                         DB = DWG.Database
                         Trans = DB.TransactionManager.StartTransaction
+                        Try
 
                         LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
                         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
@@ -313,6 +319,7 @@ Partial Public Class SpecialFeatures
                         If LT.Has(LTN) = False Then
                             LTR = New LayerTableRecord
                             LTR.Name = LTN
+                            LT.UpgradeOpen()
                             LT.Add(LTR)
                             Trans.AddNewlyCreatedDBObject(LTR, True)
                         End If
@@ -335,7 +342,9 @@ Partial Public Class SpecialFeatures
                         Features.Add(polyline1)
                         completed = True
                         Trans.Commit()
+                        Finally
                         Trans.Dispose()
+                        End Try
                         End Using
                     End Using
                 End If
