@@ -43,6 +43,19 @@ Public Class ConnectTests
     End Sub
 
     <Fact>
+    Public Sub GetPartInfo_OnASquarePanel_MeasuresTheGrainFromItsXSide()
+        Using w As New Workbench
+            ' X and Y tie for the longest side; the grain sketch's line runs along Y, at 90 degrees to X.
+            Dim square = w.MakePart("Square.ipt", "Maple", "MAP-075", 59.055, 59.055, 1.905)
+            square.ComponentDefinition.Sketches.Add("Sketch1", New Inventor.Plane(New Inventor.Point(0, 0, 0), New Inventor.UnitVector(1, 0, 0), New Inventor.UnitVector(0, 1, 0))).
+                SketchBlocks.Add("SOLID-CIM_GRAIN_DIR:1", New Inventor.Matrix2d(0, 10, 10)).Definition.SketchLines.AddByTwoPoints(New Inventor.Point2d(0, 0), New Inventor.Point2d(0, 5))
+            square.Activate()
+            Workbench.CallOn("PublicFunctions", "GetPartInfo", False)
+            Assert.Equal(90, CType(Workbench.CallOn("PublicFunctions", "PartInfo"), Collection)("Square").GrainDirection)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Connect_Pressed_WithoutAnApplicationGuid_IsRefusedBeforeAnyFileIsWritten()
         Using w As New Workbench
             ' Pressed where Activate placed it: on the Router-CIM panel of the assembly ribbon.

@@ -48,7 +48,7 @@ Friend NotInheritable Class Workbench
         cabinet.Activate()
     End Sub
 
-    Private Function MakePart(name As String, material As String, stock As String, x As Double, y As Double, z As Double) As PartDocument
+    Public Function MakePart(name As String, material As String, stock As String, x As Double, y As Double, z As Double) As PartDocument
         Dim part = CType(App.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", False), PartDocument)
         part.ComponentDefinition.Material = New Material(material)
         part.ComponentDefinition.AddBox("Solid1", 0, 0, 0, x, y, z)
