@@ -91,6 +91,18 @@ Public Class PropertiesTests
     End Sub
 
     <Fact>
+    Public Sub Properties_ApplyWithAnEmptyThicknessBox_WritesTheCodeIntoThePartsOfTheMaterial()
+        Using rows As New MaterialRows, w As New Workbench, form = OpenDialog()
+            Workbench.Control(Of TextBox)(form, "txtMatCode").Text = "VTQ-MAP-050"
+            ' An empty thickness box lists every thickness, as All does.
+            Assert.Equal({"VTQ-MAP-050", "VTQ-MAP-075"}, Filter(form, "Maple", "All", ""))
+            Workbench.Control(Of Button)(form, "btnApply").PerformClick()
+
+            Assert.Equal({"VTQ-MAP-050", "VTQ-MAP-050", "", "BIR-050", "BIR-025"}, {"Side.ipt", "Top.ipt", "Plain.ipt", "Front.ipt", "Bottom.ipt"}.Select(Function(p) Stock(w, p)))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Properties_EmptyFilterKeepsEveryCode_AndAPartWithoutPropertiesTakesTheCode()
         Using rows As New MaterialRows, w As New Workbench, form = OpenDialog()
             Assert.Equal({"VTQ-BIR-050", "VTQ-MAP-050", "VTQ-MAP-075"}, Filter(form, "", "", ""))
