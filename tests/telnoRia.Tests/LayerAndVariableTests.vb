@@ -50,6 +50,17 @@ Public Class LayerAndVariableTests
     End Sub
 
     <Fact>
+    Public Sub AnAuditRecordTakenOffTheListOnlyStaysInTheDatabase()
+        Dim text As String = Db.RunTag & "AUDIT"
+        Db.Execute("INSERT INTO AuditTrail (AuditText) VALUES (@p0)", text)
+        Dim item = bsGlobals.AutomationDB.AuditTrails.ToList().Single(Function(a) a.AuditText = text)
+        Dim list As New AuditTrail_List(New List(Of AuditTrail) From {item})
+        list.Remove(item, False)
+        Db.Data.SaveChanges("test")
+        Assert.Equal(1L, CLng(Db.Execute("SELECT COUNT(*) FROM AuditTrail WHERE AuditText = @p0", text)))
+    End Sub
+
+    <Fact>
     Public Sub ALayerStoredTwiceIsReportedAndKeptOnce()
         Dim layer As New ExcLayer With {.ExcLayerGUID = NewGuid(), .LayerName = Db.RunTag & "TWICE"}
         Db.Data.InsertNewExcludedeLayer(layer)
