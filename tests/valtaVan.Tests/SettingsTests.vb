@@ -124,4 +124,16 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PadToDecimalPlaces_PadsUnderACommaDecimalCulture()
+        Dim s As New clsSettings()
+        Dim old = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal("4,50", s.PadToDecimalPlaces(4.5D, 2))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = old
+        End Try
+    End Sub
+
 End Class
