@@ -212,6 +212,19 @@ Public Class ChannelTests
     End Sub
 
     <Fact>
+    Public Sub TNP_HostStopsAfterItsClientClosed()
+        ' The client closed its channel (its program ended) while the host still counts it as connected.
+        Dim host As New TNPHost("net.pipe://localhost/TNP/T15")
+        host.StartWCFTransmitter()
+        Dim client As New TNPClient("net.pipe://localhost/TNP/T15")
+        Connect(host, client)
+        client.DisposeWCF(True)
+        client.StopTransmittingAsync(True)
+        Threading.Thread.Sleep(500)
+        Assert.True(host.StopWCFTransmitter())
+    End Sub
+
+    <Fact>
     Public Sub CimWinServH_ProductStatisticsOfTheAskedProduct()
         Dim ownProcessName As String = Process.GetCurrentProcess().ProcessName
         Dim monitor As New BraviNorMonitor.BraviNorMonitor(New Dictionary(Of String, String) From {{"AutoCIM", ownProcessName}})
