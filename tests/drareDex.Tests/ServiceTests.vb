@@ -32,6 +32,15 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
+    Public Sub SystemHealthMonitor_KeepsMonitoringWhenGivenNewSettings()
+        Dim health As New SystemHealthMonitor(New HealthMonitorSettings With {.GlobalRecovery_TimeoutThreshold = 60000})
+        health.MonitorFolders = True
+        health.Initialize(New HealthMonitorSettings With {.GlobalRecovery_TimeoutThreshold = 30000})
+        Assert.True(health.MonitorFolders)
+        health.MonitorFolders = False
+    End Sub
+
+    <Fact>
     Public Sub BsAppProperties_SavesToAndLoadsFromTheRegistry()
         bsAppProperties.Global_JobNameColumnLetter = "F"
         bsAppProperties.Global_DeleteJobs = True
