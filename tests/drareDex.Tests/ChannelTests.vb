@@ -283,4 +283,17 @@ Public Class ChannelTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Host_StartOnAnAddressInUse_ReportsTheFailure()
+        Dim first As New ACADHost("net.pipe://localhost/ACAD/T15")
+        first.StartWCFTransmitter()
+        Dim second As New ACADHost("net.pipe://localhost/ACAD/T15")
+        Try
+            Assert.False(second.StartWCFTransmitter().BoolValue)
+            Assert.False(second.Transmitting)
+        Finally
+            first.StopWCFTransmitter()
+        End Try
+    End Sub
+
 End Class
