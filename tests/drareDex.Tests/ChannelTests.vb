@@ -296,4 +296,24 @@ Public Class ChannelTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Automation_MoreFilesThanMachines_ClientGetsAFailedFinish()
+        Dim host As New AutomationHost("net.pipe://localhost/Automation/T16")
+        host.StartWCFTransmitter()
+        Dim client As New AutomationClient("net.pipe://localhost/Automation/T16")
+        Dim passed As Boolean? = Nothing
+        AddHandler client.AutomationJobFinish_Forwarder, Sub(pass, notes, infra) passed = pass
+        Try
+            Connect(host, client)
+            Dim machines As New DC_MachineLists
+            machines.MachineList.Add(New DC_Machine With {.JobTemplate = "T-Router"})
+            client.RunAutomationJob(New Collection From {"a.csv", "b.csv"}, New DC_Configuration With {.DatabaseName = "Shop"}, machines)
+            Assert.True(Wait.Until(Function() passed.HasValue, 5000))
+            Assert.False(passed.Value)
+        Finally
+            client.StopTransmittingAsync(True)
+            host.StopWCFTransmitter()
+        End Try
+    End Sub
+
 End Class
