@@ -316,4 +316,21 @@ Public Class ChannelTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AutoCIMServer_JobFinishWhileNotConnected_Throws()
+        ' The pause lets the pool thread build the first proxy (see README, 002).
+        Dim host As New AutoCIMServiceHost(ConcurrencyModeEnum.Concurrency_Mode_Default, "net.pipe://localhost/AutoCIM/T17")
+        host.StartWCFTransmitter()
+        Dim client As New AutoCIMServiceClient("net.pipe://localhost/AutoCIM/T17")
+        Try
+            client.StartTransmittingAsync()
+            Threading.Thread.Sleep(500)
+            Assert.Throws(Of System.ServiceModel.CommunicationException)(Sub() client.JobFinish(True, "J-1", "", "Q-1", False))
+            Assert.True(Wait.Until(Function() client.Connected AndAlso host.Connected), "client did not connect")
+        Finally
+            client.StopTransmittingAsync(True)
+            host.StopWCFTransmitter()
+        End Try
+    End Sub
+
 End Class
