@@ -487,12 +487,7 @@ Public MustInherit Class BravinorWCFHost
             ' If this runs before any start, or a second time, WCFHost is Nothing and this line
             ' throws. The outer catch then logs the error and the function returns False without
             ' raising ConnectionInactive.
-            RemoveHandler WCFHost.Closed, AddressOf host_Closed
-            RemoveHandler WCFHost.Closing, AddressOf host_Closing
-            RemoveHandler WCFHost.Faulted, AddressOf host_Faulted
-            RemoveHandler WCFHost.Opened, AddressOf host_Opened
-            RemoveHandler WCFHost.Opening, AddressOf host_Opening
-            RemoveHandler WCFHost.UnknownMessageReceived, AddressOf host_UnknownMessageReceived
+            RemoveHostHandlers()
 
             Try
 
@@ -547,6 +542,18 @@ Public MustInherit Class BravinorWCFHost
 #Region " Host Transmittion Routines "
 
 #Region " Standard Setup Routines "
+
+    ''' <summary>
+    ''' Detaches this class's handlers from WCFHost. Throws when WCFHost is Nothing.
+    ''' </summary>
+    Private Sub RemoveHostHandlers()
+        RemoveHandler WCFHost.Closed, AddressOf host_Closed
+        RemoveHandler WCFHost.Closing, AddressOf host_Closing
+        RemoveHandler WCFHost.Faulted, AddressOf host_Faulted
+        RemoveHandler WCFHost.Opened, AddressOf host_Opened
+        RemoveHandler WCFHost.Opening, AddressOf host_Opening
+        RemoveHandler WCFHost.UnknownMessageReceived, AddressOf host_UnknownMessageReceived
+    End Sub
 
     Private Sub host_Closed(ByVal sender As Object, ByVal e As EventArgs)
 
@@ -624,12 +631,7 @@ Public MustInherit Class BravinorWCFHost
 
             ' The faulted host's handlers are removed and it is aborted before it is replaced.
             ' StartWCFTransmitter builds the new host itself; otherwise it is built here.
-            RemoveHandler WCFHost.Closed, AddressOf host_Closed
-            RemoveHandler WCFHost.Closing, AddressOf host_Closing
-            RemoveHandler WCFHost.Faulted, AddressOf host_Faulted
-            RemoveHandler WCFHost.Opened, AddressOf host_Opened
-            RemoveHandler WCFHost.Opening, AddressOf host_Opening
-            RemoveHandler WCFHost.UnknownMessageReceived, AddressOf host_UnknownMessageReceived
+            RemoveHostHandlers()
 
             WCFHost.Abort()
 
