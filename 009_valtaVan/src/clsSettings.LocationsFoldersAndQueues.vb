@@ -35,8 +35,6 @@ Partial Public Class clsSettings
             If _DeveloperAccessCode = "-1" Then  ' Code doesn't exist in registry
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "0")
                 _DeveloperAccessCode = "0"
-            Else
-                _DeveloperAccessCode = CType(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "-1"), String)
             End If
             Return _DeveloperAccessCode
         End Get

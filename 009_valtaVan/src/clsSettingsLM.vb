@@ -358,8 +358,6 @@ Public Class clsSettingsLM
             If _DeveloperAccessCode = "-1" Then
                 Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "0")
                 _DeveloperAccessCode = "0"
-            Else
-                _DeveloperAccessCode = CType(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "-1"), String)
             End If
             Return _DeveloperAccessCode
         End Get

@@ -37,10 +37,6 @@ Partial Public Class clsSettings
             If _DeveloperAccessCode = "-1" Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "0")
                 _DeveloperAccessCode = "0"
-            Else
-                ' A missing value is read back as "-1". The next get compares it numerically to
-                ' -1, then stores and returns "0".
-                _DeveloperAccessCode = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "DeveloperAccessCode", "-1")
             End If
             Return _DeveloperAccessCode
         End Get
