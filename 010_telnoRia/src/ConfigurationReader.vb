@@ -7,7 +7,7 @@ Public Class ConfigurationReader
     Public Shared Function GetConfig(typ As Type) As Configuration
 
         Dim ExeConfigName = typ.Assembly.Location + ".config"
-        If ExeConfigName Is Nothing Then
+        If Not System.IO.File.Exists(ExeConfigName) Then
             Throw New Exception("Could not find config file, add .config in DLL location")
         End If
         Dim ef As New ExeConfigurationFileMap()
