@@ -350,12 +350,11 @@ Partial Public Class CurrentDatabase
 
 
   ''' <summary>
-  ''' Same registry lookup, but the result is prefixed with "name=". DbContext then treats it as the
-  ''' name of a connection string entry in the application configuration rather than as a connection
+  ''' Same registry lookup, and the converted result is passed to DbContext as a connection
   ''' string itself.
   ''' </summary>
   Public Sub New(ByVal psConnectionString As String)
-    MyBase.New("name=" & bsGlobals.Return_An_Entity_Connection_String(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", psConnectionString, "DidNotFindOne")))
+    MyBase.New(bsGlobals.Return_An_Entity_Connection_String(Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings", psConnectionString, "DidNotFindOne")))
     initializeObjectContext()
   End Sub
 
