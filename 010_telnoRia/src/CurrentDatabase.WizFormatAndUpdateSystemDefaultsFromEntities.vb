@@ -139,9 +139,9 @@ Partial Public Class CurrentDatabase
 
         Dim NameSpace5Parameter As System.Data.Entity.Core.Objects.ObjectParameter = If(psSysDef.NameSpace5.HasValue, New System.Data.Entity.Core.Objects.ObjectParameter("NameSpace5", psSysDef.NameSpace5), New System.Data.Entity.Core.Objects.ObjectParameter("NameSpace5", GetType(Integer)))
 
-        Dim AxesIdentifierParameter As System.Data.Entity.Core.Objects.ObjectParameter = If(psSysDef.AxesIdentifier, New System.Data.Entity.Core.Objects.ObjectParameter("AxesIdentifier", psSysDef.AxesIdentifier), New System.Data.Entity.Core.Objects.ObjectParameter("AxesIdentifier", GetType(Boolean)))
+        Dim AxesIdentifierParameter As System.Data.Entity.Core.Objects.ObjectParameter = If(psSysDef.AxesIdentifier.HasValue, New System.Data.Entity.Core.Objects.ObjectParameter("AxesIdentifier", psSysDef.AxesIdentifier), New System.Data.Entity.Core.Objects.ObjectParameter("AxesIdentifier", GetType(Boolean)))
 
-        Dim UseDelimiterParameter As System.Data.Entity.Core.Objects.ObjectParameter = If(psSysDef.UseDelimiter, New System.Data.Entity.Core.Objects.ObjectParameter("UseDelimiter", psSysDef.UseDelimiter), New System.Data.Entity.Core.Objects.ObjectParameter("UseDelimiter", GetType(Boolean)))
+        Dim UseDelimiterParameter As System.Data.Entity.Core.Objects.ObjectParameter = If(psSysDef.UseDelimiter.HasValue, New System.Data.Entity.Core.Objects.ObjectParameter("UseDelimiter", psSysDef.UseDelimiter), New System.Data.Entity.Core.Objects.ObjectParameter("UseDelimiter", GetType(Boolean)))
 
         Dim DelimiterStandardParameter As System.Data.Entity.Core.Objects.ObjectParameter = If(psSysDef.DelimiterStandard.HasValue, New System.Data.Entity.Core.Objects.ObjectParameter("DelimiterStandard", psSysDef.DelimiterStandard), New System.Data.Entity.Core.Objects.ObjectParameter("DelimiterStandard", GetType(Integer)))
 
