@@ -1,5 +1,5 @@
 Public Class FileFormatter
-    Implements telnoRia.IFormatter
+    Implements telnoRia.IFormatter, IDisposable
 
     Private data As clsInterface
     Private oFile As System.IO.StreamWriter
@@ -33,5 +33,15 @@ Public Class FileFormatter
     End Sub
 
     Public Sub EndList() Implements telnoRia.IFormatter.EndList
+    End Sub
+
+    ''' <summary>
+    ''' Flushes and closes the output file.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If oFile IsNot Nothing Then
+            oFile.Dispose()
+            oFile = Nothing
+        End If
     End Sub
 End Class
