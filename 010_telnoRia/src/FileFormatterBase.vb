@@ -22,11 +22,11 @@ Public Class FileFormatterBase
         Try
             Dim dir
             dir = Path.GetDirectoryName(filename)
-            If Not Directory.Exists(dir) Then
+            If dir <> "" AndAlso Not Directory.Exists(dir) Then
                 Directory.CreateDirectory(dir)
             End If
 
-            If Directory.Exists(dir) Then
+            If dir = "" OrElse Directory.Exists(dir) Then
                 ' When AppendToFile is True, text is appended to an existing file. Otherwise the
                 ' file is overwritten.
                 Return New StreamWriter(filename, AppendToFile)
