@@ -52,6 +52,10 @@ Public Class FormatHelper
             lsResult = lsResult.Substring(0, lenString - numCharsToTrim)
         End If
 
+        If psPlaces = 0 Then
+            lsResult = lsResult.Substring(0, startPosit - 1)
+        End If
+
         Return lsResult
 
     End Function
@@ -68,7 +72,7 @@ Public Class FormatHelper
 
             If (Not String.IsNullOrEmpty(text)) Then
 
-                Using sha As Object = New System.Security.Cryptography.SHA256Managed()
+                Using sha As System.Security.Cryptography.SHA256Managed = New System.Security.Cryptography.SHA256Managed()
                     Dim textData As Byte() = System.Text.Encoding.UTF8.GetBytes(text)
                     Dim hash As Byte() = sha.ComputeHash(textData)
                     sResult = BitConverter.ToString(hash).Replace("-", [String].Empty)
