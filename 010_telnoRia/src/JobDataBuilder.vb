@@ -160,6 +160,7 @@ Public Class JobDataBuilder
 
         Dim bMasterAssembly As Boolean
         Dim prnParameters = New PRNParams()
+        AssemblyList.Clear()
 
         Dim PartList As New List(Of valtaVan.ZALRELIO_Shared_Datatypes.PartList)
         Dim Prnname As String = LoadJobFromDatabase(jobguid, isAssembly, PRNNumber, True)
@@ -235,7 +236,10 @@ Public Class JobDataBuilder
 
         ' Each assembly gets its PRN name, part list, KNO and DYN under the current PRNNumber. The
         ' number then advances, so names run Job1, Job2 and so on.
-        For Each assemblyItem In AssemblyList
+        Dim nAssemblyIndex As Integer = 0
+        Do While nAssemblyIndex < AssemblyList.Count
+            Dim assemblyItem = AssemblyList(nAssemblyIndex)
+            nAssemblyIndex += 1
             Dim AssemblyGUID As String = assemblyItem.AssemblyGUID
             Prnname = LoadJobFromDatabase(AssemblyGUID, isAssembly, PRNNumber, False)
             ' An assembly with an empty job name is skipped, and its number is not used.
@@ -245,7 +249,7 @@ Public Class JobDataBuilder
                 GenerateDYN(isAssembly, assemblyItem.AssemblyGUID)
                 PRNNumber += 1
             End If
-        Next
+        Loop
 
         builtJobData.PRNParameters = prnParameters
     End Sub
@@ -1185,6 +1189,7 @@ Public Class JobDataBuilder
 
 
         Catch ex As Exception
+            Throw
         End Try
         'end of over-all try
 
@@ -1817,7 +1822,10 @@ Public Class JobDataBuilder
                                         Exit For
                                     End If
                                 Next
-                                If AssemblyKeyExists = False Then LastAssemblyCartControlKey.Add(iCtr, New KeyValuePair(Of Integer, String)(iCtr, sFirst))
+                                If AssemblyKeyExists = False Then
+                                    iCtr = LastAssemblyCartControlKey.Count + 1
+                                    LastAssemblyCartControlKey.Add(iCtr, New KeyValuePair(Of Integer, String)(iCtr, sFirst))
+                                End If
 
                             End If
 
