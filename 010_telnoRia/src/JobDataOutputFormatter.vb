@@ -65,7 +65,7 @@ Public Class JobDataOutputFormatter
                 Next
             Next
         Catch ex As Exception
-
+            Throw
         Finally
             For Each jobFormatter As IJobDataFormatter In FormatterList
                 jobFormatter.CloseStream()
@@ -114,6 +114,7 @@ Public Class JobDataOutputFormatter
 
         For Each formatter In FormatterList
             If formatter.GetPartOutputType() = IJobDataFormatter.PartOutputEnum.unique Then
+                partCntr = 1
                 For Each uniquePart In stock.UniquePartDictionary.Values.ToList
                     Try
                         'performs the loop once for each part on a unique sheet.  Typically only 1 sheet is output for a unique sheet pattern
@@ -166,7 +167,7 @@ Public Class JobDataOutputFormatter
             ' A blank scrap cut distance is replaced with "1" before it is read as a Double.
             If materialEntity.ScrapCutDistFromPart.ToString.Trim = "" Then materialEntity.ScrapCutDistFromPart = "1"
             Dim scrapCutDist As Double = materialEntity.ScrapCutDistFromPart
-            Dim scraps = jobData.ScrapList
+            Dim scraps = jobData.ScrapList.ToList()
             scraps.Reverse()
             Dim CTR = 1
             For Each scrap In scraps
@@ -184,7 +185,7 @@ Public Class JobDataOutputFormatter
                 CTR += 1
             Next
         Catch ex As Exception
-
+            bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try
     End Sub
     Private Sub OutputSingleParts()
