@@ -431,9 +431,8 @@ Public Class JobDefault
 
         If PinTrimAmountX Is Nothing Then PinTrimAmountX = "EDGE"
 
-        ' This is the one numeric default written as text. The string is converted to Decimal when
-        ' it is assigned, giving 0.15.
-        If BridgeRadius Is Nothing Then BridgeRadius = "0.1500"
+        ' This numeric default is a Decimal literal, giving 0.15.
+        If BridgeRadius Is Nothing Then BridgeRadius = 0.1500D
 
 
         If ISMLArea Is Nothing Then ISMLArea = 0
