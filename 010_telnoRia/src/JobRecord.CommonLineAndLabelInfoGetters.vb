@@ -18,11 +18,11 @@ Partial Public Class JobRecord
         ' Other text, such as "yes", throws.
         Try
             result = CBool(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
-        ' Reached only after the direct conversion threw. That exception is dropped without
+        ' Reached when the source is Nothing or after the direct conversion threw. Any such exception is dropped without
         ' logging, and the runtime type is checked instead.
         Try
             If objSourceData Is Nothing Then
@@ -61,7 +61,7 @@ Partial Public Class JobRecord
         Dim result As Boolean
         Try
             result = CBool(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -97,7 +97,7 @@ Partial Public Class JobRecord
         Dim result As Boolean
         Try
             result = CBool(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -136,7 +136,7 @@ Partial Public Class JobRecord
             ' CDec parses strings with the current culture's number format. Boolean True becomes
             ' -1 and False becomes 0.
             result = CDec(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -189,7 +189,7 @@ Partial Public Class JobRecord
             ' CLng rounds fractional values to the nearest even integer: 2.5 gives 2, 3.5 gives 4
             ' and "7.5" gives 8. Boolean True gives -1.
             result = CLng(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -239,7 +239,7 @@ Partial Public Class JobRecord
         Dim result As Boolean
         Try
             result = CBool(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -277,7 +277,7 @@ Partial Public Class JobRecord
         Try
             ' A fractional source is rounded, not truncated: 4.5 gives 4 and 5.5 gives 6.
             result = CLng(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -327,7 +327,7 @@ Partial Public Class JobRecord
         Dim result As Boolean
         Try
             result = CBool(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -363,7 +363,7 @@ Partial Public Class JobRecord
         Dim result As Boolean
         Try
             result = CBool(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -400,9 +400,9 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             ' CStr gives "True" or "False" for Booleans and formats numbers using the current
-            ' culture. Only a value with no string conversion reaches the second stage.
+            ' culture. Only Nothing or a value with no string conversion reaches the second stage.
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -441,7 +441,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -480,7 +480,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -519,7 +519,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
