@@ -16,17 +16,19 @@ Partial Public Class JobRecord
         ' Text Display based on Long Edge
         ' charField "bitTextDisplayLongEdge" nvarchar(max)
         Dim enReturn As Boolean = Nothing
-        ' The first Try converts with VB rules and returns at once. The type checks below run only
-        ' when CType threw. Numbers convert as zero to False and non-zero to True, and strings
-        ' such as "True", "false" or "1" also succeed here.
+        ' The first Try converts with VB rules and returns at once unless the value is Nothing. The
+        ' type checks below run only when CType threw or the value is Nothing. Numbers convert as
+        ' zero to False and non-zero to True, and strings such as "True", "false" or "1" also
+        ' succeed here.
         Try
             Dim blnTemp As Boolean
             blnTemp = CType(objSourceData, Boolean)
 
-            Return blnTemp
+            If objSourceData IsNot Nothing Then Return blnTemp
         Catch ex As Exception
         End Try
-        ' Reached only after a failed conversion. A string CType rejects, such as "yes", lands in
+        ' Reached only with Nothing or after a failed conversion. A string CType rejects, such as
+        ' "yes", lands in
         ' the String branch and prints. The method then returns False because enReturn is a plain
         ' Boolean.
         Try
@@ -58,7 +60,7 @@ Partial Public Class JobRecord
             Dim blnTemp As Boolean
             blnTemp = CType(objSourceData, Boolean)
 
-            Return blnTemp
+            If objSourceData IsNot Nothing Then Return blnTemp
         Catch ex As Exception
         End Try
         Try
@@ -86,7 +88,7 @@ Partial Public Class JobRecord
             Dim blnTemp As Boolean
             blnTemp = CType(objSourceData, Boolean)
 
-            Return blnTemp
+            If objSourceData IsNot Nothing Then Return blnTemp
         Catch ex As Exception
         End Try
         Try
@@ -112,15 +114,15 @@ Partial Public Class JobRecord
         ' Tolerance Angle
 
         Dim curTemp As Decimal = 0
-        ' The first Try returns any value CType to Decimal accepts. True becomes -1 and False
-        ' becomes 0, Short, Integer and Long widen without loss, and numeric strings are parsed.
+        ' The first Try returns any non-Nothing value CType to Decimal accepts. True becomes -1 and
+        ' False becomes 0, Short, Integer and Long widen without loss, and numeric strings are parsed.
         Try
             curTemp = CType(objSourceData, Decimal)
 
-            Return curTemp
+            If objSourceData IsNot Nothing Then Return curTemp
         Catch ex As Exception
         End Try
-        ' Reached only when the conversion above threw. The type checks below repeat the same
+        ' Reached only with Nothing or when the conversion above threw. The type checks below repeat the same
         ' casts, so a value that failed above usually fails again and goes to the handler.
         Try
             If objSourceData Is Nothing Then
@@ -162,7 +164,7 @@ Partial Public Class JobRecord
         Try
             curTemp = CType(objSourceData, Decimal)
 
-            Return curTemp
+            If objSourceData IsNot Nothing Then Return curTemp
         Catch ex As Exception
         End Try
         Try
@@ -203,7 +205,7 @@ Partial Public Class JobRecord
         Try
             curTemp = CType(objSourceData, Decimal)
 
-            Return curTemp
+            If objSourceData IsNot Nothing Then Return curTemp
         Catch ex As Exception
         End Try
         Try
@@ -243,7 +245,7 @@ Partial Public Class JobRecord
         Try
             curTemp = CType(objSourceData, Decimal)
 
-            Return curTemp
+            If objSourceData IsNot Nothing Then Return curTemp
         Catch ex As Exception
         End Try
         Try
@@ -284,7 +286,7 @@ Partial Public Class JobRecord
             Dim blnTemp As Boolean
             blnTemp = CType(objSourceData, Boolean)
 
-            Return blnTemp
+            If objSourceData IsNot Nothing Then Return blnTemp
         Catch ex As Exception
         End Try
         Try
@@ -312,11 +314,11 @@ Partial Public Class JobRecord
 
         Dim strTemp As String = ""
         ' CType to String already succeeds for Boolean ("True"), Short, Integer, Long and Decimal.
-        ' The type checks below therefore only see values that this conversion rejected.
+        ' The type checks below therefore only see Nothing and values that this conversion rejected.
         Try
             strTemp = CType(objSourceData, String)
 
-            Return strTemp
+            If objSourceData IsNot Nothing Then Return strTemp
         Catch ex As Exception
         End Try
         Try
@@ -351,7 +353,7 @@ Partial Public Class JobRecord
         Try
             strTemp = CType(objSourceData, String)
 
-            Return strTemp
+            If objSourceData IsNot Nothing Then Return strTemp
         Catch ex As Exception
         End Try
         Try
@@ -384,7 +386,7 @@ Partial Public Class JobRecord
         Try
             strTemp = CType(objSourceData, String)
 
-            Return strTemp
+            If objSourceData IsNot Nothing Then Return strTemp
         Catch ex As Exception
         End Try
         Try
@@ -417,7 +419,7 @@ Partial Public Class JobRecord
         Try
             strTemp = CType(objSourceData, String)
 
-            Return strTemp
+            If objSourceData IsNot Nothing Then Return strTemp
         Catch ex As Exception
         End Try
         Try
@@ -450,7 +452,7 @@ Partial Public Class JobRecord
         Try
             strTemp = CType(objSourceData, String)
 
-            Return strTemp
+            If objSourceData IsNot Nothing Then Return strTemp
         Catch ex As Exception
         End Try
         Try
@@ -482,7 +484,7 @@ Partial Public Class JobRecord
         Try
             strTemp = CType(objSourceData, String)
 
-            Return strTemp
+            If objSourceData IsNot Nothing Then Return strTemp
         Catch ex As Exception
         End Try
         Try
@@ -519,11 +521,11 @@ Public Function ClusterParts_(Optional ByVal objSourceData As Object = Nothing) 
         Try
             lngTemp = CType(objSourceData, Long)
 
-            Return lngTemp
+            If objSourceData IsNot Nothing Then Return lngTemp
         Catch ex As Exception
         End Try
-        ' Reached only after the first conversion threw, for example on a non-numeric string or an
-        ' out-of-range Decimal.
+        ' Reached only with Nothing or after the first conversion threw, for example on a
+        ' non-numeric string or an out-of-range Decimal.
         Try
             If objSourceData Is Nothing Then
                 lngTemp = objJobDefaults.ClusterParts
