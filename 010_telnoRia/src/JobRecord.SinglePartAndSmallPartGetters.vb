@@ -120,7 +120,7 @@ Partial Public Class JobRecord
                     ' An Int64 outside the Int32 range, such as 3000000000, makes CInt throw
                     ' OverflowException. The error is reported and 0 is returned.
                     PlotDirection_ = CInt(objSourceData)
-                ElseIf objSourceData.GetType Is GetType(Integer) Then
+                ElseIf objSourceData.GetType Is GetType(Decimal) Then
                     PlotDirection_ = CInt(objSourceData)
                 End If
             End If
@@ -298,7 +298,7 @@ Partial Public Class JobRecord
                     SingleEdgeAllowance_ = CInt(objSourceData)
                 ElseIf objSourceData.GetType Is GetType(Int64) Then
                     SingleEdgeAllowance_ = CInt(objSourceData)
-                ElseIf objSourceData.GetType Is GetType(Integer) Then
+                ElseIf objSourceData.GetType Is GetType(Decimal) Then
                     SingleEdgeAllowance_ = CInt(objSourceData)
                 End If
             End If
@@ -387,7 +387,7 @@ Partial Public Class JobRecord
                     StaydownPIPBridging_ = CInt(objSourceData)
                 ElseIf objSourceData.GetType Is GetType(Int64) Then
                     StaydownPIPBridging_ = CInt(objSourceData)
-                ElseIf objSourceData.GetType Is GetType(Integer) Then
+                ElseIf objSourceData.GetType Is GetType(Decimal) Then
                     StaydownPIPBridging_ = CInt(objSourceData)
                 End If
             End If
