@@ -325,9 +325,9 @@ Partial Public Class JobRecord
          ' without reporting, and falls through to the checks below.
          bTemp = objSourceData
          RenameInsideLayers_ = bTemp
-         ' Leaving here skips the default lookup and the type checks for every value that
-         ' converted.
-         Exit Function
+         ' Leaving here skips the default lookup and the type checks for every value other
+         ' than Nothing that converted.
+         If objSourceData IsNot Nothing Then Exit Function
       Catch ex As Exception
       End Try
 
@@ -357,11 +357,11 @@ Partial Public Class JobRecord
       Dim bTemp As Boolean
 
       Try
-         ' Same direct-conversion shortcut as RenameInsideLayers_. Only values that fail to
-         ' convert reach the branches below.
+         ' Same direct-conversion shortcut as RenameInsideLayers_. Only Nothing and values that
+         ' fail to convert reach the branches below.
          bTemp = objSourceData
          CreateFMAFile_ = bTemp
-         Exit Function
+         If objSourceData IsNot Nothing Then Exit Function
       Catch ex As Exception
       End Try
 
@@ -398,7 +398,7 @@ Partial Public Class JobRecord
          ' Int64 throws and drops to the checks below.
          iTemp = objSourceData    'v5.10 Verify Value is Nothing, else cast not allowed and will error
          NestMode_ = iTemp
-         Exit Function
+         If objSourceData IsNot Nothing Then Exit Function
       Catch ex As Exception
       End Try
 
@@ -444,7 +444,7 @@ Partial Public Class JobRecord
          ' Same conversion shortcut and fall-through rules as NestMode_.
          iTemp = objSourceData    'v5.10 Verify Value is Nothing, else cast not allowed and will error
          StockDisplayFilter_ = iTemp
-         Exit Function
+         If objSourceData IsNot Nothing Then Exit Function
       Catch ex As Exception
       End Try
 
@@ -487,7 +487,7 @@ Partial Public Class JobRecord
          ' swallowed silently before the reported checks below.
          bTemp = objSourceData  'v4.18
          EnableNestingTaskSummary_ = bTemp   'v4.18
-         Exit Function   'v4.18
+         If objSourceData IsNot Nothing Then Exit Function   'v4.18
       Catch ex As Exception
       End Try
 
