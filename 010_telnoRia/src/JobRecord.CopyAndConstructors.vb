@@ -541,11 +541,11 @@ Partial Public Class JobRecord
 
         'If it is not equal to anything, character validate it.
         Try
-            ' This is the same conversion as in JobGUID_. Nothing returns Nothing, and Boolean or
-            ' numeric input returns its text. Only rejected types reach the block below, where
-            ' they come back as an empty string.
+            ' This is the same conversion as in JobGUID_, but Nothing goes on to the default job
+            ' name below, and Boolean or numeric input returns its text. Other than Nothing, only
+            ' rejected types reach the block below, where they come back as an empty string.
             strRetVal = CType(objSourceData, String)
-            Return strRetVal
+            If objSourceData IsNot Nothing Then Return strRetVal
         Catch ex As Exception
         End Try
 
