@@ -98,7 +98,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -129,7 +129,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -158,7 +158,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -187,7 +187,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -216,7 +216,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -287,7 +287,7 @@ Partial Public Class JobRecord
             ' True. The strings "True" and "False" also convert. Other text throws and falls
             ' through.
             blnTmpReturnValue = CType(objSourceData, Boolean)
-            Return blnTmpReturnValue
+            If objSourceData IsNot Nothing Then Return blnTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -320,7 +320,7 @@ Partial Public Class JobRecord
         Dim blnTmpReturnValue As Boolean
         Try
             blnTmpReturnValue = CType(objSourceData, Boolean)
-            Return blnTmpReturnValue
+            If objSourceData IsNot Nothing Then Return blnTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -350,7 +350,7 @@ Partial Public Class JobRecord
         Dim blnTmpReturnValue As Boolean
         Try
             blnTmpReturnValue = CType(objSourceData, Boolean)
-            Return blnTmpReturnValue
+            If objSourceData IsNot Nothing Then Return blnTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -383,7 +383,7 @@ Partial Public Class JobRecord
             ' and 3.5 gives 4. A Long above Integer.MaxValue throws here and ends up in the Long
             ' branch below, which leaves 0.
             intTmpReturnValue = CType(objSourceData, Integer)
-            Return intTmpReturnValue
+            If objSourceData IsNot Nothing Then Return intTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -417,7 +417,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -450,7 +450,7 @@ Partial Public Class JobRecord
         Dim blnTmpReturnValue As Boolean
         Try
             blnTmpReturnValue = CType(objSourceData, Boolean)
-            Return blnTmpReturnValue
+            If objSourceData IsNot Nothing Then Return blnTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -479,7 +479,7 @@ Partial Public Class JobRecord
         Dim blnTmpReturnValue As Boolean
         Try
             blnTmpReturnValue = CType(objSourceData, Boolean)
-            Return blnTmpReturnValue
+            If objSourceData IsNot Nothing Then Return blnTmpReturnValue
         Catch exCastException As Exception
 
         End Try
@@ -542,7 +542,7 @@ Partial Public Class JobRecord
         Dim strTmpReturnValue As String = ""
         Try
             strTmpReturnValue = CType(objSourceData, String)
-            Return strTmpReturnValue
+            If objSourceData IsNot Nothing Then Return strTmpReturnValue
         Catch exCastException As Exception
 
         End Try
