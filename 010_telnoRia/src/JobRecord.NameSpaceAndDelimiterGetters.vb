@@ -50,12 +50,13 @@ Partial Public Class JobRecord
         Dim intRet As Int64 = 0
 
         Try
-            ' Any value that VB's late-bound conversion accepts returns here, so the type
-            ' checks below run only when this conversion throws. True gives -1 and False gives
-            ' 0. A numeric string is rounded to even, so "2.5" gives 2 and "3.7" gives 4.
+            ' Any value other than Nothing that VB's late-bound conversion accepts returns here,
+            ' so the type checks below run only for Nothing or when this conversion throws. True
+            ' gives -1 and False gives 0. A numeric string is rounded to even, so "2.5" gives 2
+            ' and "3.7" gives 4.
             intRet = objSourceData
 
-            Return intRet
+            If objSourceData IsNot Nothing Then Return intRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -103,8 +104,8 @@ Partial Public Class JobRecord
 
 
     ''' <summary>
-    ''' Same shape as DefaultQty_. A convertible value returns at once from the first Try, and
-    ''' anything reaching the second Try failed that conversion.
+    ''' Same shape as DefaultQty_. A convertible value other than Nothing returns at once from
+    ''' the first Try, and anything else reaches the second Try.
     ''' </summary>
     Public Function NameSpace1_(Optional ByVal objSourceData As Object = Nothing) As Int64?
         Dim intRet As Int64 = 0
@@ -113,7 +114,7 @@ Partial Public Class JobRecord
             ' True gives -1, and a numeric string is rounded to even, as in DefaultQty_.
             intRet = objSourceData
 
-            Return intRet
+            If objSourceData IsNot Nothing Then Return intRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -165,7 +166,7 @@ Partial Public Class JobRecord
         Try
             intRet = objSourceData
 
-            Return intRet
+            If objSourceData IsNot Nothing Then Return intRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -213,7 +214,7 @@ Partial Public Class JobRecord
         Try
             intRet = objSourceData
 
-            Return intRet
+            If objSourceData IsNot Nothing Then Return intRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -260,7 +261,7 @@ Partial Public Class JobRecord
         Try
             intRet = objSourceData
 
-            Return intRet
+            If objSourceData IsNot Nothing Then Return intRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -307,7 +308,7 @@ Partial Public Class JobRecord
         Try
             intRet = objSourceData
 
-            Return intRet
+            If objSourceData IsNot Nothing Then Return intRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -392,7 +393,7 @@ Partial Public Class JobRecord
             ' Same conversion rules as Imported_: non-zero numbers give True and unconvertible
             ' strings end as False.
             bliRet = objSourceData
-            Return bliRet
+            If objSourceData IsNot Nothing Then Return bliRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -430,7 +431,7 @@ Partial Public Class JobRecord
         Try
             ' Same conversion rules as Imported_.
             bliRet = objSourceData
-            Return bliRet
+            If objSourceData IsNot Nothing Then Return bliRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -467,7 +468,7 @@ Partial Public Class JobRecord
         Try
             ' Same conversion rules as Imported_.
             bliRet = objSourceData
-            Return bliRet
+            If objSourceData IsNot Nothing Then Return bliRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -504,7 +505,7 @@ Partial Public Class JobRecord
         Try
             ' Same conversion rules as Imported_.
             bliRet = objSourceData
-            Return bliRet
+            If objSourceData IsNot Nothing Then Return bliRet
 
         Catch ex As Exception
             rem Do Nothing.
@@ -542,9 +543,11 @@ Partial Public Class JobRecord
         Try
             ' Numbers and Booleans become their string form here, so True gives "True" and 12
             ' gives "12". The function returns at once for those inputs, and the branches
-            ' below run only when the conversion to String throws.
-            intReturn = objSourceData
-            Return intReturn
+            ' below run only for Nothing or when the conversion to String throws.
+            If objSourceData IsNot Nothing Then
+                intReturn = objSourceData
+                Return intReturn
+            End If
 
         Catch ex As Exception
         End Try
@@ -585,8 +588,10 @@ Partial Public Class JobRecord
         Try
             ' Same conversion rules as Delimiter2_. Only the field read from objJobDefaults
             ' differs.
-            intReturn = objSourceData
-            Return intReturn
+            If objSourceData IsNot Nothing Then
+                intReturn = objSourceData
+                Return intReturn
+            End If
 
         Catch ex As Exception
         End Try
@@ -626,8 +631,10 @@ Partial Public Class JobRecord
 
         Try
             ' Same conversion rules as Delimiter2_.
-            intReturn = objSourceData
-            Return intReturn
+            If objSourceData IsNot Nothing Then
+                intReturn = objSourceData
+                Return intReturn
+            End If
 
         Catch ex As Exception
         End Try
@@ -668,8 +675,10 @@ Partial Public Class JobRecord
 
         Try
             ' Same conversion rules as Delimiter2_.
-            intReturn = objSourceData
-            Return intReturn
+            If objSourceData IsNot Nothing Then
+                intReturn = objSourceData
+                Return intReturn
+            End If
 
         Catch ex As Exception
         End Try
