@@ -18,9 +18,9 @@ Partial Public Class JobRecord
         Try
             ' Conversion to String succeeds for primitive values, and they are returned here. An
             ' object with no string conversion throws InvalidCastException, which is ignored here,
-            ' and falls through to the checks below.
+            ' and falls through to the checks below, as does Nothing.
             strReturnValue = objSourceData
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -200,10 +200,10 @@ Partial Public Class JobRecord
         Try
             ' This late-bound conversion settles the result for most input. True becomes -1, and a
             ' numeric string or Decimal is rounded half to even, so "2.5" gives 2 and "3.5" gives
-            ' 4. Any value that converts is returned at once. Only a conversion that throws
-            ' reaches the type checks below, and that exception is not reported.
+            ' 4. Any value other than Nothing that converts is returned at once. Only Nothing or a
+            ' conversion that throws reaches the type checks below, and that exception is not reported.
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -469,7 +469,7 @@ Partial Public Class JobRecord
 
         Try
             strReturnValue = objSourceData
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -514,7 +514,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
