@@ -11,17 +11,18 @@ Partial Public Class JobRecord
         ' get 0 where no value could be read.
         Dim lData As Long = 0
         Try
-            ' CLng of Nothing gives 0 without throwing, so a missing value returns 0 here and
-            ' never reaches the default below. The later steps run only when this conversion
-            ' throws, e.g. for DBNull, a Date or text such as "abc". CLng rounds halves to even:
-            ' 2.5 gives 2 and 3.5 gives 4. True gives -1.
-            lData = CLng(objSourceData)
-            Return lData
+            ' A missing value skips this conversion and takes the default below. The later steps
+            ' also run when this conversion throws, e.g. for DBNull, a Date or text such as "abc".
+            ' CLng rounds halves to even: 2.5 gives 2 and 3.5 gives 4. True gives -1.
+            If objSourceData IsNot Nothing Then
+                lData = CLng(objSourceData)
+                Return lData
+            End If
         Catch ex As Exception
 
         End Try
-        ' Reached only after the first conversion threw. That first failure is swallowed and never
-        ' reported.
+        ' Reached for a missing value or after the first conversion threw. That first failure is
+        ' swallowed and never reported.
         Try
             If objSourceData Is Nothing Then
                 lData = objJobDefaults.SPCNCNameSpace5
@@ -62,10 +63,13 @@ Partial Public Class JobRecord
         ' Starts as False, so every path that assigns nothing returns False.
         Dim bData As Boolean
         Try
-            ' CBool of Nothing is False, and any nonzero number is True. Only inputs CBool
-            ' rejects, such as DBNull or text like "yes", get past this step.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default, and any nonzero number is
+            ' True. Otherwise only inputs CBool rejects, such as DBNull or text like "yes", get
+            ' past this step.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -94,10 +98,12 @@ Partial Public Class JobRecord
     Public Function UsePrimaryPost_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Same rules as UsePrimaryKnowDrawing_: only inputs CBool rejects reach the checks
-            ' below, and they come back False.
-            bData = CBool(objSourceData)
-            Return bData
+            ' Same rules as UsePrimaryKnowDrawing_: a missing value takes the default, and
+            ' otherwise only inputs CBool rejects reach the checks below, and they come back False.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -298,10 +304,12 @@ Partial Public Class JobRecord
     Public Function SecondShiftName_(Optional ByVal objSourceData As Object = Nothing) As String
         Dim sData As String = ""
         Try
-            ' CStr of Nothing gives Nothing, so a missing value returns Nothing rather than an
-            ' empty string. DBNull makes CStr throw and falls through to the checks below.
-            sData = CStr(objSourceData)
-            Return sData
+            ' A missing value skips this step and takes the default below. DBNull makes CStr
+            ' throw and falls through to the checks below.
+            If objSourceData IsNot Nothing Then
+                sData = CStr(objSourceData)
+                Return sData
+            End If
         Catch ex As Exception
 
         End Try
@@ -331,10 +339,12 @@ Partial Public Class JobRecord
     Public Function PackingDirection_(Optional ByVal objSourceData As Object = Nothing) As Long?
         Dim lData As Long = 0
         Try
-            ' Same rules as SPCNCNameSpace5_: Nothing gives 0, and halves round to even, so 2.5
-            ' becomes 2.
-            lData = CLng(objSourceData)
-            Return lData
+            ' Same rules as SPCNCNameSpace5_: Nothing takes the default, and halves round to even,
+            ' so 2.5 becomes 2.
+            If objSourceData IsNot Nothing Then
+                lData = CLng(objSourceData)
+                Return lData
+            End If
         Catch ex As Exception
 
         End Try
@@ -374,9 +384,11 @@ Partial Public Class JobRecord
         ' text.
         Dim sData As String = "1"
         Try
-            ' A Nothing input returns Nothing here, not the initial "1".
-            sData = CStr(objSourceData)
-            Return sData
+            ' A Nothing input skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                sData = CStr(objSourceData)
+                Return sData
+            End If
         Catch ex As Exception
 
         End Try
@@ -463,10 +475,12 @@ Partial Public Class JobRecord
     Public Function LabelTextSize_(Optional ByVal objSourceData As Object = Nothing) As String
         Dim sData As String = ""
         Try
-            ' A Nothing input returns Nothing. Only inputs CStr rejects, such as DBNull, reach the
-            ' type checks.
-            sData = CStr(objSourceData)
-            Return sData
+            ' A Nothing input takes the default below. Otherwise only inputs CStr rejects, such as
+            ' DBNull, reach the type checks.
+            If objSourceData IsNot Nothing Then
+                sData = CStr(objSourceData)
+                Return sData
+            End If
         Catch ex As Exception
 
         End Try
@@ -528,10 +542,12 @@ Partial Public Class JobRecord
     Public Function SummaryTextSize_(Optional ByVal objSourceData As Object = Nothing) As String
         Dim sData As String = ""
         Try
-            ' A Nothing input returns Nothing. Only inputs CStr rejects, such as DBNull, reach the
-            ' type checks.
-            sData = CStr(objSourceData)
-            Return sData
+            ' A Nothing input takes the default below. Otherwise only inputs CStr rejects, such as
+            ' DBNull, reach the type checks.
+            If objSourceData IsNot Nothing Then
+                sData = CStr(objSourceData)
+                Return sData
+            End If
         Catch ex As Exception
 
         End Try
