@@ -22,14 +22,14 @@ Partial Public Class JobRecord
         Try
             ' Assigning an Object to a Long implicitly needs Option Strict Off and follows CLng
             ' rules. True gives -1, text "12" gives 12, and a Decimal 2.5 rounds to even, giving
-            ' 2. Any success returns at once.
+            ' 2. Any success with a value returns at once.
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Runs only when the assignment above threw. Examples are text such as "abc", text such as
+        ' Runs when no value was passed or the assignment above threw. Throw examples are text such as "abc", text such as
         ' "1E30" that overflows a Long, or a Double beyond the Long range.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
@@ -75,12 +75,12 @@ Partial Public Class JobRecord
         Try
             ' Any IConvertible value converts here and returns at once.
             strReturnValue = CType(objSourceData, String)
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Reached only by values the cast rejects, such as an object that is not IConvertible.
+        ' Reached by Nothing, which takes the default, and by values the cast rejects, such as an object that is not IConvertible.
         ' Those match none of the listed types and leave an empty string.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
@@ -115,7 +115,7 @@ Partial Public Class JobRecord
             ' Follows CBool rules. Any nonzero number gives True and 0 gives False. Text is
             ' accepted only as "True", "False" or a number, so "1" gives True and "yes" throws.
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -149,13 +149,13 @@ Partial Public Class JobRecord
         Dim lngReturnValue As Long = 0
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Runs only after the implicit assignment above threw, for example on non-numeric or
-        ' overflowing text.
+        ' Runs when no value was passed, or after the implicit assignment above threw, for example on
+        ' non-numeric or overflowing text.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
                 lngReturnValue = objJobDefaults.SheetOrgin
@@ -194,7 +194,7 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -227,7 +227,7 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -259,7 +259,7 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -291,7 +291,7 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -323,7 +323,7 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -356,12 +356,12 @@ Partial Public Class JobRecord
         Dim decReturnValue As Decimal = 0.0
         Try
             decReturnValue = CType(objSourceData, Decimal)
-            Return decReturnValue
+            If objSourceData IsNot Nothing Then Return decReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Reached only when the cast above threw. Non-numeric text gives 0 without a report. Text
+        ' Reached when no value was passed or the cast above threw. Non-numeric text gives 0 without a report. Text
         ' such as "1E30", which is beyond the Decimal range, passes IsNumeric, throws again and is
         ' reported. A Double beyond the range matches no branch and gives 0 silently.
         Try
@@ -403,13 +403,13 @@ Partial Public Class JobRecord
         Dim decReturnValue As Decimal = 0.0
         Try
             decReturnValue = CType(objSourceData, Decimal)
-            Return decReturnValue
+            If objSourceData IsNot Nothing Then Return decReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Reached only when the direct cast threw. The outcomes are 0 silently, or 0 with a report
-        ' for overflowing numeric text.
+        ' Reached when no value was passed, which takes the default, or when the direct cast threw.
+        ' For a throw the outcomes are 0 silently, or 0 with a report for overflowing numeric text.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
                 decReturnValue = objJobDefaults.MinCornerOffset
@@ -447,12 +447,12 @@ Partial Public Class JobRecord
         Dim decReturnValue As Decimal = 0.0
         Try
             decReturnValue = CType(objSourceData, Decimal)
-            Return decReturnValue
+            If objSourceData IsNot Nothing Then Return decReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Reached only when the direct cast threw, with the same outcomes as in BridgeWidth_.
+        ' Reached when no value was passed or the direct cast threw, with the same outcomes as in BridgeWidth_.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
                 decReturnValue = objJobDefaults.MinAngle
@@ -490,13 +490,13 @@ Partial Public Class JobRecord
         Dim lngReturnValue As Long = 0
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Runs only after the implicit assignment above threw, for example on non-numeric or
-        ' overflowing text.
+        ' Runs when no value was passed, or after the implicit assignment above threw, for example on
+        ' non-numeric or overflowing text.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
                 lngReturnValue = objJobDefaults.MinBridgePerPart
@@ -535,7 +535,7 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
@@ -576,12 +576,12 @@ Partial Public Class JobRecord
 
         Try
             blnReturnValue = CType(objSourceData, Boolean)
-            Return blnReturnValue
+            If objSourceData IsNot Nothing Then Return blnReturnValue
         Catch ex As Exception
             'Do nothing
         End Try
 
-        ' Reached only when the direct cast threw. The String and integer branches leave False in
+        ' Reached when no value was passed or the direct cast threw. The String and integer branches leave False in
         ' place.
         Try
             If objSourceData Is Nothing Then                                            'Set to default value.
