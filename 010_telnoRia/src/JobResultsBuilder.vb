@@ -65,7 +65,7 @@ Public Class JobResultsBuilder
         jobResults.OutputFolder = outputFolder
 
         Dim times = dbdata.MachineTimeParameters
-        Dim selectedMachine As MachineTimeData.TimeData = Nothing
+        selectedMachine = Nothing
         ' When several machines are active, the last active one in the list is taken.
         For Each tmd In times.MachineList
             If tmd.Active Then
@@ -367,97 +367,97 @@ Public Class JobResultsBuilder
     ''' </summary>
     Private Function ChooseCorrectLabelsForAssemblyPart(ByRef assmPart As PartRecord, ByRef masterPart As PartRecord)
 
-        If jobResults.JobRecord.LabelInfo1 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo1 <> "" Then
             assmPart.LabelInfo1 = jobResults.JobRecord.LabelInfo1
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo1 = masterPart.LabelInfo1
         End If
 
-        If jobResults.JobRecord.LabelInfo2 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo2 <> "" Then
             assmPart.LabelInfo2 = jobResults.JobRecord.LabelInfo2
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo2 = masterPart.LabelInfo2
         End If
 
-        If jobResults.JobRecord.LabelInfo3 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo3 <> "" Then
             assmPart.LabelInfo3 = jobResults.JobRecord.LabelInfo3
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo3 = masterPart.LabelInfo3
         End If
 
-        If jobResults.JobRecord.LabelInfo4 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo4 <> "" Then
             assmPart.LabelInfo4 = jobResults.JobRecord.LabelInfo4
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo4 = masterPart.LabelInfo4
         End If
 
-        If jobResults.JobRecord.LabelInfo5 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo5 <> "" Then
             assmPart.LabelInfo5 = jobResults.JobRecord.LabelInfo5
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo5 = masterPart.LabelInfo5
         End If
 
-        If jobResults.JobRecord.LabelInfo6 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo6 <> "" Then
             assmPart.LabelInfo6 = jobResults.JobRecord.LabelInfo6
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo6 = masterPart.LabelInfo6
         End If
 
-        If jobResults.JobRecord.LabelInfo7 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo7 <> "" Then
             assmPart.LabelInfo7 = jobResults.JobRecord.LabelInfo7
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo7 = masterPart.LabelInfo7
         End If
 
-        If jobResults.JobRecord.LabelInfo8 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo8 <> "" Then
             assmPart.LabelInfo8 = jobResults.JobRecord.LabelInfo8
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo8 = masterPart.LabelInfo8
         End If
 
-        If jobResults.JobRecord.LabelInfo9 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo9 <> "" Then
             assmPart.LabelInfo9 = jobResults.JobRecord.LabelInfo9
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo9 = masterPart.LabelInfo9
         End If
 
-        If jobResults.JobRecord.LabelInfo10 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo10 <> "" Then
             assmPart.LabelInfo10 = jobResults.JobRecord.LabelInfo10
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo10 = masterPart.LabelInfo10
         End If
 
-        If jobResults.JobRecord.LabelInfo11 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo11 <> "" Then
             assmPart.LabelInfo11 = jobResults.JobRecord.LabelInfo11
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo11 = masterPart.LabelInfo11
         End If
 
-        If jobResults.JobRecord.LabelInfo12 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo12 <> "" Then
             assmPart.LabelInfo12 = jobResults.JobRecord.LabelInfo12
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo12 = masterPart.LabelInfo12
         End If
 
-        If jobResults.JobRecord.LabelInfo13 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo13 <> "" Then
             assmPart.LabelInfo13 = jobResults.JobRecord.LabelInfo13
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo13 = masterPart.LabelInfo13
         End If
 
-        If jobResults.JobRecord.LabelInfo14 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo14 <> "" Then
             assmPart.LabelInfo14 = jobResults.JobRecord.LabelInfo14
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo14 = masterPart.LabelInfo14
         End If
 
-        If jobResults.JobRecord.LabelInfo15 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo15 <> "" Then
             assmPart.LabelInfo15 = jobResults.JobRecord.LabelInfo15
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo15 = masterPart.LabelInfo15
         End If
 
-        If jobResults.JobRecord.LabelInfo16 IsNot "" Then
+        If jobResults.JobRecord.LabelInfo16 <> "" Then
             assmPart.LabelInfo16 = jobResults.JobRecord.LabelInfo16
         ElseIf jobResults.JobRecord.AssemblyLabelsInheritSetting = 0 Then
             assmPart.LabelInfo16 = masterPart.LabelInfo16
@@ -604,6 +604,8 @@ Public Class JobResultsBuilder
         jobResults = New JobData()
 
         jobResults.JobRecord = jobRec
+        jobResults.OutputFolder = jobOutputFolder
+        jobResults.JobMaterials = materialDictionary.Values.ToList()
 
         jobResults.CodeFileList = ReadCodeFileData()
 
@@ -940,6 +942,7 @@ Public Class JobResultsBuilder
                 ' One scrap lookup per nested copy, and only for sheets that are not full sheets;
                 ' a full sheet is never marked scrap or alternate here.
                 Dim rest = stock.NestedQty
+                Dim sheetCost = tmpNestedStock.Cost
                 dbdata.SaveChanges(Reflection.MethodBase.GetCurrentMethod().Name)
                 If Not isfullSHeet Then
                     While rest > 0
@@ -958,7 +961,7 @@ Public Class JobResultsBuilder
                                 Dim measure = tmpNestedStock.Material.Material.XDim * tmpNestedStock.Material.Material.YDim
                                 Dim area = width * height
                                 Dim factor = area / measure
-                                tmpNestedStock.Cost = tmpNestedStock.Cost * factor
+                                tmpNestedStock.Cost = sheetCost * factor
                                 tmpNestedStock.ScrapIdentifier = foundScrap.ScrapID               'IF SCRAP, POPULATE STOCK ID AND DIMENSIONS
                                 tmpNestedStock.ScrapBin = foundScrap.Bin
 
@@ -1301,7 +1304,7 @@ Public Class JobResultsBuilder
             End If
 
             ' Applies the running counts to the current material's regular stocks.
-            If allPartNameDict IsNot Nothing And allPartNameDict.Count > 0 Then
+            If allPartNameDict IsNot Nothing AndAlso allPartNameDict.Count > 0 AndAlso tmpNestedMaterial IsNot Nothing Then
 
                 For Each stk In tmpNestedMaterial.Stocks
 
@@ -1676,9 +1679,13 @@ Public Class JobResultsBuilder
                     foundPart = outputPartList.Find(Function(x As NestedPartRecord) x.MaterialID = tmpNestedMaterial.Material.MaterialID AndAlso x.PassedPartName.ToUpper = part.Name.ToUpper)
                     If foundPart IsNot Nothing Then
 
-                        ' Unlike the nest build, the matched record itself is placed, not a copy,
-                        ' so each placement overwrites its stock, name and coordinates. Only the
-                        ' UniquePartDictionary entry is a copy.
+                        Dim placedPart As New NestedPartRecord
+                        placedPart.Copy(foundPart)
+                        foundPart = placedPart
+
+                        ' As in the nest build, each placement gets its own copy of the matched
+                        ' record, so several placements each keep their own stock, name and
+                        ' coordinates. The UniquePartDictionary entry is a further copy.
                         foundPart.Stock = tmpNestedStock
 
                         foundPart.Name = part.Name
@@ -2417,6 +2424,7 @@ Public Class JobResultsBuilder
 
                             SetupData.MaterialCycleTime += Convert.ToSingle(timeTotal)
                             SetupData.SheetList.Add(tmpCodeFileData)
+                            tmpCodeFileData = New JobData.SetupData.SheetData
                         ElseIf line.StartsWith("CUTTER COMP") Then
 
                             tmpCodeFileData.ToolList.Last().CutterComp = 1
