@@ -85,7 +85,7 @@ Public Class JobResultsOutputFormatter
             Next
 
         Catch ex As Exception
-
+            Throw
         Finally
             For Each formatter As IJobResultsFormatter In FormatterList
                 formatter.CloseStream()
@@ -142,6 +142,7 @@ Public Class JobResultsOutputFormatter
         Dim Sheetname = System.IO.Path.GetFileNameWithoutExtension(stock.NCCodeFileName(repeatedIndex))
         For Each formatter As IJobResultsFormatter In FormatterList
             If formatter.GetPartOutputType = IJobResultsFormatter.PartOutputEnum.unique Then
+                partsCtr = 1
                 For Each part As NestedPartRecord In stock.UniquePartDictionary.Values.ToList
                     Try
                         formatter.AddPartData(jobRecord, part, Sheetname, sheetCntr, partsCtr)
@@ -204,7 +205,7 @@ Public Class JobResultsOutputFormatter
             distance = CDbl(materialEntity.ScrapCutDistFromPart)
 
             If jobResults.ScrapList IsNot Nothing Then
-                scraplist = jobResults.ScrapList
+                scraplist = New System.Collections.ArrayList(jobResults.ScrapList)
                 scraplist.Reverse()
                 scrapcounter = 1
 
