@@ -404,7 +404,7 @@ Public Class KNOParams
                 s = s & l & Environment.NewLine
             End While
         Catch ex As Exception
-
+            Return
         Finally
             r.Close()
         End Try
@@ -515,7 +515,7 @@ Public Class KNOParams
                 End Select
             End While
         Catch ex As Exception
-
+            Return
         Finally
             r.Close()
         End Try
