@@ -16,8 +16,14 @@ Public Class KnowledgeBlock_List
         Try
 
             ' Sorts by Name only. A Nothing Name on the left throws; the error is logged and not
-            ' rethrown, and the list may be left partly sorted.
-            Call Me.ToList.Sort(Function(x, y) x.Name.CompareTo(y.Name))
+            ' rethrown, and the list keeps its order.
+            Dim newlist = Me.ToList
+            If psSortOrder = SortOrderEnum.ASC Then
+                Call newlist.Sort(Function(x, y) x.Name.CompareTo(y.Name))
+            Else
+                Call newlist.Sort(Function(x, y) y.Name.CompareTo(x.Name))
+            End If
+            SetList = newlist
 
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
