@@ -74,6 +74,7 @@ Public Class LabelConfiguration
 
         Set(ByVal newVal As String)
             _PrimGUID = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("PrimGUID"))
         End Set
     End Property
 
@@ -85,6 +86,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _SingleLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SingleLabelEnabled"))
         End Set
     End Property
 
@@ -96,6 +98,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _SheetLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SheetLabelEnabled"))
         End Set
     End Property
 
@@ -107,6 +110,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _PartLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("PartLabelEnabled"))
         End Set
     End Property
 
@@ -118,6 +122,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _ScrapLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ScrapLabelEnabled"))
         End Set
     End Property
 
@@ -129,6 +134,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _MaterialLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("MaterialLabelEnabled"))
         End Set
     End Property
 
@@ -140,6 +146,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _JobLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("JobLabelEnabled"))
         End Set
     End Property
 
@@ -151,6 +158,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _NcCodeLabelEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("NcCodeLabelEnabled"))
         End Set
     End Property
 
@@ -162,6 +170,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _BorderEnabled = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("BorderEnabled"))
         End Set
     End Property
 
@@ -173,6 +182,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _LabelImage = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("LabelImage"))
         End Set
     End Property
 
@@ -188,6 +198,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Integer)
             _LabelImageDPI = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("LabelImageDPI"))
         End Set
     End Property
 
@@ -199,6 +210,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As Boolean)
             _LabelPrint = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("LabelPrint"))
         End Set
     End Property
 
@@ -210,6 +222,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _LabelPrinter = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("LabelPrinter"))
         End Set
     End Property
 
@@ -221,6 +234,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _LabelPrinterResolution = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("LabelPrinterResolution"))
         End Set
     End Property
 
@@ -232,6 +246,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _SheetLabelTemplate = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SheetLabelTemplate"))
         End Set
     End Property
 
@@ -243,6 +258,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _NCCodeLabelTemplate = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("NCCodeLabelTemplate"))
         End Set
     End Property
 
@@ -254,6 +270,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _MaterialLabelTemplate = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("MaterialLabelTemplate"))
         End Set
     End Property
 
@@ -265,6 +282,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _JobLabelTemplate = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("JobLabelTemplate"))
         End Set
     End Property
 
@@ -276,6 +294,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _ScrapLabelTemplate = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ScrapLabelTemplate"))
         End Set
     End Property
 
@@ -287,6 +306,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _PartLabelTemplate = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("PartLabelTemplate"))
         End Set
     End Property
 
@@ -298,6 +318,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _PartLabelNamingScheme = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("PartLabelNamingScheme"))
         End Set
     End Property
 
@@ -309,6 +330,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _ImageFormat = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("ImageFormat"))
         End Set
     End Property
 
@@ -323,6 +345,7 @@ Public Class LabelConfiguration
         End Get
         Set(ByVal newVal As String)
             _Name = newVal
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Name"))
         End Set
     End Property
 
