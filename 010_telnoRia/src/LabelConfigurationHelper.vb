@@ -5,8 +5,8 @@ Option Compare Text
 Public Class LabelConfigurationHelper
     ''' <summary>
     ''' Each of the five template kinds is handled the same way. The existence test accepts either
-    ''' the stored path or the same file name under LabelTemplates. The copy source, however, is
-    ''' always the file under LabelTemplates.
+    ''' the stored path or the same file name under LabelTemplates. The copy source is the stored
+    ''' path when that file exists, otherwise the file under LabelTemplates.
     ''' </summary>
     Public Shared Sub CheckLabelTemplatesAgainstLabelConfiguration(ByVal config As LabelConfiguration)
         ' Get name of template against label configuration name
@@ -18,31 +18,31 @@ Public Class LabelConfigurationHelper
             ' nothing is copied.
             If IO.Path.GetFileNameWithoutExtension(config.PartLabelTemplate) <> config.Name & "_part" Then
                 ' The True argument overwrites any existing target with the same name.
-                IO.File.Copy(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.PartLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_part.xaml", True)
+                IO.File.Copy(If(IO.File.Exists(config.PartLabelTemplate), config.PartLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.PartLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_part.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.JobLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.JobLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.JobLabelTemplate) <> config.Name & "_job" Then
-                IO.File.Copy(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.JobLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_job.xaml", True)
+                IO.File.Copy(If(IO.File.Exists(config.JobLabelTemplate), config.JobLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.JobLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_job.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.MaterialLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.MaterialLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.MaterialLabelTemplate) <> config.Name & "_material" Then
-                IO.File.Copy(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.MaterialLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_material.xaml", True)
+                IO.File.Copy(If(IO.File.Exists(config.MaterialLabelTemplate), config.MaterialLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.MaterialLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_material.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.ScrapLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.ScrapLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.ScrapLabelTemplate) <> config.Name & "_scrap" Then
-                IO.File.Copy(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.ScrapLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_scrap.xaml", True)
+                IO.File.Copy(If(IO.File.Exists(config.ScrapLabelTemplate), config.ScrapLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.ScrapLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_scrap.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.NCCodeLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.NCCodeLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.NCCodeLabelTemplate) <> config.Name & "_nccode" Then
-                IO.File.Copy(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.NCCodeLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_nccode.xaml", True)
+                IO.File.Copy(If(IO.File.Exists(config.NCCodeLabelTemplate), config.NCCodeLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.NCCodeLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_nccode.xaml", True)
 
             End If
         End If
@@ -59,31 +59,31 @@ Public Class LabelConfigurationHelper
     End Sub
 
     ''' <summary>
-    ''' Each stored template value is appended to RCIMROOT\LabelTemplates\, so the values are
-    ''' treated as names relative to that folder.
+    ''' The file name of each stored template value is appended to RCIMROOT\LabelTemplates\, so
+    ''' both plain names and full paths resolve to that folder.
     ''' </summary>
     Public Shared Sub DeleteConfigurationSupportingFiles(ByRef labelConfig As telnoRia.LabelConfiguration)
         Try
             ' Any exception is swallowed. Files deleted before the failure stay deleted, and the
             ' remaining ones are left in place.
-            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.PartLabelTemplate) Then
-                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.PartLabelTemplate)
+            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.PartLabelTemplate)) Then
+                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.PartLabelTemplate))
             End If
 
-            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.JobLabelTemplate) Then
-                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.JobLabelTemplate)
+            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.JobLabelTemplate)) Then
+                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.JobLabelTemplate))
             End If
 
-            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.MaterialLabelTemplate) Then
-                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.MaterialLabelTemplate)
+            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.MaterialLabelTemplate)) Then
+                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.MaterialLabelTemplate))
             End If
 
-            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.ScrapLabelTemplate) Then
-                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.ScrapLabelTemplate)
+            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.ScrapLabelTemplate)) Then
+                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.ScrapLabelTemplate))
             End If
 
-            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.NCCodeLabelTemplate) Then
-                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & labelConfig.NCCodeLabelTemplate)
+            If IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.NCCodeLabelTemplate)) Then
+                IO.File.Delete(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(labelConfig.NCCodeLabelTemplate))
             End If
         Catch ex As Exception
         End Try
