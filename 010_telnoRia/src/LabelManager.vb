@@ -62,11 +62,11 @@ Public Class LabelManager
 					test.Close()
 				End If
 
-				Dim testnext As New System.IO.StreamReader(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat")
-				' CInt throws on an empty or non-numeric first line, and the empty Catch then
-				' leaves lowestRotary at 0.
-				lowestRotary = CInt(testnext.ReadLine)
-				testnext.Close()
+				Using testnext As New System.IO.StreamReader(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat")
+					' CInt throws on an empty or non-numeric first line, and the empty Catch then
+					' leaves lowestRotary at 0.
+					lowestRotary = CInt(testnext.ReadLine)
+				End Using
 			Catch ex As Exception
 
 			End Try
@@ -130,7 +130,9 @@ Public Class LabelManager
 		'the label writer class will be responsible for marrying the part labels up with the results file... that is how it currently works
 		Dim jobResultsData = BuildResultsDataFromMaterial(materialCode)
 
-		GetZALRELIOLabelData(jobResultsData)
+		If jobResultsData IsNot Nothing Then
+			GetZALRELIOLabelData(jobResultsData)
+		End If
 
 	End Function
 
