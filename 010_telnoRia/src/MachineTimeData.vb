@@ -152,9 +152,10 @@ Public Class MachineTimeData
 
             Set(value As Single)
                 _SetupTimePerRun = value
-                ' The raised name is "SetupTime", not the property name SetupTimePerRun. A handler
-                ' that filters on PropertyName must match this string.
+                ' Raised under the property name SetupTimePerRun and also under "SetupTime". A handler
+                ' that filters on PropertyName may match either string.
                 RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SetupTime"))
+                RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("SetupTimePerRun"))
             End Set
         End Property
 
