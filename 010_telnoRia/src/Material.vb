@@ -1400,14 +1400,13 @@ Public Class Material : Inherits clsReturnValueBase
         Return result
     End Function
     ''' <summary>
-    ''' Same rules as Cost_. The default for a Nothing source is the literal text "LEdgeAllowance",
-    ''' not the value of the LEdgeAllowance property. A caller that treats this field as a number
-    ''' has to allow for that text.
+    ''' Same rules as Cost_. The default for a Nothing source is the value of the LEdgeAllowance
+    ''' property of this record.
     ''' </summary>
     Public Function IrEdgeAllowance_(Optional ByVal objSourceData As Object = Nothing) As String
         Dim result As String = ""
         If objSourceData Is Nothing Then
-            result = "LEdgeAllowance"
+            result = LEdgeAllowance
         Else
             If objSourceData.GetType Is GetType(Boolean) Then
             ElseIf objSourceData.GetType Is GetType(String) Then
