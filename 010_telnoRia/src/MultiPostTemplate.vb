@@ -329,7 +329,7 @@ Public Class MultiPostTemplate
     End Function
     'Function To convert the incoming properties from database into the required properties
     Public Function TemplateFilename_(Optional objSourceData As Object = Nothing) As String
-        ' Same conversion as MaterialSettings_. A DBNull file name becomes the text "0", not "".
+        ' Same conversion as MaterialSettings_, except a DBNull file name becomes "", not "0".
         ' Nothing is returned as Nothing.
         Dim ldataSouce As String = ""
         Try
@@ -339,7 +339,7 @@ Public Class MultiPostTemplate
             'Do Nothing: error trying to convert to type
         End Try
         If objSourceData Is Nothing Or IsDBNull(objSourceData) Then
-            ldataSouce = "0"
+            ldataSouce = ""
         ElseIf objSourceData.GetType = GetType(Boolean) Then
             ldataSouce = objSourceData
         ElseIf objSourceData.GetType = GetType(String) Then
@@ -508,11 +508,10 @@ Public Class MultiPostTemplate
             'Create new GUID for primGUID
             Me.PrimGUID = "{" + System.Guid.NewGuid().ToString + "}"
         End If
-        ' Runs before Copy, so Nothing text fields in the source overwrite the empty strings set
-        ' here.
-        VerifyNullValues()
         ' A Nothing newRecord makes Copy throw on its first field access.
         Me.Copy(newRecord)
+        ' Runs after Copy, so Nothing text fields taken from the source become empty strings.
+        VerifyNullValues()
     End Sub
 #End Region
 
