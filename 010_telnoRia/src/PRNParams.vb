@@ -249,7 +249,7 @@ Public Class PRNParams
                 formatEngine.AddData(ppData.PostPrim)
                 formatEngine.AddData(ppData.PostSec)
                 formatEngine.AddData(BooleanConverter.ConvertToString(ppData.partRecord.RotatePart))
-                formatEngine.AddData(ppData.partRecord.RotateAngle)
+                formatEngine.AddData(ppData.partRecord.RotateAngle.GetValueOrDefault())
                 ' Dots in the concatenated name become "P", for example "A1.2" is written as
                 ' "A1P2".
                 formatEngine.AddData(Replace(ppData.ConcatPartName, ".", "P"))
