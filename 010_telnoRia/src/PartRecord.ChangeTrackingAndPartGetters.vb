@@ -463,7 +463,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType = GetType(Boolean) Then
             bValue = CBool(objSourceData)
         ElseIf objSourceData.GetType = GetType(String) Then
-            bValue = CBool(objSourceData)
+            bValue = False
         ElseIf objSourceData.GetType = GetType(Int16) Then
             bValue = CBool(objSourceData)
         ElseIf objSourceData.GetType = GetType(Int32) Then
