@@ -558,8 +558,8 @@ Partial Public Class PartRecord
         Try
             ' Nothing converts to False and returns here. A string must read "True" or "False" in
             ' any letter case, or be numeric, where any value other than 0 gives True, e.g. "1"
-            ' and "-2" both give True. Other text throws again in the String branch below and
-            ' leaves the method.
+            ' and "-2" both give True. Other text gets the False default in the String branch
+            ' below.
             blnOutVal = CType(objSourceData, Boolean)
             Return New Nullable(Of Boolean)(blnOutVal)
         Catch ex As Exception
@@ -569,7 +569,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             blnOutVal = CType(objSourceData, Boolean)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            blnOutVal = CType(objSourceData, Boolean)
+            blnOutVal = False
         ElseIf objSourceData.GetType Is GetType(Int16) Then
             blnOutVal = CType(objSourceData, Boolean)
         ElseIf objSourceData.GetType Is GetType(Int32) Then
