@@ -618,7 +618,8 @@ Partial Public Class PartRecord
             'string
         ElseIf objSourceData.GetType Is GetType(String) = True Then
 
-            blnTemp = objSourceData
+            ' Text that could not be converted above is treated as not rotated.
+            blnTemp = False
 
             'short
         ElseIf objSourceData.GetType Is GetType(Int16) = True Then
