@@ -585,9 +585,8 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             blnReturnData = CType(objSourceData, Boolean)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            ' Text that is neither a Boolean word nor a number, for example "yes", fails this
-            ' cast as it did above. The exception then reaches the caller.
-            blnReturnData = CType(objSourceData, Boolean)
+            ' Text that is neither a Boolean word nor a number, for example "yes", gives False.
+            blnReturnData = False
         ElseIf objSourceData.GetType Is GetType(Int16) Then
             blnReturnData = CType(objSourceData, Boolean)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
