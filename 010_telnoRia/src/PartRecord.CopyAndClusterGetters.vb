@@ -351,7 +351,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             bTemp = CType(objSourceData, Boolean)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            bTemp = CType(objSourceData, Boolean)
+            bTemp = False
         ElseIf objSourceData.GetType Is GetType(Int16) Then
             bTemp = CType(objSourceData, Boolean)
         ElseIf objSourceData.GetType Is GetType(Int32) Then
