@@ -30,15 +30,16 @@ Public Class Public_Class_KnowledgeBlockSecondary_List
     End Enum
 
     ''' <summary>
-    ''' DES is the default, but no step in this method reads psSortOrder.
+    ''' DES is the default; psSortOrder picks descending or ascending order by Name.
     ''' </summary>
     Public Sub SortMe(Optional psSortOrder As SortOrderEnum = SortOrderEnum.DES)
         Try
-            ' Sorts a copy taken with ToList, by Name, using culture-sensitive String.CompareTo; a
-            ' Name set to Nothing on the left throws into the Catch.
+            ' Sorts a copy taken with ToList, by Name, using culture-sensitive String.CompareTo, then
+            ' refills the list from it; a Name set to Nothing on the left throws into the Catch.
             Dim newlist = (From aItem In Me).ToList()
             newlist.Sort(Function(x As KnowledgeBlock,
-                                 y As KnowledgeBlock) x.Name.CompareTo(y.Name))
+                                 y As KnowledgeBlock) If(psSortOrder = SortOrderEnum.ASC, x.Name.CompareTo(y.Name), y.Name.CompareTo(x.Name)))
+            Me.SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try
