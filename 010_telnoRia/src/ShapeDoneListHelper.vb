@@ -174,6 +174,7 @@ Public Class ShapeDoneListHelper
                                         Dim assyMat As Material = dbData.Material_Function_GetEntity_Using_MaterialID(assyPart.MaterialID)
                                         If assyMat.ReturnStatus = True Then
                                             sMatCode = assyMat.MatCode.ToString.Trim
+                                            laMatID = assyMat.MaterialID
                                         End If
                                     End If
                                     vShapeDoneFileInfo = GetShapeDoneFileInfo(assyPart.PartName, assyPart.PassedPartName, sShapeDoneFolder, sANestPartsLocation, sWMFFolder, sMatCode).Split("|")
@@ -258,9 +259,10 @@ Public Class ShapeDoneListHelper
             sFullShapeDonePath = psAnestPartsLoc & "\" & psPassedPartName.Trim
 
             Try
-                Dim objReader As System.IO.StreamReader = New System.IO.StreamReader(System.IO.Path.GetDirectoryName(psShapeDoneFile) & "\" & System.IO.Path.GetFileNameWithoutExtension(psShapeDoneFile) & ".dat")
-                bDone = Convert.ToBoolean(objReader.ReadLine.ToString)
-                objReader.Close()
+                Using objReader As System.IO.StreamReader = New System.IO.StreamReader(System.IO.Path.GetDirectoryName(psShapeDoneFile) & "\" & System.IO.Path.GetFileNameWithoutExtension(psShapeDoneFile) & ".dat")
+                    bDone = Convert.ToBoolean(objReader.ReadLine.ToString)
+                    objReader.Close()
+                End Using
             Catch ex As Exception
 
             End Try
