@@ -1559,13 +1559,13 @@ Public Class SystemDefault
                     tempData = False
             End Select
         ElseIf objSourceData.GetType Is GetType(Short) Then
-
+            tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-
+            tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-
+            tempData = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-
+            tempData = CBool(objSourceData)
         End If
         Return (tempData)
     End Function
@@ -2200,13 +2200,13 @@ Public Class SystemDefault
     End Function
 
     ''' <summary>
-    ''' Unlike the other text conversions, Nothing and unmatched types give the text "False", not
-    ''' "". A caller testing for an empty string will not see a missing owner here.
+    ''' Like the other text conversions, Nothing and unmatched types such as DBNull give "", so a
+    ''' missing owner reads as blank.
     ''' </summary>
     Public Function LockedBy_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr(False)
+        Dim tempData As String = CStr("")
         If objSourceData Is Nothing Then
-            tempData = CStr(False)
+            tempData = CStr("")
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
