@@ -171,13 +171,13 @@ Partial Public Class clsInterface
 
             If JobRecord.Count > 0 Then
                 JobRecordItem = JobRecord.ToList.First
-                ' Only the job name is copied into the returned object; when no row is found
-                ' ReturnValueString keeps its default.
+                ' The job name and the found status are copied into the returned object; when no
+                ' row is found ReturnValueString keeps its default.
                 ReturnStatus.ReturnValueString = JobRecordItem.JobName
-                JobRecordItem.ReturnStatus = True
+                ReturnStatus.ReturnStatus = True
             Else
-                JobRecordItem.ReturnStatusMessage = "Record Not Found"
-                JobRecordItem.ReturnStatus = False
+                ReturnStatus.ReturnStatusMessage = "Record Not Found"
+                ReturnStatus.ReturnStatus = False
             End If
 
         Catch ex As Exception
@@ -559,6 +559,7 @@ Partial Public Class clsInterface
             psPartRecord.VerifyNullValues()
             ReturnStatus.ReturnInteger = AutomationDB.sp_PartRecord_Insert(psPartRecord)
         Catch ex As Exception
+            ReturnStatus.ReturnStatus = False
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
         Return ReturnStatus
@@ -603,6 +604,7 @@ Partial Public Class clsInterface
                 Me.Entity_List_PartRecord.Clear()
             End If
         Catch ex As Exception
+            ReturnStatus.ReturnStatus = False
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
         Return ReturnStatus
