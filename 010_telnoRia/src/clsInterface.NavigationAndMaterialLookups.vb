@@ -111,9 +111,8 @@ Partial Public Class clsInterface
         Try
             Dim objReturnValue As New PartRecord_List
 
-            ' If no material matches, First throws. The error is logged and the function returns
-            ' Nothing, not an "NM" list, so callers must handle Nothing too.
-            Dim objMat As Material = AutomationDB.sp_Materials_SelectRowByMatDesc(psMatDesc).ToList.First
+            ' If no material matches, objMat is Nothing and an "NM" list is returned.
+            Dim objMat As Material = AutomationDB.sp_Materials_SelectRowByMatDesc(psMatDesc).ToList.FirstOrDefault
             If objMat Is Nothing = False Then
                 ' A MaterialID of zero or less is treated the same as a missing material.
                 If objMat.MaterialID > 0 Then
