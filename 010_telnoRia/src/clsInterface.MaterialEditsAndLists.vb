@@ -106,7 +106,6 @@ Partial Public Class clsInterface
             Else
                 strMatDesc = ""
             End If
-            strMatDesc = dbM.MatDesc
 
         Catch ex As Exception
             bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
@@ -218,9 +217,9 @@ Partial Public Class clsInterface
         cintAffectedRows = bsGlobals.AutomationDB.sp_Materials_UpdateGUID(CType(psMatID, Long), dbGUID)
         Try
             If cintAffectedRows > 0 Then
-                objreturn.ReturnStatus = False
-            Else
                 objreturn.ReturnStatus = True
+            Else
+                objreturn.ReturnStatus = False
             End If
 
         Catch ex As Exception
