@@ -360,9 +360,12 @@ Partial Public Class clsInterface
         ' relies on this after changing Qty. This call sits outside the Try.
         SaveChanges(MethodBase.GetCurrentMethod.Name)
         Dim ReturnValue As New clsReturnValueBase
+        ReturnValue.ReturnStatus = True
         Try
             ReturnValue.ReturnInteger = AutomationDB.sp_Scrap_Update(psScrapData)
         Catch ex As Exception
+            ReturnValue.ReturnStatus = False
+            ReturnValue.ReturnStatusMessage = ex.Message
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", MethodBase.GetCurrentMethod.DeclaringType.FullName, MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
         Return ReturnValue
@@ -456,6 +459,7 @@ Partial Public Class clsInterface
         Try
             Dim BaseMatList As List(Of Scrap) = AutomationDB.sp_Scrap_SelectAllByMaterialID(psMatID).ToList
             Dim AltMatList As List(Of Scrap) = AutomationDB.sp_Scrap_SelectAllByMaterialIDAlternate(psMatID).ToList
+            BaseMatList.AddRange(AltMatList)
             ReturnValue = BaseMatList
         Catch ex As Exception
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", MethodBase.GetCurrentMethod.DeclaringType.FullName, MethodBase.GetCurrentMethod.Name, False, ""))
