@@ -298,7 +298,7 @@ Partial Public Class clsInterface : Implements INotifyPropertyChanged
             ' contents.
             MachineData.WriteXml(bsGlobals.objCommonSettings.ZALRELIOWork & "\Machines.XML", System.Data.XmlWriteMode.IgnoreSchema)
         Catch ex As Exception
-
+            bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name))
         End Try
 
     End Sub
@@ -328,6 +328,7 @@ Partial Public Class clsInterface : Implements INotifyPropertyChanged
             ' two separate log entries.
             Dim sLogGuid = bsGlobals.objCommonSettings.ReturnGUID
             bsGlobals.AutomationDB.sp_LogEntry_Insert(sLogGuid, psJobGUID, psLogType, psLogDate, psLogText)
+            Return sLogGuid
         Catch ex As Exception
             bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name))
         End Try
