@@ -86,10 +86,9 @@ Partial Public Class clsInterface
                 Dim szr As New XmlSerializer(GetType(MachineTimeData))
                 If File.Exists(objCommonSettings.ZALRELIOWork & "\MachinesTimeData.xml") Then
 
-                    Dim reader As TextReader = New StreamReader(objCommonSettings.ZALRELIOWork & "\MachinesTimeData.xml")
-                    MachineTimeParameters = CType(szr.Deserialize(reader), MachineTimeData)
-                    reader.Close()
-                    reader.Dispose()
+                    Using reader As TextReader = New StreamReader(objCommonSettings.ZALRELIOWork & "\MachinesTimeData.xml")
+                        MachineTimeParameters = CType(szr.Deserialize(reader), MachineTimeData)
+                    End Using
                 End If
             Catch ex As Exception
 
@@ -111,7 +110,7 @@ Partial Public Class clsInterface
             End Using
 
         Catch ex As Exception
-
+            objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodInfo.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodInfo.GetCurrentMethod().Name, False, ""))
         End Try
 
     End Sub
