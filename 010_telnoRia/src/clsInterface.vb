@@ -99,7 +99,7 @@ Partial Public Class clsInterface
             Dim bContinue As Boolean = True
             ' The schema script runs only when a check is asked for and the two versions differ. A
             ' failed script leaves bContinue False, so nothing below loads.
-            If bCheckSchema And sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() AndAlso Not SchemaModifier.ExecuteDatabaseSchemaScript(bAutoVersionDB, bDatabaseVersionCheckHasAlreadyOccured, sCurrentVersion, psDatabaseConnectionString).ReturnStatus Then
+            If bCheckSchema AndAlso sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() AndAlso Not SchemaModifier.ExecuteDatabaseSchemaScript(bAutoVersionDB, bDatabaseVersionCheckHasAlreadyOccured, sCurrentVersion, psDatabaseConnectionString).ReturnStatus Then
                 ' Work after a failed script is handed to a Windows Forms timer, which ticks only
                 ' once the message loop runs, after this constructor has returned.
                 tmAppExitTimer.Interval = 75
@@ -115,7 +115,7 @@ Partial Public Class clsInterface
                 LoadSystemWideTables()
                 ' Same condition as the schema check, so material conversion runs only on a
                 ' version change, and after the material lists have loaded.
-                If bCheckSchema And sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() Then
+                If bCheckSchema AndAlso sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() Then
                     UpdateMaterialDescToMaterialID()
                 End If
             End If
@@ -147,7 +147,7 @@ Partial Public Class clsInterface
                 SetGenerateProxyEntitiesFlag(False)
             End If
             Dim bContinue As Boolean = True
-            Dim sStructureCheckVersion As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings_StructureCheck", psDatabaseConnectionString, "0"))
+            Dim sStructureCheckVersion As String = CStr(If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings_StructureCheck", psDatabaseConnectionString, "0"), "0"))
             Dim sCurrentVersion As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\", "CurrentVersion", "0"))
             If bCheckSchema And sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() AndAlso Not SchemaModifier.ExecuteDatabaseSchemaScript(False, bDatabaseVersionCheckHasAlreadyOccured, sCurrentVersion, psDatabaseConnectionString).ReturnStatus Then
                 ' A longer delay than the first constructor's 75 ms before the timer acts on a
