@@ -56,7 +56,7 @@ Public Class clsSchemaValidator
 
     ''' <summary>
     ''' The looked-up type is only known once the name attribute has been read, so a type attribute
-    ''' listed before name receives an empty string.
+    ''' listed before name, or one whose name matches no definition, keeps its existing value.
     ''' </summary>
     Friend Function WalkAttributeList(objAttributeList As Xml.XmlAttributeCollection, psPropertyDataList As List(Of valtaVan.clsGlobalStructures.PropertyData)) As ElementParameters
         Dim objreturnedParameters As ElementParameters
@@ -78,7 +78,7 @@ Public Class clsSchemaValidator
 
             ElseIf objattribute.Name.ToUpper = "TYPE" Then
                 objreturnedParameters.Type = objattribute.Value
-                objattribute.Value = sTypeValue
+                If sTypeValue <> "" Then objattribute.Value = sTypeValue
 
             End If
 

@@ -30,8 +30,8 @@ Public Class BuilderTests
         Assert.Equal("xs:string", types("MatCode"))
         Assert.Equal("xs:long", types("MaterialID"))
         Assert.Equal("xs:boolean", types("DisableScrap"))
-        ' A name no property has gets an empty type.
-        Assert.Equal("", types("NotAProperty"))
+        ' A name no property has keeps its type.
+        Assert.Equal("xs:date", types("NotAProperty"))
     End Sub
 
     ''' <summary>A nested job: one material, one layout cut twice (sheets 3 and 4), two parts on it.</summary>
