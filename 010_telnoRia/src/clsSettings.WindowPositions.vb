@@ -30,7 +30,7 @@ Partial Public Class clsSettings
             ' "0" is the default GetValue hands back when the name is absent from the key, so it
             ' marks the "never set" case. A stored value of literally "0" is treated the same way.
             Dim tempList As String = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "AutocadFileNames", "0")
-            If tempList = "0" Then
+            If tempList Is Nothing OrElse tempList = "0" Then
                 ' Seeds the two standard executable names, then reads the value back so the list
                 ' is built from what the registry now holds. For example, "acad.exe,acadm.exe"
                 ' splits into "acad.exe" and "acadm.exe".
@@ -39,6 +39,7 @@ Partial Public Class clsSettings
             End If
             ' StringSplitOptions.None keeps empty pieces and surrounding spaces.
             ' "acad.exe,,acadm.exe" gives three entries, the middle one empty.
+            _AutocadFileNames.Clear()
             For Each itm In tempList.Split(",", StringSplitOptions.None)
                 _AutocadFileNames.Add(itm)
             Next
@@ -228,7 +229,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _PartScreenMaximized = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "PartScreenMaximized", _PartScreenMaximized)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "PartScreenMaximized", _PartScreenMaximized)
         End Set
     End Property
     Public Property PartScreenLabelColumnWidth As Integer
@@ -237,7 +238,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _PartScreenLabelColumnWidth = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "PartScreenLabelColumnWidth", _PartScreenLabelColumnWidth)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "PartScreenLabelColumnWidth", _PartScreenLabelColumnWidth)
         End Set
     End Property
     ''' <summary>
@@ -417,7 +418,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _MaterialDatabaseTop = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "MaterialDatabaseTop", _MaterialDatabaseTop)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "MaterialDatabaseTop", _MaterialDatabaseTop)
         End Set
     End Property
     Public Property MaterialDatabaseLeft As Integer
@@ -426,7 +427,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _MaterialDatabaseLeft = value
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "MaterialDatabaseLeft", _MaterialDatabaseLeft)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "MaterialDatabaseLeft", _MaterialDatabaseLeft)
         End Set
     End Property
     Public Property MaterialDatabaseMaximized As Boolean
