@@ -153,7 +153,7 @@ Public Class VM
                     ' changes the loaded settings object itself.
                     eachPartFilter.CBF = New ComboBoxField With {.Name = eachPartFilter.Filter}
                 End If
-                If Not Filters.Where(Function(n) n.Name.ToUpper = eachPartFilter.CBF.Name).Any Then
+                If Not Filters.Where(Function(n) n.Name.ToUpper = eachPartFilter.CBF.Name.ToUpper).Any Then
                     Filters.Add(eachPartFilter.CBF)
                 End If
             Next
@@ -185,8 +185,9 @@ Public Class VM
 
             For Each eachPropMap In Settings.PropertyMapping
                 ' VB treats Nothing as equal to "", so each test alone already matches a missing
-                ' value. This branch expects CBF to be set.
+                ' value. A mapping with no CBF in this branch adds nothing to the list.
                 If eachPropMap.PartProperty Is Nothing Or eachPropMap.PartProperty = "" Then
+                    If eachPropMap.CBF Is Nothing Then Continue For
                     If eachPropMap.CBF.Name <> "" Then
                         ' An empty PartProperty is filled from CBF.Name, so the loaded mapping
                         ' gains a PartProperty value.
@@ -198,7 +199,7 @@ Public Class VM
                     ' CBF is not put in the list.
                     mcbf = New ComboBoxField With {.Name = eachPropMap.PartProperty}
                 End If
-                If Not Filters2.Where(Function(n) n.Name.ToUpper = mcbf.Name).Any Then
+                If Not Filters2.Where(Function(n) n.Name.ToUpper = mcbf.Name.ToUpper).Any Then
                     Filters2.Add(mcbf)
                 End If
 
