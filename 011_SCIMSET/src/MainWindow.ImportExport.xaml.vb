@@ -112,6 +112,8 @@ Partial Public Class MainWindow
 
             'Finally, mark the project as not containing unsaved changes
             ChangesDetected = False
+        Else
+            If UnitFlag = 1 Then RadMetric.IsChecked = True
         End If
 
     End Sub
@@ -143,10 +145,12 @@ Partial Public Class MainWindow
         If Errors = 1 Then
             MsgBox(Prompt:="There is currently " & Errors & " Error. Please see below for the location of the error:" + Environment.NewLine + Environment.NewLine + LineItem,
                        Buttons:=MsgBoxStyle.Exclamation, Title:="Errors Detected")
+            If UnitFlag = 1 Then RadMetric.IsChecked = True
             Exit Sub
         ElseIf Errors <> 0 Then
             MsgBox(Prompt:="There are currently " & Errors & " Errors. Please see below for the locations of the errors:" + Environment.NewLine + Environment.NewLine + LineItem,
                        Buttons:=MsgBoxStyle.OkOnly, Title:="Errors Detected")
+            If UnitFlag = 1 Then RadMetric.IsChecked = True
             Exit Sub
         End If
 
@@ -289,7 +293,7 @@ Partial Public Class MainWindow
 
         'Determine the last Tab that was clicked on and select it
         Tab = Registry.GetValue("HKEY_CURRENT_USER\SOFTWARE\BRAVINOR.COM\Applications\Solid-CIM3D", "Settings_Tab", "Geometric")
-        If Tab = "" Then Tab = Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "CurrentAcadPath", "")
+        If Tab = "" Then Tab = Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\CIM-TECH.COM\Applications\Solid-CIM3D", "Settings_Tab", "")
 
         ' An unrecognised tab name selects no tab. Options and Custom fall back to Geometric when
         ' their button is hidden.
