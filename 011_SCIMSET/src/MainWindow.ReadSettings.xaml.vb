@@ -567,12 +567,12 @@ Partial Public Class MainWindow
                         Settings.PartNumberTextHeight = CDbl(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", ""))
                         ' The value was just read from this key, so the key exists. It is opened
                         ' writable because DeleteValue needs write access.
-                        Dim regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
-                        regKey.DeleteValue("PartNumberTextHeight")
+                        Using regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                            regKey.DeleteValue("PartNumberTextHeight")
+                        End Using
                     Else
                         Settings.PartNumberTextHeight = 1
                     End If
-                    Settings.PartNumberTextHeight = 1
 
                 End If
             Else
@@ -582,10 +582,11 @@ Partial Public Class MainWindow
                 'use setting from Registry into Settings file for now
                 If Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", "") <> "" Then
                     Settings.PartNumberTextHeight = CDbl(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", ""))
-                    Dim regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
-                    ' After deletion the registry value is used only once; later loads without
-                    ' #PARTNUMBERING get 1.
-                    regKey.DeleteValue("PartNumberTextHeight")
+                    Using regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                        ' After deletion the registry value is used only once; later loads without
+                        ' #PARTNUMBERING get 1.
+                        regKey.DeleteValue("PartNumberTextHeight")
+                    End Using
                 Else
                     Settings.PartNumberTextHeight = 1
                 End If
@@ -896,7 +897,7 @@ Partial Public Class MainWindow
                     Else
                         Settings.DisplayText = True
 
-                        Settings.TextHeight = CDbl("1.0")
+                        Settings.TextHeight = 1.0
                         Settings.TextStyle = "Standard"
                         Settings.TextLocation = "Inside"
                         Settings.TextAlignment = "Align"
@@ -904,7 +905,7 @@ Partial Public Class MainWindow
                 Else
                     Settings.DisplayText = True
 
-                    Settings.TextHeight = CDbl("1.0")
+                    Settings.TextHeight = 1.0
                     Settings.TextStyle = "Standard"
                     Settings.TextLocation = "Inside"
                     Settings.TextAlignment = "Align"
