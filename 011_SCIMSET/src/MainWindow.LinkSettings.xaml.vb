@@ -266,7 +266,9 @@ Partial Public Class MainWindow
             Try
                 ' The key is opened writable so the obsolete Second_shift value can be removed.
                 ' The setting is now read from Settings.SecondShift above.
-                Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-SELTEVIA3D", True).DeleteValue("Second_shift")
+                Using key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-SELTEVIA3D", True)
+                    key.DeleteValue("Second_shift")
+                End Using
             Catch err As Exception
                 ' If the delete fails, for example because OpenSubKey returned Nothing or access
                 ' was refused, the value is blanked instead. That makes the check above skip it on
