@@ -101,7 +101,7 @@ Partial Public Class MainWindow
             scolor = CType(btnHatch.Background, System.Windows.Media.SolidColorBrush)
             Settings.HatchColorRGB = {scolor.Color.R, scolor.Color.G, scolor.Color.B}
         End If
-        If Me.txtHatchColor.Visibility = Windows.Visibility.Hidden Then
+        If Me.txtIgnoreColor.Visibility = Windows.Visibility.Hidden Then
             scolor = CType(btnIgnore.Background, System.Windows.Media.SolidColorBrush)
             Settings.IgnoreColorRGB = {scolor.Color.R, scolor.Color.G, scolor.Color.B}
         End If
