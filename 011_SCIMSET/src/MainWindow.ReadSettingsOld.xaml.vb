@@ -498,6 +498,10 @@ Partial Public Class MainWindow
                     End Select
                     OldVersion = False
                 Else
+                    If Not FoGs Then
+                        DoARect = Contents
+                        FoGs = True
+                    End If
                     HoleThruYes.IsChecked = True
                     HoleDepthYes.IsChecked = False
                     OldVersion = True
