@@ -269,6 +269,9 @@ Partial Public Class MainWindow
                 CCRestartYes.IsEnabled = False
                 PostContractTermination.IsEnabled = False
                 MonitoringParameters.IsEnabled = False
+                CCSCIMTerminateOnFailToExit.IsEnabled = False
+                Me.lblDelayBeforeTerminating.IsEnabled = False
+                Me.ScrollDelayBeforeTerminating.IsEnabled = False
             End If
         Else
             CCSCIMMonitorYes.IsEnabled = False
@@ -277,13 +280,16 @@ Partial Public Class MainWindow
             CCRestartYes.IsEnabled = False
             PostContractTermination.IsEnabled = False
             MonitoringParameters.IsEnabled = False
+            CCSCIMTerminateOnFailToExit.IsEnabled = False
+            Me.lblDelayBeforeTerminating.IsEnabled = False
+            Me.ScrollDelayBeforeTerminating.IsEnabled = False
         End If
     End Sub
 
     ''' <summary>
     ''' In the layout, the terminate box, the delay label and the delay editor sit outside the
     ''' PostContractTermination group. The group's IsEnabled does not reach them, so this method
-    ''' alone sets their state.
+    ''' and CommandCenterMonitoring set their state.
     ''' </summary>
     Private Sub PostContractTerminationOptions() Handles CCSCIMMonitorForExit.Checked, CCSCIMMonitorForExit.Unchecked
         ' IsChecked is nullable; a Nothing value takes the Else branch.
