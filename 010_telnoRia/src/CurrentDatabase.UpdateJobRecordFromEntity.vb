@@ -554,16 +554,16 @@ Partial Public Class CurrentDatabase
         Dim LabelInfo16Parameter As ObjectParameter = If(psJobrecord.LabelInfo16 IsNot Nothing, New ObjectParameter("LabelInfo16", psJobrecord.LabelInfo16), New ObjectParameter("LabelInfo16", GetType(String)))
 
 
-        Dim CreateFMAFileParameter As ObjectParameter = If(psJobrecord.CreateFMAFile.HasValue, New ObjectParameter("CreateFMAFile", psJobrecord.CreateFMAFile), New ObjectParameter("CreateFMAFile", GetType(String)))
+        Dim CreateFMAFileParameter As ObjectParameter = If(psJobrecord.CreateFMAFile.HasValue, New ObjectParameter("CreateFMAFile", psJobrecord.CreateFMAFile), New ObjectParameter("CreateFMAFile", GetType(Boolean)))
 
 
-        Dim NestModeParameter As ObjectParameter = If(psJobrecord.NestMode.HasValue, New ObjectParameter("NestMode", psJobrecord.NestMode), New ObjectParameter("NestMode", GetType(String)))
+        Dim NestModeParameter As ObjectParameter = If(psJobrecord.NestMode.HasValue, New ObjectParameter("NestMode", psJobrecord.NestMode), New ObjectParameter("NestMode", GetType(Integer)))
 
 
-        Dim StockDisplayFilterParameter As ObjectParameter = If(psJobrecord.StockDisplayFilter.HasValue, New ObjectParameter("StockDisplayFilter", psJobrecord.StockDisplayFilter), New ObjectParameter("StockDisplayFilter", GetType(String)))
+        Dim StockDisplayFilterParameter As ObjectParameter = If(psJobrecord.StockDisplayFilter.HasValue, New ObjectParameter("StockDisplayFilter", psJobrecord.StockDisplayFilter), New ObjectParameter("StockDisplayFilter", GetType(Integer)))
 
 
-        Dim EnableNestingTaskSummaryParameter As ObjectParameter = If(psJobrecord.EnableNestingTaskSummary.HasValue, New ObjectParameter("EnableNestingTaskSummary", psJobrecord.EnableNestingTaskSummary), New ObjectParameter("EnableNestingTaskSummary", GetType(String)))
+        Dim EnableNestingTaskSummaryParameter As ObjectParameter = If(psJobrecord.EnableNestingTaskSummary.HasValue, New ObjectParameter("EnableNestingTaskSummary", psJobrecord.EnableNestingTaskSummary), New ObjectParameter("EnableNestingTaskSummary", GetType(Boolean)))
 
 
         ' The names given to each ObjectParameter, not the variable names, are what bind to the
