@@ -365,6 +365,7 @@ Partial Public Class clsInterface
                 psJobRecord.VerifyNullValues()
                 ReturnStatus.ReturnInteger = AutomationDB.spUpdateJobRecord(psJobRecord)
             Catch ex As Exception
+                ReturnStatus.ReturnStatus = False
                 objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
             End Try
             ' Return the status object.
@@ -579,6 +580,7 @@ Partial Public Class clsInterface
             psPartRecord.VerifyNullValues()
             ReturnStatus.ReturnInteger = AutomationDB.sp_PartRecord_Update(psPartRecord)
         Catch ex As Exception
+            ReturnStatus.ReturnStatus = False
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
         Return ReturnStatus
