@@ -149,7 +149,7 @@ Partial Public Class clsInterface
             Dim bContinue As Boolean = True
             Dim sStructureCheckVersion As String = CStr(If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\DBManager\ConnectionStrings_StructureCheck", psDatabaseConnectionString, "0"), "0"))
             Dim sCurrentVersion As String = CStr(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\", "CurrentVersion", "0"))
-            If bCheckSchema And sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() AndAlso Not SchemaModifier.ExecuteDatabaseSchemaScript(False, bDatabaseVersionCheckHasAlreadyOccured, sCurrentVersion, psDatabaseConnectionString).ReturnStatus Then
+            If bCheckSchema AndAlso sStructureCheckVersion.ToUpper() <> sCurrentVersion.ToUpper() AndAlso Not SchemaModifier.ExecuteDatabaseSchemaScript(False, bDatabaseVersionCheckHasAlreadyOccured, sCurrentVersion, psDatabaseConnectionString).ReturnStatus Then
                 ' A longer delay than the first constructor's 75 ms before the timer acts on a
                 ' failed schema script.
                 tmAppExitTimer.Interval = 250
