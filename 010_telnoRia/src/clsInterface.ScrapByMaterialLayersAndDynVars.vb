@@ -61,6 +61,8 @@ Partial Public Class clsInterface
         Try
             ddd.ReturnInteger = AutomationDB.sp_Scrap_DeleteRow(psScrapID)
         Catch ex As System.Exception
+            ddd.ReturnStatus = False
+            ddd.ReturnStatusMessage = ex.Message
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
                 Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
