@@ -89,4 +89,18 @@ Public Class MaterialTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub FindsThePartsOfAMaterialByItsDescription()
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " parts by material"}
+        Assert.True(Db.Data.Job_Function_InsertNewJobRecord(job).ReturnStatus)
+        Assert.True(Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID,
+            .PartName = "Side", .PassedPartName = "Side", .PartNum = 1, .PartMaterial = "m " & Db.RunTag & " 1", .XDim = "30", .YDim = "20", .ZDim = "0.75", .Qty = "1"}).ReturnStatus)
+        Assert.Equal("Side", Assert.Single(Db.Data.PartRecord_Function_GetAllPartsByMaterialDesc("m " & Db.RunTag & " 1")).PartName)
+        ' A description no material has gives an empty list marked "NM".
+        Dim none = Db.Data.PartRecord_Function_GetAllPartsByMaterialDesc(Db.RunTag & "-none")
+        Assert.Empty(none)
+        Assert.Equal("NM", none.ReturnStatusMessage)
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class
