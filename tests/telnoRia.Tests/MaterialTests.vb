@@ -103,4 +103,15 @@ Public Class MaterialTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub GivesAMaterialANewGuid()
+        Dim id = Db.Data.Material_Function_Return_MaterialID_from_MatCode(Codes(1))
+        Dim before = Db.Execute("SELECT MaterialGUID FROM Material WHERE MaterialID = @p0", id)
+        Assert.True(Db.Data.Material_Function_Update_Material_Column_MaterialGUID(CInt(id)).ReturnStatus)
+        Assert.NotEqual(before, Db.Execute("SELECT MaterialGUID FROM Material WHERE MaterialID = @p0", id))
+        ' An id no row has is not updated.
+        Assert.False(Db.Data.Material_Function_Update_Material_Column_MaterialGUID(-5).ReturnStatus)
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class
