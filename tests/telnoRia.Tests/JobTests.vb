@@ -105,4 +105,16 @@ Public Class JobTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub FindsAJobsNameByItsGuid()
+        Dim guid = NewJob(Db.RunTag & " named")
+        Dim found = Db.Data.Job_Function_GetJobNameFromJobGUID(guid)
+        Assert.True(found.ReturnStatus)
+        Assert.Equal(Db.RunTag & " named", found.ReturnValueString)
+        Dim notFound = Db.Data.Job_Function_GetJobNameFromJobGUID("{" & System.Guid.NewGuid().ToString() & "}")
+        Assert.False(notFound.ReturnStatus)
+        Assert.Equal("Record Not Found", notFound.ReturnStatusMessage)
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class
