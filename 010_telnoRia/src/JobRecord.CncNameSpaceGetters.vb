@@ -66,9 +66,10 @@ Partial Public Class JobRecord
         Dim strReturnValue As String = ""
 
         Try
-            ' Same early return as LabelInfo1_. Only input that cannot become a String continues.
+            ' Same early return as LabelInfo1_. Only Nothing or input that cannot become a String
+            ' continues.
             strReturnValue = objSourceData
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -111,7 +112,7 @@ Partial Public Class JobRecord
 
         Try
             strReturnValue = objSourceData
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -154,7 +155,7 @@ Partial Public Class JobRecord
 
         Try
             strReturnValue = objSourceData
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -262,10 +263,10 @@ Partial Public Class JobRecord
         Dim lngReturnValue As Long = 0
 
         Try
-            ' Same early return as CNCNameSpace1_. Non-numeric or overflowing input continues to
-            ' the checks below.
+            ' Same early return as CNCNameSpace1_. Nothing, non-numeric or overflowing input
+            ' continues to the checks below.
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -318,7 +319,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -368,7 +369,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -418,7 +419,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -566,7 +567,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -616,7 +617,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 
@@ -666,7 +667,7 @@ Partial Public Class JobRecord
 
         Try
             lngReturnValue = objSourceData
-            Return lngReturnValue
+            If objSourceData IsNot Nothing Then Return lngReturnValue
         Catch ex As Exception
             'do nothing, set to what it was passed in
 

@@ -558,7 +558,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -597,7 +597,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -636,7 +636,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try
@@ -675,7 +675,7 @@ Partial Public Class JobRecord
         Dim result As String = ""
         Try
             result = CStr(objSourceData)
-            Return result
+            If objSourceData IsNot Nothing Then Return result
         Catch ex As Exception
 
         End Try

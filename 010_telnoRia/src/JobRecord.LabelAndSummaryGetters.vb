@@ -130,9 +130,11 @@ Partial Public Class JobRecord
     Public Function Template_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -159,9 +161,11 @@ Partial Public Class JobRecord
     Public Function SaveGeometry_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -188,9 +192,11 @@ Partial Public Class JobRecord
     Public Function RepeatedLayout_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -217,9 +223,11 @@ Partial Public Class JobRecord
     Public Function QtyPrintLabel_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -246,9 +254,11 @@ Partial Public Class JobRecord
     Public Function PrintSingleBarCode_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -275,9 +285,11 @@ Partial Public Class JobRecord
     Public Function UseAnestDefaults_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -417,9 +429,11 @@ Partial Public Class JobRecord
     Public Function LabelParts_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -446,9 +460,11 @@ Partial Public Class JobRecord
     Public Function LabelRepParts_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try
@@ -513,9 +529,11 @@ Partial Public Class JobRecord
     Public Function SummaryReport_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bData As Boolean
         Try
-            ' Nothing converts to False here, so a missing value returns False directly.
-            bData = CBool(objSourceData)
-            Return bData
+            ' A missing value skips this step and takes the default below.
+            If objSourceData IsNot Nothing Then
+                bData = CBool(objSourceData)
+                Return bData
+            End If
         Catch ex As Exception
 
         End Try

@@ -8,16 +8,17 @@ Partial Public Class JobRecord
     ''' <summary>
     ''' Returns label text 13 from the supplied value. Any value VB can convert to String returns
     ''' from the first block: strings as they are, Booleans as "True" or "False", and numbers
-    ''' formatted with the current culture. The second block runs only when that conversion throws.
+    ''' formatted with the current culture. The second block runs for Nothing or when that conversion
+    ''' throws.
     ''' </summary>
     Public Function LabelInfo13_(Optional ByVal objSourceData As Object = Nothing) As String
         Dim strTestString As String = ""
 
         Try
-            ' Nothing converts to Nothing here without an exception, so a call with no argument
-            ' returns Nothing from this line.
+            ' Nothing converts to Nothing here without an exception, and a call with no argument
+            ' goes on to the default below.
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -64,10 +65,10 @@ Partial Public Class JobRecord
         Dim strTestString As String = ""
 
         Try
-            ' Nothing converts to Nothing here without an exception, so a call with no argument
-            ' returns Nothing from this line.
+            ' Nothing converts to Nothing here without an exception, and a call with no argument
+            ' goes on to the default below.
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -110,7 +111,7 @@ Partial Public Class JobRecord
 
         Try
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -153,7 +154,7 @@ Partial Public Class JobRecord
 
         Try
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -198,10 +199,10 @@ Partial Public Class JobRecord
 
 
         Try
-            ' Nothing converts to False here without an exception, so a call with no argument
-            ' returns False from this line.
+            ' Nothing converts to False here without an exception, and a call with no argument
+            ' goes on to the default below.
             bolTestBoolean = CType(objSourceData, Boolean)
-            Return bolTestBoolean
+            If objSourceData IsNot Nothing Then Return bolTestBoolean
         Catch ex As Exception
         End Try
 
@@ -245,10 +246,10 @@ Partial Public Class JobRecord
         Dim strTestString As String = ""
 
         Try
-            ' Nothing converts to Nothing here without an exception, so a call with no argument
-            ' returns Nothing from this line.
+            ' Nothing converts to Nothing here without an exception, and a call with no argument
+            ' goes on to the default below.
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -292,7 +293,7 @@ Partial Public Class JobRecord
 
         Try
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -336,7 +337,7 @@ Partial Public Class JobRecord
 
         Try
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -379,7 +380,7 @@ Partial Public Class JobRecord
 
         Try
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -423,7 +424,7 @@ Partial Public Class JobRecord
 
         Try
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -466,10 +467,10 @@ Partial Public Class JobRecord
         Dim strTestString As String = ""
 
         Try
-            ' Nothing converts to Nothing here without an exception, so a call with no argument
-            ' returns Nothing from this line.
+            ' Nothing converts to Nothing here without an exception, and a call with no argument
+            ' goes on to the default below.
             strTestString = CType(objSourceData, String)
-            Return strTestString
+            If objSourceData IsNot Nothing Then Return strTestString
         Catch ex As Exception
         End Try
 
@@ -510,8 +511,8 @@ Partial Public Class JobRecord
     End Function '_OpenCartControlCBOKey(
 
     ''' <summary>
-    ''' Same Boolean rules as AssemblyUseMasterSettings_. Nothing and zero give False, nonzero
-    ''' numbers give True, and the result always has a value.
+    ''' Same Boolean rules as AssemblyUseMasterSettings_. Nothing takes the job default, zero gives
+    ''' False, nonzero numbers give True, and the result always has a value.
     ''' </summary>
     Public Function BacksideNesting_(Optional ByVal objSourceData As Object = Nothing) As Boolean?
         Dim bolTestBoolean As Boolean
@@ -519,7 +520,7 @@ Partial Public Class JobRecord
 
         Try
             bolTestBoolean = CType(objSourceData, Boolean)
-            Return bolTestBoolean
+            If objSourceData IsNot Nothing Then Return bolTestBoolean
         Catch ex As Exception
         End Try
 
@@ -555,7 +556,7 @@ Partial Public Class JobRecord
 
     ''' <summary>
     ''' Converts to Long. Worked values: "12" gives 12, 12.5D rounds to even and gives 12, 13.5
-    ''' gives 14, True gives -1, and Nothing gives 0. The result always has a value.
+    ''' gives 14, True gives -1, and Nothing takes the job default. The result always has a value.
     ''' </summary>
     Public Function AssemblyLabelsInheritSetting_(Optional ByVal objSourceData As Object = Nothing) As Long?
         Dim lngTestLong As Long = 0
@@ -565,7 +566,7 @@ Partial Public Class JobRecord
             ' Values outside the Long range throw OverflowException here and fall through to the
             ' second block.
             lngTestLong = CType(objSourceData, Long)
-            Return lngTestLong
+            If objSourceData IsNot Nothing Then Return lngTestLong
         Catch ex As Exception
         End Try
 
@@ -729,7 +730,7 @@ Partial Public Class JobRecord
     End Function
 
     ''' <summary>
-    ''' Converts to Integer. Nothing gives 0 from the first conversion, and unlike PartMultiplier_,
+    ''' Converts to Integer. Nothing takes the job default, and unlike PartMultiplier_,
     ''' a 0 is kept. Fractions round to even, so 2.5 gives 2 and 3.5 gives 4.
     ''' </summary>
     Public Function DisplayPoint_(Optional ByVal objSourceData As Object = Nothing) As Integer?
@@ -742,7 +743,7 @@ Partial Public Class JobRecord
         Try
             ' Values beyond the Integer range throw here and fall through to the second block.
             intTestInteger = CType(objSourceData, Integer)
-            Return intTestInteger
+            If objSourceData IsNot Nothing Then Return intTestInteger
         Catch ex As Exception
         End Try
 

@@ -9,14 +9,15 @@ Partial Public Class JobRecord
 
 
     ''' <summary>
-    ''' Nothing and any value that converts to String return here unchanged, so Nothing comes back
-    ''' as Nothing. Only a value whose conversion to String throws reaches the second block.
+    ''' Any value other than Nothing that converts to String returns here unchanged. Only Nothing,
+    ''' which takes the job default, or a value whose conversion to String throws reaches the
+    ''' second block.
     ''' </summary>
     Public Overloads Function TNPOutputConfig_(Optional objSourceData As Object = Nothing) As String
         Dim strReturnValue As String = ""
         Try
             strReturnValue = objSourceData
-            Return strReturnValue
+            If objSourceData IsNot Nothing Then Return strReturnValue
         Catch ex As Exception
         End Try
 
