@@ -117,4 +117,24 @@ Public Class JobTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub AJobGetterCalledWithoutAValueTakesTheJobDefault()
+        Dim job As New JobRecord(New JobDefault With {.LengthScaleFactor = 2.5D}, False)
+        Assert.Equal(2.5D, job.LengthScaleFactor_().Value)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
+    Public Sub JobDefaultsGiveABridgeRadiusOf015InAGermanCulture()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim defaults As New JobDefault()
+            defaults.VerifyNullValues()
+            Assert.Equal(0.15D, defaults.BridgeRadius.Value)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
 End Class
