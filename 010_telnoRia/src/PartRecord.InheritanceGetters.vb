@@ -36,7 +36,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -65,7 +65,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -94,7 +94,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -123,7 +123,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -152,7 +152,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -181,7 +181,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -251,7 +251,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -280,7 +280,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -309,7 +309,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -338,7 +338,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -367,7 +367,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -396,7 +396,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
@@ -456,7 +456,7 @@ Partial Public Class PartRecord
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CBool(objSourceData)
+            otnL = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
             otnL = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
