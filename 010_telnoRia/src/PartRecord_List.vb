@@ -2,7 +2,7 @@ Option Compare Text
 Option Explicit On
 
 ''' <summary>
-''' In-memory list of PartRecord entities whose Add and Remove overloads also register the
+''' In-memory list of PartRecord entities whose Add and Remove overloads can also register the
 ''' change with the shared AutomationDB context.
 ''' </summary>
 Public Class PartRecord_List
@@ -27,38 +27,39 @@ Public Class PartRecord_List
             Select Case psField
                 Case "None"
                 Case "Description"
+                    ltemp = SortMe(SortFields.Description)
                 Case "LabelInfo1"
-                    SortMe(SortFields.LabelInfo1)
+                    ltemp = SortMe(SortFields.LabelInfo1)
                 Case "LabelInfo2"
-                    SortMe(SortFields.LabelInfo2)
+                    ltemp = SortMe(SortFields.LabelInfo2)
                 Case "LabelInfo3"
-                    SortMe(SortFields.LabelInfo3)
+                    ltemp = SortMe(SortFields.LabelInfo3)
                 Case "LabelInfo4"
-                    SortMe(SortFields.LabelInfo4)
+                    ltemp = SortMe(SortFields.LabelInfo4)
                 Case "LabelInfo5"
-                    SortMe(SortFields.LabelInfo5)
+                    ltemp = SortMe(SortFields.LabelInfo5)
                 Case "LabelInfo6"
-                    SortMe(SortFields.LabelInfo6)
+                    ltemp = SortMe(SortFields.LabelInfo6)
                 Case "LabelInfo7"
-                    SortMe(SortFields.LabelInfo7)
+                    ltemp = SortMe(SortFields.LabelInfo7)
                 Case "LabelInfo8"
-                    SortMe(SortFields.LabelInfo8)
+                    ltemp = SortMe(SortFields.LabelInfo8)
                 Case "LabelInfo9"
-                    SortMe(SortFields.LabelInfo9)
+                    ltemp = SortMe(SortFields.LabelInfo9)
                 Case "LabelInfo10"
-                    SortMe(SortFields.LabelInfo10)
+                    ltemp = SortMe(SortFields.LabelInfo10)
                 Case "LabelInfo11"
-                    SortMe(SortFields.LabelInfo11)
+                    ltemp = SortMe(SortFields.LabelInfo11)
                 Case "LabelInfo12"
-                    SortMe(SortFields.LabelInfo12)
+                    ltemp = SortMe(SortFields.LabelInfo12)
                 Case "LabelInfo13"
-                    SortMe(SortFields.LabelInfo13)
+                    ltemp = SortMe(SortFields.LabelInfo13)
                 Case "LabelInfo14"
-                    SortMe(SortFields.LabelInfo14)
+                    ltemp = SortMe(SortFields.LabelInfo14)
                 Case "LabelInfo15"
-                    SortMe(SortFields.LabelInfo15)
+                    ltemp = SortMe(SortFields.LabelInfo15)
                 Case "LabelInfo16"
-                    SortMe(SortFields.LabelInfo16)
+                    ltemp = SortMe(SortFields.LabelInfo16)
 
             End Select
 
@@ -300,7 +301,7 @@ Public Class PartRecord_List
     End Enum
 
     ''' <summary>
-    ''' Adds to this list first and then to the context's PartRecords set. If the context call
+    ''' Adds to this list first and then, when bAddToDB is set, to the context's PartRecords set. If the context call
     ''' throws, the part stays in this list.
     ''' </summary>
     Public Overloads Function Add(ByVal psEntity As PartRecord, ByVal bAddToDB As Boolean) As clsReturnValueBase
@@ -325,7 +326,7 @@ Public Class PartRecord_List
     End Function
 
     ''' <summary>
-    ''' Removes from this list before removing from the context's PartRecords set. If the
+    ''' Removes from this list before, when bDeleteFromDatabase is set, removing from the context's PartRecords set. If the
     ''' context call throws, the part is already gone from this list.
     ''' </summary>
     Public Overloads Function Remove(ByVal objItem As PartRecord, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
