@@ -150,6 +150,48 @@ Public Class BuilderTests
     End Sub
 
     <Fact>
+    Public Sub ShapeDoneLooksUpAPartsOwnMaterialAfterAnAssemblyChildOfAnother()
+        Dim codes = {Db.RunTag & "-SA", Db.RunTag & "-SB"}
+        Dim ids As New List(Of Long)
+        For Each code In codes
+            Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "shape done " & code, .Thickness = "0.75"})
+            ids.Add(Db.Data.Material_Function_Return_MaterialID_from_MatCode(code))
+        Next
+        Const shapeDone As String = "C:\shapedone"
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " assembly", .ShapeDone = True, .PrimaryDrawing = "hall.dwg"}
+        Db.Data.Job_Function_InsertNewJobRecord(job)
+        ' Part 1 is an assembly of material A whose one child is of material B; part 2, of material A, follows it.
+        Dim assemblyGuid = Guid.NewGuid().ToString("B"), shelfGuid = Guid.NewGuid().ToString("B")
+        Dim drawing = Path.Combine(Db.Folder, "Shelf.dwg")
+        System.IO.File.WriteAllText(drawing, "Shelf")
+        System.IO.File.SetLastWriteTime(drawing, Date.Now.AddHours(-1))
+        Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = job.JobGUID, .PartName = "Carcass.dwg", .PassedPartName = "Carcass",
+            .PartNum = 1, .MaterialID = ids(0), .ShapeDone = True, .Backside = "0", .PartType = "DWG", .IsAssembly = True, .AssemblyGUID = assemblyGuid})
+        Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = assemblyGuid, .PartName = "Door.dwg", .PassedPartName = "Door",
+            .PartNum = 1, .MaterialID = ids(1), .ShapeDone = True, .Backside = "0", .PartType = "DWG"})
+        Db.Data.PartRecord_Function_InsertNewRecord(New PartRecord With {.PartGUID = shelfGuid, .JobGUID = job.JobGUID, .PartName = drawing, .PassedPartName = "Shelf",
+            .PartNum = 2, .MaterialID = ids(0), .ShapeDone = True, .Backside = "0", .PartType = "DWG"})
+        System.IO.File.WriteAllText(shapeDone & "\hall\" & codes(0) & "\Shelf.dwg", "")
+        Db.Errors.AssertNone()
+
+        Dim sysDef = Db.Data.SysDef
+        Dim before = (sysDef.ShapeDone, sysDef.ShapeDoneFolder)
+        Try
+            sysDef.ShapeDone = True
+            sysDef.ShapeDoneFolder = shapeDone
+            Assert.True(Db.Data.Job_Function_GetJobRecordAndAllChildRecords(job.JobGUID, False).ReturnStatus)
+            Dim helper As New ShapeDoneListHelper(Db.Data)
+            helper.ProcessShapeDoneLayers(job.JobGUID)
+            ' The shelf's marker is found in its own material's folder.
+            Assert.Equal(1S, helper.GetShapeDoneStatus(shelfGuid, codes(0)))
+        Finally
+            sysDef.ShapeDone = before.Item1
+            sysDef.ShapeDoneFolder = before.Item2
+        End Try
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
     Public Sub ResultsBuilderGathersTheJobsMaterialsAndReadsTheSheetList()
         Dim codes = {Db.RunTag & "-RB1", Db.RunTag & "-RB2"}
         Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " results"}
