@@ -192,6 +192,21 @@ Public Class BuilderTests
     End Sub
 
     <Fact>
+    Public Sub JobFileLeavesAnestSysWholeWhenALineCannotBeEdited()
+        ' The program folder by a Windows name: Anest.sys is a file of the current folder (DatabaseFixture).
+        Const root As String = "C:\Router-CIM"
+        Dim sys = {"@TEXT_DISPLAY_CONTROL", "30  # tolerance angle", "1.0 without a comment", "1.0   # length scale", "0.5   # auto text"}
+        System.IO.File.WriteAllLines(root & "\Anest.sys", sys)
+        System.IO.File.WriteAllLines(root & "\Anest.set", {"@LAYOUT", "1 1      #", "36         #", "1        #", "4          #", "0          #"})
+        Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " anest", .JobDescription = "", .SecondShiftName = "", .NestingStart = "1",
+            .ToleranceAngle = 30, .WidthScaleFactor = 1, .LengthScaleFactor = 1, .AutoScaleFactor = 0.5, .SPCSmallPartZone = 2, .SPCPercentExtension = 10, .SKMinimumX = 2, .SKMinimumY = 2, .MeasurementSystem = 0, .RenameInsideLayers = False}
+        Using fields As New FileFormatter(Path.Combine(Db.Folder, "job.kno"))
+            Call New KNOParams(root) With {.JobRecord = job}.Format(fields)
+        End Using
+        Assert.Equal(sys, System.IO.File.ReadAllLines(root & "\Anest.sys"))
+    End Sub
+
+    <Fact>
     Public Sub ResultsBuilderGathersTheJobsMaterialsAndReadsTheSheetList()
         Dim codes = {Db.RunTag & "-RB1", Db.RunTag & "-RB2"}
         Dim job As New JobRecord(Db.Data.Container_DefaultJob, True) With {.JobName = Db.RunTag & " results"}
