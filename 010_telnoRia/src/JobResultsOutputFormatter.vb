@@ -198,7 +198,7 @@ Public Class JobResultsOutputFormatter
         Try
 
             ' A blank cut distance is replaced by "1" on the material itself; a non-numeric value
-            ' throws and skips all scrap for this material.
+            ' throws, is reported and skips all scrap for this material.
             If materialEntity.ScrapCutDistFromPart.ToString.Trim = "" Then
                 materialEntity.ScrapCutDistFromPart = "1"
             End If
@@ -226,7 +226,7 @@ Public Class JobResultsOutputFormatter
             End If
 
         Catch ex As Exception
-
+            bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try
     End Sub
 
