@@ -2073,7 +2073,8 @@ Public Class JobDataBuilder
             nPadding = nPadding - 1
         End While
         ' Extra decimals are truncated, not rounded: "2.999" with 2 places gives "2.99". With
-        ' psPlaces = 0 the point stays, so "5" gives "5.".
+        ' psPlaces = 0 the point goes too, so "5" gives "5".
         If nExtraDecimals > 0 Then PadToDecimalPlaces = PadToDecimalPlaces.Substring(0, nLength - nExtraDecimals)
+        If psPlaces = 0 Then PadToDecimalPlaces = PadToDecimalPlaces.Substring(0, nDecimalStart - 1)
     End Function
 End Class
