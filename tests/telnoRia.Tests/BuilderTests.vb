@@ -82,6 +82,19 @@ Public Class BuilderTests
     End Sub
 
     <Fact>
+    Public Sub NumbersEachMaterialsScrapByItsPlaceInTheJobsScrapList()
+        Dim file = Path.Combine(Db.Folder, "jobdata", "scrap.txt")
+        Dim output As New JobDataOutputFormatter(False)
+        output.AddFormatter(New RecordingFormatter(file))
+        Dim nested = NewNestedJob()
+        nested.Materials.Add(New NestedMaterial(nested) With {.Material = New Material With {.MatCode = "MDF", .ScrapCutDistFromPart = "1"}, .SymFileName = "MDF"})
+        Dim scraps As New List(Of JobData.ScrapData) From {New JobData.ScrapData With {.OriginalMaterialCode = "PLY"}, New JobData.ScrapData With {.OriginalMaterialCode = "MDF"}}
+        output.OutputJobData(New JobData With {.JobRecord = nested.JobRecord, .NestedJobResults = nested, .SawParts = New List(Of PartRecord), .JobMaterials = New List(Of Material), .ScrapList = scraps})
+        ' Each material numbers its scrap by the place in the job's scrap list read last to first.
+        Assert.Equal({"scrap PLY 2", "scrap MDF 1"}, System.IO.File.ReadAllLines(file).Where(Function(l) l.StartsWith("scrap")).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub LabelTemplatesTakeTheConfigurationsNameAndGoWithIt()
         ' RCIMROOT\LabelTemplates by the program folder's Windows name (DatabaseFixture): its templates are the files of
         ' the current folder whose names begin so.
@@ -260,6 +273,7 @@ Public Class BuilderTests
             WriteLine("saw " & partdata.PartName & " " & material.MatCode)
         End Sub
         Public Overrides Sub AddScrapData(ByRef jobRecord As JobRecord, ByRef objScrap As JobData.ScrapData, ByRef material As Material, counter As Integer)
+            WriteLine("scrap " & material.MatCode & " " & counter)
         End Sub
         Public Overrides Sub AddCodeSingleData(ByRef jobRecord As JobRecord, ByRef codeSingleData As CodeSinglePartRecord)
         End Sub
