@@ -115,6 +115,17 @@ Public Class BuilderTests
     End Sub
 
     <Fact>
+    Public Sub ALabelTemplateFromAnotherFolderIsCopiedUnderTheConfigurationsName()
+        Const templates As String = "C:\Router-CIM\LabelTemplates\"
+        Dim chosen = Path.Combine(Db.Folder, "chosen", "sat.xaml")
+        Directory.CreateDirectory(Path.GetDirectoryName(chosen))
+        System.IO.File.WriteAllText(chosen, "<chosen/>")
+        LabelConfigurationHelper.CheckLabelTemplatesAgainstLabelConfiguration(New LabelConfiguration With {.Name = "Saturday", .PartLabelTemplate = chosen})
+        Assert.Equal("<chosen/>", System.IO.File.ReadAllText(templates & "Saturday_part.xaml"))
+        System.IO.File.Delete(templates & "Saturday_part.xaml")
+    End Sub
+
+    <Fact>
     Public Sub ShapeDoneStatusComesFromTheMarkerFilesOfEachPart()
         Dim code = Db.RunTag & "-SD"
         Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "shape done " & code, .Thickness = "0.75"})
