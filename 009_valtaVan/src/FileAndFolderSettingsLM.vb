@@ -250,6 +250,7 @@ Public Class FileAndFolderSettingsLM
                 _RetainLabelFiles = "0"
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "RetainLabelFiles", "0")
             End If
+            NotifyPropertyChanged("RetainLabelFiles")
         End Set
     End Property
     Public Property RetainMiscFolder As Boolean
@@ -341,6 +342,7 @@ Public Class FileAndFolderSettingsLM
                 _RetainTouchPrintFiles = "0"
                 Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "RetainTouchPrintFiles", "0")
             End If
+            NotifyPropertyChanged("RetainTouchPrintFiles")
         End Set
     End Property
 
