@@ -232,8 +232,6 @@ Public Class FileAndFolderSettings
             End If
         End Get
         Set(ByVal value As Boolean)
-            ' Unlike most Retain setters, this one raises no PropertyChanged, so bound controls
-            ' only see the new value when they read it again.
             If value = True Then
                 _RetainLabelFiles = "1"
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "RetainLabelFiles", "1")
@@ -241,6 +239,7 @@ Public Class FileAndFolderSettings
                 _RetainLabelFiles = "0"
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "RetainLabelFiles", "0")
             End If
+            NotifyPropertyChanged("RetainLabelFiles")
         End Set
     End Property
 
@@ -326,7 +325,6 @@ Public Class FileAndFolderSettings
             End If
         End Get
         Set(ByVal value As Boolean)
-            ' This setter raises no PropertyChanged, so listeners are not told of the change.
             If value = True Then
                 _RetainTouchPrintFiles = "1"
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "RetainTouchPrintFiles", "1")
@@ -334,6 +332,7 @@ Public Class FileAndFolderSettings
                 _RetainTouchPrintFiles = "0"
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "RetainTouchPrintFiles", "0")
             End If
+            NotifyPropertyChanged("RetainTouchPrintFiles")
         End Set
     End Property
 
