@@ -67,7 +67,11 @@ Public Class WCFSettingsLM
     Public Property ZALRELIONamedPipeGateWay As String
         Get
             If _ZALRELIONamedPipeGateWay = "" Then
-                Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
+                Try
+                    Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
+                Catch ex As UnauthorizedAccessException
+                Catch ex As System.Security.SecurityException
+                End Try
                 _ZALRELIONamedPipeGateWay = "net.pipe://localhost/zalrelio"
             End If
             Return _ZALRELIONamedPipeGateWay
