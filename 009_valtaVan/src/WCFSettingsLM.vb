@@ -54,7 +54,11 @@ Public Class WCFSettingsLM
             If Me._ZALRELIONamedPipeGateWay = "" Then
                 ' A missing key yields Nothing, which compares equal to "" here, so it also takes
                 ' this path.
-                Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
+                Try
+                    Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "ZALRELIONamedPipeGateWay", "net.pipe://localhost/zalrelio")
+                Catch ex As UnauthorizedAccessException
+                Catch ex As System.Security.SecurityException
+                End Try
                 Me._ZALRELIONamedPipeGateWay = "net.pipe://localhost/zalrelio"
             End If
             Return Me._ZALRELIONamedPipeGateWay
