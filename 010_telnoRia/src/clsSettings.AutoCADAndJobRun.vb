@@ -509,6 +509,7 @@ Partial Public Class clsSettings
             Return _FileIOSleepInterval
         End Get
         Set(ByVal value As Integer)
+            Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FileIOSleepInterval", value.ToString)
             _FileIOSleepInterval = value
         End Set
     End Property
