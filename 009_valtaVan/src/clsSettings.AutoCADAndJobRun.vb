@@ -591,6 +591,7 @@ Implements INotifyPropertyChanged
             Return _FileIOSleepInterval
         End Get
         Set(value As Integer)
+            Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "FileIOSleepInterval", value.ToString)
             _FileIOSleepInterval = value
         End Set
     End Property

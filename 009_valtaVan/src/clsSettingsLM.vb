@@ -1259,6 +1259,7 @@ Public Class clsSettingsLM
             Return _FileIOSleepInterval
         End Get
         Set(ByVal value As Integer)
+            Microsoft.Win32.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "FileIOSleepInterval", value.ToString)
             _FileIOSleepInterval = value
         End Set
     End Property
