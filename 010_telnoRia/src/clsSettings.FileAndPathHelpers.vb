@@ -451,7 +451,7 @@ Partial Public Class clsSettings
         Try
             ' SHA256 is disposable by inheritance.
             If Not String.IsNullOrEmpty(text) Then
-                Using sha256 As Object = New Security.Cryptography.SHA256Managed()
+                Using sha256 As Security.Cryptography.SHA256Managed = New Security.Cryptography.SHA256Managed()
                     ' The hash is taken over the UTF-8 bytes, so the same text always gives
                     ' the same hash on any machine.
                     Dim textBytes As Byte() = System.Text.Encoding.UTF8.GetBytes(text)
