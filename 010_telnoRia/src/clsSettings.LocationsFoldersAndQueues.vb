@@ -626,11 +626,11 @@ Partial Public Class clsSettings
     Public Property DeletePRN As Boolean
         Get
             Dim originalValue As Boolean = True
-            ' The getter reads only the field, never the registry. "1" and "99" mean True;
-            ' anything else, including Nothing, means False.
+            ' The getter reads only the field, never the registry. "1", "True" (as the setter
+            ' stores it) and "99" mean True; anything else, including Nothing, means False.
             If _deletePRN = "99" Then
                 originalValue = True
-            ElseIf _deletePRN = "1" Then
+            ElseIf _deletePRN = "1" OrElse _deletePRN = "True" Then
                 originalValue = True
             Else
                 originalValue = False
