@@ -636,14 +636,13 @@ Partial Public Class clsSettings
 
     Public Property DeletePRN() As Boolean
         Get
-            ' The getter reads only the in-memory field, never the registry, so a new instance
-            ' returns False until the setter runs or the field is filled. Both "99" and "1" count
-            ' as True.
+            ' The getter reads only the in-memory field, which a new instance loads from the
+            ' registry. "99", "1" and "True" (as the setter stores it) count as True.
             Dim rtn As Boolean = True
 
             If _deletePRN = "99" Then
                 rtn = True
-            ElseIf _deletePRN = "1" Then
+            ElseIf _deletePRN = "1" OrElse _deletePRN = "True" Then
                 rtn = True
             Else
                 rtn = False
