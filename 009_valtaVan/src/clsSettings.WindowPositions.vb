@@ -62,6 +62,7 @@ Partial Public Class clsSettings
             ' The stored value is one comma-separated string. For example, "acad.exe,acadm.exe"
             ' splits into two entries, "acad.exe" and "acadm.exe". No trimming is done, so a space
             ' after a comma stays in the name.
+            _AutocadFileNames.Clear()
             For Each item As String In sFileNames.Split(","c)
                 ' Items are appended to _AutocadFileNames, which this file never creates, so the
                 ' list must be assigned before the first read.
@@ -276,9 +277,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _PartScreenMaximized = value
-            ' This value is written to the nested Automation\Automation key, not beside the other
-            ' part-screen sizes.
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "PartScreenMaximized", _PartScreenMaximized)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "PartScreenMaximized", _PartScreenMaximized)
         End Set
     End Property
 
@@ -288,8 +287,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _PartScreenLabelColumnWidth = value
-            ' This value is also written to the nested Automation\Automation key.
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "PartScreenLabelColumnWidth", _PartScreenLabelColumnWidth)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "PartScreenLabelColumnWidth", _PartScreenLabelColumnWidth)
         End Set
     End Property
 
@@ -478,10 +476,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _MaterialDatabaseTop = value
-            ' The top and left of the material database window go to the nested
-            ' Automation\Automation key, while its height, width and maximized flag stay in
-            ' Automation.
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "MaterialDatabaseTop", _MaterialDatabaseTop)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "MaterialDatabaseTop", _MaterialDatabaseTop)
         End Set
     End Property
 
@@ -491,8 +486,7 @@ Partial Public Class clsSettings
         End Get
         Set(ByVal value As Integer)
             _MaterialDatabaseLeft = value
-            ' This value is also written to the nested Automation\Automation key.
-            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation\Automation", "MaterialDatabaseLeft", _MaterialDatabaseLeft)
+            Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "MaterialDatabaseLeft", _MaterialDatabaseLeft)
         End Set
     End Property
 
