@@ -555,7 +555,9 @@ Partial Public Class MainWindow
                         txtPartNumberHeight.Text = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", "")
                         ' OpenSubKey is opened writable (True) because DeleteValue needs write
                         ' access to the key.
-                        Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True).DeleteValue("PartNumberTextHeight")
+                        Using regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                            regKey.DeleteValue("PartNumberTextHeight")
+                        End Using
                     Else
                         ' The integer 1 is converted implicitly to the text "1".
                         txtPartNumberHeight.Text = 1
@@ -571,7 +573,9 @@ Partial Public Class MainWindow
                 ' never reached.
                 If Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", "") <> "" Then
                     txtPartNumberHeight.Text = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", "")
-                    Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True).DeleteValue("PartNumberTextHeight")
+                    Using regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                        regKey.DeleteValue("PartNumberTextHeight")
+                    End Using
                 Else
                     txtPartNumberHeight.Text = 1
                 End If
