@@ -1170,7 +1170,9 @@ Module SCIMSET_StandAlone
                     PartNumberTextHeight = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", "")
 
                     ' Clean up registry
-                    Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True).DeleteValue("PartNumberTextHeight")
+                    Using regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                        regKey.DeleteValue("PartNumberTextHeight")
+                    End Using
                 Else
                     PartNumberTextHeight = 1
                 End If
@@ -1184,7 +1186,9 @@ Module SCIMSET_StandAlone
                 PartNumberTextHeight = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "PartNumberTextHeight", "")
 
                 ' Clean up registry
-                Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True).DeleteValue("PartNumberTextHeight")
+                Using regKey = Registry.CurrentUser.OpenSubKey("Software\BRAVINOR.COM\Applications\Solid-CIM3D", True)
+                    regKey.DeleteValue("PartNumberTextHeight")
+                End Using
             Else
                 PartNumberTextHeight = 1
             End If
