@@ -55,6 +55,24 @@ Public Class SettingsJobsTests
     End Sub
 
     <Fact>
+    Public Sub AMappingWithOnlyItsLabelAndAFilterNameSavedTwiceLoad()
+        Dim s = NewSettings()
+        ' A filter name in mixed case used by two rows, and a mapping row given only its label.
+        s.PartFilters.Add(New PartFiltering With {.Filter = "Finish", .Value = "OAK", .Include = True})
+        s.PartFilters.Add(New PartFiltering With {.Filter = "Finish", .Value = "ASH", .Include = False})
+        s.PropertyMapping.Add(New PartPropertyMapping With {.BraviNorProperty = "LABEL 3"})
+        Dim file = Folder & "Settings.xml"
+        Call New SettingsSerializer().SerializeConfiguration(file, s)
+
+        Dim vm As New VM
+        vm.Initialize(file)
+
+        Assert.Equal(1, vm.Filters.Where(Function(f) f.Name = "Finish").Count())
+        Assert.Equal("LABEL 3", vm.PropertyMapping.Single().BraviNorProperty)
+        Assert.Contains("KEYWORDS", vm.Filters2.Select(Function(f) f.Name))
+    End Sub
+
+    <Fact>
     Public Sub EditedListsAreSavedBackAndReadAgain()
         Dim file = Folder & "Settings.xml"
         Call New SettingsSerializer().SerializeConfiguration(file, NewSettings())
