@@ -61,6 +61,15 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub DeletePRN_TurnedOn_IsLoadedOnByTheNextInstance()
+        Using v As New RegistryValue(HKCU_RCIM, "DeletePRN")
+            Dim s As New clsSettings()
+            s.DeletePRN = True
+            Assert.True(New clsSettings().DeletePRN)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DatabaseSettings_ServerIsKeptUnderDBManager_ForUserAndMachine()
         Using a As New RegistryValue(HKCU_DBM, "CurrentServer"), b As New RegistryValue(HKLM_DBM, "CurrentServer")
             Dim user As New DatabaseSettings()
