@@ -29,25 +29,31 @@ Public Class BatchList_List
 
     'Sort our list of data
     Sub SortMe(ByVal psSortedField As SortFields, ByVal psSortOrder As SortOrderEnum)
-        ' A null key makes the comparison throw. The error is logged and the list order may be
-        ' left mixed.
+        ' A null key makes the comparison throw. The error is logged and the list keeps its
+        ' order.
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case BatchList_List.SortFields.BATCHID
-                    If psSortOrder = SortOrderEnum.DES Then
-                        Me.ToList.Sort(Function(x, y) x.BatchID.CompareTo(y.BatchID))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        newlist.Sort(Function(x, y) x.BatchID.CompareTo(y.BatchID))
                     Else
-                        Me.ToList.Sort(Function(x, y) y.BatchID.CompareTo(x.BatchID))
+                        newlist.Sort(Function(x, y) y.BatchID.CompareTo(x.BatchID))
                     End If
                 Case BatchList_List.SortFields.BATCHGUID
-                    If psSortOrder = SortOrderEnum.DES Then
-                        Me.ToList.Sort(Function(x, y) x.BatchGUID.CompareTo(y.BatchGUID))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        newlist.Sort(Function(x, y) x.BatchGUID.CompareTo(y.BatchGUID))
                     Else
-                        Me.ToList.Sort(Function(x, y) y.BatchGUID.CompareTo(x.BatchGUID))
+                        newlist.Sort(Function(x, y) y.BatchGUID.CompareTo(x.BatchGUID))
                     End If
                 Case BatchList_List.SortFields.JOBGUID
-                    Me.ToList.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        newlist.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+                    Else
+                        newlist.Sort(Function(x, y) y.JobGUID.CompareTo(x.JobGUID))
+                    End If
             End Select
+            Me.SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try
