@@ -23,44 +23,46 @@ Public Class DynVar_List
     Public Sub SortMe(ByVal psSortedField As SortFields, Optional ByVal psSortOrder As SortOrderEnum = SortOrderEnum.DES)
 
         ' Sort errors, such as a Nothing field on the left of CompareTo, are logged and not
-        ' rethrown, so callers get no signal and the list may be left partly sorted.
+        ' rethrown, so callers get no signal and the list keeps its order.
         Try
+            Dim newlist = Me.ToList
 
             Select psSortedField
 
                 Case SortFields.DynGUID
-                    If psSortOrder = SortOrderEnum.DES Then
-                        Call Me.ToList.Sort(Function(x, y) x.DynGUID.CompareTo(y.DynGUID))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        Call newlist.Sort(Function(x, y) x.DynGUID.CompareTo(y.DynGUID))
                     Else
-                        Call Me.ToList.Sort(Function(x, y) y.DynGUID.CompareTo(x.DynGUID))
+                        Call newlist.Sort(Function(x, y) y.DynGUID.CompareTo(x.DynGUID))
                     End If
                 Case SortFields.JobGUID
-                    If psSortOrder = SortOrderEnum.DES Then
-                        Call Me.ToList.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        Call newlist.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
                     Else
-                        Call Me.ToList.Sort(Function(x, y) y.JobGUID.CompareTo(x.JobGUID))
+                        Call newlist.Sort(Function(x, y) y.JobGUID.CompareTo(x.JobGUID))
                     End If
                 Case SortFields.DynVarName
-                    If psSortOrder = SortOrderEnum.DES Then
+                    If psSortOrder = SortOrderEnum.ASC Then
                         ' String CompareTo uses the current culture. Option Compare Text does not
                         ' apply to it, only to the = in Retrieve.
-                        Call Me.ToList.Sort(Function(x, y) x.DynVarName.CompareTo(y.DynVarName))
+                        Call newlist.Sort(Function(x, y) x.DynVarName.CompareTo(y.DynVarName))
                     Else
-                        Call Me.ToList.Sort(Function(x, y) y.DynVarName.CompareTo(x.DynVarName))
+                        Call newlist.Sort(Function(x, y) y.DynVarName.CompareTo(x.DynVarName))
                     End If
                 Case SortFields.VarValue
-                    If psSortOrder = SortOrderEnum.DES Then
-                        Call Me.ToList.Sort(Function(x, y) x.VarValue.CompareTo(y.VarValue))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        Call newlist.Sort(Function(x, y) x.VarValue.CompareTo(y.VarValue))
                     Else
-                        Call Me.ToList.Sort(Function(x, y) y.VarValue.CompareTo(x.VarValue))
+                        Call newlist.Sort(Function(x, y) y.VarValue.CompareTo(x.VarValue))
                     End If
                 Case SortFields.SortID
-                    If psSortOrder = SortOrderEnum.DES Then
-                        Call Me.ToList.Sort(Function(x, y) x.SortID.CompareTo(y.SortID))
+                    If psSortOrder = SortOrderEnum.ASC Then
+                        Call newlist.Sort(Function(x, y) x.SortID.CompareTo(y.SortID))
                     Else
-                        Call Me.ToList.Sort(Function(x, y) y.SortID.CompareTo(x.SortID))
+                        Call newlist.Sort(Function(x, y) y.SortID.CompareTo(x.SortID))
                     End If
             End Select
+            SetList = newlist
 
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
