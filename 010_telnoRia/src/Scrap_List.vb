@@ -39,26 +39,37 @@ Public Class Scrap_List
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As Scrap,
                                            y As Scrap) x.ScrapID.CompareTo(y.ScrapID))
+                    Me.SetList = newlist
                 Case SortFields.XDIM
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As Scrap,
                                            y As Scrap) x.XDim.CompareTo(y.XDim))
+                    Me.SetList = newlist
+                Case SortFields.YDIM
+                    Dim newlist = (From aItem In Me).ToList()
+                    newlist.Sort(Function(x As Scrap,
+                                           y As Scrap) x.YDim.CompareTo(y.YDim))
+                    Me.SetList = newlist
                 Case SortFields.DESCRIPTION
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As Scrap,
                                            y As Scrap) x.Description.CompareTo(y.Description))
+                    Me.SetList = newlist
                 Case SortFields.MATERIALCODE
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As Scrap,
                                            y As Scrap) x.MaterialCode.CompareTo(y.MaterialCode))
+                    Me.SetList = newlist
                 Case SortFields.STOCKTYPE
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As Scrap,
                                            y As Scrap) x.StockType.CompareTo(y.StockType))
+                    Me.SetList = newlist
                 Case SortFields.COST
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As Scrap,
                                            y As Scrap) x.Cost.CompareTo(y.Cost))
+                    Me.SetList = newlist
             End Select
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
