@@ -33,20 +33,24 @@ Public Class TagVar_List
                     ' VarName of Nothing on the left throws into the Catch below.
                     newlist.Sort(Function(x As TagVar,
                                            y As TagVar) x.VarName.CompareTo(y.VarName))
+                    Me.SetList = newlist
 
                 Case SortFields.VARFORMULA
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As TagVar,
                                            y As TagVar) x.VarFormula.CompareTo(y.VarFormula))
+                    Me.SetList = newlist
 
                 Case SortFields.VARVALUE
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As TagVar,
                                            y As TagVar) x.VarValue.CompareTo(y.VarValue))
+                    Me.SetList = newlist
                 Case SortFields.SORTID
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As TagVar,
                                            y As TagVar) x.SortID.CompareTo(y.SortID))
+                    Me.SetList = newlist
             End Select
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
