@@ -41,10 +41,12 @@ Public Class UserButton_List
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) x.ButtonsID.CompareTo(y.ButtonsID))
+                        Me.SetList = newlist
                     Else
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) y.ButtonsID.CompareTo(x.ButtonsID))
+                        Me.SetList = newlist
                     End If
                 Case SortFields.DESCRIPTION
                     ' String comparison here is culture-sensitive; a Description of Nothing on the
@@ -53,10 +55,12 @@ Public Class UserButton_List
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) x.Description.CompareTo(y.Description))
+                        Me.SetList = newlist
                     Else
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) y.Description.CompareTo(x.Description))
+                        Me.SetList = newlist
                     End If
 
                 Case SortFields.PATH
@@ -64,10 +68,12 @@ Public Class UserButton_List
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) x.Path.CompareTo(y.Path))
+                        Me.SetList = newlist
                     Else
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) y.Path.CompareTo(x.Path))
+                        Me.SetList = newlist
                     End If
             End Select
         Catch ex As Exception
