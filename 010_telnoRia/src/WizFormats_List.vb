@@ -30,6 +30,7 @@ Public Class WizFormats_List
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As WizFormat,
                                            y As WizFormat) x.FormatID.CompareTo(y.FormatID))
+                    Me.SetList = newlist
 
                 Case SortFields.FORMATNAME
                     Dim newlist = (From aItem In Me).ToList()
@@ -37,11 +38,13 @@ Public Class WizFormats_List
                     ' FormatName of Nothing on the left throws into the Catch.
                     newlist.Sort(Function(x As WizFormat,
                                            y As WizFormat) x.FormatName.CompareTo(y.FormatName))
+                    Me.SetList = newlist
 
                 Case SortFields.FORMATSPEC
                     Dim newlist = (From aItem In Me).ToList()
                     newlist.Sort(Function(x As WizFormat,
                                            y As WizFormat) x.FormatSpec.CompareTo(y.FormatSpec))
+                    Me.SetList = newlist
             End Select
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
