@@ -228,7 +228,7 @@ Public Class Material_List
 
         ' Entity Framework throws here if the entity is not tracked by this context. The deletion
         ' only reaches the database when the context saves.
-        AutomationDB.Materials.Remove(objItem)
+        If bDeleteFromDatabase Then AutomationDB.Materials.Remove(objItem)
 
         Return ltnReturnValue
 
@@ -321,7 +321,7 @@ Public Class MergedJob_List
         MyBase.Remove(objItem)
 
         ' The deletion reaches the database only when the context saves.
-        AutomationDB.MergedJobs.Remove(objItem)
+        If bDeleteFromDatabase Then AutomationDB.MergedJobs.Remove(objItem)
 
         Return ltnReturnValue
 
