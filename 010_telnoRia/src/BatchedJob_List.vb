@@ -27,12 +27,14 @@ Public Class BatchedJob_List
         ' List.Sort is unstable, so jobs with equal keys may swap places. Errors are logged, not
         ' rethrown.
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case BatchedJob_List.SortFields.BATCHGUID
-                    Me.ToList.Sort(Function(x, y) x.BatchGUID.CompareTo(y.BatchGUID))
+                    newlist.Sort(Function(x, y) x.BatchGUID.CompareTo(y.BatchGUID))
                 Case BatchedJob_List.SortFields.BATCHNAME
-                    Me.ToList.Sort(Function(x, y) x.BatchName.CompareTo(y.BatchName))
+                    newlist.Sort(Function(x, y) x.BatchName.CompareTo(y.BatchName))
             End Select
+            Me.SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try

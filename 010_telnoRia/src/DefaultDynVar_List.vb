@@ -26,18 +26,20 @@ Public Class DefaultDynVar_List
         ' String keys use culture-aware CompareTo, which Option Compare Text does not affect. A
         ' null field throws, and the error is logged.
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case DefaultDynVar_List.SortFields.ID
-                    Me.ToList.Sort(Function(x, y) x.ID.CompareTo(y.ID))
+                    newlist.Sort(Function(x, y) x.ID.CompareTo(y.ID))
                 Case DefaultDynVar_List.SortFields.DYNGUID
-                    Me.ToList.Sort(Function(x, y) x.DynGUID.CompareTo(y.DynGUID))
+                    newlist.Sort(Function(x, y) x.DynGUID.CompareTo(y.DynGUID))
                 Case DefaultDynVar_List.SortFields.JOBGUID
-                    Me.ToList.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+                    newlist.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
                 Case DefaultDynVar_List.SortFields.DYNVARNAME
-                    Me.ToList.Sort(Function(x, y) x.DynVarName.CompareTo(y.DynVarName))
+                    newlist.Sort(Function(x, y) x.DynVarName.CompareTo(y.DynVarName))
                 Case DefaultDynVar_List.SortFields.VARVALUE
-                    Me.ToList.Sort(Function(x, y) x.VarValue.CompareTo(y.VarValue))
+                    newlist.Sort(Function(x, y) x.VarValue.CompareTo(y.VarValue))
             End Select
+            Me.SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try

@@ -22,20 +22,22 @@ Public Class FolderStructures_List
 
         Try
 
+            Dim newlist = Me.ToList
             ' Any item whose sort field is Nothing on the left of CompareTo makes the sort fail.
-            ' The error is logged and the list may be left partly sorted.
+            ' The error is logged and the list keeps its order.
             Select Case psSortedField
 
                 Case SortFields.FOLDERGUID
-                    Call Me.ToList.Sort(Function(x, y) x.FolderGUID.CompareTo(y.FolderGUID))
+                    Call newlist.Sort(Function(x, y) x.FolderGUID.CompareTo(y.FolderGUID))
                 Case SortFields.FOLDERNAME
-                    Call Me.ToList.Sort(Function(x, y) x.FolderName.CompareTo(y.FolderName))
+                    Call newlist.Sort(Function(x, y) x.FolderName.CompareTo(y.FolderName))
                 Case SortFields.FOLDERDESC
-                    Call Me.ToList.Sort(Function(x, y) x.FolderDesc.CompareTo(y.FolderDesc))
+                    Call newlist.Sort(Function(x, y) x.FolderDesc.CompareTo(y.FolderDesc))
                 Case SortFields.SUBORDINATETO
-                    Call Me.ToList.Sort(Function(x, y) x.SubordinateTo.CompareTo(y.SubordinateTo))
+                    Call newlist.Sort(Function(x, y) x.SubordinateTo.CompareTo(y.SubordinateTo))
 
             End Select
+            SetList = newlist
 
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))

@@ -18,15 +18,17 @@ Public Class IncLayer_List
 
         Try
 
-            ' Sort errors are logged and not rethrown, and the list may be left partly sorted.
+            Dim newlist = Me.ToList
+            ' Sort errors are logged and not rethrown, and the list keeps its order.
             Select Case psSortedField
 
                 Case SortFields.INCLAYERGUID
-                    Call Me.ToList.Sort(Function(x, y) x.IncLayerGUID.CompareTo(y.IncLayerGUID))
+                    Call newlist.Sort(Function(x, y) x.IncLayerGUID.CompareTo(y.IncLayerGUID))
                 Case SortFields.LAYERNAME
-                    Call Me.ToList.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
+                    Call newlist.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
 
             End Select
+            SetList = newlist
 
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))

@@ -24,14 +24,16 @@ Public Class LogEntry_List
     Public Sub Sortme(psSortedField As SortFields)
         ' Comparison errors are logged here, not rethrown.
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case SortFields.LOGGUID
-                    Me.ToList.Sort(Function(x, y) x.LogGUID.CompareTo(y.LogGUID))
+                    newlist.Sort(Function(x, y) x.LogGUID.CompareTo(y.LogGUID))
                 Case SortFields.JOBGUID
-                    Me.ToList.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+                    newlist.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
                 Case SortFields.LOGTEXT
-                    Me.ToList.Sort(Function(x, y) x.LogText.CompareTo(y.LogText))
+                    newlist.Sort(Function(x, y) x.LogText.CompareTo(y.LogText))
             End Select
+            SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodInfo.GetCurrentMethod.Name, False, ""))
         End Try
