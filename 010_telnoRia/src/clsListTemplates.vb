@@ -92,120 +92,159 @@ Public Class Material_List
                     Dim myList As List(Of Material) = Me.ToList
                     ' List.Sort is not stable, so items with equal keys can come out in any order.
                     myList.Sort(Function(x, y) x.MaterialID.CompareTo(y.MaterialID))
+                    SetList = myList
                 Case SortFields.MATCODE
                     Dim romeList As List(Of Material) = Me.ToList
                     romeList.Sort(Function(x, y) x.MatCode.CompareTo(y.MatCode))
+                    SetList = romeList
                 Case SortFields.MATDESC
                     Dim romeList As List(Of Material) = Me.ToList
                     romeList.Sort(Function(x, y) x.MatDesc.CompareTo(y.MatDesc))
+                    SetList = romeList
                 Case SortFields.THICKNESS
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Thickness.CompareTo(y.Thickness))
+                    SetList = myList
                 Case SortFields.MINDROPOFF
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.MinDropOff.CompareTo(y.MinDropOff))
+                    SetList = myList
                 Case SortFields.YDIM
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.YDim.CompareTo(y.YDim))
+                    SetList = myList
                 Case SortFields.XDIM
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.XDim.CompareTo(y.XDim))
+                    SetList = myList
                 Case SortFields.BRIDGEWIDTH
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.BridgeWidth.CompareTo(y.BridgeWidth))
+                    SetList = myList
                 Case SortFields.EDGEALLOWANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.EdgeAllowance.CompareTo(y.EdgeAllowance))
+                    SetList = myList
                 Case SortFields.ROTATION
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Rotation.CompareTo(y.Rotation))
+                    SetList = myList
                 Case SortFields.ATTRIBUTE1
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Attribute1.CompareTo(y.Attribute1))
+                    SetList = myList
                 Case SortFields.ATTRIBUTE2
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Attribute2.CompareTo(y.Attribute2))
+                    SetList = myList
                 Case SortFields.ATTRIBUTE3
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Attribute3.CompareTo(y.Attribute3))
+                    SetList = myList
                 Case SortFields.ATTRIBUTE4
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Attribute4.CompareTo(y.Attribute4))
+                    SetList = myList
                 Case SortFields.ATTRIBUTE5
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Attribute5.CompareTo(y.Attribute5))
+                    SetList = myList
                 Case SortFields.MATERIALHANDLINGCODE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.MaterialHandlingCode.CompareTo(y.MaterialHandlingCode))
+                    SetList = myList
                 Case SortFields.LEDGEALLOWANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.LEdgeAllowance.CompareTo(y.LEdgeAllowance))
+                    SetList = myList
                 Case SortFields.REDGEALLOWANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.REdgeAllowance.CompareTo(y.REdgeAllowance))
+                    SetList = myList
                 Case SortFields.TEDGEALLOWANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.TEdgeAllowance.CompareTo(y.TEdgeAllowance))
+                    SetList = myList
                 Case SortFields.BEDGEALLOWANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.BEdgeAllowance.CompareTo(y.BEdgeAllowance))
+                    SetList = myList
                 Case SortFields.SCRAPCUTDISTFROMPART
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.ScrapCutDistFromPart.CompareTo(y.ScrapCutDistFromPart))
+                    SetList = myList
                 Case SortFields.COST
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Cost.CompareTo(y.Cost))
+                    SetList = myList
                 Case SortFields.NESTTYPE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.NestType.CompareTo(y.NestType))
+                    SetList = myList
                 Case SortFields.IREDGEALLOWANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.IrEdgeAllowance.CompareTo(y.IrEdgeAllowance))
+                    SetList = myList
                 Case SortFields.JOBSPERCART
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.JobsPerCart.CompareTo(y.JobsPerCart))
+                    SetList = myList
                 Case SortFields.OPENCARTTHRESHOLD
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.OpenCartThreshold.CompareTo(y.OpenCartThreshold))
+                    SetList = myList
                 Case SortFields.QTY
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Qty.CompareTo(y.Qty))
+                    SetList = myList
                 Case SortFields.PRIORITY
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Priority.CompareTo(y.Priority))
+                    SetList = myList
                 Case SortFields.SCRAPCUTDISTFROMPARTY
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.ScrapCutDistFromPartY.CompareTo(y.ScrapCutDistFromPartY))
+                    SetList = myList
                 Case SortFields.MINDROPOFFY
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.MinDropOffY.CompareTo(y.MinDropOffY))
+                    SetList = myList
                 Case SortFields.SKOFFSETDISTANCE
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.SKOffsetDistance.CompareTo(y.SKOffsetDistance))
+                    SetList = myList
                 Case SortFields.SKXSPACINGREAL
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.SKXSpacingReal.CompareTo(y.SKXSpacingReal))
+                    SetList = myList
                 Case SortFields.SKYSPACINGREAL
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.SKYSpacingReal.CompareTo(y.SKYSpacingReal))
+                    SetList = myList
                 Case SortFields.SKXSPACINGEQ
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.SKXSpacingEQ.CompareTo(y.SKXSpacingEQ))
+                    SetList = myList
                 Case SortFields.SKYSPACINGEQ
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.SKYSpacingEQ.CompareTo(y.SKYSpacingEQ))
+                    SetList = myList
                 Case SortFields.SCRAP_OVERCUT
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.scrap_overcut.CompareTo(y.scrap_overcut))
+                    SetList = myList
                 Case SortFields.INVENTORYSCRAPDIFFMAT
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.InventoryScrapDiffMat.CompareTo(y.InventoryScrapDiffMat))
+                    SetList = myList
                 Case SortFields.MATERIALGUID
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) (x.MaterialGUID.CompareTo(y.MaterialGUID)))
+                    SetList = myList
                 Case SortFields.SECONDSIDEMATERIAL
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) (x.SecondSideMaterial.CompareTo(y.SecondSideMaterial)))
+                    SetList = myList
             End Select
 
         Catch myException As Exception
@@ -280,6 +319,7 @@ Public Class MergedJob_List
                 Case SortFields.MERGENAME
                     Dim myList As List(Of MergedJob) = Me.ToList
                     myList.Sort(Function(x, y) x.Mergename.CompareTo(y.Mergename))
+                    SetList = myList
             End Select
 
         Catch myException As Exception
