@@ -28,7 +28,7 @@ Public Class UserButton_List
     End Enum
 
     ''' <summary>
-    ''' DES, the default, compares x to y, so the smallest value comes first; ASC swaps the operands
+    ''' ASC compares x to y, so the smallest value comes first; DES, the default, swaps the operands
     ''' and puts the largest first.
     ''' </summary>
     Public Sub Sortme(psSortedField As SortFields,
@@ -37,7 +37,7 @@ Public Class UserButton_List
             Select Case psSortedField
                 Case SortFields.BUTTONSID
                     ' The same operand order decides direction in every field below.
-                    If psSortOrder = SortOrderEnum.DES Then
+                    If psSortOrder = SortOrderEnum.ASC Then
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) x.ButtonsID.CompareTo(y.ButtonsID))
@@ -51,7 +51,7 @@ Public Class UserButton_List
                 Case SortFields.DESCRIPTION
                     ' String comparison here is culture-sensitive; a Description of Nothing on the
                     ' left throws and is handled by the Catch.
-                    If psSortOrder = SortOrderEnum.DES Then
+                    If psSortOrder = SortOrderEnum.ASC Then
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) x.Description.CompareTo(y.Description))
@@ -64,7 +64,7 @@ Public Class UserButton_List
                     End If
 
                 Case SortFields.PATH
-                    If psSortOrder = SortOrderEnum.DES Then
+                    If psSortOrder = SortOrderEnum.ASC Then
                         Dim newlist = (From aItem In Me).ToList()
                         newlist.Sort(Function(x As UserButton,
                                                y As UserButton) x.Path.CompareTo(y.Path))
