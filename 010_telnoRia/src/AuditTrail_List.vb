@@ -20,14 +20,16 @@ Public Class AuditTrail_List
     'Sort our list of data
     Sub Sortme(ByVal psSortedField As SortFields)
         ' A failing comparison, such as a null AuditText, is logged and not rethrown, and the list
-        ' order is then undefined.
+        ' keeps its order.
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case AuditTrail_List.SortFields.AUDITTRAILID
-                    Me.ToList.Sort(Function(x, y) x.AuditTrailID.CompareTo(y.AuditTrailID))
+                    newlist.Sort(Function(x, y) x.AuditTrailID.CompareTo(y.AuditTrailID))
                 Case AuditTrail_List.SortFields.AUDITTEXT
-                    Me.ToList.Sort(Function(x, y) x.AuditText.CompareTo(y.AuditText))
+                    newlist.Sort(Function(x, y) x.AuditText.CompareTo(y.AuditText))
             End Select
+            SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try

@@ -18,15 +18,17 @@ Public Class ExcLayer_List
 
         Try
 
-            ' Sort errors are logged and not rethrown, and the list may be left partly sorted.
+            ' Sort errors are logged and not rethrown, and the list keeps its order.
+            Dim newlist = Me.ToList
             Select Case psSortedField
 
                 Case SortFields.EXCLAYERGUID
-                    Call Me.ToList.Sort(Function(x, y) x.ExcLayerGUID.CompareTo(y.ExcLayerGUID))
+                    Call newlist.Sort(Function(x, y) x.ExcLayerGUID.CompareTo(y.ExcLayerGUID))
                 Case SortFields.LAYERNAME
-                    Call Me.ToList.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
+                    Call newlist.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
 
             End Select
+            SetList = newlist
 
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))

@@ -22,12 +22,14 @@ Public Class InsideLayers_List
     'Sort our list of data
     Sub Sortme(ByVal psSortedField As SortFields)
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case InsideLayers_List.SortFields.INSIDELAYERGUID
-                    Me.ToList.Sort(Function(x, y) x.InsideLayerGUID.CompareTo(y.InsideLayerGUID))
+                    newlist.Sort(Function(x, y) x.InsideLayerGUID.CompareTo(y.InsideLayerGUID))
                 Case InsideLayers_List.SortFields.LAYERNAME
-                    Me.ToList.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
+                    newlist.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
             End Select
+            SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try

@@ -18,14 +18,16 @@ Public Class InterferenceCheckLayer_List
     Public Sub Sortme(psSortedField As SortFields)
         Try
 
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case SortFields.LAYERGUID
-                    Me.ToList.Sort(Function(x, y) x.LayerGUID.CompareTo(y.LayerGUID))
+                    newlist.Sort(Function(x, y) x.LayerGUID.CompareTo(y.LayerGUID))
                 Case SortFields.LAYERNAME
                     ' String.CompareTo is not affected by Option Compare Text, so this sort is
                     ' case-sensitive even though Retrieve matches case-insensitively.
-                    Me.ToList.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
+                    newlist.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
             End Select
+            SetList = newlist
 
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, , System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name))

@@ -45,32 +45,34 @@ Public Class label_list
         Try
             ' A value outside SortFields matches no Case and leaves the order unchanged. List
             ' sorting is unstable, so labels with equal keys may swap places.
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case SortFields.LABELGUID
-                    Me.ToList.Sort(Function(x, y) x.LabelGUID.CompareTo(y.LabelGUID))
+                    newlist.Sort(Function(x, y) x.LabelGUID.CompareTo(y.LabelGUID))
                 Case SortFields.JOBGUID
-                    Me.ToList.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
+                    newlist.Sort(Function(x, y) x.JobGUID.CompareTo(y.JobGUID))
                 Case SortFields.LABELFIELD1
-                    Me.ToList.Sort(Function(x, y) x.LabelField1.CompareTo(y.LabelField1))
+                    newlist.Sort(Function(x, y) x.LabelField1.CompareTo(y.LabelField1))
                 Case SortFields.LABELFIELD2
-                    Me.ToList.Sort(Function(x, y) x.LabelField2.CompareTo(y.LabelField2))
+                    newlist.Sort(Function(x, y) x.LabelField2.CompareTo(y.LabelField2))
                 Case SortFields.LABELFIELD3
-                    Me.ToList.Sort(Function(x, y) x.LabelField3.CompareTo(y.LabelField3))
+                    newlist.Sort(Function(x, y) x.LabelField3.CompareTo(y.LabelField3))
                 Case SortFields.LABELFIELD4
-                    Me.ToList.Sort(Function(x, y) x.LabelField4.CompareTo(y.LabelField4))
+                    newlist.Sort(Function(x, y) x.LabelField4.CompareTo(y.LabelField4))
                 Case SortFields.LABELFIELD5
-                    Me.ToList.Sort(Function(x, y) x.LabelField5.CompareTo(y.LabelField5))
+                    newlist.Sort(Function(x, y) x.LabelField5.CompareTo(y.LabelField5))
                 Case SortFields.LABELFIELD6
-                    Me.ToList.Sort(Function(x, y) x.LabelField6.CompareTo(y.LabelField6))
+                    newlist.Sort(Function(x, y) x.LabelField6.CompareTo(y.LabelField6))
                 Case SortFields.LABELFIELD7
-                    Me.ToList.Sort(Function(x, y) x.LabelField7.CompareTo(y.LabelField7))
+                    newlist.Sort(Function(x, y) x.LabelField7.CompareTo(y.LabelField7))
                 Case SortFields.LABELFIELD8
-                    Me.ToList.Sort(Function(x, y) x.LabelField8.CompareTo(y.LabelField8))
+                    newlist.Sort(Function(x, y) x.LabelField8.CompareTo(y.LabelField8))
                 Case SortFields.LABELFIELD9
-                    Me.ToList.Sort(Function(x, y) x.LabelField9.CompareTo(y.LabelField9))
+                    newlist.Sort(Function(x, y) x.LabelField9.CompareTo(y.LabelField9))
                 Case SortFields.LABELFIELD10
-                    Me.ToList.Sort(Function(x, y) x.LabelField10.CompareTo(y.LabelField10))
+                    newlist.Sort(Function(x, y) x.LabelField10.CompareTo(y.LabelField10))
             End Select
+            SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodInfo.GetCurrentMethod.Name, False, ""))
         End Try

@@ -38,22 +38,24 @@ Public Class LimitCheckerResult_list
     Public Sub Sortme(psSortedField As SortFields)
         ' There is no Try here, unlike the other lists, so a failing comparison reaches the
         ' caller. An unlisted SortFields value changes nothing.
+        Dim newlist = Me.ToList
         Select Case psSortedField
             Case SortFields.LIMITGUID
-                Me.ToList.Sort(Function(x, y) x.LimitGUID.CompareTo(y.LimitGUID))
+                newlist.Sort(Function(x, y) x.LimitGUID.CompareTo(y.LimitGUID))
             Case SortFields.CODEFILE
-                Me.ToList.Sort(Function(x, y) x.CodeFile.CompareTo(y.CodeFile))
+                newlist.Sort(Function(x, y) x.CodeFile.CompareTo(y.CodeFile))
             Case SortFields.LINENUM
-                Me.ToList.Sort(Function(x, y) x.LineNum.CompareTo(y.LineNum))
+                newlist.Sort(Function(x, y) x.LineNum.CompareTo(y.LineNum))
             Case SortFields.AXIS
-                Me.ToList.Sort(Function(x, y) x.Axis.CompareTo(y.Axis))
+                newlist.Sort(Function(x, y) x.Axis.CompareTo(y.Axis))
             Case SortFields.EFFECTIVEVALUE
-                Me.ToList.Sort(Function(x, y) x.EffectiveValue.CompareTo(y.EffectiveValue))
+                newlist.Sort(Function(x, y) x.EffectiveValue.CompareTo(y.EffectiveValue))
             Case SortFields.LOWERLIMIT
-                Me.ToList.Sort(Function(x, y) x.LowerLimit.CompareTo(y.LowerLimit))
+                newlist.Sort(Function(x, y) x.LowerLimit.CompareTo(y.LowerLimit))
             Case SortFields.UPPERLIMIT
-                Me.ToList.Sort(Function(x, y) x.UpperLimit.CompareTo(y.UpperLimit))
+                newlist.Sort(Function(x, y) x.UpperLimit.CompareTo(y.UpperLimit))
         End Select
+        SetList = newlist
 
     End Sub
 

@@ -20,15 +20,17 @@ Public Class MaterialType_List
 
     'Sort our list of data
     Sub Sortme(ByVal psSortedField As SortFields)
-        ' A null MaterialTypeName throws during the sort. The error is logged and the list order
-        ' may be left mixed.
+        ' A null MaterialTypeName throws during the sort. The error is logged and the list keeps
+        ' its order.
         Try
+            Dim newlist = Me.ToList
             Select Case psSortedField
                 Case MaterialType_List.SortFields.MATERIALTYPEGUID
-                    Me.ToList.Sort(Function(x, y) x.MaterialTypeGUID.CompareTo(y.MaterialTypeGUID))
+                    newlist.Sort(Function(x, y) x.MaterialTypeGUID.CompareTo(y.MaterialTypeGUID))
                 Case MaterialType_List.SortFields.MATERIALTYPE
-                    Me.ToList.Sort(Function(x, y) x.MaterialTypeName.CompareTo(y.MaterialTypeName))
+                    newlist.Sort(Function(x, y) x.MaterialTypeName.CompareTo(y.MaterialTypeName))
             End Select
+            SetList = newlist
         Catch ex As Exception
             objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod().Name, False, ""))
         End Try

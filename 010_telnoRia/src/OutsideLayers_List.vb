@@ -18,13 +18,15 @@ Public Class OutsideLayers_List
 	End Enum
 	Public Sub Sortme(ByVal psSortedField As SortFields)
 		Try
+			Dim newlist = Me.ToList()
 			Select Case psSortedField
 				Case SortFields.OUTSIDELAYERGUID
-					Me.ToList().Sort(Function(x, y) x.OutsideLayerGUID.CompareTo(y.OutsideLayerGUID))
+					newlist.Sort(Function(x, y) x.OutsideLayerGUID.CompareTo(y.OutsideLayerGUID))
 
 				Case SortFields.LAYERNAME
-					Me.ToList().Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
+					newlist.Sort(Function(x, y) x.LayerName.CompareTo(y.LayerName))
 			End Select
+			SetList = newlist
 		Catch ex As Exception
 			objErrorHandler.ReportAndLogError(objErrorHandler.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodInfo.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodInfo.GetCurrentMethod.Name, False, ""))
 		End Try
