@@ -114,4 +114,15 @@ Public Class MaterialTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub AMaterialTakenOffTheListOnlyStaysInTheDatabase()
+        Dim code = Db.RunTag & "-OFF"
+        Assert.True(Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "m " & Db.RunTag & " off", .Thickness = "0.75"}).ReturnStatus)
+        Dim list = Db.Data.Material_Function_Get_All_Materials(enumMatSortOrder.MatCode)
+        list.Remove(list.Single(Function(m) m.MatCode = code))
+        Db.Data.SaveChanges("test")
+        Assert.True(Db.Data.Material_Function_DoesExist_By_Code(code))
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class
