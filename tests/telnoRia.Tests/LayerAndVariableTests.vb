@@ -112,4 +112,15 @@ Public Class LayerAndVariableTests
         Db.Errors.AssertNone()
     End Sub
 
+    <Fact>
+    Public Sub SortsDynamicVariablesBySortIDInTheOrderAskedFor()
+        Dim list As New DynVar_List(New List(Of DynVar) From {New DynVar With {.DynVarName = "WIDTH", .SortID = 1},
+            New DynVar With {.DynVarName = "HEIGHT", .SortID = 3}, New DynVar With {.DynVarName = "DEPTH", .SortID = 2}})
+        list.SortMe(DynVar_List.SortFields.SortID, DynVar_List.SortOrderEnum.DES)
+        Assert.Equal({"HEIGHT", "DEPTH", "WIDTH"}, list.Select(Function(v) v.DynVarName).ToArray())
+        list.SortMe(DynVar_List.SortFields.SortID, DynVar_List.SortOrderEnum.ASC)
+        Assert.Equal({"WIDTH", "DEPTH", "HEIGHT"}, list.Select(Function(v) v.DynVarName).ToArray())
+        Db.Errors.AssertNone()
+    End Sub
+
 End Class
