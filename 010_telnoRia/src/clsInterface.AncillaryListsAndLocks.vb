@@ -59,38 +59,38 @@ Partial Public Class clsInterface
                     ' name still finds the file.
                     SequenceTasks(iCount, column) = fi.Name.ToUpper.Replace("$PP", "TSL")
                     If My.Computer.FileSystem.FileExists(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, column)) = True Then
-                        Dim file As System.IO.StreamReader = New System.IO.StreamReader(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, column))
-                        Dim prev As String
-                        Dim line As String
-                        'Parse through until we find the section.
-                        Do
-                            ' Lines are upper-cased and trimmed before the compare, so the section
-                            ' header matches whatever its case or indenting.
-                            line = file.ReadLine.ToUpper.Trim
-                        Loop While line <> "(SETQ SEQ_SORT_TASKS"
-                        'Now get the next line which should be the (LIST line.
-                        line = file.ReadLine()
-                        prev = ""
-                        column = 2
-                        Do
-                            line = file.ReadLine.ToUpper.Trim
-                            ' This marker ends the task list. The tasks of one file fill columns
-                            ' 2, 3, 4 and so on, in file order.
-                            If line.ToUpper = ";#END_SORT_TASKS" Then
-                                Exit Do
-                            End If
-                            ' A line is only taken as a task when the line just before it was
-                            ' exactly "(LIST". This means every task entry has to sit on the line
-                            ' after its own "(LIST" line.
-                            If prev = "(LIST" Then
-                                ' The quotes and the "SEQ_SORT - " prefix are stripped, so a line
-                                ' reading "SEQ_SORT - DRILL" in quotes is stored as DRILL.
-                                SequenceTasks(iCount, column) = line.Replace(Chr(34), "").Replace("SEQ_SORT - ", "")
-                                column = column + 1
-                            End If
-                            prev = line
-                        Loop
-                        file.Close()
+                        Using file As System.IO.StreamReader = New System.IO.StreamReader(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + SequenceTasks(iCount, column))
+                            Dim prev As String
+                            Dim line As String
+                            'Parse through until we find the section.
+                            Do
+                                ' Lines are upper-cased and trimmed before the compare, so the section
+                                ' header matches whatever its case or indenting.
+                                line = file.ReadLine.ToUpper.Trim
+                            Loop While line <> "(SETQ SEQ_SORT_TASKS"
+                            'Now get the next line which should be the (LIST line.
+                            line = file.ReadLine()
+                            prev = ""
+                            column = 2
+                            Do
+                                line = file.ReadLine.ToUpper.Trim
+                                ' This marker ends the task list. The tasks of one file fill columns
+                                ' 2, 3, 4 and so on, in file order.
+                                If line.ToUpper = ";#END_SORT_TASKS" Then
+                                    Exit Do
+                                End If
+                                ' A line is only taken as a task when the line just before it was
+                                ' exactly "(LIST". This means every task entry has to sit on the line
+                                ' after its own "(LIST" line.
+                                If prev = "(LIST" Then
+                                    ' The quotes and the "SEQ_SORT - " prefix are stripped, so a line
+                                    ' reading "SEQ_SORT - DRILL" in quotes is stored as DRILL.
+                                    SequenceTasks(iCount, column) = line.Replace(Chr(34), "").Replace("SEQ_SORT - ", "")
+                                    column = column + 1
+                                End If
+                                prev = line
+                            Loop
+                        End Using
                         ' The row index only moves on when a .TSL file was found and read. A post
                         ' with no .TSL keeps its columns 0 and 1 only until the next post
                         ' overwrites them.
@@ -392,32 +392,32 @@ Partial Public Class clsInterface
         Try
             mPostInfo.Found = False
             If My.Computer.FileSystem.FileExists(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + strPostFile) Then
-                Dim file As System.IO.StreamReader = New System.IO.StreamReader(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + strPostFile)
-                Dim strCurrentLine As String
-                While file.EndOfStream = False
-                    strCurrentLine = file.ReadLine
-                    ' Lines of 5 characters or fewer are ignored, which also keeps the Substring
-                    ' calls below within range.
-                    If strCurrentLine.Length > 5 Then
-                        ' The keyword starts at the third character, and the first character is
-                        ' the value. For example "3 NESTCORNER" gives NestingStart = 3. Option
-                        ' Compare Text makes this compare case-insensitive.
-                        If strCurrentLine.Substring(2) = "NESTCORNER" Then
-                            mPostInfo.Found = True
-                            ' If the first character is not a digit, CInt throws. The error goes
-                            ' to the handler below and the rest of the file is not read.
-                            mPostInfo.NestingStart = CInt(strCurrentLine.Substring(0, 1))
-                        ElseIf strCurrentLine.Substring(2) = "SHEETCORNER" Then
-                            mPostInfo.SheetOrigin = CInt(strCurrentLine.Substring(0, 1))
-                        ElseIf strCurrentLine.Substring(0, 5) = "NCEXT" Then
-                            ' The extension starts after "NCEXT" and one separator character, so
-                            ' "NCEXT=NC" gives "NC".
-                            mPostInfo.NCCodeExtension = strCurrentLine.Substring(6)
+                Using file As System.IO.StreamReader = New System.IO.StreamReader(bsGlobals.objCommonSettings.RCIMROOT + "\ncpost\" + strPostFile)
+                    Dim strCurrentLine As String
+                    While file.EndOfStream = False
+                        strCurrentLine = file.ReadLine
+                        ' Lines of 5 characters or fewer are ignored, which also keeps the Substring
+                        ' calls below within range.
+                        If strCurrentLine.Length > 5 Then
+                            ' The keyword starts at the third character, and the first character is
+                            ' the value. For example "3 NESTCORNER" gives NestingStart = 3. Option
+                            ' Compare Text makes this compare case-insensitive.
+                            If strCurrentLine.Substring(2) = "NESTCORNER" Then
+                                mPostInfo.Found = True
+                                ' If the first character is not a digit, CInt throws. The error goes
+                                ' to the handler below and the rest of the file is not read.
+                                mPostInfo.NestingStart = CInt(strCurrentLine.Substring(0, 1))
+                            ElseIf strCurrentLine.Substring(2) = "SHEETCORNER" Then
+                                mPostInfo.SheetOrigin = CInt(strCurrentLine.Substring(0, 1))
+                            ElseIf strCurrentLine.Substring(0, 5) = "NCEXT" Then
+                                ' The extension starts after "NCEXT" and one separator character, so
+                                ' "NCEXT=NC" gives "NC".
+                                mPostInfo.NCCodeExtension = strCurrentLine.Substring(6)
+                            End If
                         End If
-                    End If
 
-                End While
-                file.Close()
+                    End While
+                End Using
             End If
             mReturnValue = mPostInfo
         Catch ex As Exception
