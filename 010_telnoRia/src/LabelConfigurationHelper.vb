@@ -18,31 +18,31 @@ Public Class LabelConfigurationHelper
             ' nothing is copied.
             If IO.Path.GetFileNameWithoutExtension(config.PartLabelTemplate) <> config.Name & "_part" Then
                 ' The True argument overwrites any existing target with the same name.
-                IO.File.Copy(If(IO.File.Exists(config.PartLabelTemplate), config.PartLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.PartLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_part.xaml", True)
+                IO.File.Copy(TemplateSource(config.PartLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_part.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.JobLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.JobLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.JobLabelTemplate) <> config.Name & "_job" Then
-                IO.File.Copy(If(IO.File.Exists(config.JobLabelTemplate), config.JobLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.JobLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_job.xaml", True)
+                IO.File.Copy(TemplateSource(config.JobLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_job.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.MaterialLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.MaterialLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.MaterialLabelTemplate) <> config.Name & "_material" Then
-                IO.File.Copy(If(IO.File.Exists(config.MaterialLabelTemplate), config.MaterialLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.MaterialLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_material.xaml", True)
+                IO.File.Copy(TemplateSource(config.MaterialLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_material.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.ScrapLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.ScrapLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.ScrapLabelTemplate) <> config.Name & "_scrap" Then
-                IO.File.Copy(If(IO.File.Exists(config.ScrapLabelTemplate), config.ScrapLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.ScrapLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_scrap.xaml", True)
+                IO.File.Copy(TemplateSource(config.ScrapLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_scrap.xaml", True)
 
             End If
         End If
         If IO.File.Exists(config.NCCodeLabelTemplate) Or IO.File.Exists(bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.NCCodeLabelTemplate)) Then
             If IO.Path.GetFileNameWithoutExtension(config.NCCodeLabelTemplate) <> config.Name & "_nccode" Then
-                IO.File.Copy(If(IO.File.Exists(config.NCCodeLabelTemplate), config.NCCodeLabelTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(config.NCCodeLabelTemplate)), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_nccode.xaml", True)
+                IO.File.Copy(TemplateSource(config.NCCodeLabelTemplate), bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_nccode.xaml", True)
 
             End If
         End If
@@ -57,6 +57,14 @@ Public Class LabelConfigurationHelper
         config.NCCodeLabelTemplate = bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & config.Name & "_nccode.xaml"
 
     End Sub
+
+    ''' <summary>
+    ''' The stored template path when that file exists, otherwise the file of the same name under
+    ''' LabelTemplates.
+    ''' </summary>
+    Private Shared Function TemplateSource(ByVal psTemplate As String) As String
+        Return If(IO.File.Exists(psTemplate), psTemplate, bsGlobals.objCommonSettings.RCIMROOT & "\LabelTemplates\" & IO.Path.GetFileName(psTemplate))
+    End Function
 
     ''' <summary>
     ''' The file name of each stored template value is appended to RCIMROOT\LabelTemplates\, so
