@@ -360,7 +360,6 @@ Partial Public Class clsInterface
         ' relies on this after changing Qty. This call sits outside the Try.
         SaveChanges(MethodBase.GetCurrentMethod.Name)
         Dim ReturnValue As New clsReturnValueBase
-        ReturnValue.ReturnStatus = True
         Try
             ReturnValue.ReturnInteger = AutomationDB.sp_Scrap_Update(psScrapData)
         Catch ex As Exception
