@@ -261,7 +261,6 @@ Public Class ShapeDoneListHelper
             Try
                 Using objReader As System.IO.StreamReader = New System.IO.StreamReader(System.IO.Path.GetDirectoryName(psShapeDoneFile) & "\" & System.IO.Path.GetFileNameWithoutExtension(psShapeDoneFile) & ".dat")
                     bDone = Convert.ToBoolean(objReader.ReadLine.ToString)
-                    objReader.Close()
                 End Using
             Catch ex As Exception
 
