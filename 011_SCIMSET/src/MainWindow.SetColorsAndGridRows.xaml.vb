@@ -29,7 +29,7 @@ Partial Public Class MainWindow
         Dim cnt As Integer = 0
         Try
             If FromCollection Then
-                While cnt <= Color_Layer_Collection.Count
+                While cnt < Color_Layer_Collection.Count
                     LayerNamecolor = Color_Layer_Collection(cnt)
                     ' ToUpper makes "bevel", "Bevel" and "BEVEL" land in the same case. If two
                     ' entries share a name, the later one overwrites the earlier, so the last
@@ -222,6 +222,7 @@ Partial Public Class MainWindow
 #Region "Holes"
     Private Sub RowDelete(sender As Object, e As RoutedEventArgs)
         ' Only the first selected row is offered for deletion, even when several are selected.
+        If dgColors.SelectedItems.Count = 0 Then Exit Sub
         Dim value As HoleColors = CType(dgColors.SelectedItems(0), HoleColors)
         Dim result As Integer = MsgBox("Are you sure you want to delete the following: " & Environment.NewLine & Environment.NewLine & "Hole Diameter: " & value.Diameter, MsgBoxStyle.YesNo, "Delete")
 
@@ -255,6 +256,7 @@ Partial Public Class MainWindow
 
 #Region "Bevels"
     Private Sub BevelRowDelete(sender As Object, e As RoutedEventArgs)
+        If dgBevels.SelectedItems.Count = 0 Then Exit Sub
         Dim bevel As BevelColors = CType(dgBevels.SelectedItems(0), BevelColors)
         Dim result As Integer = MsgBox("Are you sure you want to delete the following: " & Environment.NewLine & Environment.NewLine & "Bevel Angle: " & bevel.Angle, MsgBoxStyle.YesNo, "Delete")
 
@@ -285,6 +287,7 @@ Partial Public Class MainWindow
         If e.Key = Key.Delete Then
             ' The Delete key follows the same confirm-and-remove path as BevelRowDelete, acting on
             ' the first selected row only.
+            If dgBevels.SelectedItems.Count = 0 Then Exit Sub
             Dim bevel As BevelColors = CType(dgBevels.SelectedItems(0), BevelColors)
             Dim result As Integer = MsgBox("Are you sure you want to delete the following: " & Environment.NewLine & Environment.NewLine & "Bevel Angle: " & bevel.Angle, MsgBoxStyle.YesNo, "Delete")
 
