@@ -206,6 +206,7 @@ Partial Public Class MainWindow
             ' The first item is renamed to the file's own name and selected. Changing
             ' SelectedIndex raises SelectionChanged, which reloads AppSettingsFolder\Settings.xml.
             ComboBoxSettingsFiles.Items.Item(0).Content = Settings.SettingsFileName
+            ChangesDetected = False
             ComboBoxSettingsFiles.SelectedIndex = 0
 
             MsgBox("Current Settings Saved", MsgBoxStyle.OkOnly, "Settings Saved")
@@ -270,6 +271,8 @@ Partial Public Class MainWindow
                 SettingsFile = CurrentComboBoxItem.Content
 
                 If MsgBox("Would you like to save changes to " & SettingsFile & " ?", MsgBoxStyle.YesNo, "Save Changes") = MsgBoxResult.Yes Then
+                    CheckUnits = If(RadMetric.IsChecked, 1, 0)
+                    RadInch.IsChecked = True
                     If Not Dir.EndsWith("\") Then
                         GenerateXML(Dir & "\" & SettingsFile & ".xml")
                     Else
@@ -277,17 +280,19 @@ Partial Public Class MainWindow
                     End If
                     MsgBox(SettingsFile & " Settings Saved", MsgBoxStyle.OkOnly, "Settings Saved")
 
-                End If
+                    ' When the item left is the current set, the saved data is also written to
+                    ' Settings.xml in AppSettingsFolder.
+                    If CurrentComboBoxItem.Background.ToString = CurrentColor.ToString Then
+                        SettingsFile = "Settings"
+                        If Not AppSettingsFolder.EndsWith("\") Then
+                            GenerateXML(AppSettingsFolder & "\" & SettingsFile & ".xml")
+                        Else
+                            GenerateXML(AppSettingsFolder & SettingsFile & ".xml")
+                        End If
 
-                ' When the item left is the current set, its data is also written to Settings.xml
-                ' in AppSettingsFolder.
-                If CurrentComboBoxItem.Background.ToString = CurrentColor.ToString Then
-                    SettingsFile = "Settings"
-                    If Not AppSettingsFolder.EndsWith("\") Then
-                        GenerateXML(AppSettingsFolder & "\" & SettingsFile & ".xml")
-                    Else
-                        GenerateXML(AppSettingsFolder & SettingsFile & ".xml")
                     End If
+
+                    If CheckUnits = 1 Then RadMetric.IsChecked = True
 
                 End If
 
