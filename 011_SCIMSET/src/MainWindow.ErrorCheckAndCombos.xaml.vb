@@ -113,17 +113,6 @@ Partial Public Class MainWindow
             Errors += 1
             LineItem &= "Check " & CStr(lblEdgebandOffset.Content).Substring(0, CStr(lblEdgebandOffset.Content).Length - 1) & Environment.NewLine
         End If
-        ' This repeats the hole-diameter test above, so one bad value there adds two errors and
-        ' two identical lines.
-        If IsNumeric(txtMaxDiameterHole.Text) = False Then
-            Errors += 1
-            LineItem &= "Check " & CStr(lblMaxDiameterHole.Content).Substring(0, CStr(lblMaxDiameterHole.Content).Length - 1) & Environment.NewLine
-        End If
-        ' This repeats the cutout test above, so that field can also count twice.
-        If IsNumeric(txtExtofCutout.Text) = False Then
-            Errors += 1
-            LineItem &= "Check " & CStr(lblExtofCutout.Content).Substring(0, CStr(lblExtofCutout.Content).Length - 1) & Environment.NewLine
-        End If
         If IsNumeric(txtPartNumberHeight.Text) = False Then
             Errors += 1
             LineItem &= "Check " & CStr(lblPartNumberHeight.Content).Substring(0, CStr(lblPartNumberHeight.Content).Length - 1) & Environment.NewLine
