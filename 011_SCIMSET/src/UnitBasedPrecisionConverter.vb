@@ -28,7 +28,7 @@ Public Class UnitBasedPrecisionConverter
     End Function
     Public Function ConvertBack(value As Object, targetTypes() As System.Type, parameter As Object, culture As Globalization.CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
         Dim parsed As Double
-        If Double.TryParse(value.ToString(), parsed) Then
+        If Double.TryParse(value.ToString(), System.Globalization.NumberStyles.Float Or System.Globalization.NumberStyles.AllowThousands, culture, parsed) Then
             ' Only the number is written back. The unit mode source is left untouched.
             Return New Object() {parsed, Binding.DoNothing}
         Else
