@@ -210,8 +210,9 @@ Partial Public Class JobRecord
 
         End Try
 
-        ' Second pass over input whose direct conversion threw. Only the listed types are handled,
-        ' and each assignment uses the same late-bound conversion as above.
+        ' Second pass over Nothing (the job default) and over input whose direct conversion threw.
+        ' Only the listed types are handled, and each assignment uses the same late-bound conversion
+        ' as above.
         Try
 
             If objSourceData Is Nothing Then

@@ -28,9 +28,8 @@ Partial Public Class JobRecord
         Catch ex As Exception
         End Try
         ' Reached only with Nothing or after a failed conversion. A string CType rejects, such as
-        ' "yes", lands in
-        ' the String branch and prints. The method then returns False because enReturn is a plain
-        ' Boolean.
+        ' "yes", lands in the String branch and prints. The method then returns False because
+        ' enReturn is a plain Boolean.
         Try
             If objSourceData Is Nothing Then
                 enReturn = objJobDefaults.IsTextDisplayLongEdge

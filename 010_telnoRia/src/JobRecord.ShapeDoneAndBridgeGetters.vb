@@ -104,8 +104,8 @@ Partial Public Class JobRecord
     End Function
 
     ''' <summary>
-    ''' Converts a value to the ShapeDone flag. The result is False unless a conversion succeeds,
-    ''' and it never holds Nothing.
+    ''' Converts a value to the ShapeDone flag. Nothing takes the job default; otherwise the result
+    ''' is False unless a conversion succeeds, and it never holds Nothing.
     ''' </summary>
     Function ShapeDone_(Optional objSourceData As Object = Nothing) As Nullable(Of Boolean)
         ' Starts False, which is the result for any input the direct cast rejects.
