@@ -206,8 +206,6 @@ Public Class SettingsSerializer
                 Dim xmlSerializer As XmlSerializer = New XmlSerializer(GetType(SCIMSettings))
                 Using textWriter As TextWriter = New StreamWriter(sfile)
                     xmlSerializer.Serialize(textWriter, template)
-                    textWriter.Close()
-                    textWriter.Dispose()
                 End Using
             End If
         Catch ex As Exception
@@ -231,8 +229,6 @@ Public Class SettingsSerializer
                     Dim xmlSerializer As XmlSerializer = New XmlSerializer(GetType(SCIMSettings))
                     Using textReader As TextReader = New StreamReader(lfile)
                         temp = CType(xmlSerializer.Deserialize(textReader), SCIMSettings)
-                        textReader.Close()
-                        textReader.Dispose()
                     End Using
                 End If
             Catch ex As Exception
