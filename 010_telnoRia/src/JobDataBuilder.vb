@@ -1514,8 +1514,8 @@ Public Class JobDataBuilder
                 sXDim = objScrap.XDim.Trim()
                 sYDim = objScrap.YDim.Trim()
 
-                sYDim = PadToDecimalPlaces(sYDim, psAccuracy)
-                sXDim = PadToDecimalPlaces(sXDim, psAccuracy)
+                sYDim = FormatHelper.PadToDecimalPlaces(sYDim, psAccuracy)
+                sXDim = FormatHelper.PadToDecimalPlaces(sXDim, psAccuracy)
 
                 If IsDBNull(objScrap.StockType) Then
                     objScrap.StockType = "0"
@@ -1584,8 +1584,8 @@ Public Class JobDataBuilder
                 sXDim = objScrap.XDim.Trim()
                 sYDim = objScrap.YDim.Trim()
 
-                sYDim = PadToDecimalPlaces(sYDim, psAccuracy)
-                sXDim = PadToDecimalPlaces(sXDim, psAccuracy)
+                sYDim = FormatHelper.PadToDecimalPlaces(sYDim, psAccuracy)
+                sXDim = FormatHelper.PadToDecimalPlaces(sXDim, psAccuracy)
 
                 If IsDBNull(objScrap.StockType) Then
                     objScrap.StockType = "0"
@@ -1637,8 +1637,8 @@ Public Class JobDataBuilder
                 sXDim = objScrap.XDim.Trim()
                 sYDim = objScrap.YDim.Trim()
 
-                sYDim = PadToDecimalPlaces(sYDim, psAccuracy)
-                sXDim = PadToDecimalPlaces(sXDim, psAccuracy)
+                sYDim = FormatHelper.PadToDecimalPlaces(sYDim, psAccuracy)
+                sXDim = FormatHelper.PadToDecimalPlaces(sXDim, psAccuracy)
 
                 If IsDBNull(objScrap.StockType) Then
                     objScrap.StockType = "0"
@@ -2047,34 +2047,5 @@ Public Class JobDataBuilder
 
 
         Return NestCNCName
-    End Function
-
-    ''' <summary>
-    ''' Pads or cuts the fractional part of a numeric string to psPlaces digits. A value with no
-    ''' point gets ".0" first. Worked numbers: "12" with 3 places becomes "12.0", which has 1
-    ''' decimal, so 2 zeros are added to give "12.000". "1.23456" with 2 places has 5 decimals, so 3
-    ''' characters are cut to give "1.23".
-    ''' </summary>
-    Private Function PadToDecimalPlaces(psValue As String, psPlaces As Integer) As String
-        PadToDecimalPlaces = psValue
-        If Not PadToDecimalPlaces.Contains(".") Then PadToDecimalPlaces += ".0"
-        Dim nLength As Object = PadToDecimalPlaces.ToString.Length
-        Dim nDecimalStart As Integer = PadToDecimalPlaces.IndexOf(".") + 1
-        Dim nExtraDecimals As Integer = 0
-        Dim nDecimals As Object = nLength - nDecimalStart
-        Dim nPadding As Object = psPlaces - nDecimals
-        If nPadding < 0 Then
-            nExtraDecimals = nPadding
-            nExtraDecimals = nExtraDecimals * -1
-            nPadding = 0
-        End If
-        While nPadding > 0
-            PadToDecimalPlaces += "0"
-            nPadding = nPadding - 1
-        End While
-        ' Extra decimals are truncated, not rounded: "2.999" with 2 places gives "2.99". With
-        ' psPlaces = 0 the point goes too, so "5" gives "5".
-        If nExtraDecimals > 0 Then PadToDecimalPlaces = PadToDecimalPlaces.Substring(0, nLength - nExtraDecimals)
-        If psPlaces = 0 Then PadToDecimalPlaces = PadToDecimalPlaces.Substring(0, nDecimalStart - 1)
     End Function
 End Class
