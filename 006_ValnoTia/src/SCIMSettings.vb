@@ -298,8 +298,6 @@ Public Class SettingsSerializer
                     ' StreamWriter(sfile) truncates the file, so earlier contents are fully
                     ' replaced.
                     mySerializer.Serialize(myWriter, template)
-                    myWriter.Close()
-                    myWriter.Dispose()
                 End Using
             End If
         Catch Ex As Exception
@@ -330,10 +328,7 @@ Public Class SettingsSerializer
                         Using myXmlReader As XmlReader = XmlReader.Create(myFileStream, readerSettings)
                             ' Call the Deserialize method and cast to the object type.
                             DeserializeConfiguration = CType(mySerializer.Deserialize(myXmlReader), Global.ValnoTia.SCIMSettings)
-                            myXmlReader.Close()
                         End Using
-                        myFileStream.Close()
-                        myFileStream.Dispose()
                     End Using
                 End If
             Catch Ex As Exception

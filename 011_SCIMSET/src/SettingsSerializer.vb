@@ -21,8 +21,6 @@ Public Class SettingsSerializer
                 Dim serializer As New XmlSerializer(GetType(SCIMSettings))
                 Using writer As TextWriter = New StreamWriter(sfile)
                     serializer.Serialize(writer, template)
-                    writer.Close()
-                    writer.Dispose()
                 End Using
             End If
         Catch ex As Exception
@@ -44,8 +42,6 @@ Public Class SettingsSerializer
                     Dim deserializer As New XmlSerializer(GetType(SCIMSettings))
                     Using reader As TextReader = New StreamReader(lfile)
                         Settings = DirectCast(deserializer.Deserialize(reader), SCIMSettings)
-                        reader.Close()
-                        reader.Dispose()
                     End Using
                 End If
 

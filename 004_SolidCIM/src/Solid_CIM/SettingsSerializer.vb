@@ -33,8 +33,6 @@ Public Class SettingsSerializer
 
                         xs.Serialize(writer, template)
 
-                        writer.Close()
-                        writer.Dispose()
                         End Using
 
                     End If
@@ -69,8 +67,6 @@ Public Class SettingsSerializer
                             Using myFileStream As TextReader = New StreamReader(lfile)
                             ' Call the Deserialize method and cast to the object type.
                             ARDConfig = CType(xs.Deserialize(myFileStream), SCIMSettings)
-                            myFileStream.Close()
-                            myFileStream.Dispose()
                             End Using
 
                         End If
