@@ -1220,7 +1220,7 @@ Public Class clsSettingsLM
 
     ''' <summary>
     ''' The getter reflects the field. The setter writes the registry and the field. An empty value
-    ''' is rewritten as "0" on every get until then.
+    ''' is rewritten as "0" on every get until a value is set.
     ''' </summary>
     Public Property AcadNoHide() As Boolean
         Get

@@ -264,7 +264,7 @@ Public Class JobDataBuilder
         Dim PartIndex As Short = 0
         Dim ShapeDone As Short = 0
         Dim ShapeDoneFullPath As String = ""
-        ' The outer Catch is empty. An exception on any part ends the call before JobList.Add, so
+        ' An exception on any part ends the call before JobList.Add and goes to the caller, so
         ' the job then contributes no part list at all.
         Try
             Dim prnJobData = New PRNParams.PRNParamsJobData

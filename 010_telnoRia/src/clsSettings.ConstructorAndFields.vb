@@ -223,9 +223,8 @@ Partial Public Class clsSettings
     Private _WMFHeight As Single = CSng(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WMFHeight", "600"))
 
     ''' <summary>
-    ''' .ToString is called on GetValue's result, which is Nothing when the Router-CIM key is
-    ''' missing. That raises NullReferenceException and construction fails. FirstTimeStartingUp
-    ''' below behaves the same.
+    ''' GetValue returns Nothing when the Router-CIM key is missing; If(...) supplies the "0"
+    ''' default before .ToString. FirstTimeStartingUp below does the same with 99.
     ''' </summary>
     Private _SkipAutoCADWindowSizeCheck As String = CStr(If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "SkipAutoCADWindowSizeCheck", "0"), "0").ToString)
 
