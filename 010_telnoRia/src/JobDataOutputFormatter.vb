@@ -64,8 +64,6 @@ Public Class JobDataOutputFormatter
                     jobFormatter.AddSawPartData(jobRecord, material, sawedPart)
                 Next
             Next
-        Catch ex As Exception
-            Throw
         Finally
             For Each jobFormatter As IJobDataFormatter In FormatterList
                 jobFormatter.CloseStream()

@@ -65,7 +65,6 @@ Public Class JobResultsBuilder
         jobResults.OutputFolder = outputFolder
 
         Dim times = dbdata.MachineTimeParameters
-        selectedMachine = Nothing
         ' When several machines are active, the last active one in the list is taken.
         For Each tmd In times.MachineList
             If tmd.Active Then

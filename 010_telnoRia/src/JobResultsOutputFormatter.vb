@@ -84,8 +84,6 @@ Public Class JobResultsOutputFormatter
                 Next
             Next
 
-        Catch ex As Exception
-            Throw
         Finally
             For Each formatter As IJobResultsFormatter In FormatterList
                 formatter.CloseStream()
