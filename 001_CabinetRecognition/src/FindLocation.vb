@@ -586,7 +586,7 @@ Public Class FindLocation
         Try
 
             If ent.GetType.Name.ToUpper() = "CIRCLE" Then
-                bnd = ConvertCircleToPline(ent)
+                bnd = SupportFunctions.ConvertCircleToPline(ent)
             ElseIf ent.GetType.Name.ToUpper() = "LINE" Then
                 Return False
             ElseIf ent.GetType.Name.ToUpper() = "POLYLINE2D" Then
@@ -626,40 +626,6 @@ Public Class FindLocation
             If bnd IsNot Nothing AndAlso bnd IsNot ent Then bnd.Dispose()
         End Try
 
-    End Function
-
-    Function ConvertCircleToPline(ByVal circ As Circle) As Polyline
-        Dim pline As Polyline = New Polyline
-        pline.SetDatabaseDefaults()
-        pline.Normal = circ.Normal
-
-        Dim plane As Plane = New Plane(New Point3d(0, 0, 0), circ.Normal)
-        ' Bulge is tan(θ/4); with θ = 90 degrees this gives tan(π/8) ≈ 0.414, which turns each of
-        ' the four quadrant-to-quadrant segments into a quarter arc.
-        Dim bulge As Double = Math.Tan(Math.PI / 8) 'Used for circle
-
-        Dim pnt As Point3d = New Point3d(circ.Center.X + circ.Radius, circ.Center.Y, circ.Center.Z)
-        Dim pnt2d As Point2d = pnt.Convert2d(plane)
-        pline.AddVertexAt(pline.NumberOfVertices, pnt2d, bulge, 0, 0)
-        pnt = New Point3d(circ.Center.X, circ.Center.Y + circ.Radius, circ.Center.Z)
-        pnt2d = pnt.Convert2d(plane)
-        pline.AddVertexAt(pline.NumberOfVertices, pnt2d, bulge, 0, 0)
-        pnt = New Point3d(circ.Center.X - circ.Radius, circ.Center.Y, circ.Center.Z)
-        pnt2d = pnt.Convert2d(plane)
-        pline.AddVertexAt(pline.NumberOfVertices, pnt2d, bulge, 0, 0)
-        pnt = New Point3d(circ.Center.X, circ.Center.Y - circ.Radius, circ.Center.Z)
-        pnt2d = pnt.Convert2d(plane)
-        pline.AddVertexAt(pline.NumberOfVertices, pnt2d, bulge, 0, 0)
-
-        pline.Elevation = circ.Center.GetAsVector().DotProduct(circ.Normal)
-        pline.Thickness = circ.Thickness
-        pline.Layer = circ.Layer
-
-        'Finally make the polyline closed
-        pline.Closed = True
-
-
-        Return pline
     End Function
 
     ''' <summary>

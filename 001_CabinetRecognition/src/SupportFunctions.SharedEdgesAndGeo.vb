@@ -25,7 +25,7 @@ Partial Module SupportFunctions
         Dim ed2 As Autodesk.AutoCAD.BoundaryRepresentation.Edge
         Dim ed3 As Autodesk.AutoCAD.BoundaryRepresentation.Edge
         Dim BaseEdges As New Collection
-        Dim ptz As New List(Of Point3d)
+        Dim ptz As List(Of Point3d)
         Dim pt1 As Point3d
         Dim pt2 As Point3d
         Dim pt3 As Point3d

@@ -30,8 +30,6 @@ Partial Public Class FindLocation
 
             Dim RadiusPoint As Point3d = circ.Center.PolarPoint(0, circ.Radius)
             Dim SpecialPoint As Point3d = RadiusPoint
-            Dim RadiusLine As New Line(circ.Center, RadiusPoint)
-            RadiusLine.Dispose()
 
             Dim newPoint As Point3d = point
 
