@@ -165,13 +165,7 @@ Public Class clsWCFCommunicationLibrary
             Return ""
         End If
 
-        Try
-
-            objAutoCADWCFInterface.Proxy.SetVariable(var, val)
-
-        Catch ex As Exception
-            Throw
-        End Try
+        objAutoCADWCFInterface.Proxy.SetVariable(var, val)
     End Function
 
     ''' <summary>

@@ -183,11 +183,7 @@ Public Class clsWCFCommunicationLibrary
         If WCFSettings.NoWCF = True Then
             Return ""
         Else
-            Try
-                objAutoCADWCFInterface.SetVariable(var, val)
-            Catch ex As Exception
-                Throw
-            End Try
+            objAutoCADWCFInterface.SetVariable(var, val)
             Return sReply
         End If
 

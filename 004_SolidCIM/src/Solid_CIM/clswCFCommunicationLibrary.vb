@@ -210,11 +210,7 @@ Public Class clsWCFCommunicationLibrary
         If WCFSettings.NoWCF = True Then
             sReturnData = ""
         Else
-            Try
-                objAutoCADWCFInterface.Proxy.SetVariable(var, val)
-            Catch ex As Exception
-                Throw
-            End Try
+            objAutoCADWCFInterface.Proxy.SetVariable(var, val)
         End If
         Return sReturnData
     End Function
