@@ -58,15 +58,9 @@ Public Module ComputerFunctionsHelper
 
     <DllImport("advapi32.dll", SetLastError:=True, ExactSpelling:=True)>
     Private Function AdjustTokenPrivileges(ByVal htok As IntPtr, ByVal disall As Boolean,
-                    ByRef newst As LUID, ByVal len As Int32,
-                    ByVal prev As IntPtr, ByVal relen As IntPtr) As Boolean
-        'This is a dummy declaration needed by several routines.
-    End Function
-
-    <DllImport("advapi32.dll", SetLastError:=True, ExactSpelling:=True)>
-    Private Function AdjustTokenPrivileges(ByVal htok As IntPtr, ByVal disall As Boolean,
                     ByRef newst As TOKEN_PRIVILEGES, ByVal len As Int32,
                     ByVal prev As IntPtr, ByVal relen As IntPtr) As Boolean
+        'This is a dummy declaration needed by several routines.
     End Function
 
     <DllImport("kernel32.dll", ExactSpelling:=True, SetLastError:=True)>

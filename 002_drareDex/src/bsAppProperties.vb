@@ -2101,7 +2101,6 @@ Public Module bsAppProperties
             MySmtpClient.Port = 587
             MySmtpClient.EnableSsl = True
             MySmtpClient.Host = "smtp.office365.com"
-            MyMailMessage = New MailMessage()
             MyMailMessage.From = New MailAddress("appsupport@mail.example")
             Dim AddressPool() As String = AutomaticEmailList.Split(",")
             For Each sAddress As String In AddressPool
