@@ -287,14 +287,7 @@ Partial Public Class MainWindow
         If e.Key = Key.Delete Then
             ' The Delete key follows the same confirm-and-remove path as BevelRowDelete, acting on
             ' the first selected row only.
-            If dgBevels.SelectedItems.Count = 0 Then Exit Sub
-            Dim bevel As BevelColors = CType(dgBevels.SelectedItems(0), BevelColors)
-            Dim result As Integer = MsgBox("Are you sure you want to delete the following: " & Environment.NewLine & Environment.NewLine & "Bevel Angle: " & bevel.Angle, MsgBoxStyle.YesNo, "Delete")
-
-            If result = MsgBoxResult.Yes Then
-                ViewModel.BevelAngles.Remove(bevel)
-            End If
-            ChangesDetected = True
+            BevelRowDelete(sender, e)
         End If
     End Sub
 #End Region
