@@ -50,11 +50,11 @@ Partial Public Class CabRec
         Dim bevelPlane As Plane
         Dim transMat As Matrix3d
         Dim planeElevation As Double
-        Dim macroeconomic1 As Double
-        Dim macroeconomic2 As Double
-        Dim macroeconomic4 As Double
-        Dim macroeconomic5 As Double
-        Dim macroeconomic6 As Double
+        Dim startDepth As Double
+        Dim vertex1Z As Double
+        Dim endDepth As Double
+        Dim delX As Double
+        Dim delY As Double
         Dim topFaceBBmaxX As Double
         Dim facesCount As Integer = 0
         Dim selectedFacesCount As Integer
@@ -315,7 +315,7 @@ Partial Public Class CabRec
                                                                         ' there; endPt1 and endPt2 take those lower
                                                                         ' vertices.
                                                                         deepestVertex = edge1.Vertex1.Point
-                                                                        macroeconomic2 = deepestVertex.Z
+                                                                        vertex1Z = deepestVertex.Z
                                                                         prvPtDist = 0
 
                                                                         For Each prvEdg In edge1.Vertex1.Edges
@@ -337,7 +337,7 @@ Partial Public Class CabRec
                                                                             End Using
                                                                         Next
 
-                                                                        macroeconomic1 = prvPtDist
+                                                                        startDepth = prvPtDist
 
                                                                         deepestVertex = edge1.Vertex2.Point
                                                                         nextPtDist = 0
@@ -359,23 +359,23 @@ Partial Public Class CabRec
                                                                             End Using
                                                                         Next
 
-                                                                        macroeconomic4 = nextPtDist
+                                                                        endDepth = nextPtDist
 
                                                                         ' When the two end depths differ by more than 0.001
                                                                         ' * Units, the shallower end is rebuilt from the
                                                                         ' deeper one by the edge vector. Edge vector (100,
                                                                         ' 0) and endPt2 (5, 20) give endPt1 (-95, 20), so
                                                                         ' the segment stays parallel to the edge.
-                                                                        If Abs(macroeconomic1 - macroeconomic4) > 0.001 * Units Then
-                                                                            If macroeconomic1 < macroeconomic4 Then
+                                                                        If Abs(startDepth - endDepth) > 0.001 * Units Then
+                                                                            If startDepth < endDepth Then
 
-                                                                                macroeconomic5 = edge1.Vertex2.Point.X - edge1.Vertex1.Point.X
-                                                                                macroeconomic6 = edge1.Vertex2.Point.Y - edge1.Vertex1.Point.Y
-                                                                                endPt1 = New Point3d(endPt2.X - macroeconomic5, endPt2.Y - macroeconomic6, macroeconomic2)
+                                                                                delX = edge1.Vertex2.Point.X - edge1.Vertex1.Point.X
+                                                                                delY = edge1.Vertex2.Point.Y - edge1.Vertex1.Point.Y
+                                                                                endPt1 = New Point3d(endPt2.X - delX, endPt2.Y - delY, vertex1Z)
                                                                             Else
-                                                                                macroeconomic5 = edge1.Vertex2.Point.X - edge1.Vertex1.Point.X
-                                                                                macroeconomic6 = edge1.Vertex2.Point.Y - edge1.Vertex1.Point.Y
-                                                                                endPt2 = New Point3d(endPt1.X + macroeconomic5, endPt1.Y + macroeconomic6, macroeconomic2)
+                                                                                delX = edge1.Vertex2.Point.X - edge1.Vertex1.Point.X
+                                                                                delY = edge1.Vertex2.Point.Y - edge1.Vertex1.Point.Y
+                                                                                endPt2 = New Point3d(endPt1.X + delX, endPt1.Y + delY, vertex1Z)
                                                                             End If
                                                                         End If
 
@@ -393,8 +393,8 @@ Partial Public Class CabRec
 
                                                                         ' Both points take the Z of the edge's Vertex1, so
                                                                         ' the segment is level.
-                                                                        bevelData.pt1 = New Point3d(endPt1.X, endPt1.Y, macroeconomic2)
-                                                                        bevelData.pt2 = New Point3d(endPt2.X, endPt2.Y, macroeconomic2)
+                                                                        bevelData.pt1 = New Point3d(endPt1.X, endPt1.Y, vertex1Z)
+                                                                        bevelData.pt2 = New Point3d(endPt2.X, endPt2.Y, vertex1Z)
 
                                                                         bevelAngle = bevelAngle * (180 / Math.PI)
 

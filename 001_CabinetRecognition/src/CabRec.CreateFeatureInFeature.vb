@@ -23,7 +23,7 @@ Partial Public Class CabRec
                                        ByRef HasBoss As Boolean, ByVal Rounded As Boolean, ByVal HMIApp As Boolean)
 
         Dim topFace As Boolean = False
-        Dim detoriateFrom As Boolean = False
+        Dim spansFullThickness As Boolean = False
         ' unitbig is the scale for tolerances written in inches and is set from MEASUREMENT
         ' below.
         Dim unitbig As Double = 1
@@ -36,9 +36,9 @@ Partial Public Class CabRec
         Dim plexternal As Boolean
         Dim pcylindrical As Boolean
         Dim sinkangle As Double
-        ' bevel1283 is set when a non-hole loop borders a planar slanted face, and it triggers
+        ' bevelFaceFound is set when a non-hole loop borders a planar slanted face, and it triggers
         ' the bevel pass at the end.
-        Dim bevel1283 As Boolean = False
+        Dim bevelFaceFound As Boolean = False
         ' totdrill holds the FeatureLoops accepted, in walk order.
         Dim totdrill As New Collection
         Dim lpeBound As BoundBlock3d = Nothing
@@ -66,14 +66,14 @@ Partial Public Class CabRec
         ' depth is the full thickness between topZ and botZ. It is the default and upper limit
         ' for step depths, and the thickness given to through cuts.
         Dim depth As Double = Math.Abs(topZ - botZ)
-        ' This picks the walk direction. OnSide always walks from the top. detoriateFrom means
+        ' This picks the walk direction. OnSide always walks from the top. spansFullThickness means
         ' the topZ to botZ span matches the whole maxPt to minPt span within 0.01; the
         ' direction is then decided from face areas further down. Otherwise the walk starts at
         ' the top only when topZ is at maxPt.Z and botZ is not at minPt.Z.
         If OnSide Then
             topFace = True
         ElseIf Math.Abs(Math.Abs(topZ - botZ) - Math.Abs(maxPt.Z - minPt.Z)) < 0.01 Then
-            detoriateFrom = True
+            spansFullThickness = True
         ElseIf Math.Abs(topZ - maxPt.Z) < 0.01 And Math.Abs(botZ - minPt.Z) > 0.01 Then
             topFace = True
         End If
@@ -209,7 +209,7 @@ Partial Public Class CabRec
         ' 1) and the lowest face (last item) are compared. The walk starts from the top unless
         ' the lowest face is larger by more than thou. Example: a top of 600 x 400 and a
         ' bottom of 600 x 300 give a top-down walk.
-        If detoriateFrom Then
+        If spansFullThickness Then
             Dim curr = collbrepfaces.Item(1)
             currfc = If(curr Is Nothing, New FaceInxZ, DirectCast(curr, FaceInxZ))
             collbrepfacmp1 = currfc.BndBox
@@ -272,7 +272,7 @@ Partial Public Class CabRec
                     ' This applies only to parts spanning the whole thickness, and only to
                     ' faces more than 0.01 from both topZ and botZ. toolDir changes only here,
                     ' so every other face keeps the value left by the previous face.
-                    If detoriateFrom And Math.Abs(zface - topZ) > 0.01 And Math.Abs(zface - botZ) > 0.01 Then
+                    If spansFullThickness And Math.Abs(zface - topZ) > 0.01 And Math.Abs(zface - botZ) > 0.01 Then
 
                         Using srf = brepfaces.Surface
                             Dim _env = srf.GetEnvelope()
@@ -724,12 +724,12 @@ Partial Public Class CabRec
                                                             ElseIf plexternalB Then
 
                                                                 ' The loop is not a hole but borders a slanted face.
-                                                                ' bevel1283 is set whenever that neighbour is
+                                                                ' bevelFaceFound is set whenever that neighbour is
                                                                 ' planar. Once set, it stays set for the rest of the
                                                                 ' call and triggers the bevel pass at the end.
                                                                 Using eclsurf = CType(e.Surface.Clone, ExternalBoundedSurface)
-                                                                    If Not (bevel1283 And Not eclsurf.IsPlane) AndAlso eclsurf.IsPlane Then
-                                                                        bevel1283 = True
+                                                                    If Not (bevelFaceFound And Not eclsurf.IsPlane) AndAlso eclsurf.IsPlane Then
+                                                                        bevelFaceFound = True
                                                                     End If
                                                                 End Using
                                                             End If
@@ -943,7 +943,7 @@ Partial Public Class CabRec
                                     ' face lies at minPt.Z and the loop's box sits inside that
                                     ' face's exterior box, the loop becomes a full-depth cut
                                     ' from Z 0, unless it is a CSink or CBore.
-                                    If toolDir = 1 And topFace And detoriateFrom Then
+                                    If toolDir = 1 And topFace And spansFullThickness Then
                                         If Math.Abs(min.X - solextents.MinPoint.X) > 0.001 * unitbig And Math.Abs(max.X - solextents.MaxPoint.X) > 0.001 * unitbig And Math.Abs(min.Y - solextents.MinPoint.Y) > 0.001 * unitbig And Math.Abs(max.Y - solextents.MaxPoint.Y) > 0.001 * unitbig Then
                                             For ibottom = currentloop To nloop Step stepDir
                                                 If ibottom <> check Then
@@ -1211,7 +1211,7 @@ Partial Public Class CabRec
         Next
 
         Dim samegroup As New Collection
-        Dim tdriwallinvvolume As New Collection
+        Dim keptDrillWalls As New Collection
         Dim isStroverlap As Boolean = False
         Dim totdrillinvolumewalla As New Collection
 
@@ -1354,7 +1354,7 @@ Partial Public Class CabRec
                                 ' The base survives this removal and is queued into the output
                                 ' here, once for the whole group.
                                 If Not isStroverlap And Not IsNothing(totdrillinvolumewall.Item(numlp)) Then
-                                    tdriwallinvvolume.Add(totdrillinvolumewall.Item(numlp))
+                                    keptDrillWalls.Add(totdrillinvolumewall.Item(numlp))
                                     totdrillinvolumewalla.Add(totdrill.Item(numlp))
                                 End If
                                 isStroverlap = True
@@ -1369,7 +1369,7 @@ Partial Public Class CabRec
                     isStroverlap = True
                 End If
                 If Not isStroverlap Then
-                    tdriwallinvvolume.Add(totdrillinvolumewall.Item(numlp))
+                    keptDrillWalls.Add(totdrillinvolumewall.Item(numlp))
                     totdrillinvolumewalla.Add(totdrill.Item(numlp))
                 End If
                 isStroverlap = False
@@ -1379,7 +1379,7 @@ Partial Public Class CabRec
             ' The last entry never serves as a base, so it is queued here if no earlier base
             ' discarded it.
             If numlp = totdrillinvolumewall.Count And Not IsNothing(totdrillinvolumewall.Item(numlp)) Then
-                tdriwallinvvolume.Add(totdrillinvolumewall.Item(numlp))
+                keptDrillWalls.Add(totdrillinvolumewall.Item(numlp))
                 totdrillinvolumewalla.Add(totdrill.Item(numlp))
             End If
         End While
@@ -1388,7 +1388,7 @@ Partial Public Class CabRec
         ' original lists are kept.
         If totdrillinvolumewall.Count <> 1 Then
 
-            totdrillinvolumewall = tdriwallinvvolume
+            totdrillinvolumewall = keptDrillWalls
             totdrill = totdrillinvolumewalla
         End If
 
@@ -1701,9 +1701,9 @@ Partial Public Class CabRec
         Next
         totdrillinvolumewall.Clear()
 
-        ' This is equivalent to testing bevel1283 alone. The bevel pass runs whenever a planar
+        ' This is equivalent to testing bevelFaceFound alone. The bevel pass runs whenever a planar
         ' neighbour of a slanted face was found, whether or not a feature was added.
-        If ((addedfeature And bevel1283) Or (Not addedfeature And bevel1283)) Then
+        If ((addedfeature And bevelFaceFound) Or (Not addedfeature And bevelFaceFound)) Then
             BuildFeatureInFeatureBevels(solt, stepDir, Features, mat, solextents)
         End If
 

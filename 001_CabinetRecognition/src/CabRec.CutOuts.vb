@@ -91,7 +91,7 @@ Partial Public Class CabRec
         Dim BottomPlane As Boolean
         Dim editdimention As String = ""
         Dim totcount As Integer
-        Dim gamm As String = ""
+        Dim pocketSideSuffix As String = ""
         Dim actualm As Double
         Dim untfactor As Double
         Dim arcedge As ExternalCurve3d
@@ -1574,20 +1574,20 @@ Partial Public Class CabRec
 
                                                             If Settings.DefinePocketInsideOutSide = True Then
                                                                 ln = "Pocket" & CutPlaneLayerName & "_" & FormatNumber(ConvertToMeasure(m), Settings.Decs, , , TriState.False) & editdimention
-                                                                gamm = "Outside"
+                                                                pocketSideSuffix = "Outside"
                                                             Else
                                                                 ln = "Pocket" & CutPlaneLayerName & "_" & FormatNumber(ConvertToMeasure(m), Settings.Decs, , , TriState.False) & editdimention
-                                                                gamm = ""
+                                                                pocketSideSuffix = ""
                                                             End If
                                                         ElseIf face.Loops.Count > 1 And lp.LoopType = LoopType.LoopInterior And Rd = 0 And chAngle = 0 Then
                                                             Chamfered = True
 
                                                             If Settings.DefinePocketInsideOutSide = True Then
                                                                 ln = "Pocket" & CutPlaneLayerName & "_" & FormatNumber(ConvertToMeasure(m), Settings.Decs, , , TriState.False) & editdimention
-                                                                gamm = "Inside"
+                                                                pocketSideSuffix = "Inside"
                                                             Else
                                                                 ln = "Pocket" & CutPlaneLayerName & "_" & FormatNumber(ConvertToMeasure(m), Settings.Decs, , , TriState.False) & editdimention
-                                                                gamm = ""
+                                                                pocketSideSuffix = ""
                                                             End If
                                                         Else
                                                             ' A depth equal to the solid height gives CutOut.
@@ -1695,13 +1695,13 @@ Partial Public Class CabRec
                                                             tf.TransformBy(mat)
                                                             Features.Add(tf)
 
-                                                            ' The optional Pocket<gamm> duplicate is cloned from
+                                                            ' The optional Pocket<pocketSideSuffix> duplicate is cloned from
                                                             ' the already transformed outline, so it is not
                                                             ' transformed again. It keeps the thickness and goes
                                                             ' into Features right after the original.
-                                                            If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And gamm <> "" Then
+                                                            If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And pocketSideSuffix <> "" Then
                                                                 Dim pocketCopy As Polyline = CType(tf.Clone, Polyline)
-                                                                ln = ln.Replace("Pocket", "Pocket" & gamm)
+                                                                ln = ln.Replace("Pocket", "Pocket" & pocketSideSuffix)
                                                                 If LT.Has(ln) = False Then
                                                                     ltr = New LayerTableRecord()
                                                                     ltr.Name = ln
@@ -1746,9 +1746,9 @@ Partial Public Class CabRec
                                                             circ.TransformBy(mat)
                                                             Features.Add(circ)
 
-                                                            If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And gamm <> "" Then
+                                                            If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And pocketSideSuffix <> "" Then
                                                                 Dim pocketCircle As Circle = CType(circ.Clone, Circle)
-                                                                ln = ln.Replace("Pocket", "Pocket" & gamm)
+                                                                ln = ln.Replace("Pocket", "Pocket" & pocketSideSuffix)
                                                                 If LT.Has(ln) = False Then
                                                                     ltr = New LayerTableRecord()
                                                                     ltr.Name = ln
@@ -2010,7 +2010,7 @@ Partial Public Class CabRec
                                                             ' offset by -CutOutExtension when that is set, and
                                                             ' then drawn in the pocket's place as this Profile.
                                                             ' With DefinePocketInsideOutSide the last feature is
-                                                            ' the Pocket<gamm> copy, so the plain pocket before
+                                                            ' the Pocket<pocketSideSuffix> copy, so the plain pocket before
                                                             ' it is erased as well.
                                                             If loopindex = 1 And face.Loops.Count = 2 And editdimention <> "" And FeatInFeat = False Then
                                                                 'replace the pocket of the first loop by the profile
@@ -2054,7 +2054,7 @@ Partial Public Class CabRec
                                                             End If
                                                         End If
 
-                                                        gamm = ""
+                                                        pocketSideSuffix = ""
                                                         If OuterLoopFound Then
                                                             If loopindex = 0 Then
                                                                 ' When the exterior loop is alone in objc, it is
@@ -2070,13 +2070,13 @@ Partial Public Class CabRec
                                                                     OuterLoopFound = False
                                                                 Else
                                                                     ln = "Pocket" & CutPlaneLayerName & "_" & FormatNumber(ConvertToMeasure(m), Settings.Decs, , , TriState.False) & editdimention
-                                                                    gamm = "Outside"
+                                                                    pocketSideSuffix = "Outside"
                                                                 End If
                                                             Else
                                                                 ' Interior loops that follow the exterior one become
                                                                 ' Inside pockets.
                                                                 ln = "Pocket" & CutPlaneLayerName & "_" & FormatNumber(ConvertToMeasure(m), Settings.Decs, , , TriState.False) & editdimention
-                                                                gamm = "Inside"
+                                                                pocketSideSuffix = "Inside"
                                                             End If
                                                         End If
 
@@ -2167,12 +2167,12 @@ Partial Public Class CabRec
                                                                         ' shows which side mp0 lies on, and the offset sign
                                                                         ' is chosen from that.
                                                                         Dim closerightpt As Point3d = tf.GetClosestPointTo(mp0, False)
-                                                                        Dim github As Vector3d = mp0 - closerightpt
+                                                                        Dim vecToMp0 As Vector3d = mp0 - closerightpt
                                                                         Dim derevpl As Vector3d = tf.GetFirstDerivative(closerightpt)
                                                                         Dim normalderev As Vector3d = tf.GetPlane().Normal
                                                                         normalderev = normalderev.CrossProduct(derevpl)
 
-                                                                        If normalderev.DotProduct(github) < 0 Then
+                                                                        If normalderev.DotProduct(vecToMp0) < 0 Then
                                                                             obc = tf.GetOffsetCurves(-Rd)
                                                                         Else
                                                                             obc = tf.GetOffsetCurves(Rd)
@@ -2227,9 +2227,9 @@ Partial Public Class CabRec
                                                                     tf.TransformBy(mat)
                                                                     Features.Add(tf)
 
-                                                                    If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And gamm <> "" Then
+                                                                    If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And pocketSideSuffix <> "" Then
                                                                         tf1 = CType(tf.Clone, Polyline)
-                                                                        ln = ln.Replace("Pocket", "Pocket" & gamm)
+                                                                        ln = ln.Replace("Pocket", "Pocket" & pocketSideSuffix)
                                                                         If LT.Has(ln) = False Then
                                                                             ltr = New LayerTableRecord()
                                                                             ltr.Name = ln
@@ -2267,9 +2267,9 @@ Partial Public Class CabRec
                                                                 circ.TransformBy(mat)
                                                                 Features.Add(circ)
 
-                                                                If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And gamm <> "" Then
+                                                                If Settings.DefinePocketInsideOutSide = True And ln.Contains("Pocket") And pocketSideSuffix <> "" Then
                                                                     Dim pocketCircle As Circle = CType(circ.Clone, Circle)
-                                                                    ln = ln.Replace("Pocket", "Pocket" & gamm)
+                                                                    ln = ln.Replace("Pocket", "Pocket" & pocketSideSuffix)
                                                                     If LT.Has(ln) = False Then
                                                                         ltr = New LayerTableRecord()
                                                                         ltr.Name = ln

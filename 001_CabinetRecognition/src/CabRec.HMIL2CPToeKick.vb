@@ -39,10 +39,10 @@ Partial Public Class CabRec
         Dim rat As RegAppTable = Trans.GetObject(DB.RegAppTableId, OpenMode.ForRead)
         If Not rat.Has(ZALRELIORegAppName) Then
             rat.UpgradeOpen()
-            Dim RahtR As New RegAppTableRecord
-            RahtR.Name = ZALRELIORegAppName
-            rat.Add(RahtR)
-            Trans.AddNewlyCreatedDBObject(RahtR, True)
+            Dim regAppRec As New RegAppTableRecord
+            regAppRec.Name = ZALRELIORegAppName
+            rat.Add(regAppRec)
+            Trans.AddNewlyCreatedDBObject(regAppRec, True)
         End If
 
         'Toe Kick

@@ -132,7 +132,7 @@ Partial Public Class SpecialFeatures
         Dim olayres As LayerTableRecord
         Dim layname As String = ""
         Dim correctradius As Boolean
-        Dim soltfoldercount As Integer
+        Dim solidFaceCount As Integer
 
         Dim BlockstoCheck As New Series43426
         Dim Filters As New Microsoft.VisualBasic.Collection
@@ -189,7 +189,7 @@ Partial Public Class SpecialFeatures
         Using brep As New Brep(solt)
             With brep
                 match = False
-                soltfoldercount = brep.Faces.Count
+                solidFaceCount = brep.Faces.Count
                 For Each BlockstoCheck In Filters
 
                     ' VB's And binds tighter than Or, so this accepts the footprint either way
@@ -198,7 +198,7 @@ Partial Public Class SpecialFeatures
                     If Abs(lentext - BlockstoCheck.Length) < dist And Abs(widtext - BlockstoCheck.Width) < dist Or _
                         Abs(widtext - BlockstoCheck.Length) < dist And Abs(lentext - BlockstoCheck.Width) < dist Then
 
-                        If soltfoldercount = BlockstoCheck.FaceCount Then
+                        If solidFaceCount = BlockstoCheck.FaceCount Then
 
                             match = False
                             index = 0

@@ -331,13 +331,13 @@ Partial Module SupportFunctions
         ' here and centre (1, 0.75), radius 1.25; bulge 1 (a half circle) gives 0 and the
         ' midpoint. A negative bulge puts the centre on the other side of the chord. A bulge of 0
         ' makes 1/bulge infinite, so no finite centre comes back.
-        Dim xishu As Double = (1 / bulge - bulge) / 2
+        Dim centerOffsetFactor As Double = (1 / bulge - bulge) / 2
         Dim X1 As Double = startpoint(0)
         Dim Y1 As Double = startpoint(1)
         Dim X2 As Double = endpoint(0)
         Dim Y2 As Double = endpoint(1)
-        center(0) = (X1 + X2 + (Y2 - Y1) * xishu * (-1)) / 2
-        center(1) = (Y1 + Y2 + (X2 - X1) * xishu) / 2
+        center(0) = (X1 + X2 + (Y2 - Y1) * centerOffsetFactor * (-1)) / 2
+        center(1) = (Y1 + Y2 + (X2 - X1) * centerOffsetFactor) / 2
 
         Return center
 
