@@ -53,11 +53,11 @@ Partial Public Class CabRec
         If IsNothing(rb) = False Then
             Dim NextString As Boolean = False
             For Each tV As TypedValue In rb
-                If NextString AndAlso tV.TypeCode = 1000 Then
+                If NextString AndAlso tV.TypeCode = DxfCode.ExtendedDataAsciiString Then
                     pname = CStr(tV.Value)
                     NextString = False
                 End If
-                If tV.TypeCode = 1001 Then
+                If tV.TypeCode = DxfCode.ExtendedDataRegAppName Then
                     NextString = True
                 End If
             Next
@@ -65,8 +65,8 @@ Partial Public Class CabRec
         End If
         If pname <> "" Then
             pname = pname & "_" & j + 2
-            rb = New ResultBuffer(New TypedValue(1001, AppName), _
-                                  New TypedValue(1000, pname))
+            rb = New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, AppName), _
+                                  New TypedValue(DxfCode.ExtendedDataAsciiString, pname))
             solc.XData = rb
             rb.Dispose()
             AssignMaterial(solc, solo.Material)
@@ -92,11 +92,11 @@ Partial Public Class CabRec
         If IsNothing(rb) = False Then
             Dim NextString As Boolean = False
             For Each tV As TypedValue In rb
-                If NextString AndAlso tV.TypeCode = 1000 Then
+                If NextString AndAlso tV.TypeCode = DxfCode.ExtendedDataAsciiString Then
                     pname = CStr(tV.Value)
                     NextString = False
                 End If
-                If tV.TypeCode = 1001 Then
+                If tV.TypeCode = DxfCode.ExtendedDataRegAppName Then
                     NextString = True
                 End If
             Next

@@ -582,8 +582,8 @@ Module modEvroTro
             For Each obj As DBObject In blockObjectsCollection
                 BTR.AppendEntity(obj)
                 Trans.AddNewlyCreatedDBObject(obj, True)
-                Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                       New TypedValue(1000, "PD"))
+                Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                       New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
                 obj.XData = rb
                 rb.Dispose()
                 Dim im As New IdMapping()
@@ -662,8 +662,8 @@ Module modEvroTro
         ' derived paths are copied out by AddZALVEBEXToolPath.
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp2),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp2),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
@@ -855,8 +855,8 @@ Module modEvroTro
         End If
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
@@ -1208,8 +1208,8 @@ Module modEvroTro
             ' Each piece is treated as a Polyline. The pieces are new objects that are not yet in
             ' the drawing, which AddZALVEBEXToolPath requires.
             retLines = r
-            Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                      New TypedValue(1000, "PD"))
+            Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                      New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
             retLines.XData = rb
             rb.Dispose()
             LayerName = lt2(index)
@@ -1290,8 +1290,8 @@ Module modEvroTro
         End If
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
@@ -1497,8 +1497,8 @@ Module modEvroTro
         End If
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
@@ -1666,8 +1666,8 @@ Module modEvroTro
             LT.Add(newLayer)
             Trans.AddNewlyCreatedDBObject(newLayer, True)
         End If
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                  New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                  New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         retPline.XData = rb
         rb.Dispose()
         retPline.Layer = layername
@@ -1799,8 +1799,8 @@ Module modEvroTro
         End If
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
@@ -2001,8 +2001,8 @@ Module modEvroTro
         End If
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
@@ -2317,8 +2317,8 @@ Module modEvroTro
         End If
         ent.Layer = LayerName
 
-        Dim rb As New ResultBuffer(New TypedValue(1001, newRegApp),
-                                           New TypedValue(1000, "PD"))
+        Dim rb As New ResultBuffer(New TypedValue(DxfCode.ExtendedDataRegAppName, newRegApp),
+                                           New TypedValue(DxfCode.ExtendedDataAsciiString, "PD"))
         ent.XData = rb
         rb.Dispose()
 
