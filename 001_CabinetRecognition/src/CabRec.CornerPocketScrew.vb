@@ -78,7 +78,7 @@ Partial Public Class CabRec
         Dim Elevation As Double
         Dim CalloutValXData As String = "ZALRELIO_PREDEF"
         Dim typecode As Integer = 1001
-        Dim CalVal As Integer = CType(1000, Short)
+        Dim CalVal As Integer = 1000
         Dim rb As ResultBuffer
         Dim rgTbl As RegAppTable
         Dim rgRec As RegAppTableRecord
@@ -338,8 +338,8 @@ Partial Public Class CabRec
                                             ' name. Code 1000 carries the string "PD" that marks
                                             ' the entity.
                                             rb = New ResultBuffer(
-                                                New TypedValue(CInt(typecode), CalloutValXData),
-                                                New TypedValue(CInt(CalVal), "PD"))
+                                                New TypedValue(typecode, CalloutValXData),
+                                                New TypedValue(CalVal, "PD"))
                                             pline.XData = rb
                                             rb.Dispose()
 

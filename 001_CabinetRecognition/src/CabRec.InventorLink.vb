@@ -415,7 +415,7 @@ Partial Public Class CabRec
                 ' Width and length come from the X and Y extents, depth from Thickness. Example: X
                 ' 0 to 600, Y 0 to 300, Thickness 18 and Decs 1 give "Name - 600.0 X 300.0 X
                 ' 18.0".
-                PartDim = CStr(PartName) & " - " & FormatNumber(Math.Abs(Cp.Extents.MaxPoint.X - Cp.Extents.MinPoint.X), Decs) & " X " & FormatNumber(Math.Abs(Cp.Extents.MaxPoint.Y - Cp.Extents.MinPoint.Y), Decs) & " X " & FormatNumber(Cp.Thickness, Decs)
+                PartDim = PartName & " - " & FormatNumber(Math.Abs(Cp.Extents.MaxPoint.X - Cp.Extents.MinPoint.X), Decs) & " X " & FormatNumber(Math.Abs(Cp.Extents.MaxPoint.Y - Cp.Extents.MinPoint.Y), Decs) & " X " & FormatNumber(Cp.Thickness, Decs)
 
                 Grp = Trans.GetObject(DB.GroupDictionaryId, OpenMode.ForRead)
                 If IsDBNull(Grp) = False Then

@@ -101,11 +101,11 @@ Partial Public Class CabRec
             If AllMaterials Then
                 ThicknessValue = Part.Thickness
             Else
-                ThicknessValue = CabMats(CInt(Answer)).Thickness
+                ThicknessValue = CabMats(Answer).Thickness
             End If
 
             ' MaterialIndex is 1-based, hence Answer + 1.
-            If AllMaterials = True Or CInt(Answer) + 1 = Part.MaterialIndex Then
+            If AllMaterials = True Or Answer + 1 = Part.MaterialIndex Then
                 ' Parts are found through groups named "CabRecPart" plus the group number. A part
                 ' without such a group is skipped.
                 If IsDBNull(GpDict) Then
@@ -130,7 +130,7 @@ Partial Public Class CabRec
                             ' Only the top hatch is ever made visible, and the bottom hatch is
                             ' always hidden. This runs once for each hatch in the group, with the
                             ' same result each time.
-                            If (AllMaterials = True) Or (B = True And CInt(Answer) + 1 = Part.MaterialIndex) Then
+                            If (AllMaterials = True) Or (B = True And Answer + 1 = Part.MaterialIndex) Then
                                 DirectCast(HatchEntity, Entity).Visible = True
                                 strDigit = Convert.ToInt64(Part.HBottomHatch, 16)
                                 Handle2D = New Handle(strDigit)
@@ -149,7 +149,7 @@ Partial Public Class CabRec
                         ElseIf DBO.GetType.Name.ToUpper = "SOLID3D" Then
                             Dim Ent3DSld As Solid3d = Trans.GetObject(PartGroupEntity, OpenMode.ForWrite)
                             ' Solids follow the same rule as the top hatch.
-                            If (AllMaterials = True) Or (B = True And CInt(Answer) + 1 = Part.MaterialIndex) Then
+                            If (AllMaterials = True) Or (B = True And Answer + 1 = Part.MaterialIndex) Then
                                 Ent3DSld.Visible = True
                             Else
                                 Ent3DSld.Visible = False
@@ -157,7 +157,7 @@ Partial Public Class CabRec
 
                         Else
                             Dim Ent As Entity = Trans.GetObject(PartGroupEntity, OpenMode.ForWrite)
-                            If (AllMaterials = True) Or (B = True And CInt(Answer) + 1 = Part.MaterialIndex) Then
+                            If (AllMaterials = True) Or (B = True And Answer + 1 = Part.MaterialIndex) Then
                                 Ent.Visible = True
                             Else
                                 Ent.Visible = False

@@ -621,7 +621,7 @@ Public Class MVTools
             If Math.Abs(poly.Normal.Z) - CDbl(0) > 0.001 And poly.Normal.Z > CDbl(0) And poly.Thickness < CDbl(0) Then Exit Sub
             ' Most polylines leave here: any whose elevation is no more than the part thickness
             ' plus 0.01 and whose extrusion is shallower than the part are kept as drawn.
-            If Math.Abs(poly.Elevation) - CDbl(thickness) < 0.01 And Math.Abs(poly.Thickness) < CDbl(thickness) Then Exit Sub
+            If Math.Abs(poly.Elevation) - thickness < 0.01 And Math.Abs(poly.Thickness) < thickness Then Exit Sub
 
             ' A through-depth feature extruded from the back (normal -Z) is turned to face +Z. Its
             ' world vertices and bulges are captured first because changing Normal reinterprets
