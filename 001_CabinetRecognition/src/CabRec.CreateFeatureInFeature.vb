@@ -948,8 +948,7 @@ Partial Public Class CabRec
                                             For ibottom = currentloop To nloop Step stepDir
                                                 If ibottom <> check Then
                                                     If ibottom = check + stepDir Then
-                                                        Dim cl = collbrepfaces.Item(ibottom)
-                                                        newfc = CType(cl, FaceInxZ)
+                                                        newfc = CType(collbrepfaces.Item(ibottom), FaceInxZ)
                                                         savelength = newfc.FaceZ
                                                         If Math.Abs(minPt.Z - savelength) < thou * unitbig Then
                                                             Dim minFinz As Point3d = newfc.minpt

@@ -145,8 +145,7 @@ Partial Public Class CabRec
                                             ' component differs by at most 0.01 and the earlier
                                             ' face lies in this face's plane.
                                             For ss As Integer = 1 To BevelFacesNormals.Count
-                                                Dim nxx = BevelFacesNormals.Item(ss)
-                                                FNormsKVP = nxx
+                                                FNormsKVP = BevelFacesNormals.Item(ss)
                                                 nFaceNormal = FNormsKVP.Value
                                                 If Math.Abs(nFaceNormal.X - FaceNormal.X) > 0.01 Or Math.Abs(nFaceNormal.Y - FaceNormal.Y) > 0.01 Or Math.Abs(nFaceNormal.Z - FaceNormal.Z) > 0.01 Then
                                                 Else

@@ -296,8 +296,7 @@ Partial Public Class CabRec
                                                                     End Using
                                                                     lngSide = 2 * PI * crcRadius
                                                                     If lngSide > MaxSide Then
-                                                                        Dim Rotpt = crcCenterPt
-                                                                        vect = v1 - Rotpt
+                                                                        vect = v1 - crcCenterPt
                                                                         MaxSide = lngSide
                                                                         lngSideVector = vect.DivideBy(vect.Length)
                                                                         lngSideVector = lngSideVector.TransformBy(Matrix3d)

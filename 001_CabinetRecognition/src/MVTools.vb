@@ -1163,19 +1163,15 @@ Public Class MVTools
 
     Private Function MV_JobNumber() As String
         Dim seed As Integer
-        Dim randnum As Integer
-        Dim jobnumber As String
         Dim C1 As System.DateTime
 
         C1 = System.DateTime.Now
         ' The seed is minute + second + millisecond, which ranges from 0 to 1177. Runs with equal
         ' sums get the same number from 0 to 9999. At 12:30:15.400 the seed is 445.
         seed = C1.Minute + C1.Second + C1.Millisecond
-        randnum = seed
-        Dim Rand As New Random(randnum)
+        Dim Rand As New Random(seed)
         ' FormatNumber groups thousands, so "4,321" has its comma removed.
-        jobnumber = FormatNumber(CDbl(Rand.Next(10000)), 0).Replace(",", "")
-        Return jobnumber
+        Return FormatNumber(CDbl(Rand.Next(10000)), 0).Replace(",", "")
     End Function
 
 #End Region

@@ -340,8 +340,7 @@ Partial Module SupportFunctions
         Dim vect As Vector3d = New Vector3d(pt.X - refpt.X, pt.Y - refpt.Y, pt.Z - refpt.Z)
         Dim multby As Double = dist / vect.Length + 1.0
         vect = vect.MultiplyBy(multby)
-        pt = New Point3d(refpt.X + vect.X, refpt.Y + vect.Y, refpt.Z + vect.Z)
-        Return pt
+        Return New Point3d(refpt.X + vect.X, refpt.Y + vect.Y, refpt.Z + vect.Z)
     End Function
     ''' <summary>
     ''' Centre and radius come from the first segment, so it must be an arc; layer, thickness and

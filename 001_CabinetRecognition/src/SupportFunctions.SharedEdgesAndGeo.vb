@@ -291,8 +291,7 @@ Partial Module SupportFunctions
     Public Function GeoPolar(ByVal x As Double, ByVal y As Double, ByVal Angle As Double, ByVal Dist As Double) As Array
         ' Example: from (1,1) at angle π/2 and distance 2 the result is (1,3), as a two-element
         ' Double array.
-        Dim p As Array = New Double() {x + Math.Cos(Angle) * Dist, y + Math.Sin(Angle) * Dist}
-        Return p
+        Return New Double() {x + Math.Cos(Angle) * Dist, y + Math.Sin(Angle) * Dist}
 
     End Function
     Public Function GeoAngle2Points(ByVal x1 As Double, ByVal y1 As Double, ByVal X2 As Double, ByVal Y2 As Double) As Double

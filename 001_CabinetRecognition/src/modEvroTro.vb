@@ -1031,11 +1031,10 @@ Module modEvroTro
         ' A two-point outline has no enclosed direction, so the side comes from the layer name and
         ' the signed tests above instead of PlineDirection.
         If Outpoints.Count = 2 Then
-            Dim lyrName As Boolean = True
             ' Select Case True takes the first Case whose Contains is True, checking Top, Bottom,
             ' Right, Left in that order, and the match is case-sensitive. If none matches,
             ' clockwise stays 0 and the line is not reversed.
-            Select Case lyrName
+            Select Case True
                 Case retPline.Layer.Contains("Top")
                     If vert1 Then
                         clockwise = 1
