@@ -31,8 +31,8 @@ Partial Public Class CabRec
         Dim Handcode As String = "CREC_NAME"
         Dim HandMaterial As String = "CREC_MATERIAL"
         Dim HandTopBottom As String = "CREC_TOPSIDE"
-        Dim Year As Integer = 1001
-        Dim Year2 As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
         Dim xdata As ResultBuffer
 
         Dim rgt As RegAppTable
@@ -127,10 +127,10 @@ Partial Public Class CabRec
                         ' 1001 is the xdata application-name group code and 1000 a string. This
                         ' buffer replaces the material and top/bottom entries together.
                         xdata = New ResultBuffer(
-                                New TypedValue(Year, HandMaterial),
-                                New TypedValue(Year2, UpdatedTopBot))
-                        xdata.Add(New TypedValue(Year, HandTopBottom))
-                        xdata.Add(New TypedValue(Year2, "TOP"))
+                                New TypedValue(appNameCode, HandMaterial),
+                                New TypedValue(stringCode, UpdatedTopBot))
+                        xdata.Add(New TypedValue(appNameCode, HandTopBottom))
+                        xdata.Add(New TypedValue(stringCode, "TOP"))
                         HHatchTop.XData = xdata
                         xdata.Dispose()
 
@@ -140,10 +140,10 @@ Partial Public Class CabRec
                         HHatchBot = Trans.GetObject(objID, OpenMode.ForWrite)
 
                         xdata = New ResultBuffer(
-                                New TypedValue(Year, HandMaterial),
-                                New TypedValue(Year2, UpdatedTopBot))
-                        xdata.Add(New TypedValue(Year, HandTopBottom))
-                        xdata.Add(New TypedValue(Year2, "BOTTOM"))
+                                New TypedValue(appNameCode, HandMaterial),
+                                New TypedValue(stringCode, UpdatedTopBot))
+                        xdata.Add(New TypedValue(appNameCode, HandTopBottom))
+                        xdata.Add(New TypedValue(stringCode, "BOTTOM"))
                         HHatchBot.XData = xdata
                         xdata.Dispose()
 
@@ -192,12 +192,12 @@ Partial Public Class CabRec
                         ' more than one 1001 entry, the last one wins.
                         For Each item As TypedValue In xdata
                             If DoubleLoop Then
-                                If item.TypeCode = Year2 Then
+                                If item.TypeCode = stringCode Then
                                     code2 = item.Value
                                     DoubleLoop = False
                                 End If
                             End If
-                            If item.TypeCode = Year Then DoubleLoop = True
+                            If item.TypeCode = appNameCode Then DoubleLoop = True
                         Next
                         xdata.Dispose()
                     End If
@@ -210,8 +210,8 @@ Partial Public Class CabRec
                         CabAsmbly.Insert(j, pAsmbPrt)
                         CabAsmbly.RemoveAt(j + 1)
                         xdata = New ResultBuffer(
-                        New TypedValue(Year, Handcode),
-                        New TypedValue(Year2, pAsmbPrt.Name))
+                        New TypedValue(appNameCode, Handcode),
+                        New TypedValue(stringCode, pAsmbPrt.Name))
                         ' Replaces only the CREC_NAME xdata. Entries under other application names
                         ' stay on the solid.
                         Asmsolid.XData = xdata

@@ -352,8 +352,8 @@ Partial Public Class CabRec
         Dim tQty As String
         Dim spc As String
         Dim hc As String = "CREC_NAME"
-        Dim lo As Integer = 1001
-        Dim ll As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
         Dim Cnh As Boolean
         Dim rb As ResultBuffer
         Dim xstr As String
@@ -400,11 +400,11 @@ Partial Public Class CabRec
                     ' xstr takes the first 1000 (string) value after the 1001 application-name
                     ' entry. It stays empty when the solid has no CREC_NAME xdata.
                     For Each TV As TypedValue In xd
-                        If Cnh = True AndAlso TV.TypeCode = ll Then
+                        If Cnh = True AndAlso TV.TypeCode = stringCode Then
                             xstr = CStr(TV.Value)
                             Cnh = False
                         End If
-                        If TV.TypeCode = lo Then
+                        If TV.TypeCode = appNameCode Then
                             Cnh = True
                         End If
                     Next

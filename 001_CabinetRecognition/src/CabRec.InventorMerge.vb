@@ -210,8 +210,8 @@ Partial Public Class CabRec
         Dim PartNameKey As String = "CREC_NAME"
         Dim MaterialKey As String = "CREC_MATERIAL"
         Dim TopSideKey As String = "CREC_TOPSIDE"
-        Dim ltgLevel As Integer = 1001
-        Dim lssLevel As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
         Dim rb As ResultBuffer
         ' ensure that the reg apps are present
         Dim regAppTbl As RegAppTable = Trans.GetObject(DB.RegAppTableId, OpenMode.ForRead)
@@ -258,8 +258,8 @@ Partial Public Class CabRec
                 Part.InventorPart = True
 
                 Part.Name = IData.PartName
-                rb = New ResultBuffer(New TypedValue(ltgLevel, PartNameKey), _
-                                      New TypedValue(lssLevel, Part.Name))
+                rb = New ResultBuffer(New TypedValue(appNameCode, PartNameKey), _
+                                      New TypedValue(stringCode, Part.Name))
                 obj.XData = rb
                 rb.Dispose()
 
@@ -319,13 +319,13 @@ Partial Public Class CabRec
                 End If
 
 
-                rb = New ResultBuffer(New TypedValue(ltgLevel, MaterialKey), _
-                                      New TypedValue(lssLevel, mattyp))
+                rb = New ResultBuffer(New TypedValue(appNameCode, MaterialKey), _
+                                      New TypedValue(stringCode, mattyp))
                 BotFceHatch.XData = rb
                 rb.Dispose()
 
-                rb = New ResultBuffer(New TypedValue(ltgLevel, MaterialKey), _
-                                      New TypedValue(lssLevel, mattyp))
+                rb = New ResultBuffer(New TypedValue(appNameCode, MaterialKey), _
+                                      New TypedValue(stringCode, mattyp))
                 TopFceHatch.XData = rb
                 rb.Dispose()
 

@@ -45,8 +45,8 @@ Partial Public Class CabRec
         Dim Label123XDataAppName() As String = {"CREC_LABEL1", "CREC_LABEL2", "CREC_LABEL3", "CREC_LABEL4", "CREC_LABEL5", "CREC_LABEL6", "CREC_LABEL7", "CREC_LABEL8"}
         ' 1001 is the xdata group code for a registered application name, and 1000 is the xdata
         ' string code. Each value is written and read as a 1000 entry following its 1001 entry.
-        Dim ASTR As Integer = 1001
-        Dim REAL As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
 
         Dim NameRetBuf As ResultBuffer
         Dim EntInc As Integer = 1
@@ -165,12 +165,12 @@ Partial Public Class CabRec
                         ' buffer without one leaves NextMatDof empty.
                         For Each TVal In NameRetBuf
                             If ReadNextItem Then
-                                If TVal.TypeCode = REAL Then
+                                If TVal.TypeCode = stringCode Then
                                     NextMatDof = TVal.Value
                                     ReadNextItem = False
                                 End If
                             End If
-                            If TVal.TypeCode = ASTR Then ReadNextItem = True
+                            If TVal.TypeCode = appNameCode Then ReadNextItem = True
                         Next
                         NameRetBuf.Dispose()
                     End If
@@ -290,14 +290,14 @@ Partial Public Class CabRec
 
                         ' Assigning XData replaces only the data of the applications in the
                         ' buffer. Both hatches carry the material name plus a TOP or BOTTOM tag.
-                        NameRetBuf = New ResultBuffer(New TypedValue(ASTR, MatNameXDataAppName), New TypedValue(REAL, NextMatDof))
-                        NameRetBuf.Add(New TypedValue(ASTR, TopSideXDataAppName))
-                        NameRetBuf.Add(New TypedValue(REAL, "BOTTOM"))
+                        NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, MatNameXDataAppName), New TypedValue(stringCode, NextMatDof))
+                        NameRetBuf.Add(New TypedValue(appNameCode, TopSideXDataAppName))
+                        NameRetBuf.Add(New TypedValue(stringCode, "BOTTOM"))
                         BotHatch.XData = NameRetBuf
                         NameRetBuf.Dispose()
-                        NameRetBuf = New ResultBuffer(New TypedValue(ASTR, MatNameXDataAppName), New TypedValue(REAL, NextMatDof))
-                        NameRetBuf.Add(New TypedValue(ASTR, TopSideXDataAppName))
-                        NameRetBuf.Add(New TypedValue(REAL, "TOP"))
+                        NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, MatNameXDataAppName), New TypedValue(stringCode, NextMatDof))
+                        NameRetBuf.Add(New TypedValue(appNameCode, TopSideXDataAppName))
+                        NameRetBuf.Add(New TypedValue(stringCode, "TOP"))
                         TopHatch.XData = NameRetBuf
                         NameRetBuf.Dispose()
                         ' These parallel 1-based collections share one position per changed part.
@@ -373,14 +373,14 @@ Partial Public Class CabRec
                                 ThisHandle = New Handle(TH)
                                 AsID = DB.GetObjectId(False, ThisHandle, 0)
                                 BotHatch = Trans.GetObject(AsID, OpenMode.ForWrite)
-                                NameRetBuf = New ResultBuffer(New TypedValue(ASTR, MatNameXDataAppName), New TypedValue(REAL, NextMatDof))
-                                NameRetBuf.Add(New TypedValue(ASTR, TopSideXDataAppName))
-                                NameRetBuf.Add(New TypedValue(REAL, "BOTTOM"))
+                                NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, MatNameXDataAppName), New TypedValue(stringCode, NextMatDof))
+                                NameRetBuf.Add(New TypedValue(appNameCode, TopSideXDataAppName))
+                                NameRetBuf.Add(New TypedValue(stringCode, "BOTTOM"))
                                 BotHatch.XData = NameRetBuf
                                 NameRetBuf.Dispose()
-                                NameRetBuf = New ResultBuffer(New TypedValue(ASTR, MatNameXDataAppName), New TypedValue(REAL, NextMatDof))
-                                NameRetBuf.Add(New TypedValue(ASTR, TopSideXDataAppName))
-                                NameRetBuf.Add(New TypedValue(REAL, "TOP"))
+                                NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, MatNameXDataAppName), New TypedValue(stringCode, NextMatDof))
+                                NameRetBuf.Add(New TypedValue(appNameCode, TopSideXDataAppName))
+                                NameRetBuf.Add(New TypedValue(stringCode, "TOP"))
                                 TopHatch.XData = NameRetBuf
                                 NameRetBuf.Dispose()
                             End If
@@ -483,12 +483,12 @@ Partial Public Class CabRec
                     ReadNextItem = False
                     For Each TVal In NameRetBuf
                         If ReadNextItem Then
-                            If TVal.TypeCode = REAL Then
+                            If TVal.TypeCode = stringCode Then
                                 NextMatDof = TVal.Value
                                 ReadNextItem = False
                             End If
                         End If
-                        If TVal.TypeCode = ASTR Then ReadNextItem = True
+                        If TVal.TypeCode = appNameCode Then ReadNextItem = True
                     Next
                     NameRetBuf.Dispose()
                 End If
@@ -527,13 +527,13 @@ Partial Public Class CabRec
                     ReadNextItem = False
                     For Each TVal In NameRetBuf
                         If ReadNextItem Then
-                            If TVal.TypeCode = REAL Then
+                            If TVal.TypeCode = stringCode Then
                                 NextName = TVal.Value
                                 NextName = NextName.Trim
                                 ReadNextItem = False
                             End If
                         End If
-                        If TVal.TypeCode = ASTR Then ReadNextItem = True
+                        If TVal.TypeCode = appNameCode Then ReadNextItem = True
                     Next
                     NameRetBuf.Dispose()
                 End If
@@ -544,12 +544,12 @@ Partial Public Class CabRec
                         ReadNextItem = False
                         For Each TVal In NameRetBuf
                             If ReadNextItem Then
-                                If TVal.TypeCode = REAL Then
+                                If TVal.TypeCode = stringCode Then
                                     RetStr = TVal.Value
                                     ReadNextItem = False
                                 End If
                             End If
-                            If TVal.TypeCode = ASTR Then ReadNextItem = True
+                            If TVal.TypeCode = appNameCode Then ReadNextItem = True
                         Next
                         NameRetBuf.Dispose()
                     End If
@@ -638,7 +638,7 @@ Partial Public Class CabRec
                                     ' Code is rewritten to follow the new name.
                                     If UsedRepName = True Then OtherPart.Name = CurName : OtherPart.Code = OtherPart.Code.Replace("*" & CommonName & "*", "*" & CurName & "*")
                                     OtherSolid = Trans.GetObject(AsID, OpenMode.ForWrite)
-                                    NameRetBuf = New ResultBuffer(New TypedValue(ASTR, PartNameXDataAppName), New TypedValue(REAL, CurName))
+                                    NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, PartNameXDataAppName), New TypedValue(stringCode, CurName))
                                     OtherSolid.XData = NameRetBuf
                                     NameRetBuf.Dispose()
                                 Next
@@ -691,13 +691,13 @@ Partial Public Class CabRec
                                                 ReadNextItem = False
                                                 For Each TVal In NameRetBuf
                                                     If ReadNextItem Then
-                                                        If TVal.TypeCode = REAL Then
+                                                        If TVal.TypeCode = stringCode Then
                                                             OtherName = TVal.Value
                                                             OtherName = OtherName.Trim
                                                             ReadNextItem = False
                                                         End If
                                                     End If
-                                                    If TVal.TypeCode = ASTR Then ReadNextItem = True
+                                                    If TVal.TypeCode = appNameCode Then ReadNextItem = True
                                                 Next
                                                 NameRetBuf.Dispose()
                                             End If
@@ -753,12 +753,12 @@ Partial Public Class CabRec
                                             ReadNextItem = False
                                             For Each TVal In NameRetBuf
                                                 If ReadNextItem Then
-                                                    If TVal.TypeCode = REAL Then
+                                                    If TVal.TypeCode = stringCode Then
                                                         OtherMatDof = TVal.Value
                                                         ReadNextItem = False
                                                     End If
                                                 End If
-                                                If TVal.TypeCode = ASTR Then ReadNextItem = True
+                                                If TVal.TypeCode = appNameCode Then ReadNextItem = True
                                             Next
                                             NameRetBuf.Dispose()
 
@@ -824,7 +824,7 @@ Partial Public Class CabRec
                             End If
                             EntInc += 1
                         End If
-                        NameRetBuf = New ResultBuffer(New TypedValue(ASTR, PartNameXDataAppName), New TypedValue(REAL, CurName))
+                        NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, PartNameXDataAppName), New TypedValue(stringCode, CurName))
                         PartSolid2.XData = NameRetBuf
                         NameRetBuf.Dispose()
                     End If
@@ -840,7 +840,7 @@ Partial Public Class CabRec
                         End If
                         EntInc += 1
                     End If
-                    NameRetBuf = New ResultBuffer(New TypedValue(ASTR, PartNameXDataAppName), New TypedValue(REAL, CurName))
+                    NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, PartNameXDataAppName), New TypedValue(stringCode, CurName))
                     PartSolid2.XData = NameRetBuf
                     NameRetBuf.Dispose()
                 End If
@@ -917,17 +917,17 @@ Partial Public Class CabRec
                 ' Rewrites every collected hatch, this part's own and any borrowed, with the final
                 ' material name.
                 For Each ThisHatch In BotHatches
-                    NameRetBuf = New ResultBuffer(New TypedValue(ASTR, MatNameXDataAppName), New TypedValue(REAL, CurMatDof))
-                    NameRetBuf.Add(New TypedValue(ASTR, TopSideXDataAppName))
-                    NameRetBuf.Add(New TypedValue(REAL, "BOTTOM"))
+                    NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, MatNameXDataAppName), New TypedValue(stringCode, CurMatDof))
+                    NameRetBuf.Add(New TypedValue(appNameCode, TopSideXDataAppName))
+                    NameRetBuf.Add(New TypedValue(stringCode, "BOTTOM"))
                     ThisHatch.XData = NameRetBuf
                     NameRetBuf.Dispose()
                 Next
 
                 For Each ThisHatch In TopHatches
-                    NameRetBuf = New ResultBuffer(New TypedValue(ASTR, MatNameXDataAppName), New TypedValue(REAL, CurMatDof))
-                    NameRetBuf.Add(New TypedValue(ASTR, TopSideXDataAppName))
-                    NameRetBuf.Add(New TypedValue(REAL, "TOP"))
+                    NameRetBuf = New ResultBuffer(New TypedValue(appNameCode, MatNameXDataAppName), New TypedValue(stringCode, CurMatDof))
+                    NameRetBuf.Add(New TypedValue(appNameCode, TopSideXDataAppName))
+                    NameRetBuf.Add(New TypedValue(stringCode, "TOP"))
                     ThisHatch.XData = NameRetBuf
                     NameRetBuf.Dispose()
                 Next
