@@ -72,9 +72,9 @@ Partial Public Class CabRec
         ' Tolerances below are written as 0.001 * measureMultiFactor. With MEASUREMENT 1 they
         ' widen to 0.0254, and any other value leaves the factor at 1.0.
         Settings.Measurement = Application.GetSystemVariable("MEASUREMENT")
-        If Settings.Measurement = 0 Then 'fixed to mm
+        If Settings.Measurement = MeasureSetting.Imperial Then 'fixed to mm
             measureMultiFactor = 1.0
-        ElseIf Settings.Measurement = 1 Then 'metric
+        ElseIf Settings.Measurement = MeasureSetting.Metric Then 'metric
             measureMultiFactor = 25.4
         End If
 

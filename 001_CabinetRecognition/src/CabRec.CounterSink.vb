@@ -78,7 +78,7 @@ Partial Public Class CabRec
 
         Settings.Measurement = CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT"))
         'in english units
-        If Settings.Measurement = 0 Then
+        If Settings.Measurement = MeasureSetting.Imperial Then
         Else
         End If
 

@@ -57,9 +57,9 @@ Partial Public Class CabRec
         ' other value leaves unitbig at 1.
         Settings.Measurement = CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT"))
         '0 is imperial, 1 is metric
-        If Settings.Measurement = 0 Then
+        If Settings.Measurement = MeasureSetting.Imperial Then
             unitbig = 1
-        ElseIf Settings.Measurement = 1 Then
+        ElseIf Settings.Measurement = MeasureSetting.Metric Then
             unitbig = 25.4
         End If
 

@@ -410,9 +410,9 @@ Partial Public Class CabRec
         ' For MEASUREMENT, 0 means imperial and 1 means metric. All sizes below are in inches and
         ' become millimetres when multiplied by 25.4. Any other value keeps a factor of 1.
         Dim measureVal As Integer = CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT"))
-        If measureVal = 0 Then
+        If measureVal = MeasureSetting.Imperial Then
             CutListColSize = 1
-        ElseIf measureVal = 1 Then
+        ElseIf measureVal = MeasureSetting.Metric Then
             CutListColSize = 25.4
         End If
 

@@ -138,10 +138,10 @@ Partial Public Class CabRec
         ' MEASUREMENT 0 is imperial and 1 is metric. The 25.4 factor scales the inch tolerances,
         ' so 0.001 becomes 0.0254 in metric. Other values leave the factor at 1.0.
         Measurement = CInt(Application.GetSystemVariable("MEASUREMENT"))
-        If Measurement = 0 Then
+        If Measurement = MeasureSetting.Imperial Then
             ScaleFactor = 1.0 'Inches and fractional inches
 
-        ElseIf Measurement = 1 Then
+        ElseIf Measurement = MeasureSetting.Metric Then
             ScaleFactor = 25.4 'Millimeters
 
         End If
@@ -315,7 +315,7 @@ Partial Public Class CabRec
         ' solid volume and a perimeter that matches both faces, nothing has been machined. anyLoop
         ' is then cleared and no cutter is built. The volume tolerance is 0.00015, or 0.5 when
         ' Measurement is 1. The perimeter tolerance is 0.0001 scaled.
-        If TopLoopCnt = 1 And BotLoopCnt = 1 And (Abs(bfc - SolVolume) < (0.00015) Or Measurement = 1 And Abs(bfc - SolVolume) < (0.5)) And Abs(bfp - TopPerimeter) < (0.0001 * ScaleFactor) And Abs(bfp - BotPerimeter) < (0.0001 * ScaleFactor) Then
+        If TopLoopCnt = 1 And BotLoopCnt = 1 And (Abs(bfc - SolVolume) < (0.00015) Or Measurement = MeasureSetting.Metric And Abs(bfc - SolVolume) < (0.5)) And Abs(bfp - TopPerimeter) < (0.0001 * ScaleFactor) And Abs(bfp - BotPerimeter) < (0.0001 * ScaleFactor) Then
             anyLoop = False
 
         End If

@@ -65,9 +65,9 @@ Partial Public Class CabRec
         ' With MEASUREMENT 1 (metric), factor 25.4 scales the inch-based tolerances to
         ' millimetres. Any other value leaves factor at 1.0.
         Settings.Measurement = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")
-        If Settings.Measurement = 0 Then 'imperial
+        If Settings.Measurement = MeasureSetting.Imperial Then 'imperial
             factor = 1.0
-        ElseIf Settings.Measurement = 1 Then 'metric
+        ElseIf Settings.Measurement = MeasureSetting.Metric Then 'metric
             factor = 25.4
         End If
 

@@ -80,8 +80,8 @@ Partial Public Class CabRec
         Next
         Measurement = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")
         Select Case Measurement
-            Case 0 'inches
-            Case 1 'mm
+            Case MeasureSetting.Imperial 'inches
+            Case MeasureSetting.Metric 'mm
         End Select
 
         area = Abs(topZ - botZ)

@@ -41,9 +41,9 @@ Partial Public Class CabRec
             ' MEASUREMENT 0 is imperial and 1 is metric. Metric coordinates are divided by 25.4 so
             ' all extents are compared in inches.
             system_val = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")
-            If system_val = 0 Then
+            If system_val = MeasureSetting.Imperial Then
                 multipliyer = 1
-            ElseIf system_val = 1 Then
+            ElseIf system_val = MeasureSetting.Metric Then
                 multipliyer = 25.4
             End If
 

@@ -622,16 +622,16 @@ Public Class CabRecFuncs
 
         Dim MeasurementSetting As Integer = CInt(Application.GetSystemVariable("MEASUREMENT"))
 
-        If MeasurementSetting = 0 Then
+        If MeasurementSetting = MeasureSetting.Imperial Then
             ' English
             SaveSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD", "0")
-        ElseIf MeasurementSetting = 1 Then
+        ElseIf MeasurementSetting = MeasureSetting.Metric Then
             SaveSetting("SCIM_SETTINGS", "USER_SETTINGS", "ACAD", "1")
         End If
 
         SCIMSET_StandAlone.GetSolidCIMSettings()
 
-        If MeasurementSetting = 0 Then
+        If MeasurementSetting = MeasureSetting.Imperial Then
             ' English
             Settings.Decs = 4
         Else
@@ -938,9 +938,9 @@ Public Class CabRecFuncs
         Dim FILEDIA As Integer = CInt(Application.GetSystemVariable("FILEDIA"))
         Dim s As Integer = CInt(Application.GetSystemVariable("MEASUREMENT"))
         Dim oscif_mm As Double = 1
-        If s = 0 Then
+        If s = MeasureSetting.Imperial Then
             oscif_mm = 1
-        ElseIf s = 1 Then
+        ElseIf s = MeasureSetting.Metric Then
             oscif_mm = 25.4
         End If
 
@@ -2361,9 +2361,9 @@ Public Class CabRecFuncs
             curSDI = CInt(Application.GetSystemVariable("SDI"))
             curFILEDIA = CInt(Application.GetSystemVariable("FILEDIA"))
             measurement = CInt(Application.GetSystemVariable("MEASUREMENT"))
-            If measurement = 0 Then
+            If measurement = MeasureSetting.Imperial Then
                 unitFactor = 1
-            ElseIf measurement = 1 Then
+            ElseIf measurement = MeasureSetting.Metric Then
                 unitFactor = 25.4
             End If
 

@@ -670,9 +670,9 @@ Public Class FindLocation
         End Try
 
         Select Case CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT"))
-            Case 0 'Imperial (inches)
+            Case MeasureSetting.Imperial 'Imperial (inches)
                 Units = 1
-            Case 1 'Metric (mm)
+            Case MeasureSetting.Metric 'Metric (mm)
                 Units = 25.4
         End Select
 

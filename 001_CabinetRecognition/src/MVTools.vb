@@ -207,9 +207,9 @@ Public Class MVTools
         ' MEASUREMENT 0 means imperial and 1 metric. UnitsValue of 1 or 25.4 scales the inch-based
         ' constants used in tool selection.
         UnitsIndex = CInt(Application.GetSystemVariable("MEASUREMENT"))
-        If UnitsIndex = 0 Then 'Inches
+        If UnitsIndex = MeasureSetting.Imperial Then 'Inches
             UnitsValue = 1
-        ElseIf UnitsIndex = 1 Then 'mm
+        ElseIf UnitsIndex = MeasureSetting.Metric Then 'mm
             UnitsValue = 25.4
         End If
 

@@ -78,9 +78,9 @@ Module SCIMSET_StandAlone
 
         ' Metric multiplies every stored length by 25.4: a MaxThickness of 0.75 becomes 19.05, and
         ' a TextHeight of 0.125 becomes 3.175.
-        If Settings.Measurement = 0 Then
+        If Settings.Measurement = MeasureSetting.Imperial Then
             dMultiplier = 1 'English
-        ElseIf Settings.Measurement = 1 Then
+        ElseIf Settings.Measurement = MeasureSetting.Metric Then
             dMultiplier = 25.4 'Metric
         End If
 
@@ -682,9 +682,9 @@ Module SCIMSET_StandAlone
 
         Dim iMeasurement As Integer = Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")
 
-        If iMeasurement = 0 Then
+        If iMeasurement = MeasureSetting.Imperial Then
             dMultiplier = 1 'English
-        ElseIf iMeasurement = 1 Then
+        ElseIf iMeasurement = MeasureSetting.Metric Then
             dMultiplier = 25.4 'Metric
         End If
 
@@ -1312,7 +1312,7 @@ Module SCIMSET_StandAlone
     End Sub
 
     Private Function LengthMultiplier() As Double
-        If CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")) = 1 Then
+        If CInt(Autodesk.AutoCAD.ApplicationServices.Core.Application.GetSystemVariable("MEASUREMENT")) = MeasureSetting.Metric Then
             Return 25.4
         End If
         Return 1

@@ -57,7 +57,7 @@ Partial Module Settings
     ''' </summary>
     Public ReadOnly Property Units() As Double
         Get
-            If Measurement = 1 Then Return 25.4
+            If Measurement = MeasureSetting.Metric Then Return 25.4
             Return 1
         End Get
     End Property

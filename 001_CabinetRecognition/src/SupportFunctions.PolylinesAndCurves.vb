@@ -303,7 +303,7 @@ Partial Module SupportFunctions
     ''' </summary>
     Public Function ConvertToMeasure(ByVal dist As Double) As Double
         Dim numIncrements As Integer
-        If Settings.Measurement = 0 Then
+        If Settings.Measurement = MeasureSetting.Imperial Then
             If Settings.DimIncrementInch > 0.0 Then
                 ' Assigning the quotient to an Integer rounds it to the nearest whole number, with
                 ' halves going to the even one, so the remainder below can be negative and the
