@@ -1710,12 +1710,12 @@ Public Class CabRecFuncs
         End If
 
         Dim unitstr As String
-        Dim ACADFILEDIA As String
+        Dim drawingMeasurement As String
         Dim measurementCommand As String
         Using docLock = Application.DocumentManager.MdiActiveDocument.LockDocument()
             Application.SetSystemVariable("USERS5", ForgeFile)
             Application.SetSystemVariable("FILEDIA", 0)
-            ACADFILEDIA = Application.GetSystemVariable("MEASUREMENT")
+            drawingMeasurement = Application.GetSystemVariable("MEASUREMENT")
             Dim forgeline() As String
             Using forgeReader As New StreamReader(ForgeFile)
                 forgeline = forgeReader.ReadLine.Split("#")
@@ -1729,7 +1729,7 @@ Public Class CabRecFuncs
         End Using
         If unitstr = "IN" Or unitstr = "FT" Then
             measurementCommand = "MEASUREMENT 0 "
-            If ACADFILEDIA = "1" Then 'Changing to Metric when it doesn't need
+            If drawingMeasurement = "1" Then 'Changing to Metric when it doesn't need
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "1" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
             Else
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "1" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
@@ -1737,7 +1737,7 @@ Public Class CabRecFuncs
             acadApp.ActiveDocument.SendCommand(measurementCommand)
         ElseIf unitstr = "MM" Or unitstr = "M" Or unitstr = "CM" Then
             measurementCommand = "MEASUREMENT 1 "
-            If ACADFILEDIA = "0" Then 'Changing to Imperial when it doesn't need
+            If drawingMeasurement = "0" Then 'Changing to Imperial when it doesn't need
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "3" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
             Else
                 acadApp.ActiveDocument.SendCommand("-dwgunits" & vbCr & "3" & vbCr & vbCr & vbCr & vbCr & "Y" & vbCr & "Y" & vbCr & vbCr)
