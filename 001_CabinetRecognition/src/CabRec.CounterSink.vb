@@ -71,7 +71,7 @@ Partial Public Class CabRec
         Dim added As Boolean
         ' tmpval becomes 0.1 to the power (Decs - 1). For Decs = 3 it is 0.01. For Decs of 1 or
         ' less the loop does not run and tmpval stays 1. rval is reused as a loop counter below.
-        For rval = 1 To CInt(Settings.Decs - 1)
+        For rval = 1 To Settings.Decs - 1
 
             tmpval = tmpval * 0.1
         Next

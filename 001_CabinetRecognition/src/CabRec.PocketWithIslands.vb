@@ -131,7 +131,7 @@ Partial Public Class CabRec
                                                         Using cur As Curve3d = edge.Curve
                                                             If Not IsNothing(cur) Then
                                                                 ' Degenerate edges are left out of the outline.
-                                                                If Not TryCast(cur, Curve3d).IsDegenerate(TryCast(cur, Entity3d)) Then
+                                                                If Not cur.IsDegenerate(TryCast(cur, Entity3d)) Then
                                                                     tempcol.Add(cur.Clone)
                                                                 End If
                                                             End If

@@ -148,7 +148,7 @@ Select2:
                                                 ' Clones are stored because crv3d is disposed at End
                                                 ' Using. The clones are disposed after the loop has
                                                 ' been converted.
-                                                loopCurves.Add(DirectCast(crv3d, Curve3d).Clone)
+                                                loopCurves.Add(crv3d.Clone)
                                             End If
                                         End If
                                     End Using
