@@ -237,11 +237,11 @@ Partial Public Class CabRec
                                 RAT.Add(RAR)
                                 Trans.AddNewlyCreatedDBObject(RAR, True)
                             End If
-                            Dim X As Integer = 1001 ' xdata code for the application name, always 1001
-                            Dim y As Integer = 1000 ' xdata code for a string value, always 1000
+                            Dim appNameCode As Integer = 1001 ' xdata code for the application name, always 1001
+                            Dim stringCode As Integer = 1000 ' xdata code for a string value, always 1000
                             Dim rb As New ResultBuffer( _
-                                New TypedValue(X, regAppName), _
-                                New TypedValue(y, "PD"))
+                                New TypedValue(appNameCode, regAppName), _
+                                New TypedValue(stringCode, "PD"))
 
                             ' The "PD" tag under ZALRELIO_PREDEF marks this polyline as a recognised
                             ' pocket bore.

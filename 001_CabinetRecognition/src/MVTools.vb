@@ -185,8 +185,8 @@ Public Class MVTools
         Dim xDataRB As Autodesk.AutoCAD.DatabaseServices.ResultBuffer
         Dim xDataAppName As String = "CREC_NAME"
         Dim xDataAppMat As String = "CREC_MATERIAL"
-        Dim xDataStr As Integer = 1001
-        Dim xDataInt As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
         Dim xDataValue As String
         Dim markX As Boolean
         Dim thisTypedValue As Autodesk.AutoCAD.DatabaseServices.TypedValue
@@ -248,11 +248,11 @@ Public Class MVTools
                 ' PartName ends up as the last string (code 1000) that follows an application-name
                 ' entry (code 1001). With no such pair it stays empty.
                 For Each thisTypedValue In xDataRB
-                    If (markX) AndAlso thisTypedValue.TypeCode = xDataInt Then
+                    If (markX) AndAlso thisTypedValue.TypeCode = stringCode Then
                         PartName = CStr(thisTypedValue.Value)
                         markX = False
                     End If
-                    If thisTypedValue.TypeCode = xDataStr Then
+                    If thisTypedValue.TypeCode = appNameCode Then
                         markX = True
                     End If
                 Next
@@ -286,11 +286,11 @@ Public Class MVTools
             If IsNothing(xDataRB) = False Then
                 markX = False
                 For Each thisTypedValue In xDataRB
-                    If (markX) AndAlso thisTypedValue.TypeCode = xDataInt Then
+                    If (markX) AndAlso thisTypedValue.TypeCode = stringCode Then
                         xDataValue = CStr(thisTypedValue.Value)
                         markX = False
                     End If
-                    If thisTypedValue.TypeCode = xDataStr Then
+                    If thisTypedValue.TypeCode = appNameCode Then
                         markX = True
                     End If
                 Next

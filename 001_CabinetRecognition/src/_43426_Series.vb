@@ -112,7 +112,7 @@ Public Class _43426_Series
         series43426Features.Add(seriesItem)
         solBrep = New Brep(solt)
         Using solBrep
-            Dim rectFaceCount As Boolean = False
+            Dim rectFaceFound As Boolean = False
             Dim faceCount = solBrep.Faces.Count
             For Each seriesItem In series43426Features
                 ' Either orientation matches: depth as length and width as width, or the reverse.
@@ -188,7 +188,7 @@ Public Class _43426_Series
                                                         ' at least one straight edge on the extents
                                                         ' boundary.
                                                         If EndEdgeRight = seriesItem.LineCount And EndEdgeCurvedRight = seriesItem.ArcCount And eiiRight = True Then
-                                                            rectFaceCount = True
+                                                            rectFaceFound = True
                                                             faceSearch = True
                                                             ' faceToProcess is not incremented on exit, so it
                                                             ' still holds the matched face's position.
@@ -220,7 +220,7 @@ Public Class _43426_Series
                     Exit For
                 End If
             Next
-            If rectFaceCount Then
+            If rectFaceFound Then
                 Dim fullLength As Double
                 ' The face is fetched again by position. This relies on Faces enumerating in the
                 ' same order as the search loop.
