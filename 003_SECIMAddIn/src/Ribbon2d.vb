@@ -1128,7 +1128,7 @@ Class Ribbon2d
         Dim CurrentSCIMdir As String = DefaultDirectory & "\SCIM"
         Dim JobFolderName As String = System.IO.Path.GetFileName(DefaultDirectory)
         Dim PartDir As String = ""
-        Dim fileMoveSuccess As Boolean = True
+        Dim fileMovePending As Boolean = True
         Dim fileMoveAttempts As Integer = 0
         Dim fileMoveAttemptsTotal As Integer = 5
         Dim dir As New System.IO.DirectoryInfo(ExportFolder & "\" & JobFolderName)
@@ -1155,14 +1155,14 @@ Class Ribbon2d
 
         Dim DestinationFullPath As String = ExportFolder & "\" & JobFolderName
         For Each file As System.IO.FileInfo In files2
-            fileMoveSuccess = True
+            fileMovePending = True
             fileMoveAttempts = 0
-            ' fileMoveSuccess stays True while a move still has to be tried. Each failure waits
+            ' fileMovePending stays True while a move still has to be tried. Each failure waits
             ' 500 ms, for up to 5 tries, about 2.5 s per drawing. If it is still True after the
             ' loop, every try failed.
-            While fileMoveSuccess And fileMoveAttempts < fileMoveAttemptsTotal
+            While fileMovePending And fileMoveAttempts < fileMoveAttemptsTotal
                 Try
-                    fileMoveSuccess = False
+                    fileMovePending = False
                     ' Drawings already directly in the job folder are left where they are; only
                     ' those in subfolders are moved up.
                     If file.DirectoryName.ToUpper <> DestinationFullPath.ToUpper Then
@@ -1170,13 +1170,13 @@ Class Ribbon2d
                     End If
 
                 Catch ex As Exception
-                    fileMoveSuccess = True
+                    fileMovePending = True
                     fileMoveAttempts += 1
                     System.Threading.Thread.Sleep(500)
                 End Try
             End While
 
-            If fileMoveSuccess Then
+            If fileMovePending Then
                 MsgBox("Could not move Solid-CIM drawings." & vbCr & "From: " & file.FullName & vbCr & vbCr & "To: " & ExportFolder & "\" & JobFolderName & "\" & file.Name, MsgBoxStyle.Exclamation, "Unable to Move Files")
             End If
 
