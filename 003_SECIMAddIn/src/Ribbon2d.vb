@@ -644,10 +644,7 @@ Class Ribbon2d
     Private Shared Function OpenSolidEdgeDocument(ByVal documents As SolidEdgeFramework.Documents, ByVal path As String) As SolidEdgeFramework.SolidEdgeDocument
 
         ' Open the document.
-        Dim document As SolidEdgeFramework.SolidEdgeDocument = Nothing
-        document = CType(documents.Open(path), SolidEdgeFramework.SolidEdgeDocument)
-
-        Return document
+        Return CType(documents.Open(path), SolidEdgeFramework.SolidEdgeDocument)
 
     End Function
 
@@ -997,7 +994,6 @@ Class Ribbon2d
     Private Sub WriteSingleISCCFile(Filename As String, PartName As String, SEDocument As SolidEdgeFramework.SolidEdgeDocument)
         Dim Material As String = SEDocument.Properties("MechanicalModeling").Item("Material").value
         Dim rawDatabuffer As New StringBuilder
-        Dim UnitsDatabuffer As String
         ' The date and time parts are concatenated without zero padding, so the length varies. For
         ' example, hour 9 minute 5 add "95".
         Dim datetime As String = Date.Now.Year & Date.Now.Month & Date.Now.Day & Date.Now.Hour & Date.Now.Minute
@@ -1111,9 +1107,7 @@ Class Ribbon2d
                 rawDatabuffer.AppendLine(TextBlockEntry)
             Next
         End If
-        UnitsDatabuffer = rawDatabuffer.ToString()
-
-        File.AppendAllText(Filename, UnitsDatabuffer)
+        File.AppendAllText(Filename, rawDatabuffer.ToString())
         rawDatabuffer.Clear()
 
     End Sub
@@ -1333,7 +1327,6 @@ Class Ribbon2d
 
         Dim Material As String = SEDocument.Properties("MechanicalModeling").Item("Material").value
         Dim rawDatabuffer As New StringBuilder
-        Dim UnitsDatabuffer As String
         Dim datetime As String = Date.Now.Year & Date.Now.Month & Date.Now.Day & Date.Now.Hour & Date.Now.Minute
         Dim NewLabelText As List(Of String)
         Dim totalLabels As Integer = 16
@@ -1421,9 +1414,7 @@ Class Ribbon2d
                 rawDatabuffer.AppendLine(TextBlockEntry)
             Next
         End If
-        UnitsDatabuffer = rawDatabuffer.ToString()
-
-        File.AppendAllText(Filename, UnitsDatabuffer)
+        File.AppendAllText(Filename, rawDatabuffer.ToString())
         rawDatabuffer.Clear()
 
     End Sub
