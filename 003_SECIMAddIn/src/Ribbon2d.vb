@@ -438,18 +438,18 @@ Class Ribbon2d
                     If ObjSEPropertySet IsNot Nothing Then
                         ' Custom property names map to True and SummaryInformation names to False.
                         ' The first occurrence of a name decides its value.
-                        For Each ObjSEProperty As SolidEdgeFramework.Properties In ObjSEPropertySet
-                            If ObjSEProperty.Name.ToUpper = "CUSTOM" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, True)
+                        For Each propertySet As SolidEdgeFramework.Properties In ObjSEPropertySet
+                            If propertySet.Name.ToUpper = "CUSTOM" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, True)
                                     End If
 
                                 Next
-                            ElseIf ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, False)
+                            ElseIf propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, False)
                                     End If
 
                                 Next
@@ -459,18 +459,18 @@ Class Ribbon2d
                 ElseIf ObjSEDocument.Type = 4 Then
                     ObjSEPropertySet = ObjSEDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
-                        For Each ObjSEProperty As SolidEdgeFramework.Properties In ObjSEPropertySet
-                            If ObjSEProperty.Name.ToUpper = "CUSTOM" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, True)
+                        For Each propertySet As SolidEdgeFramework.Properties In ObjSEPropertySet
+                            If propertySet.Name.ToUpper = "CUSTOM" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, True)
                                     End If
 
                                 Next
-                            ElseIf ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, False)
+                            ElseIf propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, False)
                                     End If
 
                                 Next
@@ -769,7 +769,7 @@ Class Ribbon2d
     ''' matched, the result is False. With no filters, or a Nothing list, every part passes.
     ''' </summary>
     Private Function CheckPartFilters(SEDocument As SolidEdgeFramework.SolidEdgeDocument, PartName As String) As Boolean
-        Dim Proprities As SolidEdgeFramework.PropertySets = Nothing
+        Dim documentPropertySets As SolidEdgeFramework.PropertySets = Nothing
         ' This read comes before the filter-count check, so the MechanicalModeling set must
         ' resolve even when no filters are configured.
         Dim Material As String = SEDocument.Properties("MechanicalModeling").Item("Material").value
@@ -783,17 +783,17 @@ Class Ribbon2d
         If Not PartFilters Is Nothing Then
             If PartFilters.Count > 0 Then
 
-                Proprities = SEDocument.Properties
+                documentPropertySets = SEDocument.Properties
                 ' PART NAME and MATERIAL go in first, so a custom or summary property with the
                 ' same upper-cased name cannot replace them; the first value seen for a key wins.
                 PartProperties.Add("PART NAME", PartName)
                 PartProperties.Add("MATERIAL", Material)
-                If Proprities IsNot Nothing Then
-                    For Each ObjSEProperty As SolidEdgeFramework.Properties In Proprities
-                        If ObjSEProperty.Name.ToUpper = "CUSTOM" Or ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                            For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                If Not PartProperties.ContainsKey(ObjSEProperty1.Name.ToUpper) Then
-                                    PartProperties.Add(ObjSEProperty1.Name.ToUpper, ObjSEProperty1.Value)
+                If documentPropertySets IsNot Nothing Then
+                    For Each propertySet As SolidEdgeFramework.Properties In documentPropertySets
+                        If propertySet.Name.ToUpper = "CUSTOM" Or propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                            For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                If Not PartProperties.ContainsKey(documentProperty.Name.ToUpper) Then
+                                    PartProperties.Add(documentProperty.Name.ToUpper, documentProperty.Value)
                                 End If
 
                             Next
@@ -942,19 +942,19 @@ Class Ribbon2d
                     objSheetMetalDocument = CType(PartDocument, SolidEdgePart.SheetMetalDocument)
                     ObjSEPropertySet = objSheetMetalDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
-                        For Each ObjSEProperty As SolidEdgeFramework.Properties In ObjSEPropertySet
-                            If ObjSEProperty.Name.ToUpper = "CUSTOM" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, True)
+                        For Each propertySet As SolidEdgeFramework.Properties In ObjSEPropertySet
+                            If propertySet.Name.ToUpper = "CUSTOM" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, True)
                                     End If
 
                                 Next
-                            ElseIf ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
+                            ElseIf propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
 
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, False)
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, False)
                                     End If
 
                                 Next
@@ -965,18 +965,18 @@ Class Ribbon2d
                 ElseIf PartDocument.Type = 1 Then
                     ObjSEPropertySet = PartDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
-                        For Each ObjSEProperty As SolidEdgeFramework.Properties In ObjSEPropertySet
-                            If ObjSEProperty.Name.ToUpper = "CUSTOM" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, True)
+                        For Each propertySet As SolidEdgeFramework.Properties In ObjSEPropertySet
+                            If propertySet.Name.ToUpper = "CUSTOM" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, True)
                                     End If
 
                                 Next
-                            ElseIf ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                                For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                                    If Not PropertySetDict.ContainsKey(ObjSEProperty1.Name) Then
-                                        PropertySetDict.Add(ObjSEProperty1.Name, False)
+                            ElseIf propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                                For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                                    If Not PropertySetDict.ContainsKey(documentProperty.Name) Then
+                                        PropertySetDict.Add(documentProperty.Name, False)
                                     End If
 
                                 Next
@@ -1017,10 +1017,10 @@ Class Ribbon2d
             sw.WriteLine(Material)
 
         End Using
-        Dim Proprities As SolidEdgeFramework.PropertySets = Nothing
+        Dim documentPropertySets As SolidEdgeFramework.PropertySets = Nothing
         Dim PartProperties As New Dictionary(Of String, String)
         Dim Value As String = ""
-        Proprities = SEDocument.Properties
+        documentPropertySets = SEDocument.Properties
         PartProperties.Add("PART NAME", PartName)
         PartProperties.Add("MATERIAL", Material)
         ' Mapped layout: 16 label lines are filled from the Custom and SummaryInformation
@@ -1031,11 +1031,11 @@ Class Ribbon2d
             For i As Integer = 1 To totalLabels
                 NewLabelText.Add("")
             Next
-            For Each ObjSEProperty As SolidEdgeFramework.Properties In Proprities
-                If ObjSEProperty.Name.ToUpper = "CUSTOM" Or ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                    For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                        If Not PartProperties.ContainsKey(ObjSEProperty1.Name.ToUpper) Then
-                            PartProperties.Add(ObjSEProperty1.Name.ToUpper, ObjSEProperty1.Value)
+            For Each propertySet As SolidEdgeFramework.Properties In documentPropertySets
+                If propertySet.Name.ToUpper = "CUSTOM" Or propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                    For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                        If Not PartProperties.ContainsKey(documentProperty.Name.ToUpper) Then
+                            PartProperties.Add(documentProperty.Name.ToUpper, documentProperty.Value)
                         End If
                     Next
                 End If
@@ -1060,11 +1060,11 @@ Class Ribbon2d
                 rawDatabuffer.AppendLine(LabelText)
             Next
         Else
-            For Each ObjSEProperty As SolidEdgeFramework.Properties In Proprities
-                If ObjSEProperty.Name.ToUpper = "CUSTOM" Then
-                    For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                        If Not PartProperties.ContainsKey(ObjSEProperty1.Name.ToUpper) Then
-                            PartProperties.Add(ObjSEProperty1.Name.ToUpper, ObjSEProperty1.Value)
+            For Each propertySet As SolidEdgeFramework.Properties In documentPropertySets
+                If propertySet.Name.ToUpper = "CUSTOM" Then
+                    For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                        If Not PartProperties.ContainsKey(documentProperty.Name.ToUpper) Then
+                            PartProperties.Add(documentProperty.Name.ToUpper, documentProperty.Value)
                         End If
                     Next
                 End If
@@ -1335,11 +1335,11 @@ Class Ribbon2d
         rawDatabuffer.AppendLine("")
         rawDatabuffer.AppendLine("0")
         rawDatabuffer.AppendLine(Material)
-        Dim Proprities As SolidEdgeFramework.PropertySets = Nothing
+        Dim documentPropertySets As SolidEdgeFramework.PropertySets = Nothing
         Dim PartProperties As New Dictionary(Of String, String)
         Dim Value As String = ""
 
-        Proprities = SEDocument.Properties
+        documentPropertySets = SEDocument.Properties
         PartProperties.Add("PART NAME", PartName)
         PartProperties.Add("MATERIAL", Material)
         If Not PropertyMapping Is Nothing AndAlso (PropertyMapping.Count > 0 Or TextBlockFields.Count > 0) Then
@@ -1347,11 +1347,11 @@ Class Ribbon2d
             For i As Integer = 1 To totalLabels
                 NewLabelText.Add("")
             Next
-            For Each ObjSEProperty As SolidEdgeFramework.Properties In Proprities
-                If ObjSEProperty.Name.ToUpper = "CUSTOM" Or ObjSEProperty.Name.ToUpper = "SUMMARYINFORMATION" Then
-                    For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                        If Not PartProperties.ContainsKey(ObjSEProperty1.Name.ToUpper) Then
-                            PartProperties.Add(ObjSEProperty1.Name.ToUpper, ObjSEProperty1.Value)
+            For Each propertySet As SolidEdgeFramework.Properties In documentPropertySets
+                If propertySet.Name.ToUpper = "CUSTOM" Or propertySet.Name.ToUpper = "SUMMARYINFORMATION" Then
+                    For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                        If Not PartProperties.ContainsKey(documentProperty.Name.ToUpper) Then
+                            PartProperties.Add(documentProperty.Name.ToUpper, documentProperty.Value)
                         End If
                     Next
                 End If
@@ -1373,11 +1373,11 @@ Class Ribbon2d
                 rawDatabuffer.AppendLine(LabelText)
             Next
         Else
-            For Each ObjSEProperty As SolidEdgeFramework.Properties In Proprities
-                If ObjSEProperty.Name.ToUpper = "CUSTOM" Then
-                    For Each ObjSEProperty1 As SolidEdgeFramework.Property In ObjSEProperty
-                        If Not PartProperties.ContainsKey(ObjSEProperty1.Name.ToUpper) Then
-                            PartProperties.Add(ObjSEProperty1.Name.ToUpper, ObjSEProperty1.Value)
+            For Each propertySet As SolidEdgeFramework.Properties In documentPropertySets
+                If propertySet.Name.ToUpper = "CUSTOM" Then
+                    For Each documentProperty As SolidEdgeFramework.Property In propertySet
+                        If Not PartProperties.ContainsKey(documentProperty.Name.ToUpper) Then
+                            PartProperties.Add(documentProperty.Name.ToUpper, documentProperty.Value)
                         End If
                     Next
                 End If
