@@ -65,7 +65,7 @@ Class Ribbon2d
     Public Overrides Sub OnControlClick(control As RibbonControl)
         Dim version As String = ""
         Dim majorVersion As String = ""
-        Dim trimversion As String = "/ \ : * ? < > | , ' ; = """
+        Dim charsToRemove As String = "/ \ : * ? < > | , ' ; = """
         If (control.CommandId = 0) Then
             Try
                 Dim text As String
@@ -171,9 +171,9 @@ Class Ribbon2d
 
             ' Removes the characters / \ : * ? < > | , ' ; = and " from the document file name,
             ' one at a time.
-            Dim viarray As String() = trimversion.Split(" ")
-            For i = 0 To UBound(viarray)
-                documentFileName = documentFileName.Replace(viarray(i), "")
+            Dim charsToRemoveList As String() = charsToRemove.Split(" ")
+            For i = 0 To UBound(charsToRemoveList)
+                documentFileName = documentFileName.Replace(charsToRemoveList(i), "")
             Next
             ' The job folder is deleted and recreated, so each run starts empty. Every job folder path
             ' is the STEP name without ".stp" ("Bracket"), so all files of the job go to one folder.
