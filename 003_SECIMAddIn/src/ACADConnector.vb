@@ -134,11 +134,9 @@ Public Class ACADConnector
 
             StartAutoCAD()
             SendCommands()
-            Dim sStr As String
             ' The enum order makes Imperial send 0 and Metric send 1. The trailing space acts as
             ' Enter on the AutoCAD command line.
-            sStr = String.Format("MEASUREMENT {0} ", CInt(unitType).ToString)
-            objWCF.AcadSendCommand(sStr)
+            objWCF.AcadSendCommand(String.Format("MEASUREMENT {0} ", CInt(unitType).ToString))
             ' For bracket.stp, this gives bracket.iscc and bracket.scr in the same folder as the
             ' STEP file, named as the export wrote it (only the Import line takes the / form).
             sFinalDir = System.IO.Path.GetFileNameWithoutExtension(stepFileName)
@@ -160,11 +158,8 @@ Public Class ACADConnector
 
             RaiseEvent ListboxUpdate("Starting Solid-CIM")
 
-            Dim sendString As String
-
             ' USERS5 must carry the .iscc path before the script and SCIMCONNECT run.
-            sendString = "SETVAR USERS5 " & sFinalFile
-            objWCF.AcadSendCommand(sendString & vbCr)
+            objWCF.AcadSendCommand("SETVAR USERS5 " & sFinalFile & vbCr)
 
             RaiseEvent ListboxUpdate("Running Script and Importing Step File")
 
@@ -382,9 +377,7 @@ Public Class ACADConnector
                 CloseOtherDocs(app, openFileName)
 
                 SendCommands()
-                Dim sStr As String
-                sStr = String.Format("MEASUREMENT {0} ", CInt(unitType).ToString)
-                objWCF.AcadSendCommand(sStr)
+                objWCF.AcadSendCommand(String.Format("MEASUREMENT {0} ", CInt(unitType).ToString))
 
                 If File.Exists(sFile) Then
                     System.IO.File.Delete(sFile)
@@ -395,13 +388,9 @@ Public Class ACADConnector
                 End Using
 
 
-                Dim sendString As String
+                objWCF.AcadSendCommand("SETVAR USERS5 " & dwfFilePath & vbCr)
 
-                sendString = "SETVAR USERS5 " & dwfFilePath
-                objWCF.AcadSendCommand(sendString & vbCr)
-
-                sendString = "SETVAR USERS2 ACIM"
-                objWCF.AcadSendCommand(sendString & vbCr)
+                objWCF.AcadSendCommand("SETVAR USERS2 ACIM" & vbCr)
 
                 ' The export folder is written to the registry before each part's script runs.
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "ExportFolder", exportDir)

@@ -148,8 +148,7 @@ Public Class clsWCFCommunicationLibrary
 
         Try
 
-            Dim varVariable As String = objAutoCADWCFInterface.Proxy.GetVariable(psString)
-            Return varVariable
+            Return objAutoCADWCFInterface.Proxy.GetVariable(psString)
 
         Catch ex As Exception
 
