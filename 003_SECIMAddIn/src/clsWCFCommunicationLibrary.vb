@@ -396,7 +396,7 @@ Public Class clsWCFCommunicationLibrary
             Try
                 psMessage = psMessage + vbCrLf + psModule + ":" + psProc
                 oLog.Source = TargetSource
-                oLog.WriteEntry(Convert.ToString(SourceName.ToString) + Convert.ToString(psMessage), psMessageType, CInt(psEntryID))
+                oLog.WriteEntry(SourceName.ToString + psMessage, psMessageType, CInt(psEntryID))
             Catch ex As Exception
 
             End Try
