@@ -122,14 +122,14 @@ Class Ribbon2d
             End Try
             Try
                 ObjSEDocument = CType(objApp.ActiveDocument, SolidEdgeFramework.SolidEdgeDocument)
-                If ObjSEDocument.type = 2 Then
+                If ObjSEDocument.type = SolidEdgeConstants.DocumentTypeConstants.igDraftDocument Then
                     MsgBox("You must be in a ASM, PSM, or PAR Environment", MsgBoxStyle.Exclamation)
                     Exit Sub
                 End If
 
                 ' Types 1, 4 and 3 are handled as .par, .psm and .asm. The file name is cut just
                 ' after the extension, so "Bracket.par" becomes the STEP base name.
-                If ObjSEDocument.type = 1 Then
+                If ObjSEDocument.type = SolidEdgeConstants.DocumentTypeConstants.igPartDocument Then
                     path = ObjSEDocument.FullName
                     If path.Contains("/") Then
                         documentFileName = path.Substring(path.LastIndexOf("/") + 1)
@@ -137,7 +137,7 @@ Class Ribbon2d
                         documentFileName = path.Substring(path.LastIndexOf("\") + 1)
                     End If
                     documentFileName = documentFileName.Substring(0, documentFileName.IndexOf(".par") + 4)
-                ElseIf ObjSEDocument.type = 4 Then
+                ElseIf ObjSEDocument.type = SolidEdgeConstants.DocumentTypeConstants.igSheetMetalDocument Then
                     path = ObjSEDocument.FullName
                     If path.Contains("/") Then
                         documentFileName = path.Substring(path.LastIndexOf("/") + 1)
@@ -145,7 +145,7 @@ Class Ribbon2d
                         documentFileName = path.Substring(path.LastIndexOf("\") + 1)
                     End If
                     documentFileName = documentFileName.Substring(0, documentFileName.IndexOf(".psm") + 4)
-                ElseIf ObjSEDocument.type = 3 Then
+                ElseIf ObjSEDocument.type = SolidEdgeConstants.DocumentTypeConstants.igAssemblyDocument Then
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
                     path = objAsm.FullName
                     If path.Contains("/") Then
@@ -252,7 +252,7 @@ Class Ribbon2d
                 If (documentFileName.Contains("psm") OrElse documentFileName.Contains("par")) Then
                     ' A single sheet-metal document in DalvoRixSS mode: flat DXF, STEP and a
                     ' per-part connection file. Plain parts get none of these files in this mode.
-                    If DalvoRixSS And ObjSEDocument.type = 4 Then
+                    If DalvoRixSS And ObjSEDocument.type = SolidEdgeConstants.DocumentTypeConstants.igSheetMetalDocument Then
 
                         Dim lateralFaceIndex As SolidEdgeGeometry.Face = Nothing
                         Dim lateralEdgeIndex As SolidEdgeGeometry.Edge = Nothing
@@ -430,10 +430,10 @@ Class Ribbon2d
                 Dim PropertySetDict As New Dictionary(Of String, Boolean)
                 objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                 ObjSEDocument = CType(objApp.ActiveDocument, SolidEdgeFramework.SolidEdgeDocument)
-                If ObjSEDocument.Type = 3 Then
+                If ObjSEDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igAssemblyDocument Then
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
                     GetAssemblyProperties(objAsm, PropertySetDict)
-                ElseIf ObjSEDocument.Type = 1 Then
+                ElseIf ObjSEDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igPartDocument Then
                     ObjSEPropertySet = ObjSEDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
                         ' Custom property names map to True and SummaryInformation names to False.
@@ -456,7 +456,7 @@ Class Ribbon2d
                             End If
                         Next
                     End If
-                ElseIf ObjSEDocument.Type = 4 Then
+                ElseIf ObjSEDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igSheetMetalDocument Then
                     ObjSEPropertySet = ObjSEDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
                         For Each propertySet As SolidEdgeFramework.Properties In ObjSEPropertySet
@@ -689,7 +689,7 @@ Class Ribbon2d
             ' Open the part document.
             PartDocument = CType(objOccu.OccurrenceDocument, SolidEdgeFramework.SolidEdgeDocument)
 
-            If PartDocument.Type = 4 Then
+            If PartDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igSheetMetalDocument Then
                 objSheetMetalDocument = CType(PartDocument, SolidEdgePart.SheetMetalDocument)
                 If objSheetMetalDocument.FlatPatternModels.Count > 0 Then
 
@@ -748,7 +748,7 @@ Class Ribbon2d
                 ' Closed without saving, so making the flat pattern active and visible does not
                 ' change the part file on disk.
                 objSheetMetalDocument.Close(False)
-            ElseIf PartDocument.Type = 3 Then
+            ElseIf PartDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igAssemblyDocument Then
                 Try
                     objAssemblyDocument = CType(PartDocument, SolidEdgeAssembly.AssemblyDocument)
                     ISCCFileColl1 = ExportIndividualParts(objAssemblyDocument, OutputDirectory, True)
@@ -938,7 +938,7 @@ Class Ribbon2d
                 objOccu = objOccus.Item(x)
                 PartDocument = CType(objOccu.OccurrenceDocument, SolidEdgeFramework.SolidEdgeDocument)
 
-                If PartDocument.Type = 4 Then
+                If PartDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igSheetMetalDocument Then
                     objSheetMetalDocument = CType(PartDocument, SolidEdgePart.SheetMetalDocument)
                     ObjSEPropertySet = objSheetMetalDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
@@ -962,7 +962,7 @@ Class Ribbon2d
                         Next
                     End If
 
-                ElseIf PartDocument.Type = 1 Then
+                ElseIf PartDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igPartDocument Then
                     ObjSEPropertySet = PartDocument.Properties
                     If ObjSEPropertySet IsNot Nothing Then
                         For Each propertySet As SolidEdgeFramework.Properties In ObjSEPropertySet
@@ -983,7 +983,7 @@ Class Ribbon2d
                             End If
                         Next
                     End If
-                ElseIf PartDocument.Type = 3 Then
+                ElseIf PartDocument.Type = SolidEdgeConstants.DocumentTypeConstants.igAssemblyDocument Then
                     objAssemblyDocument = CType(PartDocument, SolidEdgeAssembly.AssemblyDocument)
                     GetAssemblyProperties(objAssemblyDocument, PropertySetDict)
                 End If
@@ -1282,7 +1282,7 @@ Class Ribbon2d
                 Continue For
             End If
 
-            If PartDocument.type = 3 Then
+            If PartDocument.type = SolidEdgeConstants.DocumentTypeConstants.igAssemblyDocument Then
                 Try
 
                     objAssemblyDocument = CType(PartDocument, SolidEdgeAssembly.AssemblyDocument)

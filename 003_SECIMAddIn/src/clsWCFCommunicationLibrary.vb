@@ -121,7 +121,7 @@ Public Class clsWCFCommunicationLibrary
                             MsgBoxStyle.YesNo, "Server not responding")
                     ' 6 is the Yes result of MsgBox. Only Yes resets the counter and keeps
                     ' waiting.
-                    If mBoxResult = 6 Then
+                    If mBoxResult = MsgBoxResult.Yes Then
                         nAttempts = 0 'Try again
                     Else
                         Exit Do
