@@ -113,10 +113,10 @@ Public Class ACADConnector
         Dim result As String = ""
 
         Dim response As String = ""
-        Dim dwfFilePath As String = stepFileName.Replace("\", "/")
+        Dim stepFileNameForImport As String = stepFileName.Replace("\", "/")
         Dim sPartName As String = System.IO.Path.GetDirectoryName(stepFileName)
-        Dim sFinalDir As String
-        Dim sFinalFile As String
+        Dim stepBaseName As String
+        Dim isccFileName As String
         Dim sDir As String
         Dim sFile As String
         Dim ACADver As String
@@ -139,19 +139,19 @@ Public Class ACADConnector
             objWCF.AcadSendCommand(String.Format("MEASUREMENT {0} ", CInt(unitType).ToString))
             ' For bracket.stp, this gives bracket.iscc and bracket.scr in the same folder as the
             ' STEP file, named as the export wrote it (only the Import line takes the / form).
-            sFinalDir = System.IO.Path.GetFileNameWithoutExtension(stepFileName)
-            sFinalFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(stepFileName), sFinalDir) & ".iscc"
-            sFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(stepFileName), sFinalDir) & ".scr"
+            stepBaseName = System.IO.Path.GetFileNameWithoutExtension(stepFileName)
+            isccFileName = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(stepFileName), stepBaseName) & ".iscc"
+            sFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(stepFileName), stepBaseName) & ".scr"
 
             ' The script is always recreated, so it holds exactly one Import line for this file.
             If File.Exists(sFile) Then
                 System.IO.File.Delete(sFile)
                 Using sw As StreamWriter = File.CreateText(sFile)
-                    sw.Write("Import " & Chr(34) & dwfFilePath & Chr(34) & " ")
+                    sw.Write("Import " & Chr(34) & stepFileNameForImport & Chr(34) & " ")
                 End Using
             Else
                 Using sw As StreamWriter = File.CreateText(sFile)
-                    sw.Write("Import " & Chr(34) & dwfFilePath & Chr(34) & " ")
+                    sw.Write("Import " & Chr(34) & stepFileNameForImport & Chr(34) & " ")
                 End Using
             End If
 
@@ -159,7 +159,7 @@ Public Class ACADConnector
             RaiseEvent ListboxUpdate("Starting Solid-CIM")
 
             ' USERS5 must carry the .iscc path before the script and SCIMCONNECT run.
-            objWCF.AcadSendCommand("SETVAR USERS5 " & sFinalFile & vbCr)
+            objWCF.AcadSendCommand("SETVAR USERS5 " & isccFileName & vbCr)
 
             RaiseEvent ListboxUpdate("Running Script and Importing Step File")
 
@@ -245,9 +245,9 @@ Public Class ACADConnector
         Dim result As String = ""
 
         Dim response As String = ""
-        Dim dwfFilePath As String = Dir.Replace("\", "/")
+        Dim isccFileName As String = Dir.Replace("\", "/")
         Dim sPartName As String = System.IO.Path.GetDirectoryName(Dir)
-        Dim sFinalDir As String
+        Dim dxfFileName As String
         Dim sFinalFile As String
         Dim sDir As String
         Dim sFile As String
@@ -327,9 +327,9 @@ Public Class ACADConnector
 
                 ' For bracket.stp, the paths are bracket.dxf, bracket.iscc and bracket.scr. A
                 ' bracket.dwg is created when no DXF exists.
-                sFinalDir = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dxf"
+                dxfFileName = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".dxf"
 
-                dwfFilePath = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".iscc"
+                isccFileName = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".iscc"
 
                 sFile = Dir & "\" & System.IO.Path.GetFileNameWithoutExtension(fi.FullName) & ".scr"
 
@@ -339,13 +339,13 @@ Public Class ACADConnector
                 objWCF.SetDocumentMode(False)
                 ' An existing DXF is reused. Otherwise a new drawing comes from the QNEW template,
                 ' or else from acad.dwt, and is saved as the part's .dwg.
-                If File.Exists(sFinalDir) Then
+                If File.Exists(dxfFileName) Then
 
                     IsAutoCADReady(app)
-                    objACADcurrDoc = OpenDoc(app, sFinalDir)
+                    objACADcurrDoc = OpenDoc(app, dxfFileName)
                     ActivateDoc(objACADcurrDoc)
 
-                    openFileName = sFinalDir
+                    openFileName = dxfFileName
 
                 Else
 
@@ -388,7 +388,7 @@ Public Class ACADConnector
                 End Using
 
 
-                objWCF.AcadSendCommand("SETVAR USERS5 " & dwfFilePath & vbCr)
+                objWCF.AcadSendCommand("SETVAR USERS5 " & isccFileName & vbCr)
 
                 objWCF.AcadSendCommand("SETVAR USERS2 ACIM" & vbCr)
 
