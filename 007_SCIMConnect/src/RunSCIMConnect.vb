@@ -30,8 +30,8 @@ Public Module RunSCIMConnect
         Dim Part As Part
         Dim SrcParameter As Parameter
         Dim ElemId As List(Of ElementId) = New List(Of ElementId)
-        Dim solidids As ICollection(Of ElementId)
-        Dim solid As Element = Nothing
+        Dim materialIds As ICollection(Of ElementId)
+        Dim partMaterial As Element = Nothing
         Dim Filecount As Integer = 1
 
 
@@ -73,25 +73,25 @@ Public Module RunSCIMConnect
                 For Each Part In collector
                     If Not Part.Excluded Then
                         SrcParameter = Part.LookupParameter("Mark")
-                        solid = Nothing
-                        solidids = Part.GetMaterialIds(True)
+                        partMaterial = Nothing
+                        materialIds = Part.GetMaterialIds(True)
                         ' Paint material first, then the element's own material; only the first id
                         ' is used.
-                        If solidids.Count > 0 Then
-                            solid = doc.GetElement(solidids(0))
+                        If materialIds.Count > 0 Then
+                            partMaterial = doc.GetElement(materialIds(0))
                         Else
-                            solidids = Part.GetMaterialIds(False)
-                            If solidids.Count > 0 Then
-                                solid = doc.GetElement(solidids(0))
+                            materialIds = Part.GetMaterialIds(False)
+                            If materialIds.Count > 0 Then
+                                partMaterial = doc.GetElement(materialIds(0))
                             End If
                         End If
                         ' In VB a string equals Nothing when it is Nothing or empty, so a blank
                         ' Mark takes the generated name.
                         If SrcParameter.AsString = Nothing Then
-                            If Not solid Is Nothing Then
+                            If Not partMaterial Is Nothing Then
                                 ' Parts whose material is named AIR, in any case, are left out of
                                 ' the file and the export.
-                                If Not solid.Name.ToUpper = "AIR" Then
+                                If Not partMaterial.Name.ToUpper = "AIR" Then
                                     'Add File information
                                     ElemId.Add(Part.Id())
                                     ' Only unmarked parts use up a number: three unmarked parts
@@ -100,8 +100,8 @@ Public Module RunSCIMConnect
                                     Filecount = Filecount + 1
                                     .WriteLine("")
                                     .WriteLine("0")
-                                    If Not solid Is Nothing Then
-                                        .WriteLine(solid.Name)
+                                    If Not partMaterial Is Nothing Then
+                                        .WriteLine(partMaterial.Name)
                                     Else
                                         .WriteLine("")
                                     End If
@@ -115,17 +115,17 @@ Public Module RunSCIMConnect
                         Else
                             ' Marks containing "Cavity", matched case-sensitively, are skipped.
                             If Not SrcParameter.AsString.Contains("Cavity") Then
-                                If Not solid Is Nothing Then
+                                If Not partMaterial Is Nothing Then
 
-                                    If Not solid.Name.ToUpper = "AIR" Then
+                                    If Not partMaterial.Name.ToUpper = "AIR" Then
                                         'Add File information
                                         ElemId.Add(Part.Id())
                                         .WriteLine(SrcParameter.AsString)
                                         .WriteLine("")
                                         .WriteLine("0")
 
-                                        If Not solid Is Nothing Then
-                                            .WriteLine(solid.Name)
+                                        If Not partMaterial Is Nothing Then
+                                            .WriteLine(partMaterial.Name)
                                         Else
                                             .WriteLine("")
                                         End If
