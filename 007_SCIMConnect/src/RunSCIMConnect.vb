@@ -359,8 +359,7 @@ Public Module RunSCIMConnect
         ' An unknown name yields Nothing, which the Icon constructor rejects.
         Dim stream = a.GetManifestResourceStream(strName)
 
-        Dim icon As New Icon(stream)
-        Return icon
+        Return New Icon(stream)
     End Function
 
 End Module
