@@ -1865,11 +1865,11 @@ Public Class Field
     ''' text. Against Nothing or any object that is not a Field, this one sorts after.
     ''' </summary>
     Public Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
-        Dim Feature = TryCast(obj, Field)
-        If Feature Is Nothing Then
+        Dim otherField = TryCast(obj, Field)
+        If otherField Is Nothing Then
             Return 1
         End If
-        Return String.Compare(Name, Feature.Name)
+        Return String.Compare(Name, otherField.Name)
     End Function
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Public Sub OnPropertyChanged(ByVal e As System.ComponentModel.PropertyChangedEventArgs)
@@ -1902,11 +1902,11 @@ Public Class ComboBoxField
     ''' Same ordering rule as Field.CompareTo, applied to ComboBoxField.
     ''' </summary>
     Public Function CompareTo(obj As Object) As Integer Implements IComparable.CompareTo
-        Dim Feature = TryCast(obj, ComboBoxField)
-        If Feature Is Nothing Then
+        Dim otherField = TryCast(obj, ComboBoxField)
+        If otherField Is Nothing Then
             Return 1
         End If
-        Return String.Compare(Name, Feature.Name)
+        Return String.Compare(Name, otherField.Name)
     End Function
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
     Public Sub OnPropertyChanged(ByVal e As System.ComponentModel.PropertyChangedEventArgs)
