@@ -42,13 +42,11 @@ Public Class AutoCADContext
     ''' </summary>
     Public Function AddEntity(ByVal ent As Entity, ByVal layerName As String, Optional ByVal PreDef As Boolean = False) As ObjectId
 
-        Dim ent2 As Entity
         Dim ms As BlockTableRecord
         Dim lyr As LayerTable
         Dim RetVal As ObjectId
 
         ms = Me.Transaction.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Me.Database), OpenMode.ForWrite)
-        ent2 = ent
         If Not PreDef Then
             lyr = Me.Transaction.GetObject(Me.Database.LayerTableId, OpenMode.ForWrite)
             If Not lyr.Has(layerName) Then
@@ -62,12 +60,12 @@ Public Class AutoCADContext
         End If
 
         ' Defaults are applied first, so the layer set below overrides the default layer.
-        ent2.SetDatabaseDefaults(Me.Database)
-        ent2.Layer = layerName
+        ent.SetDatabaseDefaults(Me.Database)
+        ent.Layer = layerName
 
-        RetVal = ms.AppendEntity(ent2)
+        RetVal = ms.AppendEntity(ent)
 
-        Me.Transaction.AddNewlyCreatedDBObject(ent2, True)
+        Me.Transaction.AddNewlyCreatedDBObject(ent, True)
 
         AddEntity = RetVal
 
@@ -79,14 +77,12 @@ Public Class AutoCADContext
     ''' </summary>
     Public Function AddDebugEntity(ByVal ent As Entity, ByVal colorIndex As Integer) As ObjectId
 
-        Dim ent2 As Entity
         Dim ms As BlockTableRecord
         Dim lyr As LayerTable
         Dim RetVal As ObjectId
         Dim layerName As String
 
         ms = Me.Transaction.GetObject(SymbolUtilityServices.GetBlockModelSpaceId(Me.Database), OpenMode.ForWrite)
-        ent2 = ent
         layerName = String.Format("$DA-{0}", colorIndex)
         lyr = Me.Transaction.GetObject(Me.Database.LayerTableId, OpenMode.ForWrite)
         If Not lyr.Has(layerName) Then
@@ -100,12 +96,12 @@ Public Class AutoCADContext
         End If
 
 
-        ent2.SetDatabaseDefaults(Me.Database)
-        ent2.Layer = layerName
+        ent.SetDatabaseDefaults(Me.Database)
+        ent.Layer = layerName
 
-        RetVal = ms.AppendEntity(ent2)
+        RetVal = ms.AppendEntity(ent)
 
-        Me.Transaction.AddNewlyCreatedDBObject(ent2, True)
+        Me.Transaction.AddNewlyCreatedDBObject(ent, True)
 
         AddDebugEntity = RetVal
 

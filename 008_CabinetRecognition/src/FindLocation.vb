@@ -31,9 +31,7 @@ Partial Public Class FindLocation
             Dim RadiusPoint As Point3d = circ.Center.PolarPoint(0, circ.Radius)
             Dim SpecialPoint As Point3d = RadiusPoint
 
-            Dim newPoint As Point3d = point
-
-            Dim Circle_Vector As Vector3d = Point3d.Subtract(circ.Center, newPoint)
+            Dim Circle_Vector As Vector3d = Point3d.Subtract(circ.Center, point)
             ' A point exactly at the centre counts as inside without building the polygon.
             If Circle_Vector.IsZeroLength Then Return True
             If Circle_Vector.Length < circ.Radius Then Return True

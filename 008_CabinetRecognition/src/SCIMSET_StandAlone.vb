@@ -126,7 +126,6 @@ Module SCIMSET_StandAlone
         Dim fr As System.IO.StreamReader
         Dim Line As String
         Dim SplitLine As String()
-        Dim Variable As String()
         Dim LineSplit As String()
         Dim command As String
         Dim val As String
@@ -156,11 +155,10 @@ Module SCIMSET_StandAlone
             ' ReadLine already strips CR and LF, so this split yields one element and the loop
             ' below runs once per line.
             SplitLine = Line.Split(Chr(13))
-            Variable = SplitLine
-            For x = 0 To Variable.Count - 1
+            For x = 0 To SplitLine.Count - 1
                 ' Splits at the first "=" only, so the value keeps any further "=".
                 ' For example, "Key = a=b" gives the value "a=b".
-                LineSplit = Split(Variable(x), "=", 2)
+                LineSplit = Split(SplitLine(x), "=", 2)
 
                 command = Trim(LineSplit(0))
 
