@@ -18,15 +18,15 @@ Public Class clsWCFServiceHost
     Private WithEvents tmRestartHostTimer As System.Windows.Forms.Timer
     Private WithEvents tmStartHostTimer As System.Windows.Forms.Timer
 
-    Public NphostName As NpHost
+    Public ServiceWireHost As NpHost
     Public WCFHost As ServiceHost ' the same contract for a WCF ChannelFactory client (006)
     Public Sub Initialize() Implements IExtensionApplication.Initialize
         ' The channel of this run is the one the client wrote into the flag file before starting AutoCAD.
         Dim WCFSettings As New clsCommonSettings
         If IO.File.Exists(WCFSettings.WCFFlagFileName) Then WCFSettings.SCIMTempPipeChannel = IO.File.ReadAllText(WCFSettings.WCFFlagFileName).Trim()
-        NphostName = New NpHost(WCFSettings.SCIMPipeURL)
-        NphostName.AddService(Of interSCIM__AutoCad_WCF_API)(New clsSCIM_WCF_Implementation)
-        NphostName.Open()
+        ServiceWireHost = New NpHost(WCFSettings.SCIMPipeURL)
+        ServiceWireHost.AddService(Of interSCIM__AutoCad_WCF_API)(New clsSCIM_WCF_Implementation)
+        ServiceWireHost.Open()
         WCFHost = New ServiceHost(GetType(clsSCIM_WCF_Implementation))
         WCFHost.Description.Behaviors.Find(Of ServiceBehaviorAttribute)().UseSynchronizationContext = False ' on WCF's threads, as ServiceWire's calls
         WCFHost.AddServiceEndpoint(GetType(interSCIM__AutoCad_WCF_API), New drareDex.NetNamedPipeBinding(), WCFTransport.ChannelAddress(WCFSettings.SCIMPipeURL))
@@ -35,7 +35,7 @@ Public Class clsWCFServiceHost
 
     Public Sub Terminate() Implements IExtensionApplication.Terminate
         Try
-            NphostName.Close()
+            ServiceWireHost.Close()
             WCFHost.Close()
         Catch ex As Exception
         End Try
