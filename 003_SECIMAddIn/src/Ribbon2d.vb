@@ -776,7 +776,7 @@ Class Ribbon2d
         Dim PartProperties As New Dictionary(Of String, String)
         Dim Include As Boolean = True
         Dim Value As String = ""
-        Dim SplitChar As String = ""
+        Dim filterPattern As String = ""
         Dim SplitString() As String
 
 
@@ -817,22 +817,22 @@ Class Ribbon2d
                                 ' trailing one. For example "STEEL*, AL" gives "STEEL*" and "AL".
                                 SplitString = Filter.Value.Split(",")
                                 For Each Val As String In SplitString
-                                    SplitChar = Val
-                                    SplitChar = SplitChar.ToUpper
-                                    If SplitChar.StartsWith(" ") Then
-                                        SplitChar = SplitChar.Substring(1)
-                                    ElseIf SplitChar.EndsWith(" ") Then
-                                        SplitChar = SplitChar.Substring(0, SplitChar.Length - 1)
+                                    filterPattern = Val
+                                    filterPattern = filterPattern.ToUpper
+                                    If filterPattern.StartsWith(" ") Then
+                                        filterPattern = filterPattern.Substring(1)
+                                    ElseIf filterPattern.EndsWith(" ") Then
+                                        filterPattern = filterPattern.Substring(0, filterPattern.Length - 1)
                                     End If
                                     ' Inside an exclude list, an item ending in "*" is a prefix
                                     ' match. "STEEL*" excludes "STEEL 304" and "STEELPLATE".
-                                    If SplitChar.EndsWith("*") Then
-                                        SplitChar = SplitChar.Substring(0, SplitChar.IndexOf("*")).ToUpper()
-                                        If Value.StartsWith(SplitChar) Then
+                                    If filterPattern.EndsWith("*") Then
+                                        filterPattern = filterPattern.Substring(0, filterPattern.IndexOf("*")).ToUpper()
+                                        If Value.StartsWith(filterPattern) Then
                                             Return False
                                         End If
                                     Else
-                                        If SplitChar = Value Then
+                                        If filterPattern = Value Then
                                             Return False
                                         End If
                                     End If
@@ -844,24 +844,24 @@ Class Ribbon2d
                                 ' ABC. A "*" anywhere else in the pattern matches nothing.
                                 If Filter.Value.StartsWith("*") And Filter.Value.EndsWith("*") Then
                                     'apply logic to front and back part
-                                    SplitChar = Filter.Value.Substring(1, Filter.Value.LastIndexOf("*") - 1).ToUpper()
-                                    If Value.Contains(SplitChar) Then
+                                    filterPattern = Filter.Value.Substring(1, Filter.Value.LastIndexOf("*") - 1).ToUpper()
+                                    If Value.Contains(filterPattern) Then
                                         Return False
                                     End If
                                 ElseIf Filter.Value.StartsWith("*") Then
-                                    SplitChar = Filter.Value.Substring(1).ToUpper()
-                                    If Value.EndsWith(SplitChar) Then
+                                    filterPattern = Filter.Value.Substring(1).ToUpper()
+                                    If Value.EndsWith(filterPattern) Then
                                         Return False
                                     End If
                                 ElseIf Filter.Value.EndsWith("*") Then
-                                    SplitChar = Filter.Value.Substring(0, Filter.Value.IndexOf("*")).ToUpper()
-                                    If Value.StartsWith(SplitChar) Then
+                                    filterPattern = Filter.Value.Substring(0, Filter.Value.IndexOf("*")).ToUpper()
+                                    If Value.StartsWith(filterPattern) Then
                                         Return False
                                     End If
                                 End If
                             Else
-                                SplitChar = Filter.Value.ToUpper()
-                                If SplitChar = Value Then
+                                filterPattern = Filter.Value.ToUpper()
+                                If filterPattern = Value Then
                                     Return False
                                 End If
                             End If
@@ -877,29 +877,29 @@ Class Ribbon2d
                             ' "*" patterns never include anything.
                             If Filter.Value.Contains("*") Then
                                 If Filter.Value.EndsWith("*") Then
-                                    SplitChar = Filter.Value.Substring(0, Filter.Value.IndexOf("*")).ToUpper()
-                                    If Value.StartsWith(SplitChar) Then
+                                    filterPattern = Filter.Value.Substring(0, Filter.Value.IndexOf("*")).ToUpper()
+                                    If Value.StartsWith(filterPattern) Then
                                         Return True
                                     End If
                                 End If
                             ElseIf Filter.Value.Contains(",") Then
                                 SplitString = Filter.Value.Split(",")
                                 For Each Val As String In SplitString
-                                    SplitChar = Val
-                                    SplitChar = SplitChar.ToUpper
-                                    If SplitChar.StartsWith(" ") Then
-                                        SplitChar = SplitChar.Substring(1)
-                                    ElseIf SplitChar.EndsWith(" ") Then
-                                        SplitChar = SplitChar.Substring(0, SplitChar.Length - 1)
+                                    filterPattern = Val
+                                    filterPattern = filterPattern.ToUpper
+                                    If filterPattern.StartsWith(" ") Then
+                                        filterPattern = filterPattern.Substring(1)
+                                    ElseIf filterPattern.EndsWith(" ") Then
+                                        filterPattern = filterPattern.Substring(0, filterPattern.Length - 1)
                                     End If
-                                    If SplitChar = Value Then
+                                    If filterPattern = Value Then
                                         Return True
                                     End If
                                 Next
 
                             Else
-                                SplitChar = Filter.Value.ToUpper()
-                                If SplitChar = Value Then
+                                filterPattern = Filter.Value.ToUpper()
+                                If filterPattern = Value Then
                                     Return True
                                 End If
                             End If
