@@ -399,7 +399,7 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
                             Case "Automation", "ACAD"
                         End Select
                         HostNotifiedChannelShutdown = False
-                        _HostID = CInt(WCFInterface.Proxy.GetProcessID)
+                        _HostID = WCFInterface.Proxy.GetProcessID()
                         ' Local time is recorded at contact, even when heartbeats are disabled.
                         _LastHeartBeatSent = Now
                         ' The first heartbeat is sent right after contact, and its success starts
