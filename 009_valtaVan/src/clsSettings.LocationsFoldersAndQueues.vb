@@ -123,7 +123,7 @@ Partial Public Class clsSettings
                 Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "pn_CuttingUnitCost", 0.0003)
                 pn_CuttingUnitCost = 0.0003
             End If
-            Return CType(pn_CuttingUnitCost, Decimal)
+            Return pn_CuttingUnitCost
         End Get
         Set(ByVal value As Decimal)
             Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "pn_CuttingUnitCost", value)
