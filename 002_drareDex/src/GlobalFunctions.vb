@@ -45,12 +45,12 @@ Module GlobalFunctions
                     success = True
 
                 Catch ex1 As IOException
-                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
+                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
                     retryCount += 1 'If we get an io exception of any kind, the file is in use. Try/again while calling application sleeps
                     Thread.Sleep(125) 'Sleep until the other thread can release the file. 10 retries = 1.25sec
                     objReturnValue.ReturnStatusMessage = ex1.Message
                 Catch ex2 As Exception
-                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
+                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
                     retryCount += 1 'If we get an io exception of any kind, the file is in use. Try/again while calling application sleeps
                     Thread.Sleep(125) 'Sleep until the other thread can release the file. 10 retries = 1.25sec
                     objReturnValue.ReturnStatusMessage = ex2.Message
@@ -60,7 +60,7 @@ Module GlobalFunctions
             ' This point is reached only after 10 failures, about 1.25 seconds of sleeping in
             ' total.
             If Not success Then
-                objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use and 125 retries failed. System is moving on.")
+                objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use and 125 retries failed. System is moving on.")
                 objReturnValue.ReturnStatus = False
             End If
         Catch ex As Exception
@@ -89,14 +89,14 @@ Module GlobalFunctions
                     success = True
                     bDone = True
                 Catch ex As Exception
-                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, "attempted to delete " & sFileName & " and the attempt failed. Will try again.")
+                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, "attempted to delete " & sFileName & " and the attempt failed. Will try again.")
                     retryCount += 1
                     ' After nRetryCount failures the full exception details are logged, and the
                     ' method gives up with success still False.
                     If (retryCount >= nRetryCount) Then
-                        errorsThatOccurred = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString)
+                        errorsThatOccurred = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString)
                         errorsThatOccurred = errorsThatOccurred & "Tried to delete " & sFileName & " " & nRetryCount & " times and failed. System is moving on." & vbNewLine & errorsThatOccurred
-                        objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, errorsThatOccurred)
+                        objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, errorsThatOccurred)
                         bDone = True
                     End If
                 End Try
@@ -143,12 +143,12 @@ Module GlobalFunctions
                     success = True
 
                 Catch ex1 As IOException
-                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
+                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
                     retryCount += 1 'If we get an io exception of any kind, the file is in use. Try/again while calling application sleeps
                     Thread.Sleep(125) 'Sleep until the other thread can release the file. 10 retries = 1.25sec
                     objReturnValue.ReturnStatusMessage = ex1.Message
                 Catch ex2 As Exception
-                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name.ToString, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
+                    objEventLoggingHandler.EventLog_ACIM_General_Exception(My.Application.Info.AssemblyName, System.Reflection.MethodBase.GetCurrentMethod().Name, System.Reflection.MethodBase.GetCurrentMethod().Module.ToString, sourceFileName + " was in use. Will try again.")
                     retryCount += 1 'If we get an io exception of any kind, the file is in use. Try/again while calling application sleeps
                     Thread.Sleep(125) 'Sleep until the other thread can release the file. 10 retries = 1.25sec
                     objReturnValue.ReturnStatusMessage = ex2.Message

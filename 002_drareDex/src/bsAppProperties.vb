@@ -1788,9 +1788,9 @@ Public Module bsAppProperties
     Private _Global_AddPostName As String = If(Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Auto-CIM", "AddPostName", "0"), "0") 'NOSONAR
     Public Property Global_AddPostName As Boolean
         Get
-            If _Global_AddPostName.ToString.ToUpper = "FALSE" Or _Global_AddPostName.ToString.ToUpper = "0" Then
+            If _Global_AddPostName.ToUpper = "FALSE" Or _Global_AddPostName.ToUpper = "0" Then
                 Return False
-            ElseIf _Global_AddPostName.ToString.ToUpper = "TRUE" Or _Global_AddPostName.ToString.ToUpper = "1" Then
+            ElseIf _Global_AddPostName.ToUpper = "TRUE" Or _Global_AddPostName.ToUpper = "1" Then
                 Return True
             Else
                 Return False

@@ -283,7 +283,7 @@ Public Class clsGlobalRoutineRepository
 
 
             For i As Integer = 0 To driveList.Count - 1
-                myAllDrives = myAllDrives & driveList(i).Name.ToString & " "
+                myAllDrives = myAllDrives & driveList(i).Name & " "
             Next
 
             'CHECK TO SEE IF IT IS ALREADY A UNC PATH

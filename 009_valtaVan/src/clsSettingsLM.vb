@@ -1131,11 +1131,11 @@ Public Class clsSettingsLM
     Public Property ViewTraceWindow() As Boolean
         Get
             Dim bValue As Boolean
-            If _ViewTraceWindow.ToString.ToUpper = "TRUE" Then
+            If _ViewTraceWindow.ToUpper = "TRUE" Then
                 bValue = True
             ElseIf _ViewTraceWindow = "1" Then
                 bValue = True
-            ElseIf _ViewTraceWindow.ToString.ToUpper = "FALSE" Then
+            ElseIf _ViewTraceWindow.ToUpper = "FALSE" Then
                 bValue = False
             ElseIf _ViewTraceWindow = "0" Then
                 bValue = False
@@ -1195,11 +1195,11 @@ Public Class clsSettingsLM
     Public Property MaximizeAutoCAD() As Boolean
         Get
             Dim bValue As Boolean
-            If _MaximizeAutoCAD.ToString.ToUpper = "TRUE" Then
+            If _MaximizeAutoCAD.ToUpper = "TRUE" Then
                 bValue = True
             ElseIf _MaximizeAutoCAD = "1" Then
                 bValue = True
-            ElseIf _MaximizeAutoCAD.ToString.ToUpper = "FALSE" Then
+            ElseIf _MaximizeAutoCAD.ToUpper = "FALSE" Then
                 bValue = False
             ElseIf _MaximizeAutoCAD = "0" Then
                 bValue = False
