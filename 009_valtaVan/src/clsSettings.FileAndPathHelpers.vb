@@ -64,9 +64,7 @@ Partial Public Class clsSettings
 
     Public Function TemplateCheck(psTest As clsGlobalStructures.TemplatePartdata) As clsGlobalStructures.TemplatePartdata
 
-        Dim myRet As New clsGlobalStructures.TemplatePartdata
-
-        Return myRet
+        Return New clsGlobalStructures.TemplatePartdata
 
     End Function
     'This Function finds the actual path (with spaces etc) from the command line content
@@ -120,15 +118,12 @@ Partial Public Class clsSettings
 
         Dim sFilePath As String
         Dim sFileNameNoExt As String
-        Dim sCombined As String
 
         ' Keeps the folder and drops only the last extension, so "C:\a\b.c.dxf" gives "C:\a\b.c".
         sFilePath = System.IO.Path.GetDirectoryName(psFileName)
         sFileNameNoExt = System.IO.Path.GetFileNameWithoutExtension(psFileName)
 
-        sCombined = System.IO.Path.Combine(sFilePath, sFileNameNoExt)
-
-        Return sCombined
+        Return System.IO.Path.Combine(sFilePath, sFileNameNoExt)
 
     End Function
 

@@ -412,8 +412,7 @@ Public Class clsSettingsLM
     ''' </summary>
     Public Property PartCutOrder() As clsGlobalEnums.PartCutOrderEnum
         Get
-            Dim enumVal As clsGlobalEnums.PartCutOrderEnum = CType(CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "PartCutOrder", 0)), clsGlobalEnums.PartCutOrderEnum)
-            Return enumVal
+            Return CType(CInt(Microsoft.Win32.Registry.GetValue("HKEY_LOCAL_MACHINE\Software\BRAVINOR.COM\Applications\Router-CIM", "PartCutOrder", 0)), clsGlobalEnums.PartCutOrderEnum)
         End Get
         Set(ByVal value As clsGlobalEnums.PartCutOrderEnum)
             Dim PartCutOrderEnumValue As Integer
