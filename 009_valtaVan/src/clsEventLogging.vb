@@ -45,7 +45,7 @@ Public Class clsEventLogging
         Try
             ' Module and procedure go on a new line after the message, e.g. "Disk full" then
             ' "bsGlobalFunctions:LogFuncEntry".
-            psMessage = psMessage & ChrW(13) & ChrW(10) & psModule & ":" & psProc
+            psMessage = psMessage & vbCrLf & psModule & ":" & psProc
             ZALRELIOEventLog.Source = csCustomLogName
             ' The source key is joined with no separator, e.g. "ZALRELIO_Automation_Application_Log
             ' Event Foo has fired ".
