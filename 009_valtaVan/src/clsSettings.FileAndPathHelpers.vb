@@ -386,11 +386,11 @@ Partial Public Class clsSettings
     Public Function GetPartNameFromPath(ByVal psPath As String) As String
 
         Dim i As Integer
-        Dim q As Integer
+        Dim nLen As Integer
         Dim sTest As String
         Dim iPos As Integer
-        q = Len(psPath)
-        For i = q To 1 Step -1
+        nLen = Len(psPath)
+        For i = nLen To 1 Step -1
             sTest = Mid(psPath, i, 1)
             If sTest = "\" Or sTest = ":" Then
                 iPos = i
@@ -399,7 +399,7 @@ Partial Public Class clsSettings
         Next i
         ' With no "\" or ":" found, iPos stays 0 and the whole string is returned.
         ' "C:\Parts\P1.dxf" gives "P1.dxf" and "C:P1" gives "P1". The extension is kept.
-        GetPartNameFromPath = Mid(psPath, iPos + 1, q - iPos + 1)
+        GetPartNameFromPath = Mid(psPath, iPos + 1, nLen - iPos + 1)
 
     End Function
 

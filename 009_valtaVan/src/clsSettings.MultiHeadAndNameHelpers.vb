@@ -275,12 +275,12 @@ Partial Public Class clsSettings
 
     Public ReadOnly Property WasAnAdminOnlyInstall As Boolean
         Get
-            Dim atom As String
+            Dim storedValue As String
             ' The Integer default 0 is compared as the string "0". A missing key yields Nothing,
             ' which falls to Case Else. Only "1" means True.
-            atom = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WasAnAdminOnlyInstall", 0)
+            storedValue = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "WasAnAdminOnlyInstall", 0)
 
-            Select Case atom
+            Select Case storedValue
                 Case "0"
                     Return False
                 Case "1"
@@ -299,11 +299,11 @@ Partial Public Class clsSettings
     ''' <remarks>Default is false over all other settings.</remarks>
     Public Property CurrentUserWasSetAsAdmin As Boolean
         Get
-            Dim atom As String
+            Dim storedValue As String
             ' Same reading rule as WasAnAdminOnlyInstall. Only a stored "1" returns True.
-            atom = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "CurrentUserWasSetAsAdmin", 0)
+            storedValue = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "CurrentUserWasSetAsAdmin", 0)
 
-            Select Case atom
+            Select Case storedValue
                 Case "0"
                     Return False
                 Case "1"
