@@ -371,21 +371,21 @@ Public Class clsGlobalRoutineRepository
     Public Function DeleteFileWithRetries(ByVal sFileName As String, ByVal nRetryCount As Integer, ByVal nSleepInterval As Integer) As Boolean
         Dim Ret As Boolean = False
         If bsAppProperties.MyComputer.FileSystem.FileExists(sFileName) = True Then
-            Dim bFileDeleted As Boolean = False
+            Dim bDone As Boolean = False
             Dim nCtr As Integer = 0
             'Catch the errno=6 in VB.Net line no= 950 the handle is invalid
-            While (Not bFileDeleted)
+            While (Not bDone)
 
                 Try
                     bsAppProperties.MyComputer.FileSystem.DeleteFile(sFileName)
                     Ret = True
-                    bFileDeleted = True
+                    bDone = True
                 Catch ex As Exception
                     nCtr += 1
                     ' A count of 0 or less still stops after the first failure, since nCtr is
                     ' already 1.
                     If nCtr >= nRetryCount Then
-                        bFileDeleted = True
+                        bDone = True
                     End If
                 End Try
 
