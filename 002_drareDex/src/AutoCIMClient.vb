@@ -349,7 +349,6 @@ Public Class AutoCIMClient
         ' Handlers may fill this object or replace it. With no handler, the host receives a new
         ' default DC_Configuration.
         Dim oSingleConfig = New DC_Configuration()
-        Dim ErrorConfig As DC_Configuration = New DC_Configuration()
         RaiseEvent GetConfigurationFromDatabaseWithGUID_Forwarder(ConfigGUID, oSingleConfig)
         Return oSingleConfig
     End Function

@@ -714,7 +714,6 @@ Public Class AutoCIMServiceHost
     ''' </summary>
     Private Function GetConfigurationFromDatabaseWithGUID(ByVal ConfigGUID As String) As DC_Configuration Implements IWCFAutoCIMServer.GetConfigurationFromDatabaseWithGUID
         Dim result As New DC_Configuration
-        Dim localResult As New DC_Configuration
 
         RaiseEvent GetConfigurationFromDatabaseWithGUID_Forwarder(ConfigGUID, result)
 

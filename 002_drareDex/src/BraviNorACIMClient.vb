@@ -431,7 +431,6 @@ Public MustInherit Class BravinorACIMClient
             ' replaces NphostNameCallBack with a new host.
             InitializeServiceWireCallBackHost(clientServiceChannel & "CallbackChannel")
 
-            Dim openTimeout As New TimeSpan(0, 30, 0)
             Try
                 If DebugTrace Then
                     objGlobalEventHandler.EventLog_ACIM_General_Log(CurrentMethod, FileName, "Leaving method " & CurrentMethod & " in " & FileName & ":" & ParentModule)

@@ -189,7 +189,6 @@ Public Class clsGlobalRoutineRepository
         Try
 
 
-            Dim oItem As Object
             Process.GetProcesses()
 
             ' Display information about all processes.
