@@ -823,7 +823,6 @@ ByRef lpszFile As String) As Integer
             sf.LineAlignment = StringAlignment.Near
 
             ' Compute the bounding box for the text.
-            Dim CX As Integer = width \ 2
             ' If height is below the font height the strip starts above the top edge.
             Dim BY As Integer = height - newFont.Height
             Dim rect As New RectangleF(0, BY, width, newFont.Height)

@@ -41,7 +41,6 @@ Partial Public Class clsSettings
     ''' </summary>
     Public Function ScanShapeDoneFolder(psShapeDoneFolder As String, psKnowledgeFolder As String)
 
-        Dim bOK As Boolean
         Dim sKD_DirName As String
         Dim sFilename As String
         sKD_DirName = Dir$(psKnowledgeFolder & "\*.*")
