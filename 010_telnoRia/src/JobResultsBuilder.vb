@@ -2414,7 +2414,7 @@ Public Class JobResultsBuilder
                         Dim line As Object = tmpFile.ReadLine()
 
                         If line.StartsWith("TOTAL TIME") Then
-                            Dim timeTotal = CType(line, Object)
+                            Dim timeTotal = line
                             timeTotal = timeTotal.Replace("TOTAL TIME: ", "")
                             timeTotal = timeTotal.Replace("MIN.", "")
                             timeTotal.Remove(timeTotal.Length - 2, 1)
@@ -2432,7 +2432,7 @@ Public Class JobResultsBuilder
                             Try
                                 Dim tmpToolObj As New JobData.SetupData.ToolData
 
-                                Dim tmpArray = CType(line, Object).Split(",")
+                                Dim tmpArray = line.Split(",")
                                 tmpToolObj.Description = tmpArray(0)
                                 tmpToolObj.Number = Convert.ToInt32(nonNumericCharacters.Replace(CStr(tmpArray(1).Remove(0, 1).Split(" ")(0)), String.Empty))
 

@@ -1481,116 +1481,116 @@ Public Class LabelConfiguration
         ' A Boolean compared with Nothing is compared with False. This check and the other Boolean
         ' checks below therefore only ever assign False over False and never change a value.
         If Me.SingleLabelEnabled = Nothing Then
-            Me.SingleLabelEnabled = CType(False, Boolean)
+            Me.SingleLabelEnabled = False
         End If
 
 
         If Me.SheetLabelEnabled = Nothing Then
-            Me.SheetLabelEnabled = CType(False, Boolean)
+            Me.SheetLabelEnabled = False
         End If
 
 
         If Me.PartLabelEnabled = Nothing Then
-            Me.PartLabelEnabled = CType(False, Boolean)
+            Me.PartLabelEnabled = False
         End If
 
 
         If Me.JobLabelEnabled = Nothing Then
-            Me.JobLabelEnabled = CType(False, Boolean)
+            Me.JobLabelEnabled = False
         End If
 
 
         If Me.NcCodeLabelEnabled = Nothing Then
-            Me.NcCodeLabelEnabled = CType(False, Boolean)
+            Me.NcCodeLabelEnabled = False
         End If
 
 
         If Me.ScrapLabelEnabled = Nothing Then
-            Me.ScrapLabelEnabled = CType(False, Boolean)
+            Me.ScrapLabelEnabled = False
         End If
 
 
         If Me.MaterialLabelEnabled = Nothing Then
-            Me.MaterialLabelEnabled = CType(False, Boolean)
+            Me.MaterialLabelEnabled = False
         End If
 
 
         If Me.BorderEnabled = Nothing Then
-            Me.BorderEnabled = CType(False, Boolean)
+            Me.BorderEnabled = False
         End If
 
 
         If Me.LabelImage = Nothing Then
-            Me.LabelImage = CType(False, Boolean)
+            Me.LabelImage = False
         End If
 
 
         ' An Integer equals Nothing when it is 0. A DPI of 0 set on purpose is also replaced by 96
         ' each time this runs.
         If Me.LabelImageDPI = Nothing Then
-            Me.LabelImageDPI = CType(96, Integer)
+            Me.LabelImageDPI = 96
         End If
 
 
         If Me.LabelPrint = Nothing Then
-            Me.LabelPrint = CType(False, Boolean)
+            Me.LabelPrint = False
         End If
 
 
         ' Strings are tested with Is Nothing, so an empty string is kept as it is and only a
         ' missing value is filled.
         If Me.LabelPrinter Is Nothing Then
-            Me.LabelPrinter = CType("", String)
+            Me.LabelPrinter = ""
         End If
 
 
         If Me.LabelPrinterResolution Is Nothing Then
-            Me.LabelPrinterResolution = CType("", String)
+            Me.LabelPrinterResolution = ""
         End If
 
 
         If Me.SheetLabelTemplate Is Nothing Then
-            Me.SheetLabelTemplate = CType("", String)
+            Me.SheetLabelTemplate = ""
         End If
 
 
         If Me.NCCodeLabelTemplate Is Nothing Then
-            Me.NCCodeLabelTemplate = CType("", String)
+            Me.NCCodeLabelTemplate = ""
         End If
 
 
         If Me.MaterialLabelTemplate Is Nothing Then
-            Me.MaterialLabelTemplate = CType("", String)
+            Me.MaterialLabelTemplate = ""
         End If
 
 
         If Me.JobLabelTemplate Is Nothing Then
-            Me.JobLabelTemplate = CType("", String)
+            Me.JobLabelTemplate = ""
         End If
 
 
         If Me.ScrapLabelTemplate Is Nothing Then
-            Me.ScrapLabelTemplate = CType("", String)
+            Me.ScrapLabelTemplate = ""
         End If
 
 
         If Me.PartLabelTemplate Is Nothing Then
-            Me.PartLabelTemplate = CType("", String)
+            Me.PartLabelTemplate = ""
         End If
 
 
         If Me.PartLabelNamingScheme Is Nothing Then
-            Me.PartLabelNamingScheme = CType("", String)
+            Me.PartLabelNamingScheme = ""
         End If
 
 
         If Me.ImageFormat Is Nothing Then
-            Me.ImageFormat = CType("", String)
+            Me.ImageFormat = ""
         End If
 
 
         If Me.Name Is Nothing Then
-            Me.Name = CType("", String)
+            Me.Name = ""
         End If
 
     End Sub

@@ -100,7 +100,7 @@ Public Class PreferencesParams
         formatEngine.AddData(Of Object)(IIf(WmfFile = True, "ON", "OFF"))
 
         formatEngine.AddData(Of Object)(IIf(OutsideLayerPrefix, "ON", "OFF"))
-        formatEngine.AddData(Of String)(CType("Not App", String))
+        formatEngine.AddData(Of String)("Not App")
 
         formatEngine.AddData(Of Object)(IIf(EnableMaterialHandling, "ON", "OFF"))
         ' Written even when the list is empty, so the record always ends with this marker followed

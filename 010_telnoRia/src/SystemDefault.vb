@@ -2204,9 +2204,9 @@ Public Class SystemDefault
     ''' missing owner reads as blank.
     ''' </summary>
     Public Function LockedBy_(Optional objSourceData As Object = Nothing) As String
-        Dim tempData As String = CStr("")
+        Dim tempData As String = ""
         If objSourceData Is Nothing Then
-            tempData = CStr("")
+            tempData = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
@@ -2350,7 +2350,7 @@ Public Class SystemDefault
         Dim tempData As Integer = 0
         If objSourceData Is Nothing Then
             ' -1 here differs from the 0 start value, which is what unmatched types return.
-            tempData = CInt(-1)
+            tempData = -1
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
             tempData = CInt(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
