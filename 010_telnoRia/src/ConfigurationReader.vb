@@ -12,8 +12,7 @@ Public Class ConfigurationReader
         End If
         Dim ef As New ExeConfigurationFileMap()
         ef.ExeConfigFilename = ExeConfigName
-        Dim config As Configuration = ConfigurationManager.OpenMappedExeConfiguration(ef, ConfigurationUserLevel.None)
-        Return config
+        Return ConfigurationManager.OpenMappedExeConfiguration(ef, ConfigurationUserLevel.None)
 
     End Function
 

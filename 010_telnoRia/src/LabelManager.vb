@@ -143,8 +143,7 @@ Public Class LabelManager
 		Try
 
 			Dim partRecords = DbData.PartRecord_Function_GetAllPartsByJobGUID(jobRecord.JobGUID)
-			Dim jobResultsData = JobResultsBuilder.BuildLabelData(matcode, jobRecord, partRecords)
-			Return jobResultsData
+			Return JobResultsBuilder.BuildLabelData(matcode, jobRecord, partRecords)
 		Catch ex As Exception
 			Return Nothing
 		End Try

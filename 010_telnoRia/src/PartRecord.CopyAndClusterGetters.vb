@@ -21,13 +21,11 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function MirrorType_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         Try
             sTemp = CType(objSourceData, String)
-            rtn = sTemp
-            Return rtn
+            Return sTemp
         Catch ex As Exception
 
         End Try
@@ -59,8 +57,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
     ''' <summary>
     ''' Same conversion as MirrorType_, but this fallback maps a null source to an empty string and
@@ -68,13 +65,11 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function ClusterName_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         Try
             sTemp = CType(objSourceData, String)
-            rtn = sTemp
-            Return rtn
+            Return sTemp
         Catch ex As Exception
 
         End Try
@@ -103,8 +98,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
 
     ''' <summary>
@@ -113,13 +107,11 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function ClusterLocationPoint_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         Try
             sTemp = CType(objSourceData, String)
-            rtn = sTemp
-            Return rtn
+            Return sTemp
         Catch ex As Exception
 
         End Try
@@ -148,8 +140,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
 
 
@@ -159,7 +150,6 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function ClusterNormalVector_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         ' A null source gives an empty string. Single, Double and any other type without a branch
@@ -188,8 +178,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
 
 
@@ -198,13 +187,11 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function ClusterRotation_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         Try
             sTemp = CType(objSourceData, String)
-            rtn = sTemp
-            Return rtn
+            Return sTemp
         Catch ex As Exception
 
         End Try
@@ -233,8 +220,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
 
     ''' <summary>
@@ -242,13 +228,11 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function ClusterExpansion1_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         Try
             sTemp = CType(objSourceData, String)
-            rtn = sTemp
-            Return rtn
+            Return sTemp
         Catch ex As Exception
 
         End Try
@@ -277,8 +261,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
 
     ''' <summary>
@@ -286,13 +269,11 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function ClusterExpansion2_(Optional objSourceData As Object = Nothing) As String
 
-        Dim rtn As String = ""
         Dim sTemp As String = ""
 
         Try
             sTemp = CType(objSourceData, String)
-            rtn = sTemp
-            Return rtn
+            Return sTemp
         Catch ex As Exception
 
         End Try
@@ -321,8 +302,7 @@ Partial Public Class PartRecord
             sTemp = CType(objSourceData, String)
         End If
 
-        rtn = sTemp
-        Return rtn
+        Return sTemp
     End Function
 
     ''' <summary>
@@ -331,7 +311,6 @@ Partial Public Class PartRecord
     ''' </summary>
     Public Function OutputToSaw_(Optional objSourceData As Object = Nothing) As Boolean?
 
-        Dim rtn As New Nullable(Of Boolean)
         Dim bTemp As Boolean
 
         Try
@@ -339,8 +318,7 @@ Partial Public Class PartRecord
             ' as "True" or "1" by its text. A string it cannot read throws and falls through to
             ' the checks below.
             bTemp = CType(objSourceData, Boolean)
-            rtn = New Nullable(Of Boolean)(bTemp)
-            Return rtn
+            Return New Nullable(Of Boolean)(bTemp)
         Catch ex As Exception
 
         End Try
@@ -362,8 +340,7 @@ Partial Public Class PartRecord
             bTemp = CType(objSourceData, Boolean)
         End If
 
-        rtn = New Nullable(Of Boolean)(bTemp)
-        Return rtn
+        Return New Nullable(Of Boolean)(bTemp)
     End Function
 
 
