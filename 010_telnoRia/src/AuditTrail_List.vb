@@ -37,7 +37,7 @@ Public Class AuditTrail_List
     End Sub
 
     Public Overloads Function Add(ByVal psEntity As AuditTrail, ByVal bAddToDB As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
 
         MyBase.Add(psEntity)
 
@@ -46,7 +46,7 @@ Public Class AuditTrail_List
             bsGlobals.AutomationDB.AuditTrails.Add(psEntity)
         End If
 
-        Return lrt
+        Return objRet
 
     End Function
 
@@ -56,14 +56,14 @@ Public Class AuditTrail_List
     End Function
 
     Public Overloads Function Remove(ByVal objItem As AuditTrail, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
         MyBase.Remove(objItem)
 
         If bDeleteFromDatabase Then
             bsGlobals.AutomationDB.AuditTrails.Remove(objItem)
         End If
 
-        Return lrt
+        Return objRet
     End Function
 
 

@@ -61,7 +61,7 @@ Public Class BatchList_List
     End Sub
 
     Public Overloads Function Add(ByVal psEntity As BatchList, ByVal bAddToDB As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
 
         MyBase.Add(psEntity)
 
@@ -69,7 +69,7 @@ Public Class BatchList_List
         ' it.
         If bAddToDB Then bsGlobals.AutomationDB.BatchLists.Add(psEntity)
 
-        Return lrt
+        Return objRet
 
     End Function
 
@@ -80,12 +80,12 @@ Public Class BatchList_List
     End Function
 
     Public Overloads Function Remove(ByVal objItem As BatchList, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
         MyBase.Remove(objItem)
 
         If bDeleteFromDatabase Then bsGlobals.AutomationDB.BatchLists.Remove(objItem)
 
-        Return lrt
+        Return objRet
     End Function
 
 End Class

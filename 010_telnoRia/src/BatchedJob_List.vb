@@ -41,13 +41,13 @@ Public Class BatchedJob_List
     End Sub
 
     Public Overloads Function Add(ByVal psEntity As BatchedJob, ByVal bAddToDB As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
 
         MyBase.Add(psEntity)
 
         If bAddToDB Then bsGlobals.AutomationDB.BatchedJobs.Add(psEntity)
 
-        Return lrt
+        Return objRet
 
     End Function
 
@@ -58,12 +58,12 @@ Public Class BatchedJob_List
     End Function
 
     Public Overloads Function Remove(ByVal objItem As BatchedJob, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
         MyBase.Remove(objItem)
 
         ' Marks the entity Deleted. The row goes once SaveChanges runs.
         If bDeleteFromDatabase Then bsGlobals.AutomationDB.BatchedJobs.Remove(objItem)
 
-        Return lrt
+        Return objRet
     End Function
 End Class

@@ -47,13 +47,13 @@ Public Class DefaultDynVar_List
     End Sub
 
     Public Overloads Function Add(ByVal psEntity As DefaultDynVar, ByVal bAddToDB As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
 
         MyBase.Add(psEntity)
 
         If bAddToDB Then bsGlobals.AutomationDB.DefaultDynVars.Add(psEntity)
 
-        Return lrt
+        Return objRet
 
     End Function
 
@@ -63,13 +63,13 @@ Public Class DefaultDynVar_List
     End Function
 
     Public Overloads Function Remove(ByVal objItem As DefaultDynVar, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
         MyBase.Remove(objItem)
 
         ' Marks the entity Deleted in the context. SaveChanges removes the row.
         If bDeleteFromDatabase Then bsGlobals.AutomationDB.DefaultDynVars.Remove(objItem)
 
-        Return lrt
+        Return objRet
     End Function
 
 

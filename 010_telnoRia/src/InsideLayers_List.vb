@@ -37,14 +37,14 @@ Public Class InsideLayers_List
     End Sub
 
     Public Overloads Function Add(ByVal psEntity As InsideLayer, ByVal bAddToDB As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
 
         MyBase.Add(psEntity)
         ' With bAddToDB False the layer exists only in this list and the context never tracks it.
         If bAddToDB = True Then
             bsGlobals.AutomationDB.InsideLayers.Add(psEntity)
         End If
-        Return lrt
+        Return objRet
 
     End Function
 
@@ -54,14 +54,14 @@ Public Class InsideLayers_List
     End Function
 
     Public Overloads Function Remove(ByVal objItem As InsideLayer, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
         MyBase.Remove(objItem)
         ' Pass True only for layers the context tracks. Entity Framework's Remove throws for an
         ' entity that is not attached.
         If bDeleteFromDatabase = True Then
             bsGlobals.AutomationDB.InsideLayers.Remove(objItem)
         End If
-        Return lrt
+        Return objRet
     End Function
 
 End Class

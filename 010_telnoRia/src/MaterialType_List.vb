@@ -38,7 +38,7 @@ Public Class MaterialType_List
     End Sub
 
     Public Overloads Function Add(ByVal psEntity As MaterialType, ByVal bAddToDB As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
 
         MyBase.Add(psEntity)
         ' With bAddToDB False the context never sees the type, so SaveChanges will not insert it.
@@ -46,7 +46,7 @@ Public Class MaterialType_List
             bsGlobals.AutomationDB.MaterialTypes.Add(psEntity)
 
         End If
-        Return lrt
+        Return objRet
 
     End Function
 
@@ -57,12 +57,12 @@ Public Class MaterialType_List
     End Function
 
     Public Overloads Function Remove(ByVal objItem As MaterialType, ByVal bDeleteFromDatabase As Boolean) As clsReturnValueBase
-        Dim lrt As New clsReturnValueBase
+        Dim objRet As New clsReturnValueBase
         MyBase.Remove(objItem)
         If bDeleteFromDatabase = True Then
             bsGlobals.AutomationDB.MaterialTypes.Remove(objItem)
         End If
-        Return lrt
+        Return objRet
     End Function
 
 End Class
