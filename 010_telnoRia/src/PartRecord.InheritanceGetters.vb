@@ -21,32 +21,32 @@ Partial Public Class PartRecord
     ''' Strings "True" and "False" convert, and so does numeric text, so "1" gives True.
     ''' </summary>
     Public Function UseSecKnow_(Optional objSourceData As Object = Nothing) As Boolean?
-        ' otnL is a plain Boolean, so the Boolean? result is never Nothing. Assigning Nothing to
+        ' returnValue is a plain Boolean, so the Boolean? result is never Nothing. Assigning Nothing to
         ' it below stores False.
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         ' This chain is reached only when the conversion above threw. If the type is not listed
-        ' here, otnL keeps its default of False.
+        ' here, returnValue keeps its default of False.
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -54,28 +54,28 @@ Partial Public Class PartRecord
     ''' gives True, and the result is never Nothing.
     ''' </summary>
     Public Function UseSecPost_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -83,28 +83,28 @@ Partial Public Class PartRecord
     ''' the Try, and an unlisted type ends as False.
     ''' </summary>
     Public Function UseSecDOIT_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -112,28 +112,28 @@ Partial Public Class PartRecord
     ''' though the return type is Boolean?.
     ''' </summary>
     Public Function InheritJobKnw_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -141,28 +141,28 @@ Partial Public Class PartRecord
     ''' number gives True.
     ''' </summary>
     Public Function StartPointLong_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -170,28 +170,28 @@ Partial Public Class PartRecord
     ''' cannot tell a missing value from a stored False.
     ''' </summary>
     Public Function InheritLabelData_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -199,40 +199,40 @@ Partial Public Class PartRecord
     ''' "True" or "False", and the number 12 gives "12".
     ''' </summary>
     Public Function CNCFileNameComponent_(Optional objSourceData As Object = Nothing) As String
-        ' otnL starts as an empty string, so a type that CStr rejects and that is not listed below
+        ' returnValue starts as an empty string, so a type that CStr rejects and that is not listed below
         ' returns "".
-        Dim otnL As String = ""
+        Dim returnValue As String = ""
         Try
-            otnL = CStr(objSourceData)
-            Return otnL
+            returnValue = CStr(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         ' This chain runs only after CStr threw. Unlike the flag readers, it also lists Decimal
         ' and the unsigned integer types.
         If objSourceData Is Nothing Then
-            otnL = ""
+            returnValue = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Decimal) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt16) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt32) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt64) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -240,28 +240,28 @@ Partial Public Class PartRecord
     ''' result is never Nothing.
     ''' </summary>
     Public Function InheritPrimDOIT_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -269,28 +269,28 @@ Partial Public Class PartRecord
     ''' once, and an unlisted type ends as False.
     ''' </summary>
     Public Function InheritPrimKnow_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -298,28 +298,28 @@ Partial Public Class PartRecord
     ''' True.
     ''' </summary>
     Public Function InheritPrimPost_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -327,28 +327,28 @@ Partial Public Class PartRecord
     ''' the Boolean? return type.
     ''' </summary>
     Public Function InheritSecDOIT_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -356,28 +356,28 @@ Partial Public Class PartRecord
     ''' cannot be told from a stored False.
     ''' </summary>
     Public Function InheritSecKnow_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -385,28 +385,28 @@ Partial Public Class PartRecord
     ''' give False.
     ''' </summary>
     Public Function InheritSecPost_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -414,30 +414,30 @@ Partial Public Class PartRecord
     ''' such as text that is not a date, reaches the caller. Nothing maps to 1 January 1900.
     ''' </summary>
     Public Function times_(Optional objSourceData As Object = Nothing) As Date?
-        ' otnL defaults to the zero Date, 1 January 0001. A type not listed below therefore
+        ' returnValue defaults to the zero Date, 1 January 0001. A type not listed below therefore
         ' returns that value rather than 1900, and the result is never Nothing.
-        Dim otnL As Date
+        Dim returnValue As Date
         If objSourceData Is Nothing Then
-            otnL = #1/1/1900#
+            returnValue = #1/1/1900#
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
             ' CDate reads text using the current culture's date settings. The same stored text can
             ' give different dates on machines with different regional settings.
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Date) Then
             ' A Date passes through unchanged, including its time part.
-            otnL = CDate(objSourceData)
+            returnValue = CDate(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -445,28 +445,28 @@ Partial Public Class PartRecord
     ''' gives True, and the result is never Nothing.
     ''' </summary>
     Public Function ShapeDone_(Optional objSourceData As Object = Nothing) As Boolean?
-        Dim otnL As Boolean
+        Dim returnValue As Boolean
         Try
-            otnL = CBool(objSourceData)
-            Return otnL
+            returnValue = CBool(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = Nothing
+            returnValue = Nothing
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = False
+            returnValue = False
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CBool(objSourceData)
+            returnValue = CBool(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -474,36 +474,36 @@ Partial Public Class PartRecord
     ''' unlisted type that CStr rejects returns "".
     ''' </summary>
     Public Function LabelInfo5_(Optional objSourceData As Object = Nothing) As String
-        Dim otnL As String = ""
+        Dim returnValue As String = ""
         Try
-            otnL = CStr(objSourceData)
-            Return otnL
+            returnValue = CStr(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = ""
+            returnValue = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Decimal) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt16) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt32) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt64) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
 
@@ -512,36 +512,36 @@ Partial Public Class PartRecord
     ''' "False", and a number gives its digits.
     ''' </summary>
     Public Function LabelInfo6_(Optional objSourceData As Object = Nothing) As String
-        Dim otnL As String = ""
+        Dim returnValue As String = ""
         Try
-            otnL = CStr(objSourceData)
-            Return otnL
+            returnValue = CStr(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = ""
+            returnValue = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Decimal) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt16) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt32) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt64) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
     ''' <summary>
@@ -549,36 +549,36 @@ Partial Public Class PartRecord
     ''' Decimal and the unsigned integer types.
     ''' </summary>
     Public Function LabelInfo7_(Optional objSourceData As Object = Nothing) As String
-        Dim otnL As String = ""
+        Dim returnValue As String = ""
         Try
-            otnL = CStr(objSourceData)
-            Return otnL
+            returnValue = CStr(objSourceData)
+            Return returnValue
         Catch ex As Exception
         End Try
         If objSourceData Is Nothing Then
-            otnL = ""
+            returnValue = ""
         ElseIf objSourceData.GetType Is GetType(Boolean) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(String) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Short) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Integer) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Long) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(Decimal) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt16) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt32) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         ElseIf objSourceData.GetType Is GetType(UInt64) Then
-            otnL = CStr(objSourceData)
+            returnValue = CStr(objSourceData)
         End If
-        Return otnL
+        Return returnValue
     End Function
 
 #End Region 'Output.
