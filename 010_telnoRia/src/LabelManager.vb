@@ -73,9 +73,8 @@ Public Class LabelManager
 		End If
 
 
-		Dim Cal = SysDef
 		' The counter is passed one lower than the stored value; a file holding 5 gives 4.
-		JobResultsBuilder = New JobResultsBuilder(lowestRotary - 1, Cal.GCodeFileDir & "\" & jobRecord.JobName, jobRecord, DbData)
+		JobResultsBuilder = New JobResultsBuilder(lowestRotary - 1, SysDef.GCodeFileDir & "\" & jobRecord.JobName, jobRecord, DbData)
 	End Sub
 
 	Public Function GetLabelName(ByVal partNum As String, ByVal labelConfigName As String, Optional ByVal FullPath As Boolean = True) As String
