@@ -765,18 +765,18 @@ Public Class JobResultsBuilder
 
 
 
-            Dim ulin As Object = ReadSetupFile(tmpNestedMaterial.SymFileName)
+            Dim materialSetup As Object = ReadSetupFile(tmpNestedMaterial.SymFileName)
             ' ReadSetupFile returns Nothing only when -setup.dat cannot be opened; an empty file
             ' still gives an object with no sheets.
-            If ulin IsNot Nothing Then
-                jobResults.SetupDataList.Add(CType(ulin, JobData.SetupData))
-                tmpNestedMaterial.User = ulin.User
-                tmpNestedMaterial.CodeFile = ulin.CodeFile
-                tmpNestedMaterial.PRNFile = ulin.PRNFile
-                tmpNestedMaterial.DrawingName = ulin.DrawingName
+            If materialSetup IsNot Nothing Then
+                jobResults.SetupDataList.Add(CType(materialSetup, JobData.SetupData))
+                tmpNestedMaterial.User = materialSetup.User
+                tmpNestedMaterial.CodeFile = materialSetup.CodeFile
+                tmpNestedMaterial.PRNFile = materialSetup.PRNFile
+                tmpNestedMaterial.DrawingName = materialSetup.DrawingName
 
-                tmpNestedMaterial.DateTime = ulin.DateTime
-                tmpNestedMaterial.CycleTimeUniqueNests = ulin.MaterialCycleTime
+                tmpNestedMaterial.DateTime = materialSetup.DateTime
+                tmpNestedMaterial.CycleTimeUniqueNests = materialSetup.MaterialCycleTime
 
             End If
             Dim j As Integer = 0
@@ -817,12 +817,12 @@ Public Class JobResultsBuilder
                 tmpNestedStock.EnclRectWidth = stock.EnclRectWidth
 
 
-                If Not ulin Is Nothing Then
+                If Not materialSetup Is Nothing Then
                     ' Setup sheets are assigned by position: the j-th stock gets the j-th sheet,
                     ' so the setup file must list sheets in the same order as the sym file. Stocks
                     ' past the end of that list get no setup data.
-                    If j < ulin.SheetList.Count Then
-                        tmpNestedStock.SetupData = ulin.SheetList.Item(j)
+                    If j < materialSetup.SheetList.Count Then
+                        tmpNestedStock.SetupData = materialSetup.SheetList.Item(j)
                     End If
 
                 End If

@@ -260,7 +260,7 @@ Public Class JobResultsOutputFormatter
 
     End Sub
     Private Function GetLabelMultiplier(part As PartRecord) As Integer
-        Dim Myloop As Integer
+        Dim multiplier As Integer
         Dim LabelMulti As String
         If part.LabelInfo2.ToString.Length > 4 Then
             ' The multiplier comes from LabelInfo6 only when LabelInfo2 is longer than four
@@ -275,20 +275,20 @@ Public Class JobResultsOutputFormatter
                 If Len(LabelMulti) = 1 Then
                     LabelMulti = "0" & LabelMulti
                     If LabelMulti = "0" Or LabelMulti = "00" Then
-                        Myloop = 1
+                        multiplier = 1
                     Else
-                        Myloop = CInt(LabelMulti)
+                        multiplier = CInt(LabelMulti)
                     End If
                 Else
-                    Myloop = 1
+                    multiplier = 1
                 End If
             Else
-                Myloop = 1
+                multiplier = 1
             End If
         Else
-            Myloop = 1
+            multiplier = 1
         End If
-        Return Myloop
+        Return multiplier
     End Function
 
 End Class
