@@ -17,7 +17,7 @@ Public Class KnowledgeBlock
     End Property
 End Class
 
-Public Class Public_Class_KnowledgeBlockSecondary_List
+Public Class KnowledgeBlockSecondary_List
     Inherits clsBaseList(Of KnowledgeBlock)
 
     Sub New()
