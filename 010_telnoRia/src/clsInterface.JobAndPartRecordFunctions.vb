@@ -91,14 +91,14 @@ Partial Public Class clsInterface
                     ' this job is locked by someone else or may be this user just refreshed the page without closing it properly.
                     ' the job is opened in read only mode and the locked event is raised.
 
-                    Dim ld As New JobLockedData
+                    Dim lockedData As New JobLockedData
                     ' If the plain read also returns nothing, the job does not exist, no event is
                     ' raised and the function returns a False status.
                     If LockedList.Count > 0 Then
-                        ld.JobName = LockedList(0).JobName.ToString
-                        ld.LockedBy = LockedList(0).LockedBy
-                        ld.LockedAt = LockedList(0).LockedAtTimeStamp.ToString
-                        RaiseEvent JobLocked(ld)
+                        lockedData.JobName = LockedList(0).JobName.ToString
+                        lockedData.LockedBy = LockedList(0).LockedBy
+                        lockedData.LockedAt = LockedList(0).LockedAtTimeStamp.ToString
+                        RaiseEvent JobLocked(lockedData)
                     End If
                 Else
                     RaiseEvent JobUnlocked()

@@ -56,19 +56,19 @@ Partial Public Class clsInterface
 
         ' ReturnInteger is assigned only when the procedure call returns. If it throws, the field
         ' keeps the default of a new clsReturnValueBase.
-        Dim ddd As New clsReturnValueBase
+        Dim returnValue As New clsReturnValueBase
 
         Try
-            ddd.ReturnInteger = AutomationDB.sp_Scrap_DeleteRow(psScrapID)
+            returnValue.ReturnInteger = AutomationDB.sp_Scrap_DeleteRow(psScrapID)
         Catch ex As System.Exception
-            ddd.ReturnStatus = False
-            ddd.ReturnStatusMessage = ex.Message
+            returnValue.ReturnStatus = False
+            returnValue.ReturnStatusMessage = ex.Message
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
                 Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
 
-        Return ddd
+        Return returnValue
 
     End Function
 
@@ -80,17 +80,17 @@ Partial Public Class clsInterface
     ''' <returns></returns>
     Public Function DeleteScrapByMatCode(psMatCode As String, psStockType As Integer) As clsReturnValueBase
 
-        Dim ddd As New clsReturnValueBase
+        Dim returnValue As New clsReturnValueBase
 
         Try
-            ddd.ReturnInteger = AutomationDB.sp_Scrap_DeleteRowByMatCode(psMatCode, psStockType)
+            returnValue.ReturnInteger = AutomationDB.sp_Scrap_DeleteRowByMatCode(psMatCode, psStockType)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
                 Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
 
-        Return ddd
+        Return returnValue
 
     End Function
 
@@ -101,17 +101,17 @@ Partial Public Class clsInterface
     ''' <returns></returns>
     Public Function DeleteScrapByMatID(psMatID As Long, psStockType As Integer) As clsReturnValueBase
 
-        Dim ddd As New clsReturnValueBase
+        Dim returnValue As New clsReturnValueBase
 
         Try
-            ddd.ReturnInteger = AutomationDB.sp_Scrap_DeleteRowByMatID(psMatID, psStockType)
+            returnValue.ReturnInteger = AutomationDB.sp_Scrap_DeleteRowByMatID(psMatID, psStockType)
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
                 Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
 
-        Return ddd
+        Return returnValue
 
     End Function
 
@@ -123,13 +123,13 @@ Partial Public Class clsInterface
     ''' <returns>Scrap_List object</returns>
     Public Function GetAllAlternateSizeByMaterialCode(psMatCode As String, psList As Boolean) As Scrap_List
 
-        Dim gas As New Scrap_List
+        Dim alternateScraps As New Scrap_List
 
         Try
             ' psList is never read. This overload returns the same rows as the single-argument
             ' version.
-            gas.SetList = AutomationDB.sp_Scrap_SelectAllByMaterialCodeAlternate(psMatCode).ToList
-            Return gas
+            alternateScraps.SetList = AutomationDB.sp_Scrap_SelectAllByMaterialCodeAlternate(psMatCode).ToList
+            Return alternateScraps
         Catch ex As System.Exception
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
@@ -184,25 +184,25 @@ Partial Public Class clsInterface
     ''' <returns>clsReturnValue object - contains the return status</returns>
     Public Function LockAllScrapByMaterialID(psMatID As Long) As clsReturnValueBase
 
-        Dim lasbmi As New clsReturnValueBase
+        Dim returnValue As New clsReturnValueBase
 
         Try
 
             ' The status is set True before the call, so only an exception from the stored
             ' procedure turns it False. The lock is recorded with objCommonSettings.SystemName,
             ' the same value ClearAllScrapLocks passes.
-            lasbmi.ReturnStatus = True
+            returnValue.ReturnStatus = True
             AutomationDB.sp_Scrap_LockByMaterialID(psMatID, objCommonSettings.SystemName)
 
         Catch ex As System.Exception
 
-            lasbmi.ReturnStatus = False
+            returnValue.ReturnStatus = False
             objExceptHandle.ReportAndLogError(
                 objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName,
                 Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
 
-        Return lasbmi
+        Return returnValue
 
     End Function
 

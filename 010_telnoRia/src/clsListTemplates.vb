@@ -94,13 +94,13 @@ Public Class Material_List
                     myList.Sort(Function(x, y) x.MaterialID.CompareTo(y.MaterialID))
                     SetList = myList
                 Case SortFields.MATCODE
-                    Dim romeList As List(Of Material) = Me.ToList
-                    romeList.Sort(Function(x, y) x.MatCode.CompareTo(y.MatCode))
-                    SetList = romeList
+                    Dim myList As List(Of Material) = Me.ToList
+                    myList.Sort(Function(x, y) x.MatCode.CompareTo(y.MatCode))
+                    SetList = myList
                 Case SortFields.MATDESC
-                    Dim romeList As List(Of Material) = Me.ToList
-                    romeList.Sort(Function(x, y) x.MatDesc.CompareTo(y.MatDesc))
-                    SetList = romeList
+                    Dim myList As List(Of Material) = Me.ToList
+                    myList.Sort(Function(x, y) x.MatDesc.CompareTo(y.MatDesc))
+                    SetList = myList
                 Case SortFields.THICKNESS
                     Dim myList As List(Of Material) = Me.ToList
                     myList.Sort(Function(x, y) x.Thickness.CompareTo(y.Thickness))
