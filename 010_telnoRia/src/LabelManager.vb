@@ -57,15 +57,15 @@ Public Class LabelManager
 				' Seeds the counter file with 1 on first use, so a new counter starts the builder
 				' at 0.
 				If Not My.Computer.FileSystem.FileExists(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat") Then
-					Dim test As New System.IO.StreamWriter(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat", False)
-					test.WriteLine(1)
-					test.Close()
+					Dim counterWriter As New System.IO.StreamWriter(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat", False)
+					counterWriter.WriteLine(1)
+					counterWriter.Close()
 				End If
 
-				Using testnext As New System.IO.StreamReader(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat")
+				Using counterReader As New System.IO.StreamReader(bsGlobals.objCommonSettings.ZALRELIOWork + "\queues\static\consheet.dat")
 					' CInt throws on an empty or non-numeric first line, and the empty Catch then
 					' leaves lowestRotary at 0.
-					lowestRotary = CInt(testnext.ReadLine)
+					lowestRotary = CInt(counterReader.ReadLine)
 				End Using
 			Catch ex As Exception
 
