@@ -221,15 +221,15 @@ Public Class JobDataOutputFormatter
             ' After spaces are removed, the following two characters must leave a single
             ' character, and a zero there means 1.
             If Mid(part.LabelInfo6.ToString, 1, 4) = "&$~&" Then
-                Dim partCode As String = Mid(part.LabelInfo6.ToString, 5, 2)
-                partCode = partCode.Replace(" ", "")
-                partCode = partCode.Trim
-                If Len(partCode) = 1 Then
-                    partCode = "0" & partCode
-                    If partCode = "0" Or partCode = "00" Then
+                Dim multiplierText As String = Mid(part.LabelInfo6.ToString, 5, 2)
+                multiplierText = multiplierText.Replace(" ", "")
+                multiplierText = multiplierText.Trim
+                If Len(multiplierText) = 1 Then
+                    multiplierText = "0" & multiplierText
+                    If multiplierText = "0" Or multiplierText = "00" Then
                         Return 1
                     Else
-                        Return partCode
+                        Return multiplierText
                     End If
                 Else
                     Return 1

@@ -70,17 +70,17 @@ End Sub
     Private Function GetLabelMultiplier(ByRef part As telnoRia.NestedPartRecord) As Integer
         If part.LabelInfo2.ToString().Length > 4 Then
             If Mid(part.LabelInfo6.ToString, 1, 4) = "&$~&" Then
-                Dim scriptHelper As String = Mid(part.LabelInfo6.ToString, 5, 2)
-                scriptHelper = scriptHelper.Replace(" ", "")
-                scriptHelper = scriptHelper.Trim()
+                Dim multiplierText As String = Mid(part.LabelInfo6.ToString, 5, 2)
+                multiplierText = multiplierText.Replace(" ", "")
+                multiplierText = multiplierText.Trim()
                 ' A single digit is zero-padded, so "5" becomes "05" and returns 5. A zero falls
                 ' back to 1.
-                If Len(scriptHelper) = 1 Then
-                    scriptHelper = "0" & scriptHelper
-                    If scriptHelper = "0" Or scriptHelper = "00" Then
+                If Len(multiplierText) = 1 Then
+                    multiplierText = "0" & multiplierText
+                    If multiplierText = "0" Or multiplierText = "00" Then
                         Return 1
                     Else
-                        Return CInt(scriptHelper)
+                        Return CInt(multiplierText)
                     End If
                 Else
                     Return 1
