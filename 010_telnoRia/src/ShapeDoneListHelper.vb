@@ -233,9 +233,7 @@ Public Class ShapeDoneListHelper
         sSDFName = psMatcode & "\" & sSDFName
         sSDFName = psShapeDoneFolder & "\" & sSDFName
 
-        Dim sANestFileName As String = System.IO.Path.GetFileName(psPassedPartName.Trim)
-
-        Return sSDFName & "|" & sANestFileName
+        Return sSDFName & "|" & System.IO.Path.GetFileName(psPassedPartName.Trim)
 
     End Function
 

@@ -397,10 +397,9 @@ Partial Public Class clsInterface
     End Function
 
     Public Function LabelAssoc_DeleteAllAssociationsByLabelConfig(configGUID As String) As Boolean
-        Dim retVal As Integer = AutomationDB.sp_XREF_DeleteAllAssocByConfigGUID(configGUID)
         ' Any non-zero value from the procedure counts as True, including negative values. Zero
         ' gives False.
-        Return (retVal <> 0)
+        Return (AutomationDB.sp_XREF_DeleteAllAssocByConfigGUID(configGUID) <> 0)
     End Function
 
     ''' <summary>

@@ -299,10 +299,8 @@ Partial Public Class clsInterface
     Public Function Material_Function_GetEntity_Using_GetMaterialDataByBothlong(ByVal MatCode As String, ByVal MatDesc As String) As List(Of Material)
         Try
             Dim result As New List(Of Material)
-            Dim matL1 As Material = Material_Function_GetEntity_Using_MatCode(MatCode)
-            result.Add(matL1)
-            Dim matL2 As Material = Material_Function_GetEntity_Using_BothCodeAndDesc(MatDesc)
-            result.Add(matL2)
+            result.Add(Material_Function_GetEntity_Using_MatCode(MatCode))
+            result.Add(Material_Function_GetEntity_Using_BothCodeAndDesc(MatDesc))
             Return result
         Catch ex As Exception
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", MethodBase.GetCurrentMethod().DeclaringType.FullName, MethodBase.GetCurrentMethod().Name, False, ""))
@@ -316,10 +314,8 @@ Partial Public Class clsInterface
     Public Function Material_Function_GetEntity_Using_XXX_GetMaterialDataByBothShort(ByVal MatCode As String, ByVal MatDesc As String) As List(Of Material_Short)
         Try
             Dim result As New List(Of Material_Short)
-            Dim matL1 As Material_Short = Material_Function_GetEntity_Using_MatCode_ShortSet(MatCode)
-            result.Add(matL1)
-            Dim matL2 As Material_Short = Material_Function_GetEntity_Using_MatDesc_ShortSet(MatDesc)
-            result.Add(matL2)
+            result.Add(Material_Function_GetEntity_Using_MatCode_ShortSet(MatCode))
+            result.Add(Material_Function_GetEntity_Using_MatDesc_ShortSet(MatDesc))
             Return result
         Catch ex As Exception
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", MethodBase.GetCurrentMethod().DeclaringType.FullName, MethodBase.GetCurrentMethod().Name, False, ""))

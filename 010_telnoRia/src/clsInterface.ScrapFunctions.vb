@@ -457,8 +457,7 @@ Partial Public Class clsInterface
         Dim ReturnValue As List(Of Scrap) = Nothing
         Try
             Dim BaseMatList As List(Of Scrap) = AutomationDB.sp_Scrap_SelectAllByMaterialID(psMatID).ToList
-            Dim AltMatList As List(Of Scrap) = AutomationDB.sp_Scrap_SelectAllByMaterialIDAlternate(psMatID).ToList
-            BaseMatList.AddRange(AltMatList)
+            BaseMatList.AddRange(AutomationDB.sp_Scrap_SelectAllByMaterialIDAlternate(psMatID).ToList)
             ReturnValue = BaseMatList
         Catch ex As Exception
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", MethodBase.GetCurrentMethod.DeclaringType.FullName, MethodBase.GetCurrentMethod.Name, False, ""))

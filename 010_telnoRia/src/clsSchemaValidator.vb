@@ -39,8 +39,7 @@ Public Class clsSchemaValidator
                 WalkNodeList(objNode.ChildNodes, psPropertyDataList)
             Else
                 If objNode.Name.ToUpper = CONST_ELEMENT.ToUpper Then
-                    Dim anode As XmlAttributeCollection = objNode.Attributes
-                    WalkAttributeList(anode, psPropertyDataList)
+                    WalkAttributeList(objNode.Attributes, psPropertyDataList)
 
                 End If
             End If
