@@ -22,7 +22,7 @@ PIECES='''InsertSystemDefaultsAndDynVarsFromEntities LabelConfigEntitiesAndConst
  LayerAndLookupProcedures PartRecordUpdateFromEntity LockAndCleanupProcedures LabelConfigurationProcedures InsertJobRecord
  UpdateJobRecord InsideLayerTemplateAndVersionProcedures DbSetsInterferenceCheckLayers InsertJobRecordFromEntity
  UpdateJobRecordFromEntity UpdateJobDefaultsFromEntity SystemDefaultsInsertFromEntity SystemDefaultsUpdateAndLayersFromEntities
- WizFormatAndUpdateSystemDefaultsFromEntities Designer MaterialTypeProcedures'''.split()
+ WizFormatAndUpdateSystemDefaultsFromEntities MaterialAndScrapFromEntities MaterialTypeProcedures'''.split()
 files=[SRC+'CurrentDatabase.'+p+'.vb' for p in PIECES]+[SRC+'CurrentDatabase.vb',SRC+'CurrentDatabaseConfiguration.vb',SRC+'CurrentDatabase.MaterialsUpdate.vb']
 funcs=collections.OrderedDict()
 VBT={'String':'String','Boolean':'Boolean','Integer':'Int32','Long':'Int64','Short':'Int16','Double':'Double','Single':'Single','Decimal':'Decimal','Date':'DateTime','DateTime':'DateTime','Byte()':'Byte[]','Byte':'Byte','Guid':'Guid','Int32':'Int32','Int64':'Int64'}
