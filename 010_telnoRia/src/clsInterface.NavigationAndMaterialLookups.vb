@@ -192,7 +192,7 @@ Partial Public Class clsInterface
             ' If several rows match, the first row returned by the procedure wins. With no match,
             ' the caller gets an empty Material with ReturnStatus False.
             If oList.Count > 0 Then
-                result = oList.ToList.First
+                result = oList.First
                 result.ReturnStatus = True
             Else
                 result.ReturnStatus = False
@@ -276,7 +276,7 @@ Partial Public Class clsInterface
         Try
 
             If oList.Count > 0 Then
-                result = oList.ToList.First
+                result = oList.First
                 result.ReturnStatus = True
             Else
                 result.ReturnStatus = False
@@ -381,12 +381,12 @@ Partial Public Class clsInterface
         Try
 
             If oList.Count > 0 Then
-                result = oList.ToList.First
+                result = oList.First
                 result.ReturnStatus = True
             Else
                 oList = AutomationDB.sp_Materials_SelectRowByMatCode(sString).ToList
                 If oList.Count > 0 Then
-                    result = oList.ToList.First
+                    result = oList.First
                     result.ReturnStatus = True
                 Else
                     result.ReturnStatus = False
@@ -410,7 +410,7 @@ Partial Public Class clsInterface
         Try
 
             If oList.Count > 0 Then
-                result = oList.ToList.First
+                result = oList.First
                 result.ReturnStatus = True
             Else
                 result.ReturnStatus = False
