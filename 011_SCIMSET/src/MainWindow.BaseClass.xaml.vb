@@ -1,6 +1,0 @@
-Namespace SCIMSET
-Partial Public Class MainWindow
-    Inherits System.Windows.Window
-
-End Class
-End Namespace
