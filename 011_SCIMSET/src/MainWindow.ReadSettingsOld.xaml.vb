@@ -71,7 +71,7 @@ Partial Public Class MainWindow
         Dim OutsideClosedShape As String = "No"
         Dim OutsideOpenShape As String = "No"
         Dim OutsideSplitOpenShape As String = "No"
-        Dim WriteMBOpt As Integer = 0
+        Dim HoleLayerOption As Integer = 0
         Dim MBNames As String = "No"
         Dim MBMaterials As String = "No"
         Dim LegacyCSV As String = "No"
@@ -436,9 +436,9 @@ Partial Public Class MainWindow
             End If
 
 
-            ' FoGs is set when a line read as a possible header turned out to be the ARect value.
+            ' ARectRead is set when a line read as a possible header turned out to be the ARect value.
             ' The trailing block then does not read that value a second time.
-            Dim FoGs As Boolean = False
+            Dim ARectRead As Boolean = False
             If Not reader.EndOfStream And Not OldVersion Then
                 Contents = reader.ReadLine
 
@@ -475,7 +475,7 @@ Partial Public Class MainWindow
                     ' left unchanged, so the hole-layer header is still read next.
                     Set_Colors_Layers(False, Nothing)
                     DoARect = Contents
-                    FoGs = True
+                    ARectRead = True
                 End If
             End If
             If Not reader.EndOfStream And Not OldVersion Then
@@ -484,8 +484,8 @@ Partial Public Class MainWindow
                 If Contents.StartsWith("#HOLELAYER") Then
                     ' Only 1, 2 and 3 change the checkboxes. Any other number leaves both as they
                     ' were.
-                    WriteMBOpt = CInt(reader.ReadLine())
-                    Select Case WriteMBOpt
+                    HoleLayerOption = CInt(reader.ReadLine())
+                    Select Case HoleLayerOption
                         Case 1
                             HoleThruYes.IsChecked = True
                             HoleDepthYes.IsChecked = False
@@ -498,9 +498,9 @@ Partial Public Class MainWindow
                     End Select
                     OldVersion = False
                 Else
-                    If Not FoGs Then
+                    If Not ARectRead Then
                         DoARect = Contents
-                        FoGs = True
+                        ARectRead = True
                     End If
                     HoleThruYes.IsChecked = True
                     HoleDepthYes.IsChecked = False
@@ -523,7 +523,7 @@ Partial Public Class MainWindow
                     ' A miss here means the line is the ARect value. OldVersion is set, so all
                     ' remaining tagged sections default.
                     DoARect = Contents
-                    FoGs = True
+                    ARectRead = True
                     MBNames = "No"
                     MBMaterials = "No"
                     OldVersion = True
@@ -545,7 +545,7 @@ Partial Public Class MainWindow
                 Else
                     ' As with the multibody miss, the consumed line is taken as the ARect value.
                     DoARect = Contents
-                    FoGs = True
+                    ARectRead = True
                     OldVersion = True
                     PartNumberTopFaceOnly = "No"
 
@@ -585,7 +585,7 @@ Partial Public Class MainWindow
             ' at the start of the method stand.
             If Not reader.EndOfStream Then
                 ' The ARect value is read here unless an earlier header miss already consumed it.
-                If Not FoGs Then DoARect = reader.ReadLine
+                If Not ARectRead Then DoARect = reader.ReadLine
                 If Not reader.EndOfStream Then
                     Contents = reader.ReadLine
 
