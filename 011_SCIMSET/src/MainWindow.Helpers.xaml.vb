@@ -327,7 +327,7 @@ Partial Public Class MainWindow
       End Try
    End Sub
 
-   Private Sub txtBoxNumbersSixDecimals_LostFocus(sender As Object, e As RoutedEventArgs) Handles txtDimForMetric.LostFocus, txtDimForInch.LostFocus
+   Private Sub txtBoxNumbersEightDecimals_LostFocus(sender As Object, e As RoutedEventArgs) Handles txtDimForMetric.LostFocus, txtDimForInch.LostFocus
       Dim val As String
       Dim YellowBrush As Brush = New SolidColorBrush(Color.FromRgb(255, 243, 0))
       Dim whiteBrush As Brush = New SolidColorBrush(Color.FromRgb(255, 255, 255))
