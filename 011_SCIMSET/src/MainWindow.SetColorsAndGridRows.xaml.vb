@@ -397,8 +397,8 @@ Partial Public Class MainWindow
 
             If TypeOf visual Is DataGridRow Then
                 ''''    Get a reference to the clicked row                 
-                Dim dgItems As DataGridRow = DirectCast(visual, DataGridRow)
-                dgPropertyMapping.SelectedItem = dgItems.Item
+                Dim clickedRow As DataGridRow = DirectCast(visual, DataGridRow)
+                dgPropertyMapping.SelectedItem = clickedRow.Item
             End If
         End If
     End Sub
@@ -424,8 +424,8 @@ Partial Public Class MainWindow
 
             If TypeOf visual Is DataGridRow Then
                 ''''    Get a reference to the clicked row                 
-                Dim dgItems As DataGridRow = DirectCast(visual, DataGridRow)
-                dgFilters.SelectedItem = dgItems.Item
+                Dim clickedRow As DataGridRow = DirectCast(visual, DataGridRow)
+                dgFilters.SelectedItem = clickedRow.Item
             End If
         End If
     End Sub
