@@ -492,7 +492,7 @@ Public Class SwModelTranslator
                             If Not compDoc Is Nothing Then
                                 ' 1 is the part document type. Any other document, such as a
                                 ' subassembly, is recursed into when visible.
-                                If compDoc.GetType() = 1 Then
+                                If compDoc.GetType() = swDocumentTypes_e.swDocPART Then
                                     Dim ThisOrigVis As Boolean = compDoc.Visible
                                     Material = GetMaterial(CType(compDoc, PartDoc), component.ReferencedConfiguration)
                                     ' "Side-Panel-2" becomes "Side-Panel". A name without "-"

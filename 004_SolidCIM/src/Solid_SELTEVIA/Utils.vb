@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
 
 Namespace Solid_SELTEVIA
 Public Module Utils
@@ -75,7 +76,7 @@ Public Module Utils
                         If Not swRefModel Is Nothing Then
 
                             'Get Custom Prop from Copy Nested Part
-                            If swRefModel.GetType = 1 Then
+                            If swRefModel.GetType = swDocumentTypes_e.swDocPART Then
 
                                 '***GET PROPERTY SET NAMES
                                 Dim swCustPropMngr As CustomPropertyManager, vCustPropNames As Object = Nothing
