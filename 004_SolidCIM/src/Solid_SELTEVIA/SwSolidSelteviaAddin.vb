@@ -157,50 +157,50 @@ Public Class SwSolidSelteviaAddin
 
         Dim CommonDependencyFolder = "C:\Program Files\Solid-Seltevia Works\"
 
-        Dim StrPackageIO = "System.Runtime.CompilerServices.Unsafe"
+        Dim StrUnsafe = "System.Runtime.CompilerServices.Unsafe"
         Dim Strmemory = "System.Memory"
-        Dim StrText = "System.Text.Json"
+        Dim StrTextJson = "System.Text.Json"
         Dim StrAsync = "Microsoft.Bcl.AsyncInterfaces"
-        Dim StrTextJson = "System.Text.Encodings.Web"
+        Dim StrEncodingsWeb = "System.Text.Encodings.Web"
         Dim StrNumerics = "System.Numerics.Vectors"
         Dim StrIOpipes = "System.IO.Pipes"
         Dim StrValueTuple = "System.ValueTuple"
         Dim StrBuffers = "System.Buffers"
 
         ' Search order is the folder of the calling assembly first, then CommonDependencyFolder.
-        If args.Name.StartsWith(StrPackageIO) Then
+        If args.Name.StartsWith(StrUnsafe) Then
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrPackageIO & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrUnsafe & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
                 Return System.Reflection.Assembly.LoadFile(dependent1)
 
-            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrPackageIO & ".dll")) Then
-                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrPackageIO & ".dll"))
+            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrUnsafe & ".dll")) Then
+                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrUnsafe & ".dll"))
 
             End If
 
-        ElseIf args.Name.StartsWith(StrText) Then
+        ElseIf args.Name.StartsWith(StrTextJson) Then
             ' System.Text.Json and System.Memory are looked for beside the calling assembly,
             ' then in CommonDependencyFolder.
             Dim thisAssembly1 As String = System.Reflection.Assembly.GetCallingAssembly().Location
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly1)
-            Dim dependent As String = System.IO.Path.Combine(thisCompany, StrText & ".dll")
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly1)
+            Dim dependent As String = System.IO.Path.Combine(thisFolder, StrTextJson & ".dll")
             If IO.File.Exists(dependent) Then
                 Return System.Reflection.Assembly.LoadFile(dependent)
-            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrText & ".dll")) Then
-                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrText & ".dll"))
+            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrTextJson & ".dll")) Then
+                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrTextJson & ".dll"))
             End If
 
 
         ElseIf args.Name.StartsWith(Strmemory) Then
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, Strmemory & ".dll")
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, Strmemory & ".dll")
             If IO.File.Exists(dependent1) Then
                 Return System.Reflection.Assembly.LoadFile(dependent1)
             ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, Strmemory & ".dll")) Then
@@ -211,9 +211,9 @@ Public Class SwSolidSelteviaAddin
         ElseIf args.Name.StartsWith(StrAsync) Then
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrAsync & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrAsync & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
@@ -225,19 +225,19 @@ Public Class SwSolidSelteviaAddin
             End If
 
 
-        ElseIf args.Name.StartsWith(StrTextJson) Then
+        ElseIf args.Name.StartsWith(StrEncodingsWeb) Then
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrTextJson & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrEncodingsWeb & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
                 Return System.Reflection.Assembly.LoadFile(dependent1)
 
-            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrTextJson & ".dll")) Then
-                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrTextJson & ".dll"))
+            ElseIf IO.File.Exists(IO.Path.Combine(CommonDependencyFolder, StrEncodingsWeb & ".dll")) Then
+                Return System.Reflection.Assembly.LoadFile(IO.Path.Combine(CommonDependencyFolder, StrEncodingsWeb & ".dll"))
 
             End If
 
@@ -246,9 +246,9 @@ Public Class SwSolidSelteviaAddin
 
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrNumerics & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrNumerics & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
@@ -263,9 +263,9 @@ Public Class SwSolidSelteviaAddin
 
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrIOpipes & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrIOpipes & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
@@ -281,9 +281,9 @@ Public Class SwSolidSelteviaAddin
 
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrValueTuple & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrValueTuple & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
@@ -299,9 +299,9 @@ Public Class SwSolidSelteviaAddin
 
             Dim thisAssembly As String = System.Reflection.Assembly.GetCallingAssembly().Location
 
-            Dim thisCompany As String = System.IO.Path.GetDirectoryName(thisAssembly)
+            Dim thisFolder As String = System.IO.Path.GetDirectoryName(thisAssembly)
 
-            Dim dependent1 As String = System.IO.Path.Combine(thisCompany, StrBuffers & ".dll")
+            Dim dependent1 As String = System.IO.Path.Combine(thisFolder, StrBuffers & ".dll")
 
 
             If IO.File.Exists(dependent1) Then
