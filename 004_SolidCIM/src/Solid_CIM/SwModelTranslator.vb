@@ -47,7 +47,7 @@ Public Class SwModelTranslator
         Dim SWExportOnly As String = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Solid-CIM3D", "SWExportOnly", "0")
 
         Dim IsccWritten As Boolean = False
-        Dim IsccWrittenError As Boolean = False
+        Dim PartBodiesRecorded As Boolean = False
         Dim titleBar As String
 
         If (Directory.Exists(basePath) = False) Then
@@ -102,7 +102,7 @@ Public Class SwModelTranslator
                     ' Only the part branch sets this, so the STEP-order rewrite runs for single
                     ' parts only.
                     If Parts.Count > 0 Then
-                        IsccWrittenError = True
+                        PartBodiesRecorded = True
                     End If
                 ElseIf TypeOf model Is AssemblyDoc Then
                     OutputAssembly(model)
@@ -119,7 +119,7 @@ Public Class SwModelTranslator
                 IsccWritten = False
             End Try
         End Using
-        If IsccWrittenError And MultiBodyNames = True Then
+        If PartBodiesRecorded And MultiBodyNames = True Then
             ReadStepFile(STEPFileName, ISCCFilename)
         End If
 
