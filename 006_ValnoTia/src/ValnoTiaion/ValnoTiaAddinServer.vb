@@ -231,27 +231,27 @@ Namespace ValnoTiaion
                 Dim ribbons As Ribbons = m_inventorApplication.UserInterfaceManager.Ribbons
 
                 ' Get the assembly ribbon.
-                Dim partRibbon As Ribbon = ribbons("Assembly")
+                Dim assemblyRibbon As Ribbon = ribbons("Assembly")
 
                 ' Create a new ribbon panel.
-                Dim partringRibbonPanel As RibbonPanel = ribbons("Part").RibbonTabs("id_TabEnvironments").RibbonPanels.Add("Router-CIM", _
+                Dim partRibbonPanel As RibbonPanel = ribbons("Part").RibbonTabs("id_TabEnvironments").RibbonPanels.Add("Router-CIM", _
                    "PartEnvironmentsRouterCIM3DPanel", _
                     "PartRouterCIM3DClientID", _
                     "id_PanelP_EnvironmentsAddIns", _
                     False)
 
                 ' SolidCIM~Connect Custom Command
-                partringRibbonPanel.CommandControls.AddButton(Me.m_MfgPropertiesCmd.ButtonDefinition, True, True)
+                partRibbonPanel.CommandControls.AddButton(Me.m_MfgPropertiesCmd.ButtonDefinition, True, True)
                 ' The second argument is UseLargeIcon and the third is ShowText. Only the
                 ' properties button above gets a large icon; the other three are small with text.
-                partringRibbonPanel.CommandControls.AddButton(Me.m_ValnoTiaCmd.ButtonDefinition, False, True)
-                partringRibbonPanel.CommandControls.AddButton(Me.m_SolidCimSettingsCmd.ButtonDefinition, False, True)
-                partringRibbonPanel.CommandControls.AddButton(Me.m_SolidCimHelpCmd.ButtonDefinition, False, True)
+                partRibbonPanel.CommandControls.AddButton(Me.m_ValnoTiaCmd.ButtonDefinition, False, True)
+                partRibbonPanel.CommandControls.AddButton(Me.m_SolidCimSettingsCmd.ButtonDefinition, False, True)
+                partRibbonPanel.CommandControls.AddButton(Me.m_SolidCimHelpCmd.ButtonDefinition, False, True)
                 ' Get the Assembly environment ribbon.
 
 
                 Dim assemblyRibbonPanel As RibbonPanel = _
-                partRibbon.RibbonTabs("id_TabEnvironments").RibbonPanels.Add("Router-CIM", _
+                assemblyRibbon.RibbonTabs("id_TabEnvironments").RibbonPanels.Add("Router-CIM", _
                    "AssmEnvironmentsRouterCIM3DPanel", "AssmRouterCIM3DClientID", "id_PanelA_EnvironmentsAddIns", False)
 
 
