@@ -813,7 +813,7 @@ Partial Friend Class ValnoTiaCmd
         Dim sTmpFileName As String
         Dim sDWGName As String
         Dim sFileNameNoExt As String
-        Dim sFileName As String
+        Dim sTimeStamp As String
         Dim tmpPart As PartData
         Dim sPrtName As String
         Dim sStock As String
@@ -847,8 +847,8 @@ Partial Friend Class ValnoTiaCmd
             PartParamFile.WriteLine(sDWGName)
             ' The fields have no zero padding, so month 1 day 12 and month 11 day 2 give the same
             ' digits for the same year and time.
-            sFileName = CStr(Date.Now.Year) & CStr(Date.Now.Month) & CStr(Date.Now.Day) & CStr(Date.Now.Hour) & CStr(Date.Now.Minute)
-            PartParamFile.WriteLine(sFileName)
+            sTimeStamp = CStr(Date.Now.Year) & CStr(Date.Now.Month) & CStr(Date.Now.Day) & CStr(Date.Now.Hour) & CStr(Date.Now.Minute)
+            PartParamFile.WriteLine(sTimeStamp)
 
             For Each tmpPart In PartInfo
                 With tmpPart
