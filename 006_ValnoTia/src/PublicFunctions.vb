@@ -1011,8 +1011,6 @@ Module PublicFunctions
                             MultiBodyMaterials = False
                         End If
                     Loop
-                    projReader.Close()
-                    projReader.Dispose()
                 End Using
             Else
                 ' With no settings file at all, body names are appended and per-body materials are

@@ -868,8 +868,6 @@ Partial Friend Class ValnoTiaCmd
                 End With
             Next tmpPart
 
-            PartParamFile.Close()
-
         End Using
 
     End Sub

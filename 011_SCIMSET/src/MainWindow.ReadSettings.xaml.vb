@@ -978,8 +978,6 @@ Partial Public Class MainWindow
             ComboBoxMinMax()
 
             cbCutoutMinMax.SelectedIndex = 0
-            SettingsReader.Dispose()
-            SettingsReader.Close()
 
         End Using
 

@@ -405,8 +405,6 @@ Public Class SwModelTranslator
                             Me.MultiBodyMaterials = False
                         End If
                     Loop
-                    reader.Close()
-                    reader.Dispose()
                 End Using
             Else
                 Me.MultiBodyMaterials = False
