@@ -297,7 +297,7 @@ Module PublicFunctions
                 If IsNothing(CompOcc.ReferencedDocumentDescriptor) = False Then
                     If CompOcc.Visible = True Then
                         'ignore missing reference files
-                        If CBool(CompOcc.ReferencedDocumentDescriptor.ReferenceMissing) = False Then
+                        If CompOcc.ReferencedDocumentDescriptor.ReferenceMissing = False Then
                             ' Leaf occurrences that are parts are collected here. The ElseIf
                             ' further down pairs with this test, so only occurrences that have
                             ' children and an assembly definition are walked recursively; an
@@ -469,7 +469,7 @@ Module PublicFunctions
             System.IO.Path.GetInvalidFileNameChars()
             For Each CompOcc In oCompOcc.SubOccurrences
                 If IsNothing(CompOcc.ReferencedDocumentDescriptor) = False Then
-                    If CBool(CompOcc.ReferencedDocumentDescriptor.ReferenceMissing) = False Then
+                    If CompOcc.ReferencedDocumentDescriptor.ReferenceMissing = False Then
                         If CompOcc.Visible Then
                             If CompOcc.SubOccurrences.Count = 0 Then
                                 If CompOcc.DefinitionDocumentType = Inventor.DocumentTypeEnum.kPartDocumentObject Then

@@ -503,7 +503,7 @@ Partial Friend Class ValnoTiaCmd
         Dim Brd1DirUnit As UnitVector
         Dim ACADLayoutCmd As String
 
-        sModuleName = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+        sModuleName = System.Reflection.MethodBase.GetCurrentMethod.Name
 
         '   *****************************************************************************
         '   * Sets up communication with AutoCAD                                        *
@@ -534,8 +534,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -556,8 +556,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -608,8 +608,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -637,8 +637,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -664,8 +664,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -677,8 +677,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -694,8 +694,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -734,8 +734,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 
@@ -757,8 +757,8 @@ Partial Friend Class ValnoTiaCmd
 
         Catch ex As Exception
 
-            sErrorMsg = ex.Message.ToString()
-            MsgBox(sModuleName & " at stage " & sErrorStep.ToString() & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
+            sErrorMsg = ex.Message
+            MsgBox(sModuleName & " at stage " & sErrorStep & " in ValnoTiaCmd.vb has thrown an exception. The error data is displayed below. " & vbNewLine & sErrorMsg)
 
         End Try
 

@@ -41,7 +41,7 @@ Public Class clsWCFCommunicationLibrary
 
     Public Sub New()
 
-        Dim strMethodName As String = MethodBase.GetCurrentMethod.Name.ToString
+        Dim strMethodName As String = MethodBase.GetCurrentMethod.Name
 
         PublicFunctions.dMsgBox("Before CreateWCFStartUpFlag")
 
@@ -320,7 +320,7 @@ Public Class clsWCFCommunicationLibrary
 
     Public Sub CreateWCFStartUpFlag()
 
-        Dim strMethodName As String = MethodBase.GetCurrentMethod.Name.ToString
+        Dim strMethodName As String = MethodBase.GetCurrentMethod.Name
 
         Try
             If WCFSettings.NoWCF = False Then
@@ -365,7 +365,7 @@ Public Class clsWCFCommunicationLibrary
             ' "clsWCFCommunicationLibrary:LogFuncEntry".
             psMessage = psMessage & vbCrLf & psModule & ":" & psProc
             actlogEntry.Source = (sLogName)
-            actlogEntry.WriteEntry(Convert.ToString(SourceName.ToString) & Convert.ToString(psMessage), psMessageType, CInt(psEntryID))
+            actlogEntry.WriteEntry(SourceName.ToString & psMessage, psMessageType, CInt(psEntryID))
 
         Catch ex As Exception
 

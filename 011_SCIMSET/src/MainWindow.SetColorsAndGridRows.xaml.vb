@@ -190,7 +190,7 @@ Partial Public Class MainWindow
 
         ' On cancel the text box keeps its previous path.
         If folder.ShowDialog() = CommonFileDialogResult.Ok Then
-            txtSettingsFolder.Text = CType(folder.FileName, String)
+            txtSettingsFolder.Text = folder.FileName
         End If
         ' GetSettingsFiles runs after every close of the picker, including cancel, so the settings
         ' files are reloaded from whatever path the text box holds.

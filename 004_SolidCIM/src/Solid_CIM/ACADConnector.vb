@@ -184,7 +184,7 @@ Public Class ACADConnector
                 Loop
 
             Catch ex As Exception
-                Dim errormsg As String = ex.Message.ToString
+                Dim errormsg As String = ex.Message
             End Try
 
             ' Closes every process named acad, not only this session, unless the add-in left

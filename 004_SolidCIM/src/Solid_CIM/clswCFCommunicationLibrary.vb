@@ -32,7 +32,7 @@ Public Class clsWCFCommunicationLibrary
     Public AppFolder As String = "C:\Program Files\BraviNor.com, Inc\Solid-CIM3D\"
     Public AppSettingsFolder As String = "C:\Users\Public\Documents\BraviNor.Com\Solid-CIM3D\"
     Public Sub New()
-        Dim CurrentMethodName As String = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+        Dim CurrentMethodName As String = System.Reflection.MethodBase.GetCurrentMethod.Name
 
         PublicFunctions.dMsgBox("Before CreateWCFStartUpFlag")
 
@@ -418,7 +418,7 @@ Public Class clsWCFCommunicationLibrary
     ''' newline, so the file holds exactly the GUID.
     ''' </summary>
     Public Sub CreateWCFStartUpFlag()
-        Dim CurrentMethodName As String = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+        Dim CurrentMethodName As String = System.Reflection.MethodBase.GetCurrentMethod.Name
         Try
             If WCFSettings.NoWCF = False Then
 
@@ -471,7 +471,7 @@ Public Class clsWCFCommunicationLibrary
             psMessage = psMessage + vbCrLf + psModule + ":" & psProc
             EventLogInstance.Source = LogName
             ' The source name is prefixed to the message with no separator.
-            EventLogInstance.WriteEntry(Convert.ToString(SourceName.ToString) + (Convert.ToString(psMessage)), psMessageType, CInt(psEntryID))
+            EventLogInstance.WriteEntry(SourceName.ToString + psMessage, psMessageType, CInt(psEntryID))
 
         Catch ex As Exception
 
