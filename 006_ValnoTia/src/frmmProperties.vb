@@ -117,9 +117,7 @@ Public Class frmmProperties
         Dim coll As New Collection
 
         For Each part As PublicFunctions.PartData In PublicFunctions.PartInfo
-            Dim matdesc As PublicFunctions.PartData = CType(part, PublicFunctions.PartData)
-
-            MatDescription = matdesc.Material
+            MatDescription = part.Material
             MatDescription = MatDescription.Trim()
             If MatDescription <> "" Then
                 If Not coll.Contains(MatDescription) Then
@@ -168,8 +166,7 @@ Public Class frmmProperties
         Dim coll As New Collection
 
         For Each part As PublicFunctions.PartData In PublicFunctions.PartInfo
-            Dim Thickn As PublicFunctions.PartData = CType(part, PublicFunctions.PartData)
-            matThickness = Thickn.Thickness
+            matThickness = part.Thickness
             ' Thicknesses of 0.0001 or less are left out. Values are rounded to four decimals
             ' before de-duplication, so 0.125 and 0.12500001 give one "0.1250" entry.
             If matThickness > 0.0001 Then

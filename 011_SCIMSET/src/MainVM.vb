@@ -262,8 +262,7 @@ Public Class AlphanumericComparer
                     ' both values are numeric
                     cr = vx.CompareTo(vy)
                     If cr <> 0 Then
-                        r = cr
-                        Return r
+                        Return cr
                     End If
                 Else
                     ' compare the values as text
@@ -272,8 +271,7 @@ Public Class AlphanumericComparer
                     ' Text runs are compared ordinally, ignoring case, so "label" and "LABEL" tie.
                     cr = [String].Compare(sx, sy, StringComparison.OrdinalIgnoreCase)
                     If cr <> 0 Then
-                        r = cr
-                        Return r
+                        Return cr
                     End If
                 End If
             Next

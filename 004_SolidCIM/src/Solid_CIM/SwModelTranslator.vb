@@ -278,13 +278,9 @@ Public Class SwModelTranslator
     End Sub
 
     Private Function GetUnitsSystem(ByVal model As ModelDoc2) As ACADConnector.UnitType_e
-        Dim retVal As ACADConnector.UnitType_e
-
         Dim objUnits As UserUnit = model.GetUserUnit(0)
 
-        retVal = IIf(objUnits.IsMetric, ACADConnector.UnitType_e.Metric, ACADConnector.UnitType_e.Imperial)
-
-        Return retVal
+        Return IIf(objUnits.IsMetric, ACADConnector.UnitType_e.Metric, ACADConnector.UnitType_e.Imperial)
     End Function
     ''' <summary>
     ''' Saves the assembly as a PRT file and then convert to a STEP file
@@ -537,8 +533,7 @@ Public Class SwModelTranslator
     End Sub
     Private Function GetMaterial(ByVal part As PartDoc, ByVal confName As String) As String
         Dim DB As String = ""
-        Dim material As String = part.GetMaterialPropertyName2(confName, DB)
-        Return material
+        Return part.GetMaterialPropertyName2(confName, DB)
     End Function
 
     Private Sub FindBodies(ByVal model As ModelDoc2,
