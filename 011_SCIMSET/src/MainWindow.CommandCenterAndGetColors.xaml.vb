@@ -52,8 +52,8 @@ Partial Public Class MainWindow
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             ' FileDrop data is an array of paths; index 0 takes the first.
             Dim file As String = e.Data.GetData(DataFormats.FileDrop)(0)
-            Dim filefoundpath As String = Path.GetExtension(file).ToUpper()
-            Select Case filefoundpath
+            Dim fileExtension As String = Path.GetExtension(file).ToUpper()
+            Select Case fileExtension
                 Case ".SCIM"
                     ' .SCIM files are always read with Inches selected. The user's earlier choice
                     ' is restored further down.
