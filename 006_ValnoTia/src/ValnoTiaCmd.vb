@@ -500,7 +500,7 @@ Partial Friend Class ValnoTiaCmd
         Dim sDwgName As String
         Dim iUnitType As UnitsTypeEnum
         Dim SetMeasurement As String
-        Dim Brd1DirUnit As UnitVector
+        Dim FrontDirUnit As UnitVector
         Dim ACADLayoutCmd As String
 
         sModuleName = System.Reflection.MethodBase.GetCurrentMethod.Name
@@ -621,7 +621,7 @@ Partial Friend Class ValnoTiaCmd
 
                 With CType(ActiveDoc, AssemblyDocument)
 
-                    Brd1DirUnit = .DisplaySettings.GroundPlaneSettings.FrontDirection
+                    FrontDirUnit = .DisplaySettings.GroundPlaneSettings.FrontDirection
 
                 End With
 
@@ -629,7 +629,7 @@ Partial Friend Class ValnoTiaCmd
 
                 With CType(ActiveDoc, PartDocument)
 
-                    Brd1DirUnit = .DisplaySettings.GroundPlaneSettings.FrontDirection
+                    FrontDirUnit = .DisplaySettings.GroundPlaneSettings.FrontDirection
 
                 End With
 
@@ -648,8 +648,8 @@ Partial Friend Class ValnoTiaCmd
 
             ' A front direction with no Y component (within 0.0001 of zero) makes the whole
             ' drawing rotate 90 degrees about the X axis through the origin. If the previous stage
-            ' failed, Brd1DirUnit is Nothing, and this stage reports its own error.
-            If Math.Abs(Brd1DirUnit.Y) < 0.0001 Then
+            ' failed, FrontDirUnit is Nothing, and this stage reports its own error.
+            If Math.Abs(FrontDirUnit.Y) < 0.0001 Then
 
                 ACADLayoutCmd = "Rotate3D" & vbCr & _
                                 "all" & vbCr & _
