@@ -329,7 +329,7 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                 End If
             ElseIf TypeOf owner Is DBDictionary Then
                 Dim d = DirectCast(owner, DBDictionary)
-                Dim key = DirectCast(src.Database.FindOwnerKey(src), String)
+                Dim key = src.Database.FindOwnerKey(src)
                 d.SetAt(If(key, "*" & src.Handle.ToString()), c)
             Else
                 db.AddObject(c)
