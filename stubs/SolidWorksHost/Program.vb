@@ -60,7 +60,7 @@ Module Program
         Next
         p.SetMaterialPropertyName2("", "SolidWorks Materials", material)
         For Each kv In props
-            p.Extension.CustomPropertyManager("").Add3(kv.Split("="c)(0), 30, kv.Split("="c)(1), 1)
+            p.Extension.CustomPropertyManager("").Add3(kv.Split("="c)(0), swCustomInfoType_e.swCustomInfoText, kv.Split("="c)(1), 1)
         Next
         p.Extension.SaveAs(path, 0, 1, Nothing, 0, 0)
         Return p

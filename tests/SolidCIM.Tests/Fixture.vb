@@ -1,5 +1,6 @@
 Imports System.Windows.Forms
 Imports Microsoft.Win32
+Imports SolidWorks.Interop.swconst
 
 ''' <summary>
 ''' Builds stand-in documents, writes Settings.xml where the add-in reads it, runs a translation and catches the
@@ -47,7 +48,7 @@ Public Class Fixture
         For Each kv In props
             Dim f = kv.Split("="c)
             Dim conf As String = If(f(0).Contains("|"), f(0).Split("|"c)(0), "")
-            p.Extension.CustomPropertyManager(conf).Add3(f(0).Split("|"c).Last(), 30, f(1), 1)
+            p.Extension.CustomPropertyManager(conf).Add3(f(0).Split("|"c).Last(), swCustomInfoType_e.swCustomInfoText, f(1), 1)
         Next
         Directory.CreateDirectory("parts")
         Dim e As Integer, w As Integer
