@@ -415,7 +415,7 @@ Namespace Autodesk.AutoCAD.EditorInput
             While pos < _v.Length
                 Dim tv = _v(pos)
                 pos += 1
-                If tv.TypeCode = -4 Then
+                If tv.TypeCode = DxfCode.Operator Then
                     Dim s = CStr(tv.Value).Trim().ToLowerInvariant()
                     If s.StartsWith("<") Then
                         Dim inner = s.Substring(1)
@@ -444,18 +444,18 @@ Namespace Autodesk.AutoCAD.EditorInput
         End Function
         Private Shared Function Test(e As Entity, tv As TypedValue) As Boolean
             Select Case tv.TypeCode
-                Case 0 : Return Wild(CStr(tv.Value), RXClass.GetClass(e.GetType()).DxfName)
-                Case 8 : Return Wild(CStr(tv.Value), e.Layer)
-                Case 62 : Return e.ColorIndex = CInt(tv.Value)
-                Case 6 : Return Wild(CStr(tv.Value), e.Linetype)
-                Case 2
+                Case DxfCode.Start : Return Wild(CStr(tv.Value), RXClass.GetClass(e.GetType()).DxfName)
+                Case DxfCode.LayerName : Return Wild(CStr(tv.Value), e.Layer)
+                Case DxfCode.Color : Return e.ColorIndex = CInt(tv.Value)
+                Case DxfCode.LinetypeName : Return Wild(CStr(tv.Value), e.Linetype)
+                Case DxfCode.BlockName
                     Dim br = TryCast(e, BlockReference)
                     Return br IsNot Nothing AndAlso Wild(CStr(tv.Value), br.Name)
-                Case 1001, -3
+                Case DxfCode.ExtendedDataRegAppName, DxfCode.XDataStart
                     If tv.Value Is Nothing Then Return e.XData IsNot Nothing
                     Return e.GetXDataForApplication(CStr(tv.Value)) IsNot Nothing
                 Case 67 : Return True
-                Case 410 : Return True
+                Case DxfCode.LayoutName : Return True
                 Case Else : Return True
             End Select
         End Function
