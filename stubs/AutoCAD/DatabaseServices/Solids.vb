@@ -434,15 +434,15 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                         C(i, j) = T(i, j) - vol * cen(i) * cen(j)
                     Next
                 Next
-                Dim Inert(2, 2) As Double
+                Dim Inertia(2, 2) As Double
                 Dim tr = C(0, 0) + C(1, 1) + C(2, 2)
                 For p1 = 0 To 2
                     For q1 = 0 To 2
-                        Inert(p1, q1) = If(p1 = q1, tr, 0) - C(p1, q1)
+                        Inertia(p1, q1) = If(p1 = q1, tr, 0) - C(p1, q1)
                     Next
                 Next
                 Dim vals(2) As Double, vecs(2) As Vector3d
-                Jacobi(Inert, vals, vecs)
+                Jacobi(Inertia, vals, vecs)
                 mp.PrincipalMoments = New Vector3d(vals) : mp.PrincipalAxes = vecs
                 If Lumps.Count > 0 Then mp.Extents = GeometricExtents
                 Return mp
