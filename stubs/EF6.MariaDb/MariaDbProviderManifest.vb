@@ -12,8 +12,7 @@ Public NotInheritable Class MariaDbProviderManifest
     End Sub
 
     Private Shared Function OpenManifest() As XmlReader
-        Dim stream = GetType(MariaDbProviderManifest).Assembly.GetManifestResourceStream("EF6.MariaDb.ProviderManifest.xml")
-        Return XmlReader.Create(stream)
+        Return XmlReader.Create(GetType(MariaDbProviderManifest).Assembly.GetManifestResourceStream("EF6.MariaDb.ProviderManifest.xml"))
     End Function
 
     Protected Overrides Function GetDbInformation(informationType As String) As XmlReader

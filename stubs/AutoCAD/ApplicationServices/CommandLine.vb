@@ -279,8 +279,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
 
         Public Shared Sub Execute(token As String)
             If token.StartsWith("(") Then
-                Dim r = Lisp.Evaluate(token)
-                WriteLine(Lisp.Format(r))
+                WriteLine(Lisp.Format(Lisp.Evaluate(token)))
                 Return
             End If
             Dim name = StripPrefixes(token)
@@ -396,8 +395,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Private Shared ReadOnly Inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         Public Shared Function Evaluate(expr As String) As Object
             Dim pos = 0
-            Dim form = Parse(expr, pos)
-            Return Eval(form)
+            Return Eval(Parse(expr, pos))
         End Function
         Private Class Sym
             Public Name As String

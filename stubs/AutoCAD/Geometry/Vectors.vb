@@ -300,8 +300,7 @@ Namespace Autodesk.AutoCAD.Geometry
         End Function
         ''' <summary>Angle of the vector projected on the plane, from the plane's X axis (0..2pi).</summary>
         Public Function AngleOnPlane(plane As Plane) As Double
-            Dim v = Convert2d(plane)
-            Return v.Angle
+            Return Convert2d(plane).Angle
         End Function
         Public Function Convert2d(pl As Plane) As Vector2d
             Dim cs = pl.GetCoordinateSystem()
