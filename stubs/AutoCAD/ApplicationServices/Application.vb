@@ -476,9 +476,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Sub
         Public Shared Sub LoadPartialMenu(file As String)
         End Sub
-        Public Shared Sub SetSystemVariable2(name As String, value As Object)
-            SetSystemVariable(name, value)
-        End Sub
         Public Shared Function GetCurrentTheme() As Object
             Return Nothing
         End Function

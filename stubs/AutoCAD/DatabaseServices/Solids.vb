@@ -557,9 +557,6 @@ Namespace Autodesk.AutoCAD.DatabaseServices
                         ea.MaxPoint.Y < eb.MinPoint.Y - tol OrElse eb.MaxPoint.Y < ea.MinPoint.Y - tol OrElse
                         ea.MaxPoint.Z < eb.MinPoint.Z - tol OrElse eb.MaxPoint.Z < ea.MinPoint.Z - tol)
         End Function
-        Private Shared Function LoopInside(inner As ProfileLoop, outer As ProfileLoop) As Boolean
-            Return inner.Sample(8).All(Function(p) outer.Contains(p))
-        End Function
 
         Public Sub BooleanOperation(operation As BooleanOperationType, solid As Solid3d)
             If solid Is Nothing Then Throw New Runtime.Exception(ErrorStatus.InvalidInput)
