@@ -15,7 +15,7 @@ Partial Public Class CabRec
     '-------------------------------------------------------------------
     Public Sub AfterTableShow()
         Dim gpid As ObjectId
-        Dim Hotspot As DBObject
+        Dim groupMember As DBObject
         Dim gps As DBDictionary
         Dim groupobjid As ObjectId
         Dim Obj As DBObject
@@ -79,14 +79,14 @@ Partial Public Class CabRec
                 gpid = gps.GetAt("CabRecPart" & Asmbly.GroupNumber)
                 s3d = Nothing
                 For Each groupobjid In CType(Trans.GetObject(gpid, OpenMode.ForWrite), Group).GetAllEntityIds
-                    Hotspot = Trans.GetObject(groupobjid, OpenMode.ForRead)
+                    groupMember = Trans.GetObject(groupobjid, OpenMode.ForRead)
                     ' Only the first Solid3d in the group is taken. Its visibility decides whether
                     ' the part's top hatch is shown again.
-                    If Hotspot.GetType.Name.ToUpper = "SOLID3D" Then
+                    If groupMember.GetType.Name.ToUpper = "SOLID3D" Then
                         s3d = CType(Trans.GetObject(groupobjid, OpenMode.ForRead), Solid3d)
                         Exit For
                     End If
-                    Hotspot.Dispose()
+                    groupMember.Dispose()
                 Next
                 '--------------------------------------------------------
                 If s3d IsNot Nothing AndAlso s3d.Visible = True Then
@@ -117,7 +117,7 @@ Partial Public Class CabRec
         Dim gps As DBDictionary
         Dim groupobjid As ObjectId
         Dim layerrec As LayerTableRecord
-        Dim Hotspot As DBObject
+        Dim groupMember As DBObject
         Dim Hatch As DBObject
         Dim asmblyHhandle As Handle = Nothing
         Dim HexID As Long
@@ -158,15 +158,15 @@ Partial Public Class CabRec
                                     If IsDBNull(gps) = False AndAlso gps.Contains("CabRecPart" & CabAsmblyPart2.GroupNumber) Then
                                         gpid = gps.GetAt("CabRecPart" & CabAsmblyPart2.GroupNumber)
                                         For Each groupobjid In CType(Trans.GetObject(gpid, OpenMode.ForWrite), Group).GetAllEntityIds
-                                            Hotspot = Trans.GetObject(groupobjid, OpenMode.ForWrite)
-                                            If Hotspot.GetType.Name.ToUpper = "HATCH" Then
-                                                CType(Hotspot, Hatch).Visible = False
-                                            ElseIf Hotspot.GetType.Name.ToUpper = "SOLID3D" Then
-                                                CType(Hotspot, Solid3d).Visible = False
+                                            groupMember = Trans.GetObject(groupobjid, OpenMode.ForWrite)
+                                            If groupMember.GetType.Name.ToUpper = "HATCH" Then
+                                                CType(groupMember, Hatch).Visible = False
+                                            ElseIf groupMember.GetType.Name.ToUpper = "SOLID3D" Then
+                                                CType(groupMember, Solid3d).Visible = False
                                             Else
-                                                CType(Hotspot, Entity).Visible = False
+                                                CType(groupMember, Entity).Visible = False
                                             End If
-                                            Hotspot.Dispose()
+                                            groupMember.Dispose()
                                         Next
                                     End If
                                     'Add the part to the Hidden parts list
@@ -204,17 +204,17 @@ Partial Public Class CabRec
                                 HexID = Convert.ToInt64(CabAsmblyPart1.HTopHatch, 16)
                                 asmblyHhandle = New Handle(HexID)
                                 HObjID = DB.GetObjectId(False, asmblyHhandle, 0)
-                                Hotspot = Trans.GetObject(HObjID, OpenMode.ForWrite)
-                                CType(Hotspot, Hatch).Visible = True
-                                Hotspot.Dispose()
+                                groupMember = Trans.GetObject(HObjID, OpenMode.ForWrite)
+                                CType(groupMember, Hatch).Visible = True
+                                groupMember.Dispose()
                             ElseIf Hatch.GetType.Name.ToUpper = "SOLID3D" Then
-                                Hotspot = Trans.GetObject(groupobjid, OpenMode.ForWrite)
-                                CType(Hotspot, Solid3d).Visible = True
-                                Hotspot.Dispose()
+                                groupMember = Trans.GetObject(groupobjid, OpenMode.ForWrite)
+                                CType(groupMember, Solid3d).Visible = True
+                                groupMember.Dispose()
                             Else
-                                Hotspot = Trans.GetObject(groupobjid, OpenMode.ForWrite)
-                                CType(Hotspot, Entity).Visible = True
-                                Hotspot.Dispose()
+                                groupMember = Trans.GetObject(groupobjid, OpenMode.ForWrite)
+                                CType(groupMember, Entity).Visible = True
+                                groupMember.Dispose()
                             End If
                         Next
                     End If

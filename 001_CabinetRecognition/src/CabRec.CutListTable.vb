@@ -44,13 +44,13 @@ Partial Public Class CabRec
         Dim PRow As PartRow
         Dim materialName As String = ""
         Dim materialName2 As String = ""
-        Dim materialName3, AcRec2, thk As String
+        Dim materialName3, dupMaterialName, thk As String
         Dim UsePaintColor As Boolean
         Dim IDHandleAsd As Long
         Dim IDiD As ObjectId
         Dim HandleIDAsd As Handle
         Dim Solid1, Solid2 As Solid3d
-        Dim AcRec As String
+        Dim partName As String
         Dim sf As ResultBuffer
         Dim TheDictName As String = "CREC_NAME"
         Dim TheDictMaterial As String = "CREC_MATERIAL"
@@ -219,7 +219,7 @@ Partial Public Class CabRec
                 HandleIDAsd = New Handle(IDHandleAsd)
                 IDiD = DB.GetObjectId(False, HandleIDAsd, 0)
                 Solid1 = Trans.GetObject(IDiD, OpenMode.ForWrite)
-                AcRec = ""
+                partName = ""
                 sf = Solid1.GetXDataForApplication(TheDictName)
                 If Not IsNothing(sf) Then
                     insideDict = False
@@ -227,7 +227,7 @@ Partial Public Class CabRec
                     ' Later strings in the same group are ignored.
                     For Each tValue In sf
                         If insideDict = True AndAlso tValue.TypeCode = TextCode Then
-                            AcRec = CStr(tValue.Value)
+                            partName = CStr(tValue.Value)
                             insideDict = False
                         End If
                         If tValue.TypeCode = AppNameCode Then
@@ -237,7 +237,7 @@ Partial Public Class CabRec
                     sf.Dispose()
                 End If
 
-                PRow.Name = AcRec
+                PRow.Name = partName
 
                 IDHandleAsd = Convert.ToInt64(pndw.HTopHatch, 16)
                 HandleIDAsd = New Handle(IDHandleAsd)
@@ -319,14 +319,14 @@ Partial Public Class CabRec
                                         HandleIDAsd = New Handle(IDHandleAsd)
                                         IDiD = DB.GetObjectId(False, HandleIDAsd, 0)
                                         hatch = Trans.GetObject(IDiD, OpenMode.ForWrite)
-                                        AcRec2 = ""
+                                        dupMaterialName = ""
                                         sf = hatch.GetXDataForApplication(TheDictMaterial)
 
                                         If Not IsNothing(sf) Then
                                             insideDict = False
                                             For Each tValue In sf
                                                 If insideDict = True AndAlso tValue.TypeCode = TextCode Then
-                                                    AcRec2 = CStr(tValue.Value)
+                                                    dupMaterialName = CStr(tValue.Value)
                                                     insideDict = False
                                                 End If
                                                 If tValue.TypeCode = AppNameCode Then
@@ -338,16 +338,16 @@ Partial Public Class CabRec
 
                                         If cp.MaterialID.Handle.Value Then
                                             If Solid2.Material.ToUpper <> "BYLAYER" And Solid2.Material.ToUpper <> "BYBLOCK" And Solid2.Material.ToUpper <> "GLOBAL" Then
-                                                AcRec2 = Solid2.Material
+                                                dupMaterialName = Solid2.Material
                                             End If
                                         End If
                                         Solid2.Dispose()
 
-                                        If cp.InventorPart And AcRec2 <> "" Then
-                                            materialName2 = AcRec2
+                                        If cp.InventorPart And dupMaterialName <> "" Then
+                                            materialName2 = dupMaterialName
                                             UsePaintColor = True
-                                        ElseIf AcRec2.StartsWith("Material_") = False Then
-                                            materialName2 = AcRec2
+                                        ElseIf dupMaterialName.StartsWith("Material_") = False Then
+                                            materialName2 = dupMaterialName
                                             UsePaintColor = True
                                         End If
                                         hatch.Dispose()

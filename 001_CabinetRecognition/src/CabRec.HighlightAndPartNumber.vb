@@ -49,7 +49,7 @@ Partial Public Class CabRec
         Dim PartName As String = ""
         Dim PartNumber As Integer = 0
 
-        Dim Option1 As String
+        Dim HighlightOption As String
         Dim DoorStyle As String = ""
         Dim Part As CabPart
         Dim PartGroupID As ObjectId
@@ -89,8 +89,8 @@ Partial Public Class CabRec
             PSO.AllowSpaces = False
             ' The input is upper-cased, so "n", "name", "u" and "number" are all accepted. Any
             ' other entry leaves PartName empty and PartNumber at 0.
-            Option1 = ED.GetString(PSO).StringResult.ToUpper
-            Select Case Option1
+            HighlightOption = ED.GetString(PSO).StringResult.ToUpper
+            Select Case HighlightOption
                 Case "N", "NAME", ""
                     PSO = New Acad.EditorInput.PromptStringOptions("Enter Part Name: ")
                     PSO.AllowSpaces = False
@@ -164,7 +164,7 @@ Partial Public Class CabRec
                 End If
 
                 ' A part matches on the number or on the name, whichever option was chosen.
-                If ((Option1 = "U" OrElse Option1 = "NUMBER") AndAlso OldPartNumber = CStr(PartNumber)) OrElse ((Option1 = "N" OrElse Option1 = "NAME" OrElse Option1 = "") AndAlso DoorStyle.ToUpper = PartName) Then
+                If ((HighlightOption = "U" OrElse HighlightOption = "NUMBER") AndAlso OldPartNumber = CStr(PartNumber)) OrElse ((HighlightOption = "N" OrElse HighlightOption = "NAME" OrElse HighlightOption = "") AndAlso DoorStyle.ToUpper = PartName) Then
                     'Highlight Object
                     LongHandle = Convert.ToInt64(Part.HBottomHatch, 16)
                     PartHandle = New Handle(LongHandle)

@@ -49,7 +49,7 @@ Partial Public Class CabRec
     Dim FaceCenter As Point3d
     Dim ExtEnt As ExternalBoundedSurface
     Dim CpS As Autodesk.AutoCAD.Geometry.Surface
-    Dim environment() As Interval
+    Dim envelope() As Interval
     Dim uParam As Double
     Dim vParam As Double
     Dim paramPt As Point2d
@@ -106,11 +106,11 @@ Partial Public Class CabRec
                     Using CheckFace
                       CpS = CheckFace.Surface
                       Using CpS
-                        environment = CpS.GetEnvelope()
+                        envelope = CpS.GetEnvelope()
                         ' The normal is sampled at the middle of the parameter envelope. For
                         ' example, u in [0, 6] and v in [2, 4] give (3, 3).
-                        uParam = environment(0).LowerBound + environment(0).Length / 2.0
-                        vParam = environment(1).LowerBound + environment(1).Length / 2.0
+                        uParam = envelope(0).LowerBound + envelope(0).Length / 2.0
+                        vParam = envelope(1).LowerBound + envelope(1).Length / 2.0
 
                         paramPt = New Point2d(uParam, vParam)
                         pSurfacePt = New PointOnSurface(CpS, paramPt)
@@ -187,9 +187,9 @@ Partial Public Class CabRec
             Using holeFace
               CpS = holeFace.Surface
               Using CpS
-                environment = CpS.GetEnvelope()
-                uParam = environment(0).LowerBound + environment(0).Length / 2.0
-                vParam = environment(1).LowerBound + environment(1).Length / 2.0
+                envelope = CpS.GetEnvelope()
+                uParam = envelope(0).LowerBound + envelope(0).Length / 2.0
+                vParam = envelope(1).LowerBound + envelope(1).Length / 2.0
 
                 paramPt = New Point2d(uParam, vParam)
                 pSurfacePt = New PointOnSurface(CpS, paramPt)

@@ -348,7 +348,7 @@ Partial Public Class CabRec
         Dim Fc As New Collection
         Dim i, k, j, m As Integer
         Dim eNameE, eNameI As String
-        Dim Ays As Integer = 0
+        Dim TotalFeatures As Integer = 0
         Dim tQty As String
         Dim spc As String
         Dim hc As String = "CREC_NAME"
@@ -452,7 +452,7 @@ Partial Public Class CabRec
                     ' Feature names are grouped by layer and counted. k and i are 1-based
                     ' positions in Ec. Fc holds the positions already counted, keyed by the
                     ' position as a string, so each layer name is listed once. Example: layers A,
-                    ' B, A, C give A=2, B=1, C=1 and Ays=4, which always equals Bc.Count.
+                    ' B, A, C give A=2, B=1, C=1 and TotalFeatures=4, which always equals Bc.Count.
                     For Each tName In Ec
                         If Not Fc.Contains(CStr(k)) Then
                             eNameE = tName
@@ -481,7 +481,7 @@ Partial Public Class CabRec
                             ReDim Preserve FQty(j)
                             FList(j) = tName
                             FQty(j) = m
-                            Ays += m
+                            TotalFeatures += m
                             j += 1
                         End If
                         k += 1
@@ -507,7 +507,7 @@ Partial Public Class CabRec
                         ED.WriteMessage(vbCrLf & "  " & tQty & FList(k))
                     Next
                     ED.WriteMessage(vbCrLf)
-                    ED.WriteMessage(vbCrLf & "  Total Features:  " & Ays)
+                    ED.WriteMessage(vbCrLf & "  Total Features:  " & TotalFeatures)
                     ED.WriteMessage(vbCrLf)
                     ED.WriteMessage(vbCrLf)
                 Else
