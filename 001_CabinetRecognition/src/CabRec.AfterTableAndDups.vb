@@ -72,11 +72,11 @@ Partial Public Class CabRec
         Next
         '-------------------------------------------------------------------
         gps = CType(Trans.GetObject(DB.GroupDictionaryId, OpenMode.ForWrite), DBDictionary)
-        For Each Asmbly As CabPart In CabAsmbly
+        For Each Part As CabPart In CabAsmbly
             ' A part's entities are found through the group named "CabRecPart" plus its
             ' GroupNumber. Parts with no such group are skipped.
-            If IsDBNull(gps) = False AndAlso gps.Contains("CabRecPart" & Asmbly.GroupNumber) Then
-                gpid = gps.GetAt("CabRecPart" & Asmbly.GroupNumber)
+            If IsDBNull(gps) = False AndAlso gps.Contains("CabRecPart" & Part.GroupNumber) Then
+                gpid = gps.GetAt("CabRecPart" & Part.GroupNumber)
                 s3d = Nothing
                 For Each groupobjid In CType(Trans.GetObject(gpid, OpenMode.ForWrite), Group).GetAllEntityIds
                     groupMember = Trans.GetObject(groupobjid, OpenMode.ForRead)
@@ -92,7 +92,7 @@ Partial Public Class CabRec
                 If s3d IsNot Nothing AndAlso s3d.Visible = True Then
                     ' HTopHatch holds the hatch handle as hex text, for example "2A3F" gives
                     ' 10815.
-                    Dim HandleNumber As Int64 = Convert.ToInt64(Asmbly.HTopHatch, 16)
+                    Dim HandleNumber As Int64 = Convert.ToInt64(Part.HTopHatch, 16)
                     asmblyHhandle = New Handle(HandleNumber)
                     ' False means a missing handle is not created.
                     Dim HatchID As ObjectId = DB.GetObjectId(False, asmblyHhandle, 0)

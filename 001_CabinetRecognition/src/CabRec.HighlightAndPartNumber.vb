@@ -151,12 +151,12 @@ Partial Public Class CabRec
                     State = False
                     ' Each 1001 entry arms State. The next 1000 string is taken as the value and
                     ' disarms State, so only the first string after the application name is read.
-                    For Each RB As Autodesk.AutoCAD.DatabaseServices.TypedValue In ResultsBuffer
-                        If State AndAlso RB.TypeCode = lngValueType Then
-                            DoorStyle = RB.Value
+                    For Each TV As Autodesk.AutoCAD.DatabaseServices.TypedValue In ResultsBuffer
+                        If State AndAlso TV.TypeCode = lngValueType Then
+                            DoorStyle = TV.Value
                             State = False
                         End If
-                        If RB.TypeCode = lngDxfCode Then
+                        If TV.TypeCode = lngDxfCode Then
                             State = True
                         End If
                     Next
@@ -221,7 +221,7 @@ Partial Public Class CabRec
         Dim lngValueType As Integer = 1000
         Dim AppName As String = "CREC_NAME"
         Dim State As Boolean
-        Dim rb As Autodesk.AutoCAD.DatabaseServices.TypedValue
+        Dim TV As Autodesk.AutoCAD.DatabaseServices.TypedValue
         Dim RBArray() As Acad.DatabaseServices.TypedValue
         Dim AssignedPartNumber As String
         Dim ParentName As String = ""
@@ -320,12 +320,12 @@ Partial Public Class CabRec
                 ResultsBuffer = DirectCast(PartSolid, Autodesk.AutoCAD.DatabaseServices.Solid3d).GetXDataForApplication(AppName)
                 If Not IsNothing(ResultsBuffer) Then
                     State = False
-                    For Each RB In ResultsBuffer
-                        If State AndAlso RB.TypeCode = lngValueType Then
-                            ParentName = RB.Value
+                    For Each TV In ResultsBuffer
+                        If State AndAlso TV.TypeCode = lngValueType Then
+                            ParentName = TV.Value
                             State = False
                         End If
-                        If RB.TypeCode = lngDxfCode Then
+                        If TV.TypeCode = lngDxfCode Then
                             State = True
                         End If
                     Next

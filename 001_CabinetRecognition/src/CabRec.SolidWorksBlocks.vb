@@ -92,7 +92,7 @@ Partial Public Class CabRec
         'Now create new XData using the previously added RegApp and modify the selected
         ' entities by adding the XData
 
-        Dim LayerName As ResultBuffer
+        Dim xdata As ResultBuffer
 
         Dim explodedItem As DBObject
 
@@ -217,12 +217,12 @@ Partial Public Class CabRec
                                                     sol = ent
 
                                                     'append xdata to the solid holding the name of the original block
-                                                    LayerName = New ResultBuffer(New Autodesk.AutoCAD.DatabaseServices.TypedValue(LstTypedValue, acRegAppName),
+                                                    xdata = New ResultBuffer(New Autodesk.AutoCAD.DatabaseServices.TypedValue(LstTypedValue, acRegAppName),
                                                                              New Autodesk.AutoCAD.DatabaseServices.TypedValue(LstTypedValue2, name))
 
-                                                    sol.XData = LayerName
+                                                    sol.XData = xdata
 
-                                                    LayerName.Dispose()
+                                                    xdata.Dispose()
 
                                                     'find the number of solid objects processed in this loop
                                                     it = it + 1
