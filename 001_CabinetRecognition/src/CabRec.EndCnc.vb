@@ -44,19 +44,19 @@ Partial Public Class CabRec
         SawDimension = 0.05 * Units
         kerf = 0.15 * Units
 
-        Dim rightBorder As String = "ZALRELIO_PREDEF"
-        Dim rightGroupCode As Integer = 1001
-        Dim rightObject As Integer = 1000
+        Dim regAppName As String = "ZALRELIO_PREDEF"
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
 
         ' XData can only be set under a registered application name, so the name is registered
         ' before it is used below.
         Dim regAppTbl As RegAppTable = Trans.GetObject(DB.RegAppTableId, OpenMode.ForRead)
 
         Dim regAppTblRcd As RegAppTableRecord
-        If regAppTbl.Has(rightBorder) = False Then
+        If regAppTbl.Has(regAppName) = False Then
             regAppTbl.UpgradeOpen()
             regAppTblRcd = New RegAppTableRecord
-            regAppTblRcd.Name = rightBorder
+            regAppTblRcd.Name = regAppName
             regAppTbl.Add(regAppTblRcd)
             Trans.AddNewlyCreatedDBObject(regAppTblRcd, True)
         End If
@@ -153,8 +153,8 @@ Partial Public Class CabRec
 
 
         Dim resbuf As New ResultBuffer(
-                New TypedValue(rightGroupCode, rightBorder),
-                New TypedValue(rightObject, "PD")
+                New TypedValue(appNameCode, regAppName),
+                New TypedValue(stringCode, "PD")
                 )
         ent.XData = resbuf
         resbuf.Dispose()

@@ -34,8 +34,8 @@ Partial Public Class CabRec
         Dim cnntrmax As Integer = 7
         Dim op1max As Double = 0.3 * Units
         Dim AppName As String = "ZALRELIO_PREDEF"
-        Dim DxfCode As Integer = 1001
-        Dim DxfCodeHMI As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
         Dim RB As ACMDB.ResultBuffer
 
         ' create PD regapp
@@ -83,7 +83,7 @@ Partial Public Class CabRec
         End If
         ent.Layer = layName
 
-        RB = New ACMDB.ResultBuffer(New ACMDB.TypedValue(DxfCode, AppName), New ACMDB.TypedValue(DxfCodeHMI, "PD"))
+        RB = New ACMDB.ResultBuffer(New ACMDB.TypedValue(appNameCode, AppName), New ACMDB.TypedValue(stringCode, "PD"))
         ent.XData = RB
         RB.Dispose()
 
@@ -292,8 +292,8 @@ Partial Public Class CabRec
         Dim cnntrmax As Integer = 7
         Dim op1max As Double = 0.45 * Units
         Dim AppName As String = "ZALRELIO_PREDEF"
-        Dim DxfCode As Integer = 1001
-        Dim DxfCodeHMI As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
         Dim RB As ACMDB.ResultBuffer
 
         ' create PD regapp
@@ -334,7 +334,7 @@ Partial Public Class CabRec
         End If
         ent.Layer = layName
 
-        RB = New ACMDB.ResultBuffer(New ACMDB.TypedValue(DxfCode, AppName), New ACMDB.TypedValue(DxfCodeHMI, "PD"))
+        RB = New ACMDB.ResultBuffer(New ACMDB.TypedValue(appNameCode, AppName), New ACMDB.TypedValue(stringCode, "PD"))
         ent.XData = RB
         RB.Dispose()
 

@@ -98,8 +98,8 @@ Partial Public Class CabRec
 
         ' 1001 is the XData group code for the application name and 1000 is the code for a string
         ' value.
-        Dim LstTypedValue As Integer = 1001
-        Dim LstTypedValue2 As Integer = 1000
+        Dim appNameCode As Integer = 1001
+        Dim stringCode As Integer = 1000
 
         'select all the objects on the screen
         PSR = ED.SelectAll(acSelFtr)
@@ -217,8 +217,8 @@ Partial Public Class CabRec
                                                     sol = ent
 
                                                     'append xdata to the solid holding the name of the original block
-                                                    xdata = New ResultBuffer(New Autodesk.AutoCAD.DatabaseServices.TypedValue(LstTypedValue, acRegAppName),
-                                                                             New Autodesk.AutoCAD.DatabaseServices.TypedValue(LstTypedValue2, name))
+                                                    xdata = New ResultBuffer(New Autodesk.AutoCAD.DatabaseServices.TypedValue(appNameCode, acRegAppName),
+                                                                             New Autodesk.AutoCAD.DatabaseServices.TypedValue(stringCode, name))
 
                                                     sol.XData = xdata
 
