@@ -31,7 +31,7 @@ Partial Public Class CabRec
         For i As Integer = 0 To MiterFeatureCol.Count - 1
             ' The dictionary is looked up by key, not by position, so its keys must run from 0 to
             ' Count-1. A missing key throws KeyNotFoundException.
-            fInfo = MiterFeatureCol.Item(CType(i, Integer))
+            fInfo = MiterFeatureCol.Item(i)
             If fInfo.SolidId = solt.ObjectId Then
                 taperFeature = True
                 Exit For
