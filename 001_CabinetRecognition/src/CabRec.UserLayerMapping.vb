@@ -47,12 +47,11 @@ Partial Public Class CabRec
     ' current drawing before cloning and erased again after the copy.
     BTR.AppendEntity(tempPline)
     Trans.AddNewlyCreatedDBObject(tempPline, True)
-    Dim em = tempPline
     Dim idMapping As New Autodesk.AutoCAD.DatabaseServices.IdMapping
     Dim idColl As New Autodesk.AutoCAD.DatabaseServices.ObjectIdCollection
     idColl.Add(tempPline.ObjectId)
     newDB.WblockCloneObjects(idColl, newBTR.ObjectId, idMapping, Autodesk.AutoCAD.DatabaseServices.DuplicateRecordCloning.Replace, False)
-    em.Erase() 'we are eating out Acad's memory!
+    tempPline.Erase() 'we are eating out Acad's memory!
   End Sub
   Private Sub MapUserLayerNamesAndColors(ByRef newDB As Autodesk.AutoCAD.DatabaseServices.Database, ByRef newTrans As Autodesk.AutoCAD.DatabaseServices.Transaction,
                                            ByRef newBTR As Autodesk.AutoCAD.DatabaseServices.BlockTableRecord, ByRef newLT As Autodesk.AutoCAD.DatabaseServices.LayerTable, ByVal ThruHoleDepth As Double)
