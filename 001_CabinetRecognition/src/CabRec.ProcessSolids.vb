@@ -42,7 +42,7 @@ Partial Public Class CabRec
         Dim TotalMultCount As Integer = 0
         Dim nSelectedItem As Autodesk.AutoCAD.DatabaseServices.ObjectId
         Dim nBrep As Brep
-        Dim SepaRent() As Solid3d = Nothing
+        Dim separateSolids() As Solid3d = Nothing
         Dim PFeatures As Collection = Nothing
         Dim TopEnt As Entity = Nothing
         Dim BotEnt As Entity = Nothing
@@ -213,11 +213,11 @@ Partial Public Class CabRec
                         ' model-space solid and is queued for processing.
                         If nBrep.Complexes.Count > 1 Then
                             ' Separate the body into separate entities
-                            SepaRent = DumSolid.SeparateBody
+                            separateSolids = DumSolid.SeparateBody
                             ' Add each separated solid to the BlockTableRecord 
-                            For SepCount = 0 To UBound(SepaRent)
+                            For SepCount = 0 To UBound(separateSolids)
                                 Dim currEnt As Solid3d
-                                currEnt = SepaRent(SepCount)
+                                currEnt = separateSolids(SepCount)
 
                                 ' Separated solids must be appended and registered with the
                                 ' transaction before their Ids are valid for the queue.
