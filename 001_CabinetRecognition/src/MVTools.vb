@@ -1262,7 +1262,7 @@ Public Class MVTools
             If Math.Abs(Normal.Y) > 0.001 Then
                 'Looking at a side
                 'Looking at a front
-                If Normal.Y > CDbl(0.001) Then
+                If Normal.Y > 0.001 Then
                     'Face#1
                     'XPos.Facing.Face#1 = Top.AC.Face#1
 
@@ -1277,7 +1277,7 @@ Public Class MVTools
             Else
                 ' Only reached when the normal has no Z or Y part above 0.001. A non-positive X
                 ' gives face 3 (-X) and a positive X gives face 4 (+X).
-                If Normal.X < CDbl(0.001) Then
+                If Normal.X < 0.001 Then
                     'Face#3
                     'XNeg.Facing.Face#3 = Top.CW.Face #3
                     FaceNumber = 3
@@ -1550,13 +1550,13 @@ Public Class MVTools
         Dim SegmentType As Integer = 1
         ' Tool radius must lie between 0.0625 and 0.5 drawing units. That is 1/16 in to 1/2 in, or
         ' 1.5875 mm to 12.7 mm when units is 25.4.
-        Dim MinimumCorner As Double = CDbl(0.0625) * units
-        Dim RunningSegmentMult As Double = CDbl(0.5) * units
+        Dim MinimumCorner As Double = 0.0625 * units
+        Dim RunningSegmentMult As Double = 0.5 * units
 
         TempLayer = ent.Layer
 
         ' A cut whose depth is within 0.01 units of the part thickness counts as a through cut.
-        If Math.Abs(Math.Abs(DepthOfPart) - Math.Abs(DepthOfCut)) < (CDbl(0.01) * units) Then NarrowOperation = True
+        If Math.Abs(Math.Abs(DepthOfPart) - Math.Abs(DepthOfCut)) < (0.01 * units) Then NarrowOperation = True
 
         If ent.GetType.Name.ToUpper = "POLYLINE" Then
             Poly = CType(ent, Autodesk.AutoCAD.DatabaseServices.Polyline)
@@ -1592,7 +1592,7 @@ Public Class MVTools
                     If TempLayer.ToUpper.StartsWith("OUTSIDE") = True Then
                         ' An OUTSIDE circle gets a width no tool matches. Pass 1 never hits, and
                         ' pass 2 picks the largest qualifying tool.
-                        DiaValue = CDbl(999.9)
+                        DiaValue = 999.9
                     End If
                     SwitchClosed = True
 
@@ -1641,7 +1641,7 @@ Public Class MVTools
 
                         CircleDia = medialAxisTransform.MinimallyInscribedCircle(BTR, Trans, SegmentDia, units)
                         'kill any circles smaller than 1/100 of an inch, sometimes they get created at the trailing edges of interior cut-outs
-                        If CircleDia < CDbl(0.01) Then
+                        If CircleDia < 0.01 Then
                             CircleDia = CDbl(0)
                         End If
 
@@ -1821,12 +1821,12 @@ Public Class MVTools
         Z = PointOnPlane.Z
         If Math.Abs(Z) < 0.0001 Then
             'Change negative zero to zero, negative zero value confuses Vcarve
-            Z = CDbl(0.0)
+            Z = 0.0
         End If
 
-        EndX = CDbl(0.0)
-        EndY = CDbl(0.0)
-        DistanceBetweenHoles = CDbl(0.0)
+        EndX = 0.0
+        EndY = 0.0
+        DistanceBetweenHoles = 0.0
 
         Dim center2D As Geometry.Point2d
         Dim EndPt As Geometry.Point2d
