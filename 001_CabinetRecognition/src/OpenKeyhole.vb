@@ -90,22 +90,22 @@ Public Class OpenKeyhole
                             Using nurbface As NurbSurface = fea.GetSurfaceAsNurb
                                 If nurbface.DegreeInU = 1 And nurbface.DegreeInV = 1 Then 'flat face
 
-                                    Dim pre As BoundaryLoop = fea.Loops(0)
-                                    Using pre
-                                        If pre.LoopType = LoopType.LoopExterior Then
+                                    Dim faceLoop As BoundaryLoop = fea.Loops(0)
+                                    Using faceLoop
+                                        If faceLoop.LoopType = LoopType.LoopExterior Then
                                             Dim minPoi As Point3d
                                             Dim maxPoi As Point3d
                                             Dim deg As Integer
 
                                             'z of maxpt and minpt on the face
-                                            GetMinMaxOfLoop(pre, minPoi, maxPoi)
+                                            GetMinMaxOfLoop(faceLoop, minPoi, maxPoi)
 
                                             'ignore a little difference
                                             If Math.Abs(minPoi.Z - topZ) < preccalc And Math.Abs(maxPoi.Z - topZ) < preccalc Then 'if z max and min equal to top of part
 
                                                 ' An open keyhole outline on the top face has
                                                 ' exactly two edges: one straight edge and one arc.
-                                                If pre.Edges.Count = 2 Then
+                                                If faceLoop.Edges.Count = 2 Then
 
                                                     Dim edge2 As Edge
                                                     Dim nurb As NurbCurve3d
@@ -114,7 +114,7 @@ Public Class OpenKeyhole
 
                                                     c = 0
                                                     sideEdge = False
-                                                    For Each edge2 In pre.Edges
+                                                    For Each edge2 In faceLoop.Edges
 
                                                         Using edge2
                                                             nurb = edge2.GetCurveAsNurb

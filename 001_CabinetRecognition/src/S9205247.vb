@@ -42,7 +42,7 @@ Public Class S9205247
     End Function
     Private Sub CreateS9205247Feature(ByRef solt As Solid3d, ByVal topZ As Double, ByVal botZ As Double, ByVal maxPt As Point3d, ByVal minPt As Point3d, solextents As Extents3d, mat As Matrix3d, ByRef completed As Boolean)
         Dim i, index As Integer
-        Dim cline As BoundaryLoop
+        Dim faceLoop As BoundaryLoop
         Dim anArc As NurbCurve3d
         Dim thisNurb As NurbSurface = Nothing
         Dim Delta As Double
@@ -107,17 +107,17 @@ Public Class S9205247
                                     ' A degree of 1 in both directions means the face is
                                     ' planar.
                                     If thisNurb.DegreeInU = 1 And thisNurb.DegreeInV = 1 Then
-                                        cline = face.Loops(0)
-                                        Using cline
-                                            If cline.LoopType = LoopType.LoopExterior Then
-                                                SupportFunctions.GetMinMaxOfLoop(cline, minpt1, maxpt1)
+                                        faceLoop = face.Loops(0)
+                                        Using faceLoop
+                                            If faceLoop.LoopType = LoopType.LoopExterior Then
+                                                SupportFunctions.GetMinMaxOfLoop(faceLoop, minpt1, maxpt1)
                                                 ' The whole loop must sit at topZ, so only the top
                                                 ' face qualifies.
                                                 If Abs(minpt1.Z - topZ) < Delta And Abs(maxpt1.Z - topZ) < Delta Then
-                                                    If cline.Edges.Count = 6 Then
+                                                    If faceLoop.Edges.Count = 6 Then
                                                         LineCount = 0
                                                         ArcCount = 0
-                                                        For Each edge As Edge In cline.Edges
+                                                        For Each edge As Edge In faceLoop.Edges
 
                                                             Using edge
                                                                 anArc = edge.GetCurveAsNurb
@@ -176,7 +176,7 @@ Public Class S9205247
                     brepface1 = brep1.Faces(index)
                     Using brepface1
 
-                        cline = brepface1.Loops(0)
+                        faceLoop = brepface1.Loops(0)
 
                         ' Depth is the span between the Z values, e.g. topZ = 18 and
                         ' botZ = 0 give 18.
@@ -195,7 +195,7 @@ Public Class S9205247
                         ' A BRep exception abandons the feature. The plane and the curves
                         ' gathered before it are disposed and nothing is converted.
                         Try
-                            For Each edge1 As Edge In cline.Edges
+                            For Each edge1 As Edge In faceLoop.Edges
                                 Using edge1
                                     Using curve1 = edge1.Curve
                                         ' Null and degenerate curves are skipped. Clones

@@ -216,8 +216,8 @@ endloop:
                 'define the plan face to move it from 0 level to the specific altitude
                 myface = solBrep.Faces(faceIndex)
                 Using face As Autodesk.AutoCAD.BoundaryRepresentation.Face = myface
-                    Dim planeface As Autodesk.AutoCAD.BoundaryRepresentation.BoundaryLoop
-                    planeface = face.Loops(0)
+                    Dim faceLoop As Autodesk.AutoCAD.BoundaryRepresentation.BoundaryLoop
+                    faceLoop = face.Loops(0)
 
                     Dim thickness As Double
                     ' Thickness as the span from botZ to topZ, e.g. topZ 18 and botZ 2 give 16.
@@ -236,7 +236,7 @@ endloop:
 
                     Dim LoopCurves As New Collection
                     Try
-                        For Each edge As Autodesk.AutoCAD.BoundaryRepresentation.Edge In planeface.Edges
+                        For Each edge As Autodesk.AutoCAD.BoundaryRepresentation.Edge In faceLoop.Edges
                             Using myedge As Autodesk.AutoCAD.BoundaryRepresentation.Edge = edge
                                 Using myCurve As Autodesk.AutoCAD.Geometry.Curve3d = edge.Curve
                                     ' Degenerate edges are skipped so the loop has no zero-length

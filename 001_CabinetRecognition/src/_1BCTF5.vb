@@ -64,7 +64,7 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
         Dim edgepnt3dmin As New Point3d()
         Dim edgeNurb As NurbCurve3d
         Dim Degree As Integer
-        Dim Vertex As BoundaryLoop
+        Dim faceLoop As BoundaryLoop
         Dim RightSolution As Boolean
         Dim FacePairDistance As Double
         Dim e As Edge
@@ -87,7 +87,7 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
         Dim Depth As Double
         Dim CurveCollection As Collection
 
-        Dim EdgeLenghtIndex As Boolean = False
+        Dim boundaryEdgeFound As Boolean = False
         ' Feature block name
         Dim FeaNam As String = "1BCTF5"
 
@@ -159,27 +159,27 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
                                     ' Check Surface degree
                                     If SurfaceFace.DegreeInU = 1 And _
                                        SurfaceFace.DegreeInV = 1 Then
-                                        Vertex = F.Loops(0)
+                                        faceLoop = F.Loops(0)
                                         ' The candidate must be the exterior loop lying wholly in
                                         ' the top plane, with its highest and lowest Z both within
                                         ' FeaR2 of topZ. It must also have ten edges: six straight
                                         ' edges and four circular arcs.
-                                        Using Vertex
+                                        Using faceLoop
                                             ' Check the Loop type
-                                            If Vertex.LoopType = LoopType.LoopExterior Then
+                                            If faceLoop.LoopType = LoopType.LoopExterior Then
                                                 ' Store the surface MIN and MAX point
-                                                SupportFunctions.GetMinMaxOfLoop(Vertex, edgepnt3d, edgepnt3dmin)
+                                                SupportFunctions.GetMinMaxOfLoop(faceLoop, edgepnt3d, edgepnt3dmin)
                                                 ' Check that all the points Z is similar to the MAX point Z (There is only 1 surface)
                                                 If Math.Abs(edgepnt3d.Z - topZ) < FeaR2 And _
                                                    Math.Abs(edgepnt3dmin.Z - topZ) < FeaR2 Then
                                                     ' Verify the number of edges
-                                                    If Vertex.Edges.Count = 10 Then
+                                                    If faceLoop.Edges.Count = 10 Then
                                                         ' Counters restart for the one face that reaches
                                                         ' this scan.
                                                         lineedgescount = 0
                                                         arcpolylinecount = 0
                                                         ' Iterate through all the Edges of the loop
-                                                        For Each e In Vertex.Edges
+                                                        For Each e In faceLoop.Edges
                                                             Using e
                                                                 ' Check the degree of every edge
                                                                 edgeNurb = e.GetCurveAsNurb
@@ -207,7 +207,7 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
 
                                                                         ' Only one face ever reaches this edge scan, so the
                                                                         ' flag needs no reset between faces.
-                                                                        EdgeLenghtIndex = True
+                                                                        boundaryEdgeFound = True
 
                                                                         Continue For
                                                                     ElseIf Degree = 2 Then
@@ -232,7 +232,7 @@ Public Class _1BCTF5 : Implements IFeatureAlgorithm
                                                         ' All three conditions must hold. A failure still
                                                         ' ends the search, because ClosedLoopIsFound is set
                                                         ' below regardless.
-                                                        If lineedgescount = 6 And arcpolylinecount = 4 And EdgeLenghtIndex Then
+                                                        If lineedgescount = 6 And arcpolylinecount = 4 And boundaryEdgeFound Then
                                                             ' Solution found
                                                             TopFace = True
                                                             faceIndex = LoopIndex

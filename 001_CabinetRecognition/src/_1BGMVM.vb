@@ -64,7 +64,7 @@ Public Class _1BGMVM : Implements IFeatureAlgorithm
         Dim edgepnt3dmin As New Point3d()
         Dim edgeNurb As NurbCurve3d
         Dim Degree As Integer
-        Dim Vertex As BoundaryLoop
+        Dim faceLoop As BoundaryLoop
         Dim RightSolution As Boolean
         Dim FacePairDistance As Double
         Dim e As Edge
@@ -89,7 +89,7 @@ Public Class _1BGMVM : Implements IFeatureAlgorithm
 
         ' Feature block name
         Dim FeaName As String = ""
-        Dim EdgeLenghtIndex As Boolean = False
+        Dim boundaryEdgeFound As Boolean = False
         ' CutOutProfile5 names the output when CustomOutsideShape is set, and CutOutProfile18
         ' names it otherwise.
         Dim CutOutProfile5 As String = "1BH9KR"
@@ -162,26 +162,26 @@ Public Class _1BGMVM : Implements IFeatureAlgorithm
                                     ' Check Surface degree
                                     If SurfaceFace.DegreeInU = 1 And _
                                        SurfaceFace.DegreeInV = 1 Then
-                                        Vertex = F.Loops(0)
+                                        faceLoop = F.Loops(0)
                                         ' The face must be the exterior loop lying wholly in the
                                         ' top plane, with its highest and lowest Z within FeaR2 of
                                         ' topZ. It must also be bounded by exactly six edges.
-                                        Using Vertex
+                                        Using faceLoop
                                             ' Check the Loop type
-                                            If Vertex.LoopType = LoopType.LoopExterior Then
+                                            If faceLoop.LoopType = LoopType.LoopExterior Then
                                                 ' Store the surface MIN and MAX point
-                                                SupportFunctions.GetMinMaxOfLoop(Vertex, edgepnt3d, edgepnt3dmin)
+                                                SupportFunctions.GetMinMaxOfLoop(faceLoop, edgepnt3d, edgepnt3dmin)
                                                 ' Check that all the points Z is similar to the MAX point Z (There is only 1 surface)
                                                 If Math.Abs(edgepnt3d.Z - topZ) < FeaR2 And _
                                                    Math.Abs(edgepnt3dmin.Z - topZ) < FeaR2 Then
                                                     ' Verify the number of edges
-                                                    If Vertex.Edges.Count = 6 Then
+                                                    If faceLoop.Edges.Count = 6 Then
                                                         ' Counters restart for the single face that reaches
                                                         ' this scan.
                                                         lineedgescount = 0
                                                         arcpolylinecount = 0
                                                         ' Iterate through all the Edges of the loop
-                                                        For Each e In Vertex.Edges
+                                                        For Each e In faceLoop.Edges
                                                             Using e
                                                                 ' Check the degree of every edge
                                                                 edgeNurb = e.GetCurveAsNurb
@@ -207,7 +207,7 @@ Public Class _1BGMVM : Implements IFeatureAlgorithm
 
                                                                         ' Only one face ever reaches this scan, so the flag
                                                                         ' needs no reset.
-                                                                        EdgeLenghtIndex = True
+                                                                        boundaryEdgeFound = True
 
                                                                         Continue For
                                                                     ElseIf Degree = 2 Then
@@ -232,7 +232,7 @@ Public Class _1BGMVM : Implements IFeatureAlgorithm
                                                         ' The outline needs four straight edges and two
                                                         ' circular arcs. CustomOutsideShape waives the
                                                         ' boundary-edge requirement.
-                                                        If lineedgescount = 4 And arcpolylinecount = 2 And (EdgeLenghtIndex Or CustomOutsideShape) Then
+                                                        If lineedgescount = 4 And arcpolylinecount = 2 And (boundaryEdgeFound Or CustomOutsideShape) Then
                                                             ' Solution found
                                                             TopFace = True
                                                             faceIndex = LoopIndex
