@@ -73,7 +73,7 @@ Public Class Glove_Box
         Dim eb As Brep
         Dim fc As Autodesk.AutoCAD.BoundaryRepresentation.Face
         Dim lp As BoundaryLoop
-        Dim RotationTimesFive As Boolean
+        Dim repeat As Boolean
         Dim ed As Edge
 
         Dim FaceCount As Integer = 0
@@ -101,7 +101,7 @@ Public Class Glove_Box
             ' Any other face count leaves clsfaces1 empty, so nothing is drawn and completed stays
             ' False.
             If eb.Faces.Count = 30 Then
-                RotationTimesFive = False
+                repeat = False
                 FaceCount = 0
                 For Each fc In eb.Faces
                     Using fc
@@ -174,7 +174,7 @@ Public Class Glove_Box
                         Catch ex As Autodesk.AutoCAD.BoundaryRepresentation.Exception
                         End Try
                     End Using
-                    If RotationTimesFive Then Exit For
+                    If repeat Then Exit For
                     ' Counted for every face, skipped or not, so FaceInx stays the face's position
                     ' in eb.Faces.
                     FaceCount += 1
@@ -207,21 +207,21 @@ Public Class Glove_Box
                                     ' reach the caller.
                                     minPt = lp.BoundBlock.GetMinimumPoint
                                     maxPt = lp.BoundBlock.GetMaximumPoint
-                                    Dim dealingDimX As Double = Math.Abs((maxPt.X - minPt.X))
-                                    Dim dealingDimY As Double = Math.Abs((maxPt.Y - minPt.Y))
+                                    Dim loopDimX As Double = Math.Abs((maxPt.X - minPt.X))
+                                    Dim loopDimY As Double = Math.Abs((maxPt.Y - minPt.Y))
                                     Dim index As Integer
                                     ' The opening may lie either way round: PanelLength along X
                                     ' with the height along Y, or turned 90 degrees.
-                                    If Math.Abs(dealingDimX - PanelLength) < 0.001 * Units Then
+                                    If Math.Abs(loopDimX - PanelLength) < 0.001 * Units Then
                                         For index = 0 To PanelHeight.Count - 1
-                                            If Math.Abs(dealingDimY - PanelHeight(index)) < 0.001 * Units Then
+                                            If Math.Abs(loopDimY - PanelHeight(index)) < 0.001 * Units Then
                                                 PictureNumber = picNumber(index)
                                                 Exit For
                                             End If
                                         Next
-                                    ElseIf Math.Abs(dealingDimY - PanelLength) < 0.001 * Units Then
+                                    ElseIf Math.Abs(loopDimY - PanelLength) < 0.001 * Units Then
                                         For index = 0 To PanelHeight.Count - 1
-                                            If Math.Abs(dealingDimX - PanelHeight(index)) < 0.001 * Units Then
+                                            If Math.Abs(loopDimX - PanelHeight(index)) < 0.001 * Units Then
                                                 PictureNumber = picNumber(index)
                                                 Exit For
                                             End If

@@ -1551,7 +1551,7 @@ Public Class MVTools
         ' Tool radius must lie between 0.0625 and 0.5 drawing units. That is 1/16 in to 1/2 in, or
         ' 1.5875 mm to 12.7 mm when units is 25.4.
         Dim MinimumCorner As Double = 0.0625 * units
-        Dim RunningSegmentMult As Double = 0.5 * units
+        Dim MaxToolRadius As Double = 0.5 * units
 
         TempLayer = ent.Layer
 
@@ -1726,7 +1726,7 @@ Public Class MVTools
             For Each Tool In SuitableToolCollection
                 If Math.Abs(Tool.ToolDiameter - DiaValue) < CircleCheckDouble _
                 And Tool.ToolRadius >= MinimumCorner _
-                And Tool.ToolRadius <= RunningSegmentMult Then
+                And Tool.ToolRadius <= MaxToolRadius Then
                     ToolNumber = CStr(Tool.ToolNumber)
                     SwitchMatch = True
                     Exit For
@@ -1738,7 +1738,7 @@ Public Class MVTools
             For Each Tool In SuitableToolCollection
                 If Math.Abs(Tool.ToolDiameter - DiaValue) > CircleCheckDouble _
                 And Tool.ToolRadius >= MinimumCorner _
-                And Tool.ToolRadius <= RunningSegmentMult _
+                And Tool.ToolRadius <= MaxToolRadius _
                 And Tool.ToolDiameter < DiaValue Then
                     ToolNumber = CStr(Tool.ToolNumber)
                     SwitchMatch = True
@@ -1752,7 +1752,7 @@ Public Class MVTools
                 For Each Tool In SuitableToolCollection
                     If Math.Abs(Tool.ToolDiameter - DiaValue) > CircleCheckDouble _
                     And Tool.ToolRadius >= MinimumCorner _
-                    And Tool.ToolRadius <= RunningSegmentMult _
+                    And Tool.ToolRadius <= MaxToolRadius _
                     And DiaValue > Tool.ToolDiameter Then
                         ToolNumber = CStr(Tool.ToolNumber)
                         SwitchMatch = True

@@ -250,7 +250,7 @@ Select2:
         Dim i As Integer
         Dim ev As ExternalCurve3d
         Dim israd As Boolean = False
-        Dim radrad As String = ""
+        Dim layerCode As String = ""
         ' These are reference arc lengths for the curved cutout, matched at 0.01 in the checks
         ' below.
         Dim cr11 As Double = 3.839
@@ -353,13 +353,13 @@ Select4:
                         b1 = SupportFunctions.Bulge3pts(rarr, darr, tarr)
                         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
                         If Math.Abs(rad - cr11) < 0.01 Then
-                            radrad = "424260"
+                            layerCode = "424260"
                         ElseIf Math.Abs(rad - cr12) < 0.01 Then
-                            radrad = "SB6F93"
+                            layerCode = "SB6F93"
                         ElseIf Math.Abs(rad - cr13) < 0.01 Then
-                            radrad = "1B0KH5"
+                            layerCode = "1B0KH5"
                         End If
-                        layername = "HMICurvedCutout_" & radrad & "_" & FormatNumber(SupportFunctions.ConvertToMeasure(thkfr), Settings.Decs)
+                        layername = "HMICurvedCutout_" & layerCode & "_" & FormatNumber(SupportFunctions.ConvertToMeasure(thkfr), Settings.Decs)
                         '''''''''''''''''''''''''''''
                         lnD = New Polyline()
                         ' The bulge sits on the first vertex, so the polyline is one arc from the
