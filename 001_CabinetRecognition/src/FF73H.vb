@@ -80,7 +80,7 @@ Public Class FF73H
             roundUnit *= 0.1
         Next
 
-        Dim bplaneBase As Double = Math.Abs(topZ - botZ)
+        Dim solidThickness As Double = Math.Abs(topZ - botZ)
 
         Using br As New Brep(solt)
             isBottom = False
@@ -215,7 +215,7 @@ Public Class FF73H
 
                         ' Thickness uses a tighter tolerance (0.001 units) than length and width
                         ' (0.01 units).
-                        If HelperFunctions.IsThicknessBetween(bplaneBase, rule.ThicknessMin.Value, rule.ThicknessMax.Value, 0.001 * Units) Then
+                        If HelperFunctions.IsThicknessBetween(solidThickness, rule.ThicknessMin.Value, rule.ThicknessMax.Value, 0.001 * Units) Then
                             featureName = rule.Name
                             Exit For
                         End If

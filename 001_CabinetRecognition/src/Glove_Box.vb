@@ -95,7 +95,7 @@ Public Class Glove_Box
         For j = 1 To Settings.Decs - 1
             multiplyFactor *= 0.1
         Next
-        Dim dcFtInch As Double = Math.Abs(topZ - botZ)
+        Dim solidThickness As Double = Math.Abs(topZ - botZ)
         eb = New Brep(CType(solt, Autodesk.AutoCAD.DatabaseServices.Entity))
         Using eb
             ' Any other face count leaves clsfaces1 empty, so nothing is drawn and completed stays
@@ -183,13 +183,13 @@ Public Class Glove_Box
         End Using
         ' Requires exactly three Z levels, and a thickness within 0.7 to 0.8 units allowing 0.001
         ' units either way.
-        If clsfaces1.Count = 3 AndAlso (PanelThicknessLow <= dcFtInch + thicknessTolerance And PanelThicknessHigh >= dcFtInch - thicknessTolerance) Then
+        If clsfaces1.Count = 3 AndAlso (PanelThicknessLow <= solidThickness + thicknessTolerance And PanelThicknessHigh >= solidThickness - thicknessTolerance) Then
             ' Item 2 is the middle Z level, the floor of the lip.
             topFaceInfo = clsfaces1(2)
             topFaceZ = topFaceInfo.FaceZ
             ' With thickness 0.75 and the middle level at Z 0.35, 0.75 − 0.35 = 0.4 matches
             ' LipThickness.
-            If Math.Abs(dcFtInch - Math.Abs(topFaceZ) - LipThickness) < 0.001 * Units Then ' "Depth of notch is matching glove boxes LipThickness
+            If Math.Abs(solidThickness - Math.Abs(topFaceZ) - LipThickness) < 0.001 * Units Then ' "Depth of notch is matching glove boxes LipThickness
                 ' A new Brep of the same solid is built, and the stored FaceInx is used as an
                 ' index into it, so face order must match the first enumeration.
                 eb = New Brep(CType(solt, Autodesk.AutoCAD.DatabaseServices.Entity))

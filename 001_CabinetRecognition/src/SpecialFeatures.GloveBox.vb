@@ -26,7 +26,7 @@ Partial Public Class SpecialFeatures
                             mat As AcMpg.Matrix3d, _
                             ByRef Completed As Boolean)
         'purpose is to determine if solid3D is a glove box or not.
-        Dim BothX As Double
+        Dim solidThickness As Double
         Dim bndblock As Autodesk.AutoCAD.Geometry.BoundBlock3d
         Dim ifaceZ As New Collection
         Dim jFaceZ As New Collection
@@ -84,7 +84,7 @@ Partial Public Class SpecialFeatures
         Next
 
         'depth of the solid from its top and bottom Z values.
-        BothX = System.Math.Abs(topZ - botZ)
+        solidThickness = System.Math.Abs(topZ - botZ)
         brp = New AcBr.Brep(solt)
 
         Using brp
@@ -217,11 +217,11 @@ Partial Public Class SpecialFeatures
         ' A glove box has exactly three distinct flat levels.
         If ifaceZ.Count = 3 Then
             ' The total depth must lie between PlateZ and PinZ, widened by l1 on each side.
-            If PlateZ <= BothX + l1 And PinZ >= BothX - l1 Then
+            If PlateZ <= solidThickness + l1 And PinZ >= solidThickness - l1 Then
                 facei = ifaceZ.Item(2)
                 ' The middle level must sit EdgeZ_Clearance below the full depth, within 0.001.
                 ' For example, a depth of 0.75 and a face Z of 0.35 give 0.4.
-                If Abs(BothX - Abs(facei.FaceZ) - EdgeZ_Clearance) < 0.001 Then
+                If Abs(solidThickness - Abs(facei.FaceZ) - EdgeZ_Clearance) < 0.001 Then
                     ' The first Brep was disposed when its Using block ended, so the solid is read
                     ' again here.
                     brp = New AcBr.Brep(solt)
