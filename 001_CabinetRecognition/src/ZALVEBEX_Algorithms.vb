@@ -518,8 +518,7 @@ Public Class Trash_Can
                                                 ent.Dispose()
                                             Next
                                             plyline = ent1
-                                            Dim oldstartpt As Point3d = SupportFunctions.GetMidPointofLongestSegment(plyline)
-                                            SupportFunctions.NewStartPoint(plyline, oldstartpt)
+                                            SupportFunctions.NewStartPoint(plyline, SupportFunctions.GetMidPointofLongestSegment(plyline))
                                             ' ent1 and plyline are the same object, so the
                                             ' start-point change above is kept through the
                                             ' transform.
