@@ -2018,8 +2018,8 @@ Public Class CabRecFuncs
                     For i As Integer = 0 To UBound(idArray2)
                         objId = idArray2(i)
                         If Not idArray Is Nothing AndAlso idArray.Contains(objId) = False Then
-                            Dim doo As Entity = tx.GetObject(objId, OpenMode.ForWrite)
-                            doo.Erase()
+                            Dim ent As Entity = tx.GetObject(objId, OpenMode.ForWrite)
+                            ent.Erase()
                         End If
                     Next
                 End If
