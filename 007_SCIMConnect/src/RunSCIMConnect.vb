@@ -346,10 +346,8 @@ Public Module RunSCIMConnect
         Dim stream = a.GetManifestResourceStream(name)
 
         'Convert the stream to a BitmapFrame.
-        Dim bmp = Windows.Media.Imaging.BitmapFrame.Create(stream)
-
         ' Return the image.
-        Return bmp
+        Return Windows.Media.Imaging.BitmapFrame.Create(stream)
     End Function
     '
     '.............................................
