@@ -149,7 +149,6 @@ Public Module RunSCIMConnect
             BaseExportOptions.GetPredefinedSetupNames(doc)
 
             Dim elements As List(Of ElementId) = New List(Of ElementId)()
-            Dim layers As ICollection(Of ElementId)
             Dim dwgOptions As DWGExportOptions = New DWGExportOptions()
 
             Dim t As New Transaction(doc, "Isolate Items")
@@ -166,13 +165,12 @@ Public Module RunSCIMConnect
                 doc.ActiveView.IsolateElementsTemporary(ElemId)
                 ' The id collection passed to Export holds only the active view.
                 elements.Add(doc.ActiveView.Id)
-                layers = elements
 
                 ' ACIS writes solids as 3D solids rather than meshes.
                 dwgOptions.ExportOfSolids = SolidGeometry.ACIS
 
                 ' export the selection
-                doc.Export("C:\zalrelio_work", doc.Title, layers, dwgOptions)
+                doc.Export("C:\zalrelio_work", doc.Title, elements, dwgOptions)
             Catch
                 frmProgressBar1.Close()
                 Throw
