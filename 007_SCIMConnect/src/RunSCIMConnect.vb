@@ -148,7 +148,7 @@ Public Module RunSCIMConnect
         If collector.Count > 0 Then
             BaseExportOptions.GetPredefinedSetupNames(doc)
 
-            Dim elements As List(Of ElementId) = New List(Of ElementId)()
+            Dim viewIds As List(Of ElementId) = New List(Of ElementId)()
             Dim dwgOptions As DWGExportOptions = New DWGExportOptions()
 
             Dim t As New Transaction(doc, "Isolate Items")
@@ -164,13 +164,13 @@ Public Module RunSCIMConnect
                 ' Isolation limits the export to the parts listed in ElemId.
                 doc.ActiveView.IsolateElementsTemporary(ElemId)
                 ' The id collection passed to Export holds only the active view.
-                elements.Add(doc.ActiveView.Id)
+                viewIds.Add(doc.ActiveView.Id)
 
                 ' ACIS writes solids as 3D solids rather than meshes.
                 dwgOptions.ExportOfSolids = SolidGeometry.ACIS
 
                 ' export the selection
-                doc.Export("C:\zalrelio_work", doc.Title, elements, dwgOptions)
+                doc.Export("C:\zalrelio_work", doc.Title, viewIds, dwgOptions)
             Catch
                 frmProgressBar1.Close()
                 Throw
