@@ -574,7 +574,7 @@ Public Class ACADConnector
         While Not blnIsready
             Try
 
-                oDoc.SaveAs(FileName, 24)
+                oDoc.SaveAs(FileName, Autodesk.AutoCAD.Interop.Common.AcSaveAsType.ac2004_dwg)
 
                 blnIsready = True
             Catch ex As COMException
