@@ -254,41 +254,41 @@ Class Ribbon2d
                     ' per-part connection file. Plain parts get none of these files in this mode.
                     If DalvoRixSS And ObjSEDocument.type = SolidEdgeConstants.DocumentTypeConstants.igSheetMetalDocument Then
 
-                        Dim lateralFaceIndex As SolidEdgeGeometry.Face = Nothing
-                        Dim lateralEdgeIndex As SolidEdgeGeometry.Edge = Nothing
-                        Dim lateralVertexIndex As SolidEdgeGeometry.Vertex = Nothing
+                        Dim lateralFace As SolidEdgeGeometry.Face = Nothing
+                        Dim lateralEdge As SolidEdgeGeometry.Edge = Nothing
+                        Dim lateralVertex As SolidEdgeGeometry.Vertex = Nothing
 
-                        Dim flatPatternModelsIndex As FlatPatternModels = Nothing
-                        Dim flatPatternModelIndex As FlatPatternModel = Nothing
-                        Dim modelsIndex As Models = Nothing
-                        Dim modelIndex As Model = Nothing
+                        Dim objFlatPatternModels As FlatPatternModels = Nothing
+                        Dim objFlatPatternModel As FlatPatternModel = Nothing
+                        Dim objModels As Models = Nothing
+                        Dim objModel As Model = Nothing
                         Dim SheetMetalDocument As SheetMetalDocument = Nothing
                         Dim dxfFileName As String = DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace(".stp", "") & ".dxf"
                         SheetMetalDocument = TryCast(objApp.ActiveDocument, SheetMetalDocument)
 
                         If SheetMetalDocument.FlatPatternModels.Count > 0 Then
 
-                            flatPatternModelsIndex = SheetMetalDocument.FlatPatternModels
-                            flatPatternModelIndex = flatPatternModelsIndex.Item(1)
+                            objFlatPatternModels = SheetMetalDocument.FlatPatternModels
+                            objFlatPatternModel = objFlatPatternModels.Item(1)
                             ' The flat pattern is made active and its body visible before
                             ' SaveAsFlatDXFEx. The first design model is made active again
                             ' afterwards.
-                            flatPatternModelIndex.MakeActive()
-                            flatPatternModelIndex.Body.Visible = True
-                            If flatPatternModelsIndex.Count > 0 Then
-                                modelsIndex = SheetMetalDocument.Models
+                            objFlatPatternModel.MakeActive()
+                            objFlatPatternModel.Body.Visible = True
+                            If objFlatPatternModels.Count > 0 Then
+                                objModels = SheetMetalDocument.Models
                                 If System.IO.File.Exists(dxfFileName) Then
                                     System.IO.File.Delete(dxfFileName)
                                 End If
-                                modelsIndex.SaveAsFlatDXFEx(dxfFileName, lateralFaceIndex, lateralEdgeIndex, lateralVertexIndex, True)
+                                objModels.SaveAsFlatDXFEx(dxfFileName, lateralFace, lateralEdge, lateralVertex, True)
                                 If System.IO.File.Exists(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName) Then
                                     System.IO.File.Delete(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
                                 End If
                                 ObjSEDocument.SaveAs(DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName)
-                                modelIndex = modelsIndex.Item(1)
+                                objModel = objModels.Item(1)
                             End If
-                            modelIndex = modelsIndex.Item(1)
-                            modelIndex.MakeActive()
+                            objModel = objModels.Item(1)
+                            objModel.MakeActive()
                         End If
                         Dim fileNameWO As String = System.IO.Path.GetFileNameWithoutExtension(ObjSEDocument.Name)
                         WriteSingleISCCFile(FolderOutputTool & "\" & fileNameWO & ".iscc", fileNameWO, ObjSEDocument)
@@ -658,9 +658,9 @@ Class Ribbon2d
         Dim objOccus As SolidEdgeAssembly.Occurrences = Nothing
         Dim objDocuments As SolidEdgeFramework.Documents = objApp.Documents
         Dim objSheetMetalDocument As SolidEdgePart.SheetMetalDocument = Nothing
-        Dim LateralFaceIndex As SolidEdgeGeometry.Face = Nothing
-        Dim LateralEdgeIndex As SolidEdgeGeometry.Edge = Nothing
-        Dim LateralVertexIndex As SolidEdgeGeometry.Vertex = Nothing
+        Dim LateralFace As SolidEdgeGeometry.Face = Nothing
+        Dim LateralEdge As SolidEdgeGeometry.Edge = Nothing
+        Dim LateralVertex As SolidEdgeGeometry.Vertex = Nothing
 
 
         Dim objFlatPatternModels As SolidEdgePart.FlatPatternModels = Nothing
@@ -721,7 +721,7 @@ Class Ribbon2d
                             PartName = sPartNamenew
                             SaveToFile = OutputDirectory & "\" & PartName & ".dxf"
                             Try
-                                objModels.SaveAsFlatDXFEx(SaveToFile, LateralFaceIndex, LateralEdgeIndex, LateralVertexIndex, True)
+                                objModels.SaveAsFlatDXFEx(SaveToFile, LateralFace, LateralEdge, LateralVertex, True)
                                 ' Write access is requested before SaveAs so the part document
                                 ' opened from the occurrence can be saved out as STEP.
                                 PartDocument.SeekWriteAccess(True)
@@ -1254,9 +1254,9 @@ Class Ribbon2d
         Dim objOccus As SolidEdgeAssembly.Occurrences = Nothing
         Dim objDocuments As SolidEdgeFramework.Documents = objApp.Documents
         Dim objSheetMetalDocument As SolidEdgePart.SheetMetalDocument = Nothing
-        Dim LateralFaceIndex As SolidEdgeGeometry.Face = Nothing
-        Dim LateralEdgeIndex As SolidEdgeGeometry.Edge = Nothing
-        Dim LateralVertexIndex As SolidEdgeGeometry.Vertex = Nothing
+        Dim LateralFace As SolidEdgeGeometry.Face = Nothing
+        Dim LateralEdge As SolidEdgeGeometry.Edge = Nothing
+        Dim LateralVertex As SolidEdgeGeometry.Vertex = Nothing
         Dim objFlatPatternModels As SolidEdgePart.FlatPatternModels = Nothing
         Dim objFlatPatternModel As SolidEdgePart.FlatPatternModel = Nothing
         Dim objModels As SolidEdgePart.Models = Nothing
