@@ -194,7 +194,7 @@ Class Ribbon2d
             End Try
 
             Dim datetime As String = Date.Now.Year & Date.Now.Month & Date.Now.Day & Date.Now.Hour & Date.Now.Minute
-            Dim sFolderFiles As String
+            Dim isccFileName As String
 
             If Not DalvoRixSS Then
                 Try
@@ -216,8 +216,8 @@ Class Ribbon2d
                 End Try
             End If
             ObjSEPropertySet = ObjSEDocument.Properties
-            sFolderFiles = DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace("stp", "iscc")
-            Dim FolderOutputTool = DefaultDirectory & "\" & stepFileName.Replace(".stp", "")
+            isccFileName = DefaultDirectory & "\" & stepFileName.Replace(".stp", "") & "\" & stepFileName.Replace("stp", "iscc")
+            Dim jobFolder = DefaultDirectory & "\" & stepFileName.Replace(".stp", "")
             Try
                 If documentFileName.Contains("asm") Then
                     objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
@@ -233,10 +233,10 @@ Class Ribbon2d
                         progressDlg.AddListBoxEntry("Looking for Sheet Metal Parts")
                         progressDlg.Update()
                         objApp.SuspendMRU()
-                        ExportIndividualParts(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), FolderOutputTool, False)
+                        ExportIndividualParts(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), jobFolder, False)
                         objApp.ResumeMRU()
                     Else
-                        GetPartInfo(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), sFolderFiles, False)
+                        GetPartInfo(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), isccFileName, False)
                     End If
 
                 End If
@@ -291,7 +291,7 @@ Class Ribbon2d
                             objModel.MakeActive()
                         End If
                         Dim fileNameWO As String = System.IO.Path.GetFileNameWithoutExtension(ObjSEDocument.Name)
-                        WriteSingleISCCFile(FolderOutputTool & "\" & fileNameWO & ".iscc", fileNameWO, ObjSEDocument)
+                        WriteSingleISCCFile(jobFolder & "\" & fileNameWO & ".iscc", fileNameWO, ObjSEDocument)
                     End If
                 End If
             Catch ex As Exception
