@@ -1142,13 +1142,13 @@ Class Ribbon2d
         Else
             MsgBox("Could not find export folder" & vbCr & CurrentSCIMdir, MsgBoxStyle.Exclamation, "Unable to Find Files")
         End If
-        Dim files1() As System.IO.FileInfo
-        Dim files2() As System.IO.FileInfo
-        files1 = dir.GetFiles("*.csv", System.IO.SearchOption.AllDirectories)
-        files2 = dir.GetFiles("*.dwg", System.IO.SearchOption.AllDirectories)
+        Dim csvFiles() As System.IO.FileInfo
+        Dim dwgFiles() As System.IO.FileInfo
+        csvFiles = dir.GetFiles("*.csv", System.IO.SearchOption.AllDirectories)
+        dwgFiles = dir.GetFiles("*.dwg", System.IO.SearchOption.AllDirectories)
 
         Dim DestinationFullPath As String = ExportFolder & "\" & JobFolderName
-        For Each file As System.IO.FileInfo In files2
+        For Each file As System.IO.FileInfo In dwgFiles
             fileMovePending = True
             fileMoveAttempts = 0
             ' fileMovePending stays True while a move still has to be tried. Each failure waits
@@ -1187,7 +1187,7 @@ Class Ribbon2d
             Dim SplitString() As String
             Dim NewStr As String = ""
 
-            For Each CSVInfo In files1
+            For Each CSVInfo In csvFiles
                 Using CSVReader As New StreamReader(CSVInfo.FullName)
                     If PartRecognition = False Then
                         Do While Not CSVReader.EndOfStream
