@@ -29,7 +29,7 @@ Public Class clsWCFCommunicationLibrary
     ''' many minutes.
     ''' </summary>
     Public Sub New()
-        Dim sProc = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+        Dim sProc = System.Reflection.MethodBase.GetCurrentMethod.Name
         dMsgBox("Before CreateWCFStartUpFlag")
         ' Runs before the launch below, so the flag file already holds the new GUID when the
         ' program starts.
@@ -353,7 +353,7 @@ Public Class clsWCFCommunicationLibrary
     ''' the GUID in SCIMTempPipeChannel.
     ''' </summary>
     Public Sub CreateWCFStartUpFlag()
-        Dim sProc = System.Reflection.MethodBase.GetCurrentMethod.Name.ToString
+        Dim sProc = System.Reflection.MethodBase.GetCurrentMethod.Name
         Try
             If WCFSettings.NoWCF = False Then
                 dMsgBox("Nowcf is false")
