@@ -205,7 +205,7 @@ Public Module RunSCIMConnect
 
     Private Sub RunSCIMinACAD(ByVal DwgName As String)
 
-        Dim sMsg As String = MethodBase.GetCurrentMethod.Name
+        Dim sProc As String = MethodBase.GetCurrentMethod.Name
         dMsgBox("Before objwcfcom creation")
 
         Dim Count As Double
