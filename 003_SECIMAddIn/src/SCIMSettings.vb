@@ -882,25 +882,25 @@ Public Class SCIMSettings
     ''' </summary>
     Public Sub PopulateDefaultLayersAndColors(ByRef Settings As SCIMSettings)
         Dim DefaultLayers = {"Bevel", "BevelInside", "CBore", "CSink", "Cutout", "Dado", "Dovetail", "Embossed", "Hole", "Miter", "MiterInside", "Outside", "Pocket", "PBore", "PktCutOut", "Profile", "Rabbet", "Slot_Ball", "Slot_End", "ToeKick", "SideHole"}
-        Dim temp As LayerNameAndColor
+        Dim layerNameAndColor As LayerNameAndColor
         ' Clears the collection on the instance passed in, which need not be Me. Any renamed
         ' layers or colours already in it are lost before the defaults are added.
         Settings.LayerNamesAndColorsCol.Clear()
         For Each entry In DefaultLayers
-            temp = New LayerNameAndColor
-            temp.Default_LayerName = entry
+            layerNameAndColor = New LayerNameAndColor
+            layerNameAndColor.Default_LayerName = entry
             ' SideHole is the only entry whose custom name differs from its default name, so by
             ' default side holes share the Hole layer.
             If entry = "SideHole" Then
-                temp.Custom_LayerName = "Hole"
+                layerNameAndColor.Custom_LayerName = "Hole"
             Else
-                temp.Custom_LayerName = entry
+                layerNameAndColor.Custom_LayerName = entry
             End If
-            temp.R = 255
-            temp.G = 255
-            temp.B = 255
-            temp.Custom_ColorIndex = 7
-            Settings.LayerNamesAndColorsCol.Add(temp)
+            layerNameAndColor.R = 255
+            layerNameAndColor.G = 255
+            layerNameAndColor.B = 255
+            layerNameAndColor.Custom_ColorIndex = 7
+            Settings.LayerNamesAndColorsCol.Add(layerNameAndColor)
         Next
     End Sub
     ''' <summary>
@@ -913,51 +913,51 @@ Public Class SCIMSettings
     ''' round-band type, 15 in all.
     ''' </summary>
     Public Sub PopulateDefaultSymbols(ByRef Settings As SCIMSettings)
-        ' DefaultLayers and DefaultAppearances are parallel arrays read with the same index i.
+        ' DefaultSymbolTypes and DefaultAppearances are parallel arrays read with the same index i.
         ' They must keep the same length and order, or the loop below pairs the wrong appearance
         ' with a type or throws IndexOutOfRangeException.
-        Dim DefaultLayers = {"EDGEBAND1", "EDGEBAND2", "EDGEBAND3", "EDGEBAND4", "EDGEBAND5", "EDGEBAND6", "EDGEBAND7", "EDGEBAND8", "ROUNDBAND1", "ROUNDBAND2", "ROUNDBAND3", "ROUNDBAND4"}
+        Dim DefaultSymbolTypes = {"EDGEBAND1", "EDGEBAND2", "EDGEBAND3", "EDGEBAND4", "EDGEBAND5", "EDGEBAND6", "EDGEBAND7", "EDGEBAND8", "ROUNDBAND1", "ROUNDBAND2", "ROUNDBAND3", "ROUNDBAND4"}
         Dim DefaultAppearances = {"Edgeband1", "Edgeband2", "Edgeband3", "Edgeband4", "Edgeband5", "Edgeband6", "Edgeband7", "Edgeband8", "Roundband1", "Roundband2", "Roundband3", "Roundband4"}
         Dim i As Integer = 0
         Settings.SymbolCol.Clear()
-        Dim Temp As Symbol
+        Dim symbol As Symbol
         ' The three fixed symbols are always added first, in this order (TOP, X-AXIS,
         ' EXTENDEDNEST). The twelve band symbols therefore start at index 3 of SymbolCol.
-        Temp = New Symbol
-        Temp.Appearance = "Top"
-        Temp.Description = "Top"
-        Temp.Offset = 0
-        Temp.Type = "TOP"
-        Settings.SymbolCol.Add(Temp)
+        symbol = New Symbol
+        symbol.Appearance = "Top"
+        symbol.Description = "Top"
+        symbol.Offset = 0
+        symbol.Type = "TOP"
+        Settings.SymbolCol.Add(symbol)
 
 
-        Temp = New Symbol
-        Temp.Appearance = "X-Axis"
-        Temp.Description = "X-Axis"
-        Temp.Offset = 0
-        Temp.Type = "X-AXIS"
-        Settings.SymbolCol.Add(Temp)
+        symbol = New Symbol
+        symbol.Appearance = "X-Axis"
+        symbol.Description = "X-Axis"
+        symbol.Offset = 0
+        symbol.Type = "X-AXIS"
+        Settings.SymbolCol.Add(symbol)
 
-        Temp = New Symbol
-        Temp.Appearance = "ExtendedNest"
-        Temp.Description = "ExtendedNest"
+        symbol = New Symbol
+        symbol.Appearance = "ExtendedNest"
+        symbol.Description = "ExtendedNest"
         ' Copies ExtendedNestOffset from this instance, not from Settings, at the time of the
         ' call. A later change to ExtendedNestOffset does not update this symbol.
-        Temp.Offset = ExtendedNestOffset
-        Temp.Type = "EXTENDEDNEST"
-        Settings.SymbolCol.Add(Temp)
+        symbol.Offset = ExtendedNestOffset
+        symbol.Type = "EXTENDEDNEST"
+        Settings.SymbolCol.Add(symbol)
 
-        For Each item In DefaultLayers
-            Temp = New Symbol
-            Temp.Appearance = DefaultAppearances(i)
-            Temp.Description = DefaultAppearances(i)
+        For Each item In DefaultSymbolTypes
+            symbol = New Symbol
+            symbol.Appearance = DefaultAppearances(i)
+            symbol.Description = DefaultAppearances(i)
             ' Every band symbol gets the same offset of -0.03. Only the EXTENDEDNEST symbol takes
             ' its offset from a setting.
-            Temp.Offset = -0.03
-            Temp.Type = item
-            Settings.SymbolCol.Add(Temp)
+            symbol.Offset = -0.03
+            symbol.Type = item
+            Settings.SymbolCol.Add(symbol)
             ' Advances the index into DefaultAppearances in step with the For Each over
-            ' DefaultLayers.
+            ' DefaultSymbolTypes.
             i += 1
         Next
     End Sub
