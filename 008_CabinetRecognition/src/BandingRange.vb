@@ -23,11 +23,11 @@ Partial Public Class BandingRange
         Dim jsonText = IO.File.ReadAllText(DefaultFolder)
         Dim EdgebandAppearances As List(Of EdgebandAppearance) = ReadJsonFile(jsonText)
 
-        For Each appz In EdgebandAppearances
+        For Each bandAppearance In EdgebandAppearances
 
-            If appz.Appearance = appearance Then
+            If bandAppearance.Appearance = appearance Then
 
-                For Each r In appz.Ranges
+                For Each r In bandAppearance.Ranges
 
                     If r.MinSize <= thickness AndAlso thickness <= r.MaxSize Then
                         Return r.Output
