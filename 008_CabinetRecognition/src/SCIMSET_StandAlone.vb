@@ -127,7 +127,7 @@ Module SCIMSET_StandAlone
         Dim Line As String
         Dim SplitLine As String()
         Dim LineSplit As String()
-        Dim command As String
+        Dim settingKey As String
         Dim val As String
 
         Dim s As SCIMSettings = DefaultInstance.DEFAULTSETTINGs
@@ -160,7 +160,7 @@ Module SCIMSET_StandAlone
                 ' For example, "Key = a=b" gives the value "a=b".
                 LineSplit = Split(SplitLine(x), "=", 2)
 
-                command = Trim(LineSplit(0))
+                settingKey = Trim(LineSplit(0))
 
                 Try
                     ' A line with no "=", a blank one included, has no second element. The
@@ -176,7 +176,7 @@ Module SCIMSET_StandAlone
                     ' The String from EvaluateRead is converted late bound by each property
                     ' (Option Strict Off). Numbers are parsed with the current culture, the same
                     ' culture the writer formatted them with.
-                    Select Case command
+                    Select Case settingKey
                         Case "HalfThick_Cube"
                             s.CubeLimit = EvaluateRead(val)
                         Case "MaxThick"
