@@ -38,11 +38,11 @@ Public Class ACADConnector
 
     ''' <summary>
     ''' Worked example: CurVer "R24.0" loses its first character, giving "24.0", then its ".0",
-    ''' giving "24". pID is then 24 and progID is "AutoCAD.Application.24". Values below 19 fall
+    ''' giving "24". releaseNumber is then 24 and progID is "AutoCAD.Application.24". Values below 19 fall
     ''' back to "AutoCAD.Application.19" under key "R19.0". If the AutoCAD key is absent under HKCU,
     ''' the ByRef outputs are left unchanged.
     ''' </summary>
-    Private Sub GetCurAcadInfo(ByRef progID As String, ByRef exePath As String, ByRef pID As Double)
+    Private Sub GetCurAcadInfo(ByRef progID As String, ByRef exePath As String, ByRef releaseNumber As Double)
 
         Dim curVer As String
         curVer = ""
@@ -54,8 +54,8 @@ Public Class ACADConnector
             curVer = regSubKey.GetValue("CurVer")
             progID = curVer.Substring(1)
             If progID.EndsWith(".0") Then progID = progID.Substring(0, progID.Length - 2)
-            pID = Double.Parse(progID, System.Globalization.CultureInfo.InvariantCulture)
-            If pID < 19.0 Then
+            releaseNumber = Double.Parse(progID, System.Globalization.CultureInfo.InvariantCulture)
+            If releaseNumber < 19.0 Then
                 progID = "AutoCAD.Application.19"
                 curVer = "R19.0"
             Else
