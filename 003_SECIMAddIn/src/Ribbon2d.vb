@@ -1183,7 +1183,7 @@ Class Ribbon2d
 
             Dim CSVInfo As System.IO.FileInfo
 
-            Dim CSVDirTxt As String = ""
+            Dim csvLine As String = ""
             Dim SplitString() As String
             Dim NewStr As String = ""
 
@@ -1191,20 +1191,20 @@ Class Ribbon2d
                 Using CSVReader As New StreamReader(CSVInfo.FullName)
                     If PartRecognition = False Then
                         Do While Not CSVReader.EndOfStream
-                            CSVDirTxt = CSVReader.ReadLine()
+                            csvLine = CSVReader.ReadLine()
                             ' The directory of the first CSV field, with its quotes removed, is
                             ' replaced everywhere in the line with the export job folder. This
                             ' points the list at the files after the move.
-                            PartDir = CSVDirTxt.Split(",")(0).Replace(Chr(34), "")
+                            PartDir = csvLine.Split(",")(0).Replace(Chr(34), "")
                             PartDir = System.IO.Path.GetDirectoryName(PartDir)
-                            CSVDirTxt = CSVDirTxt.Replace(PartDir, ExportFolder & "\" & JobFolderName)
-                            finalStreamWriter.WriteLine(CSVDirTxt)
-                            CSVDirTxt = ""
+                            csvLine = csvLine.Replace(PartDir, ExportFolder & "\" & JobFolderName)
+                            finalStreamWriter.WriteLine(csvLine)
+                            csvLine = ""
                         Loop
                     Else
                         Do While Not CSVReader.EndOfStream
-                            CSVDirTxt = CSVReader.ReadLine()
-                            SplitString = CSVDirTxt.Split(",")
+                            csvLine = CSVReader.ReadLine()
+                            SplitString = csvLine.Split(",")
                             PartDir = SplitString(0).Replace(Chr(34), "")
                             PartDir = System.IO.Path.GetDirectoryName(PartDir)
                             SplitString(0) = SplitString(0).Replace(PartDir, ExportFolder & "\" & JobFolderName)
@@ -1214,17 +1214,17 @@ Class Ribbon2d
                             If PartRecognitionDictionary.ContainsKey(SplitString(12)) Then
                                 SplitString(2) = PartRecognitionDictionary.Item(SplitString(12))
                             End If
-                            CSVDirTxt = ""
+                            csvLine = ""
                             For i = 0 To SplitString.Count - 1
                                 If Not i = SplitString.Count - 1 Then
-                                    CSVDirTxt = CSVDirTxt & SplitString(i) & ","
+                                    csvLine = csvLine & SplitString(i) & ","
                                 Else
-                                    CSVDirTxt = CSVDirTxt & SplitString(i)
+                                    csvLine = csvLine & SplitString(i)
                                 End If
 
                             Next
-                            finalStreamWriter.WriteLine(CSVDirTxt)
-                            CSVDirTxt = ""
+                            finalStreamWriter.WriteLine(csvLine)
+                            csvLine = ""
 
                         Loop
                     End If
