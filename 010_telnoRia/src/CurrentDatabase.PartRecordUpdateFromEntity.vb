@@ -85,15 +85,12 @@ Partial Public Class CurrentDatabase
         ' itself, so this field is always passed as it stands.
         IgnorePanelParameter = New ObjectParameter("IgnorePanel", psPartRecord.IgnorePanel)
 
-        ' The variable name does not match the parameter name "Backside". The procedure sees only
-        ' the name given to ObjectParameter, so the variable can be renamed freely but the string
-        ' cannot.
-        Dim smTestChangeParameter As ObjectParameter
+        Dim BacksideParameter As ObjectParameter
         If psPartRecord.Backside IsNot Nothing Then
             ' Only the string "Backside" ties this value to the procedure's parameter.
-            smTestChangeParameter = New ObjectParameter("Backside", psPartRecord.Backside)
+            BacksideParameter = New ObjectParameter("Backside", psPartRecord.Backside)
         Else
-            smTestChangeParameter = New ObjectParameter("Backside", GetType(String))
+            BacksideParameter = New ObjectParameter("Backside", GetType(String))
         End If
 
         Dim LabelInfo1Parameter As ObjectParameter
@@ -563,7 +560,7 @@ Partial Public Class CurrentDatabase
             QtyParameter,
             DescriptionParameter,
             IgnorePanelParameter,
-            smTestChangeParameter,
+            BacksideParameter,
             LabelInfo1Parameter,
             LabelInfo2Parameter,
             LabelInfo3Parameter,
