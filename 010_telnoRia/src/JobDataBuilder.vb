@@ -1938,7 +1938,7 @@ Public Class JobDataBuilder
 
     Private Function AreSortFieldsIntegers(SortField As String) As Boolean
         Dim sValue As String = ""
-        Dim bNumeric As Boolean = False, bAreSortFieldsIntegers As Boolean = False
+        Dim bNonNumeric As Boolean = False, bAreSortFieldsIntegers As Boolean = False
 
         Try
             For Each Entity In PartRecords
@@ -1948,18 +1948,18 @@ Public Class JobDataBuilder
 
                     If (sValue IsNot Nothing) Then
                         Dim ValueHolder = 0
-                        ' bNumeric is set when any value fails to parse as Int32 or is longer than
+                        ' bNonNumeric is set when any value fails to parse as Int32 or is longer than
                         ' 3 characters. The function therefore returns True only when every
                         ' non-null value is an integer of at most 3 characters.
                         If Int32.TryParse(sValue.ToString().Trim(), ValueHolder) = False Or sValue.ToString().Trim().Length > 3 Then
-                            bNumeric = True
+                            bNonNumeric = True
                         End If
                     End If
                 End If
 
             Next
 
-            If Not bNumeric Then
+            If Not bNonNumeric Then
 
                 ' When all values are integers, the property values are rewritten without leading
                 ' zeros, for example "007" becomes "7". This happens in memory before the caller
@@ -1977,7 +1977,7 @@ Public Class JobDataBuilder
         End Try
 
 
-        If bNumeric Then
+        If bNonNumeric Then
             bAreSortFieldsIntegers = False
         Else
             bAreSortFieldsIntegers = True
