@@ -462,37 +462,37 @@ Partial Public Class clsInterface
 
     Public Function Material_Function_DoesExist_By_Code_Material_Integrity(ByVal MatCode As String) As Boolean
         Dim lstMaterialId As List(Of Long?) = bsGlobals.AutomationDB.sp_Materials_DoesMatExistFromCode(MatCode).ToList
-        Dim lngMatExist As Boolean = False
+        Dim bMatExists As Boolean = False
 
         Try
             ' Any returned row counts as existing, even one whose id is null.
             If lstMaterialId.Count > 0 Then
-                lngMatExist = True
+                bMatExists = True
             Else
-                lngMatExist = False
+                bMatExists = False
             End If
         Catch ex As Exception
             bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
-        Return lngMatExist
+        Return bMatExists
 
     End Function
 
     Public Function Material_Function_DoesExist_By_Desc_Material_Integrity(ByVal MatDesc As String) As Boolean
         Dim lstMaterialId As List(Of Long?) = bsGlobals.AutomationDB.sp_Materials_DoesMatExistFromDesc(MatDesc).ToList
-        Dim lngMatExist As Boolean = False
+        Dim bMatExists As Boolean = False
 
         Try
             ' Any returned row counts as existing, even one whose id is null.
             If lstMaterialId.Count > 0 Then
-                lngMatExist = True
+                bMatExists = True
             Else
-                lngMatExist = False
+                bMatExists = False
             End If
         Catch ex As Exception
             bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
-        Return lngMatExist
+        Return bMatExists
 
     End Function
 
@@ -501,18 +501,18 @@ Partial Public Class clsInterface
     ''' </summary>
     Public Function Material_Function_DoesExist_By_Code(ByVal MatCode As String) As Boolean
         Dim lstMaterialId As List(Of Long?) = bsGlobals.AutomationDB.sp_Materials_DoesMatExistFromCode(MatCode).ToList
-        Dim lngMatExist As Boolean = False
+        Dim bMatExists As Boolean = False
 
         Try
             If lstMaterialId.Count > 0 Then
-                lngMatExist = True
+                bMatExists = True
             Else
-                lngMatExist = False
+                bMatExists = False
             End If
         Catch ex As Exception
             bsGlobals.objExceptHandle.ReportAndLogError(bsGlobals.objExceptHandle.ReportErrorToGlobalHandler(ex, "", System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, System.Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
-        Return lngMatExist
+        Return bMatExists
 
     End Function
 
