@@ -538,15 +538,15 @@ Partial Public Class JobRecord
 
 
     Public Function Delimiter2_(Optional ByVal objSourceData As Object = Nothing) As String
-        Dim intReturn As String = ""
+        Dim strReturnValue As String = ""
 
         Try
             ' Numbers and Booleans become their string form here, so True gives "True" and 12
             ' gives "12". The function returns at once for those inputs, and the branches
             ' below run only for Nothing or when the conversion to String throws.
             If objSourceData IsNot Nothing Then
-                intReturn = objSourceData
-                Return intReturn
+                strReturnValue = objSourceData
+                Return strReturnValue
             End If
 
         Catch ex As Exception
@@ -557,13 +557,13 @@ Partial Public Class JobRecord
             If objSourceData Is Nothing Then
                 ' objJobDefaults must be set for this path. Otherwise the exception is logged
                 ' and the empty string is returned.
-                intReturn = Me.objJobDefaults.Delimiter2
+                strReturnValue = Me.objJobDefaults.Delimiter2
             Else
 
                 If objSourceData.GetType Is GetType(Boolean) Then
 
                 ElseIf objSourceData.GetType Is GetType(String) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
 
                 ElseIf objSourceData.GetType Is GetType(Int16) Then
 
@@ -572,25 +572,25 @@ Partial Public Class JobRecord
                 ElseIf objSourceData.GetType Is GetType(Int64) Then
 
                 ElseIf objSourceData.GetType Is GetType(Decimal) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
                 End If
             End If
         Catch ex As Exception
             Call objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, , Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name))
         End Try
 
-        Return intReturn
+        Return strReturnValue
     End Function
 
     Public Function Delimiter3_(Optional ByVal objSourceData As Object = Nothing) As String
-        Dim intReturn As String = ""
+        Dim strReturnValue As String = ""
 
         Try
             ' Same conversion rules as Delimiter2_. Only the field read from objJobDefaults
             ' differs.
             If objSourceData IsNot Nothing Then
-                intReturn = objSourceData
-                Return intReturn
+                strReturnValue = objSourceData
+                Return strReturnValue
             End If
 
         Catch ex As Exception
@@ -601,13 +601,13 @@ Partial Public Class JobRecord
             If objSourceData Is Nothing Then
                 ' objJobDefaults must be set for this path, or the empty string is returned
                 ' after logging.
-                intReturn = Me.objJobDefaults.Delimiter3
+                strReturnValue = Me.objJobDefaults.Delimiter3
             Else
 
                 If objSourceData.GetType Is GetType(Boolean) Then
 
                 ElseIf objSourceData.GetType Is GetType(String) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
 
                 ElseIf objSourceData.GetType Is GetType(Int16) Then
 
@@ -616,24 +616,24 @@ Partial Public Class JobRecord
                 ElseIf objSourceData.GetType Is GetType(Int64) Then
 
                 ElseIf objSourceData.GetType Is GetType(Decimal) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
                 End If
             End If
         Catch ex As Exception
             Call objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, , Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name))
         End Try
 
-        Return intReturn
+        Return strReturnValue
     End Function
 
     Public Function Delimiter4_(Optional ByVal objSourceData As Object = Nothing) As String
-        Dim intReturn As String = ""
+        Dim strReturnValue As String = ""
 
         Try
             ' Same conversion rules as Delimiter2_.
             If objSourceData IsNot Nothing Then
-                intReturn = objSourceData
-                Return intReturn
+                strReturnValue = objSourceData
+                Return strReturnValue
             End If
 
         Catch ex As Exception
@@ -644,13 +644,13 @@ Partial Public Class JobRecord
             If objSourceData Is Nothing Then
                 ' objJobDefaults must be set for this path, or the empty string is returned
                 ' after logging.
-                intReturn = Me.objJobDefaults.Delimiter4
+                strReturnValue = Me.objJobDefaults.Delimiter4
             Else
 
                 If objSourceData.GetType Is GetType(Boolean) Then
 
                 ElseIf objSourceData.GetType Is GetType(String) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
 
                 ElseIf objSourceData.GetType Is GetType(Int16) Then
 
@@ -659,25 +659,25 @@ Partial Public Class JobRecord
                 ElseIf objSourceData.GetType Is GetType(Int64) Then
 
                 ElseIf objSourceData.GetType Is GetType(Decimal) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
                 End If
             End If
         Catch ex As Exception
             Call objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, , Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name))
         End Try
 
-        Return intReturn
+        Return strReturnValue
     End Function
 
 
     Public Function Delimiter5_(Optional ByVal objSourceData As Object = Nothing) As String
-        Dim intReturn As String = ""
+        Dim strReturnValue As String = ""
 
         Try
             ' Same conversion rules as Delimiter2_.
             If objSourceData IsNot Nothing Then
-                intReturn = objSourceData
-                Return intReturn
+                strReturnValue = objSourceData
+                Return strReturnValue
             End If
 
         Catch ex As Exception
@@ -688,13 +688,13 @@ Partial Public Class JobRecord
             If objSourceData Is Nothing Then
                 ' objJobDefaults must be set for this path, or the empty string is returned
                 ' after logging.
-                intReturn = Me.objJobDefaults.Delimiter5
+                strReturnValue = Me.objJobDefaults.Delimiter5
             Else
 
                 If objSourceData.GetType Is GetType(Boolean) Then
 
                 ElseIf objSourceData.GetType Is GetType(String) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
 
                 ElseIf objSourceData.GetType Is GetType(Int16) Then
 
@@ -703,14 +703,14 @@ Partial Public Class JobRecord
                 ElseIf objSourceData.GetType Is GetType(Int64) Then
 
                 ElseIf objSourceData.GetType Is GetType(Decimal) Then
-                    intReturn = objSourceData
+                    strReturnValue = objSourceData
                 End If
             End If
         Catch ex As Exception
             Call objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, , Reflection.MethodBase.GetCurrentMethod().DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod().Name))
         End Try
 
-        Return intReturn
+        Return strReturnValue
     End Function
 
 
