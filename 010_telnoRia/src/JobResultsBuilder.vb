@@ -1513,11 +1513,11 @@ Public Class JobResultsBuilder
                     'BuildPartsCost from machinetime has begin
 
                     Dim Tooling As Object = 0.0
-                    For Each Line In part.ToolResults.ToolInformation
+                    For Each tool In part.ToolResults.ToolInformation
                         ' Tooling per run is the sum over tools of cut distance x parts per run /
                         ' tool life x tool cost. A mill: 500 x 100 / 30000 x 45 = 75. A drill: 20
                         ' x 100 / 1000 x 8 = 16. A zero LifeDistance divides by zero.
-                        Tooling += (Line.CutDistance * selectedMachine.EstQtyPerRun) / Line.LifeDistance * Line.Cost
+                        Tooling += (tool.CutDistance * selectedMachine.EstQtyPerRun) / tool.LifeDistance * tool.Cost
 
                     Next
 
@@ -1804,8 +1804,8 @@ Public Class JobResultsBuilder
             If selectedMachine IsNot Nothing Then
 
                 Dim Tooling As Object = 0.0
-                For Each Line As ToolResults.toolInfo In codePart.ToolResults.ToolInformation
-                    Tooling += (Line.CutDistance * selectedMachine.EstQtyPerRun) / Line.LifeDistance * Line.Cost
+                For Each tool As ToolResults.toolInfo In codePart.ToolResults.ToolInformation
+                    Tooling += (tool.CutDistance * selectedMachine.EstQtyPerRun) / tool.LifeDistance * tool.Cost
                 Next
 
                 codePart.newPartCostReport.PCSSkid = selectedMachine.PCSSkid
