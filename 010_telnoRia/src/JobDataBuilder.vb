@@ -857,14 +857,14 @@ Public Class JobDataBuilder
                                     ' part's MaterialID is then compared against this one and
                                     ' refetched if it differs.
                                     lastMaterial = dbdata.Material_Function_GetEntity_Using_MaterialID(psAssembly.MaterialID)
-                                    PartData.AlternateMaterial = CStr(lastMaterial.MatDesc)
+                                    PartData.AlternateMaterial = lastMaterial.MatDesc
                                     CNCFileNameSP = CreateCNCNameSP(dbdata.Container_JobRecord, PartRecord, lastMaterial)
                                     CNCFileNameNest = CreateCNCNameNest(dbdata.Container_JobRecord, PartRecord, lastMaterial, bIsAssembly, psMasterJobGUID)
                                 End If
                             End If
                         End If
 
-                        Dim vMat As String = CStr(lastMaterial.MatDesc).ToString.Trim
+                        Dim vMat As String = lastMaterial.MatDesc.ToString.Trim
                         ' List.Contains compares exactly, so descriptions that differ only in case
                         ' are listed twice.
                         If matList.Contains(vMat) = False Then
@@ -1088,7 +1088,7 @@ Public Class JobDataBuilder
                 ExportPartRecord.Copy(sPartRecord)
 
                 Dim sMaterial = dbdata.Material_Function_GetEntity_Using_MaterialID(sPartRecord.MaterialID)
-                Dim vMat As String = CStr(sMaterial.MatDesc).ToString.Trim
+                Dim vMat As String = sMaterial.MatDesc.ToString.Trim
                 If matList.Contains(vMat) = False Then
                     matList.Add(vMat)
                 End If
