@@ -74,8 +74,7 @@ Public Class FormatHelper
 
                 Using sha As System.Security.Cryptography.SHA256Managed = New System.Security.Cryptography.SHA256Managed()
                     Dim textData As Byte() = System.Text.Encoding.UTF8.GetBytes(text)
-                    Dim hash As Byte() = sha.ComputeHash(textData)
-                    sResult = BitConverter.ToString(hash).Replace("-", [String].Empty)
+                    sResult = BitConverter.ToString(sha.ComputeHash(textData)).Replace("-", [String].Empty)
                 End Using
 
             End If
