@@ -29,9 +29,9 @@ Public Class ComboBoxField
         If obj Is Nothing Then
             Return 1
         Else
-            Dim otherTemperature As ComboBoxField = TryCast(obj, ComboBoxField)
-            If otherTemperature IsNot Nothing Then
-                Return Me.Name.CompareTo(otherTemperature.Name)
+            Dim otherField As ComboBoxField = TryCast(obj, ComboBoxField)
+            If otherField IsNot Nothing Then
+                Return Me.Name.CompareTo(otherField.Name)
             Else
                 Throw New ArgumentException("Object is not a Field")
             End If

@@ -36,9 +36,9 @@ Public Class Field
             Return 1
         Else
             ' Comparing with any type other than Field throws ArgumentException.
-            Dim otherTemperature As Field = TryCast(obj, Field)
-            If otherTemperature IsNot Nothing Then
-                Return Me.Name.CompareTo(otherTemperature.Name)
+            Dim otherField As Field = TryCast(obj, Field)
+            If otherField IsNot Nothing Then
+                Return Me.Name.CompareTo(otherField.Name)
             Else
                 Throw New ArgumentException("Object is not a Field")
             End If
