@@ -546,7 +546,7 @@ Public Class SwModelTranslator
         Dim swPartDoc As PartDoc = CType(model, PartDoc)
         Dim bendState As Integer = model.GetBendState
         Dim body As Body2, bVisible As Boolean
-        Dim complianceFolder As Boolean = False
+        Dim cutListFolderFound As Boolean = False
         Dim feat As Feature
         Dim featName As String
         Dim matName As String = ""
@@ -561,12 +561,12 @@ Public Class SwModelTranslator
             feat = firstFeat
             Do Until feat Is Nothing
                 If feat.GetTypeName2() = featName Then
-                    complianceFolder = True
+                    cutListFolderFound = True
                     Exit Do
                 End If
                 feat = feat.GetNextFeature()
             Loop
-            If complianceFolder = False Then
+            If cutListFolderFound = False Then
                 featName = "SolidBodyFolder"
             End If
         Else
