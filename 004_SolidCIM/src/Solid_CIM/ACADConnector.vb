@@ -90,8 +90,8 @@ Public Class ACADConnector
         Try
 
             Dim physvar As String
-            Dim userCommand As String
-            Dim scriptFileName As String
+            Dim stepBaseName As String
+            Dim isccFileName As String
             Dim scriptName As String
             Dim scriptCommand As String
 
@@ -104,11 +104,11 @@ Public Class ACADConnector
             objWCF.AcadSendCommand(physvar) 'sets inches or centimeters    
             objWCF.AcadSendCommand("FILEDIA 0 ")  'Allows for the command line interface            
             'Set iscc file path            
-            userCommand = Path.GetFileNameWithoutExtension(stepFileNameSlash)
+            stepBaseName = Path.GetFileNameWithoutExtension(stepFileNameSlash)
             'userName.iscc file located in inputstepfile folder.
-            scriptFileName = Path.Combine(Path.GetDirectoryName(stepFileNameSlash), userCommand) + ".iscc"
+            isccFileName = Path.Combine(Path.GetDirectoryName(stepFileNameSlash), stepBaseName) + ".iscc"
 
-            scriptName = System.IO.Path.Combine(Path.GetDirectoryName(stepFileNameSlash), userCommand) + ".scr"
+            scriptName = System.IO.Path.Combine(Path.GetDirectoryName(stepFileNameSlash), stepBaseName) + ".scr"
 
             ' The script holds a single Import of the quoted STEP path. Any earlier script of the
             ' same name is replaced.
@@ -127,7 +127,7 @@ Public Class ACADConnector
 
             ' The .iscc path shares the STEP file's folder and base name, e.g. bracket.stp gives
             ' bracket.iscc beside bracket.scr.
-            scriptCommand = "SETVAR USERS5 " + scriptFileName
+            scriptCommand = "SETVAR USERS5 " + isccFileName
             objWCF.AcadSendCommand(scriptCommand + ControlChars.Cr) 'sets script name and path.
 
             RaiseEvent ListboxUpdate("Running Script and Importing Step File")
