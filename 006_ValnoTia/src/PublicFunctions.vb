@@ -114,7 +114,7 @@ Module PublicFunctions
         Dim tmpPartData As PartData
         Dim htPartData As System.Collections.Hashtable
         Dim PosOfDot As Integer
-        Dim PncIP As Inventor.PartComponentDefinition
+        Dim PartDef As Inventor.PartComponentDefinition
         Dim ObjSurfBody As Inventor.SurfaceBody
         Dim dblThickness As Double
         Dim PartMaterial As String
@@ -132,7 +132,7 @@ Module PublicFunctions
             Dim objPartDocument As Inventor.PartDocument = ActiveDoc
             Dim PartCompDef As Inventor.ComponentDefinition = objPartDocument.ComponentDefinition
             If PartCompDef.SurfaceBodies.Count > 0 Then
-                PncIP = PartCompDef
+                PartDef = PartCompDef
                 PartCnt = PartCnt + 1
                 PartName = ActiveDoc.FullFileName
                 FileName = System.IO.Path.GetFileName(PartName)
@@ -159,7 +159,7 @@ Module PublicFunctions
                     tmpPartData.Stock = PartStock
                     dblThickness = GetPartThickness(ObjSurfBody, ActiveDoc)
                     tmpPartData.Thickness = dblThickness
-                    GrainDirAngle = GetGrainDirection(PncIP, ObjSurfBody)
+                    GrainDirAngle = GetGrainDirection(PartDef, ObjSurfBody)
                     ' GrainDirection is an Integer, so the Double angle is rounded on assignment
                     ' with VB's banker's rounding: 44.5 becomes 44 and 45.5 becomes 46.
                     tmpPartData.GrainDirection = GrainDirAngle
@@ -176,7 +176,7 @@ Module PublicFunctions
                             tmpPartData.Label(intIndex) = ""
                         End Try
                     Next
-                    PartMaterial = PncIP.Material.Name
+                    PartMaterial = PartDef.Material.Name
                     tmpPartData.Material = PartMaterial
                     If ObjSurfBody.Visible Then
                         ' Collection keys are case-insensitive. The first entry for a name is
@@ -279,7 +279,7 @@ Module PublicFunctions
         Dim dblThickness As Double
         Dim PartMaterial As String
         Dim GrainDirAngle As Double
-        Dim PncIP As Inventor.PartComponentDefinition
+        Dim PartDef As Inventor.PartComponentDefinition
         Dim ObjSurfBody As Inventor.SurfaceBody
         Dim CustomiProp(7) As String
 
@@ -377,22 +377,22 @@ Module PublicFunctions
                                             For iIndex As Integer = 0 To 7
                                                 tmpPartData.Label(iIndex) = CustomiProp(iIndex)
                                             Next
-                                            PncIP = CompOcc.Definition
-                                            GrainDirAngle = GetGrainDirection(PncIP, ObjSurfBody)
+                                            PartDef = CompOcc.Definition
+                                            GrainDirAngle = GetGrainDirection(PartDef, ObjSurfBody)
                                             tmpPartData.GrainDirection = GrainDirAngle
                                             ' The first body gets "-" and its body name only when
                                             ' the part has several bodies and changes are not
                                             ' being applied; bodies 2 onwards always get their
                                             ' body name.
-                                            If PncIP.HasMultipleSolidBodies Then
+                                            If PartDef.HasMultipleSolidBodies Then
                                                 PartName = FileName
-                                                If (PncIP.SurfaceBodies.Count > 1 And ApplyingChanges = False) Then 'here is where we add the body name
-                                                    ObjSurfBody = PncIP.SurfaceBodies.Item(1)
+                                                If (PartDef.SurfaceBodies.Count > 1 And ApplyingChanges = False) Then 'here is where we add the body name
+                                                    ObjSurfBody = PartDef.SurfaceBodies.Item(1)
                                                     PartName = FileName & "-" & ObjSurfBody.Name
                                                 End If
                                                 tmpPartData.PartName = PartName
                                             End If
-                                            PartMaterial = PncIP.Material.Name
+                                            PartMaterial = PartDef.Material.Name
                                             tmpPartData.Material = PartMaterial
                                             If ObjSurfBody.Visible = True Then
                                                 If PartInfo.Contains(PartName) = False Then
@@ -403,9 +403,9 @@ Module PublicFunctions
                                             End If
                                             'Process other Solid Bodies in the part file - starts with body #2 - first one is handle above
                                             Dim Cnt As Integer
-                                            If PncIP.HasMultipleSolidBodies Then
-                                                For Cnt = 2 To PncIP.SurfaceBodies.Count
-                                                    ObjSurfBody = PncIP.SurfaceBodies.Item(Cnt)
+                                            If PartDef.HasMultipleSolidBodies Then
+                                                For Cnt = 2 To PartDef.SurfaceBodies.Count
+                                                    ObjSurfBody = PartDef.SurfaceBodies.Item(Cnt)
                                                     If ObjSurfBody.IsSolid = True And ObjSurfBody.Visible = True Then
                                                         PartCnt = PartCnt + 1
                                                         PartName = FileName & "-" & ObjSurfBody.Name
@@ -456,7 +456,7 @@ Module PublicFunctions
         Dim PartStock As String = ""
         Dim tmpPartData As PartData
         Dim PosOfDot As Integer
-        Dim PncIP As Inventor.PartComponentDefinition
+        Dim PartDef As Inventor.PartComponentDefinition
         Dim ObjSurfBody As Inventor.SurfaceBody
         Dim dblThickness As Double
         Dim PartMaterial As String
@@ -504,19 +504,19 @@ Module PublicFunctions
                                             For intIndex As Integer = 0 To 7
                                                 tmpPartData.Label(intIndex) = lblProps(intIndex)
                                             Next
-                                            PncIP = CompOcc.Definition
-                                            GrainDirAngle = GetGrainDirection(PncIP, ObjSurfBody)
+                                            PartDef = CompOcc.Definition
+                                            GrainDirAngle = GetGrainDirection(PartDef, ObjSurfBody)
                                             tmpPartData.GrainDirection = GrainDirAngle
-                                            If PncIP.HasMultipleSolidBodies Then 'Getting the name of the first solid in the part
+                                            If PartDef.HasMultipleSolidBodies Then 'Getting the name of the first solid in the part
 
                                                 PartName = FileName
-                                                If PncIP.SurfaceBodies.Count > 1 Then
-                                                    ObjSurfBody = PncIP.SurfaceBodies.Item(1)
+                                                If PartDef.SurfaceBodies.Count > 1 Then
+                                                    ObjSurfBody = PartDef.SurfaceBodies.Item(1)
                                                     PartName = FileName & "-" & ObjSurfBody.Name
                                                 End If
                                                 tmpPartData.PartName = PartName
                                             End If
-                                            PartMaterial = PncIP.Material.Name
+                                            PartMaterial = PartDef.Material.Name
                                             tmpPartData.Material = PartMaterial
                                             If ObjSurfBody.Visible = True Then
                                                 If PartInfo.Contains(PartName) = False Then
@@ -528,9 +528,9 @@ Module PublicFunctions
 
                                             'Process other Solid Bodies in the part file - starts with body #2 - first one is handle above
                                             Dim Cnt As Integer
-                                            If PncIP.HasMultipleSolidBodies Then
-                                                For Cnt = 2 To PncIP.SurfaceBodies.Count
-                                                    ObjSurfBody = PncIP.SurfaceBodies.Item(Cnt)
+                                            If PartDef.HasMultipleSolidBodies Then
+                                                For Cnt = 2 To PartDef.SurfaceBodies.Count
+                                                    ObjSurfBody = PartDef.SurfaceBodies.Item(Cnt)
                                                     If ObjSurfBody.IsSolid = True And ObjSurfBody.Visible = True Then
                                                         PartCnt = PartCnt + 1
                                                         PartName = FileName & "-" & ObjSurfBody.Name
