@@ -583,7 +583,7 @@ Module PublicFunctions
         Dim SkB As Inventor.SketchBlock
         Dim SksLns As Inventor.SketchLines
         Dim dblX, dblY, dblZ As Double
-        Dim vecReducer As Inventor.Vector = Nothing
+        Dim vecLongestAxis As Inventor.Vector = Nothing
         Dim VecFromSketch As Inventor.Vector
         Dim ptOrigin As Inventor.Point
         Dim ptDest As Inventor.Point
@@ -615,23 +615,23 @@ Module PublicFunctions
         px.Y = 0
         px.Z = 0
         ' Picks the axis with the strictly longest extent as the reference direction. Example: a
-        ' body of 60 x 2 x 40 gives dblX = 60, so vecReducer is (1,0,0). When two extents tie for
+        ' body of 60 x 2 x 40 gives dblX = 60, so vecLongestAxis is (1,0,0). When two extents tie for
         ' longest, the earlier of the tied axes in X, Y, Z order is used.
         If dblX >= dblY And dblX >= dblZ Then
             py.X = 1
             py.Y = 0
             py.Z = 0
-            vecReducer = px.VectorTo(py)
+            vecLongestAxis = px.VectorTo(py)
         ElseIf dblY >= dblX And dblY >= dblZ Then
             py.X = 0
             py.Y = 1
             py.Z = 0
-            vecReducer = px.VectorTo(py)
+            vecLongestAxis = px.VectorTo(py)
         ElseIf dblZ > dblX And dblZ > dblY Then
             py.X = 0
             py.Y = 0
             py.Z = 1
-            vecReducer = px.VectorTo(py)
+            vecLongestAxis = px.VectorTo(py)
         End If
         'Look for a Sketch with Solid-CIM Grain Direction Sub Name
         Dim FoundCimGrainDir As Boolean = False
@@ -720,8 +720,8 @@ Module PublicFunctions
             ' angle stays 0.
             Select Case GDir
                 Case "X"
-                    If Math.Abs(Math.Abs(vecReducer.Y) - 1.0F) < 0.0001 Then
-                        VectorX.X = vecReducer.Y
+                    If Math.Abs(Math.Abs(vecLongestAxis.Y) - 1.0F) < 0.0001 Then
+                        VectorX.X = vecLongestAxis.Y
                         VectorX.Y = 0
                         VectorSketch.X = VecFromSketch.Y
                         VectorSketch.Y = VecFromSketch.Z
@@ -732,8 +732,8 @@ Module PublicFunctions
                         Else
                             nAngle = 0
                         End If
-                    ElseIf Math.Abs(Math.Abs(vecReducer.Z) - 1.0F) < 0.0001 Then
-                        VectorX.X = vecReducer.Z
+                    ElseIf Math.Abs(Math.Abs(vecLongestAxis.Z) - 1.0F) < 0.0001 Then
+                        VectorX.X = vecLongestAxis.Z
                         VectorX.Y = 0
                         VectorSketch.X = VecFromSketch.Z
                         VectorSketch.Y = VecFromSketch.Y
@@ -746,8 +746,8 @@ Module PublicFunctions
                         End If
                     End If
                 Case "Y"
-                    If Math.Abs(Math.Abs(vecReducer.X) - 1.0F) < 0.0001 Then
-                        VectorX.X = vecReducer.X
+                    If Math.Abs(Math.Abs(vecLongestAxis.X) - 1.0F) < 0.0001 Then
+                        VectorX.X = vecLongestAxis.X
                         VectorX.Y = 0
                         VectorSketch.X = VecFromSketch.X
                         VectorSketch.Y = VecFromSketch.Z
@@ -758,8 +758,8 @@ Module PublicFunctions
                         Else
                             nAngle = 0
                         End If
-                    ElseIf Math.Abs(Math.Abs(vecReducer.Z) - 1.0F) < 0.0001 Then
-                        VectorX.X = vecReducer.Z
+                    ElseIf Math.Abs(Math.Abs(vecLongestAxis.Z) - 1.0F) < 0.0001 Then
+                        VectorX.X = vecLongestAxis.Z
                         VectorX.Y = 0
                         VectorSketch.X = VecFromSketch.Z
                         VectorSketch.Y = VecFromSketch.X
@@ -772,8 +772,8 @@ Module PublicFunctions
                         End If
                     End If
                 Case "Z"
-                    If Math.Abs(Math.Abs(vecReducer.X) - 1.0F) < 0.0001 Then
-                        VectorX.X = vecReducer.X
+                    If Math.Abs(Math.Abs(vecLongestAxis.X) - 1.0F) < 0.0001 Then
+                        VectorX.X = vecLongestAxis.X
                         VectorX.Y = 0
                         VectorSketch.X = VecFromSketch.X
                         VectorSketch.Y = VecFromSketch.Y
@@ -784,8 +784,8 @@ Module PublicFunctions
                         Else
                             nAngle = 0
                         End If
-                    ElseIf Math.Abs(Math.Abs(vecReducer.Y) - 1.0F) < 0.0001 Then
-                        VectorX.X = vecReducer.Y
+                    ElseIf Math.Abs(Math.Abs(vecLongestAxis.Y) - 1.0F) < 0.0001 Then
+                        VectorX.X = vecLongestAxis.Y
                         VectorX.Y = 0
                         VectorSketch.X = VecFromSketch.Y
                         VectorSketch.Y = VecFromSketch.X
