@@ -277,8 +277,7 @@ Namespace ValnoTiaion
             ' The name must be the full manifest resource name, including the default namespace
             ' prefix, and it is matched case-sensitively. An unmatched name returns Nothing
             ' instead of a stream.
-            Dim strm As System.IO.Stream = asm.GetManifestResourceStream(strName)
-            Return New System.Drawing.Icon(strm)
+            Return New System.Drawing.Icon(asm.GetManifestResourceStream(strName))
 
         End Function
 
