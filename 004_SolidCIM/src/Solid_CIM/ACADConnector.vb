@@ -82,7 +82,7 @@ Public Class ACADConnector
         Dim sDisplay As String = ""
         Dim sTranslate As String = ""
         Dim k As Integer
-        Dim savVer As Object
+        Dim acadKilled As Object
         Dim stepFileNameSlash As String = stepFileName.Replace("\", "/")
         'Handles extra directory.
         Dim strdirectoryonly As String = System.IO.Path.GetDirectoryName(stepFileName)
@@ -196,7 +196,7 @@ Public Class ACADConnector
                 Do While AcadTranslater.Length > 0 And k <= 5
                     Try
                         AcadTranslater(0).Kill()
-                        savVer = True
+                        acadKilled = True
                     Catch ex As Exception
                         System.Threading.Thread.Sleep(1000)
                         k += 1
