@@ -20,7 +20,7 @@ Public MustInherit Class BravinorServiceWireAutomationHost
     ''' This initializer runs in this class's constructor, so it holds this base class's name even
     ''' for derived instances.
     ''' </summary>
-    Protected FileName As String = GetCurrentMethod.DeclaringType.Name.ToString
+    Protected FileName As String = GetCurrentMethod.DeclaringType.Name
 #End Region
 
     Public Property DebugTrace As Boolean

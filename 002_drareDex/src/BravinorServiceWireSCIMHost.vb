@@ -31,7 +31,7 @@ Public MustInherit Class BravinorServiceWireSCIMHost
     ''' GetCurrentMethod runs in this class's constructor, so this is always this base class name,
     ''' even in derived classes.
     ''' </summary>
-    Dim FileName As String = System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name.ToString
+    Dim FileName As String = System.Reflection.MethodBase.GetCurrentMethod.DeclaringType.Name
     Dim _DebugTrace As String = CStr(Registry.GetValue("HKEY_LOCAL_MACHINE\Software\CIM-TECH.COM\Applications\HMIServices", "DebugTrace", "0"))
     Dim _connected As Boolean = False
     Protected _transmitting As Boolean = False

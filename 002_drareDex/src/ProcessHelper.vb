@@ -5,7 +5,7 @@ Public Module ProcessHelper
     Public Sub KillProcessID(ByVal nProcessID As Integer)
         ' Nothing for an Integer is 0, so process id 0 returns without killing anything.
         If nProcessID = Nothing Then Exit Sub
-        Dim sInfoText As String = String.Concat(GetCurrentMethod().Name, ":", GetCurrentMethod().Module.Name.ToString)
+        Dim sInfoText As String = String.Concat(GetCurrentMethod().Name, ":", GetCurrentMethod().Module.Name)
 
 
         Dim keepTrying As Boolean = True
@@ -43,7 +43,7 @@ Public Module ProcessHelper
     ''' <remarks></remarks>
     Public Function IsProcessActive(ByVal nProcessID As Integer) As Boolean
 
-        Dim sInfoText As String = String.Concat(GetCurrentMethod().Name, ":", GetCurrentMethod().Module.Name.ToString)
+        Dim sInfoText As String = String.Concat(GetCurrentMethod().Name, ":", GetCurrentMethod().Module.Name)
 
         Try
             ' Stays False when no process has the id or enumeration throws.

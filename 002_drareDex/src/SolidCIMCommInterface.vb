@@ -271,7 +271,7 @@ Public Class SolidCIMHost
     ''' </summary>
     Private Function StartSCIM(psFileName As String) As Boolean Implements IWCFSolidCIM.StartSCIM
         Dim ProcedureName As String = System.Reflection.MethodBase.GetCurrentMethod().Name
-        ProcedureName = ProcedureName & ":" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name.ToString
+        ProcedureName = ProcedureName & ":" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name
         sStartSCIMLocation = psFileName
         RaiseEvent StartSCIMCommand(sStartSCIMLocation)
         Return True
@@ -283,14 +283,14 @@ Public Class SolidCIMHost
     ''' </summary>
     Private Function SendCommand(command As String) As Boolean Implements IWCFSolidCIM.SendCommand
         Dim ProcedureName As String = System.Reflection.MethodBase.GetCurrentMethod().Name
-        ProcedureName = ProcedureName & ":" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name.ToString
+        ProcedureName = ProcedureName & ":" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name
         RaiseEvent SendCommandtoACAD(command)
         Return True
     End Function
 
     Private Function UniqueBehaviorPassThru(SpecialKey As String) As Boolean Implements IWCFSolidCIM.UniqueBehaviorPassThru
         Dim ProcedureName As String = System.Reflection.MethodBase.GetCurrentMethod().Name
-        ProcedureName = ProcedureName & ":" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name.ToString
+        ProcedureName = ProcedureName & ":" & System.Reflection.MethodBase.GetCurrentMethod().Module.Name
         RaiseEvent NotifySCIMOfUniqueBehavior(SpecialKey)
         Return True
     End Function
