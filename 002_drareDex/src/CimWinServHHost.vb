@@ -141,8 +141,7 @@ Public Class CimWinServHHost
             ' One entry per instance, each carrying the product name. Two running instances give
             ' two entries.
             For Each inst In cimProduct.Instances
-                Dim newProduct As New ProductStatistics(cimProduct.Name, inst)
-                newProductList.Add(newProduct)
+                newProductList.Add(New ProductStatistics(cimProduct.Name, inst))
             Next
         End If
         Return newProductList
@@ -157,8 +156,7 @@ Public Class CimWinServHHost
             For Each prt In p.Partitions
                 Dim newPartition As New PartitionStatistics(prt)
                 For Each L In prt.LogicalDrives
-                    Dim newLogicalStats As New LogicalDriveStatistics(L)
-                    newPartition.LogicalDrives.Add(newLogicalStats)
+                    newPartition.LogicalDrives.Add(New LogicalDriveStatistics(L))
                 Next
                 newPhysicalDrive.Partitions.Add(newPartition)
             Next
@@ -174,8 +172,7 @@ Public Class CimWinServHHost
         For Each p In monitor.ComputerNodes(0).HardwareMonitor.PhysicalDrives.Values.ToList()
             For Each prt In p.Partitions
                 For Each LD In prt.LogicalDrives
-                    Dim newLogicalStats As New LogicalDriveStatistics(LD)
-                    newLogicalList.Add(newLogicalStats)
+                    newLogicalList.Add(New LogicalDriveStatistics(LD))
                 Next
             Next
         Next
