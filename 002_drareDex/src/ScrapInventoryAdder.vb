@@ -15,8 +15,8 @@ Public Class ScrapInventoryAdder
 
         '**** Scrap Price Info *****
         Dim scrapTotalCost As Double = 0.0
-        Dim XAlreadyset As Double = 0.0
-        Dim YAlreadyset As Double = 0.0
+        Dim scrapXDim As Double = 0.0
+        Dim scrapYDim As Double = 0.0
         Dim oScrapMat As telnoRia.Material = DbData.Material_Function_GetEntity_Using_MatCode(inventoryRequest.MatCode)
         Dim materialArea As Double = 0.0
         If IsNumeric(oScrapMat.XDim) AndAlso IsNumeric(oScrapMat.YDim) AndAlso IsNumeric(oScrapMat.Cost) Then
@@ -25,13 +25,13 @@ Public Class ScrapInventoryAdder
 
         Try
 
-            YAlreadyset = inventoryRequest.Yval
-            XAlreadyset = inventoryRequest.Xval
+            scrapYDim = inventoryRequest.Yval
+            scrapXDim = inventoryRequest.Xval
             If materialArea <> 0 Then
                 ' Prices the offcut by its share of sheet area, e.g. 20×25 of a 100×50 sheet
                 ' costing 80 gives 500/5000×80 = 8. It stays 0 when the sheet's dimensions or
                 ' cost are not numeric.
-                scrapTotalCost = (XAlreadyset * YAlreadyset / materialArea) * oScrapMat.Cost
+                scrapTotalCost = (scrapXDim * scrapYDim / materialArea) * oScrapMat.Cost
             End If
             Dim ScrapMatID As Long = DbData.Material_Function_Return_MaterialID_from_MatCode(inventoryRequest.MatCode)
             Dim redirectedMat As telnoRia.Material = IsMaterialScrapRedirected(ScrapMatID)
@@ -61,13 +61,13 @@ Public Class ScrapInventoryAdder
                     ' Axes swap only for redirected scrap; cost was computed before this and
                     ' is unchanged, since the area product is the same.
                     If oScrapMat.InventoryToDiffMat_SwapAxis Then
-                        Dim swapDim As Double = XAlreadyset
-                        XAlreadyset = YAlreadyset
-                        YAlreadyset = swapDim
+                        Dim swapDim As Double = scrapXDim
+                        scrapXDim = scrapYDim
+                        scrapYDim = swapDim
                     End If
                 End If
-                .XDim = telnoRia.FormatHelper.PadToDecimalPlaces(CStr(CDec(XAlreadyset)), 4)
-                .YDim = telnoRia.FormatHelper.PadToDecimalPlaces(CStr(CDec(YAlreadyset)), 4)
+                .XDim = telnoRia.FormatHelper.PadToDecimalPlaces(CStr(CDec(scrapXDim)), 4)
+                .YDim = telnoRia.FormatHelper.PadToDecimalPlaces(CStr(CDec(scrapYDim)), 4)
             End With
 
             Dim newScrapId As Int64 = DbData.InsertScrapReturnID(newScrap)
