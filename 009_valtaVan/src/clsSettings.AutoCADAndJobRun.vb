@@ -694,14 +694,14 @@ Implements INotifyPropertyChanged
 
     Public ReadOnly Property LspKillAutoCAD() As Boolean
         Get
-            Dim tVal As String
+            Dim sKill As String
 
             ' A missing value reads True. Only "0" reads False.
-            tVal = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "LspKillAutoCAD", "")
+            sKill = Microsoft.Win32.Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM", "LspKillAutoCAD", "")
 
-            If tVal.Length = 0 Then
+            If sKill.Length = 0 Then
                 _LspKillAutoCAD = True
-            ElseIf tVal = "0" Then
+            ElseIf sKill = "0" Then
                 _LspKillAutoCAD = False
             Else
                 _LspKillAutoCAD = True 'For now, default should be true

@@ -176,12 +176,12 @@ Partial Public Class clsSettings
             ' GetValue returns the "-1" default only when the value name is absent from an
             ' existing key. Both a missing value and a stored "-1" are written back as "128" and
             ' read as 128. Example: a stored "256" reads as 256, and nothing stored reads as 128.
-            Dim s = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "-1")
-            If s = "-1" Then
+            Dim oLength = Registry.GetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "-1")
+            If oLength = "-1" Then
                 Registry.SetValue("HKEY_CURRENT_USER\Software\BRAVINOR.COM\Applications\Router-CIM\Automation", "AutoCADCommandLineBufferLength", "128")
-                s = "128"
+                oLength = "128"
             End If
-            Return CInt(s)
+            Return CInt(oLength)
         End Get
         Set(ByVal value As Integer)
             ' Stored as text (REG_SZ) to match the string read above. Setting -1 makes later reads
