@@ -70,15 +70,15 @@ Partial Public Class clsSettings
     Public Function GetPath(psPath As String) As String
 
         Dim i As Int16
-        Dim q As Int16
+        Dim nAfterSlash As Int16
 
         ' Returns everything up to and including the last backslash, so "C:\Jobs\My Part.dxf"
         ' gives "C:\Jobs\". With no backslash nothing is assigned and Nothing is returned. Int16
         ' counters overflow past 32767 characters.
         For i = Len(psPath) To 1 Step -1
             If Mid(psPath, i, 1) = "\" Then
-                q = Len(psPath) - i
-                GetPath = Mid(psPath, 1, Len(psPath) - q)
+                nAfterSlash = Len(psPath) - i
+                GetPath = Mid(psPath, 1, Len(psPath) - nAfterSlash)
                 ' Setting i to 0 ends the loop after the last backslash is found.
                 i = 0
             End If
@@ -202,17 +202,17 @@ Partial Public Class clsSettings
     ' Returns True if string contains any invalid characters, false Otherwise
     Function HasSpecialCharacters(ByVal psString As String) As Boolean
 
-        Dim s As Int16
+        Dim i As Int16
         Dim OneChar As String
-        For s = 1 To Len(psString)
-            OneChar = Mid(psString, s, 1)
+        For i = 1 To Len(psString)
+            OneChar = Mid(psString, i, 1)
             If IsValidChar(UCase(OneChar)) = False Then
                 HasSpecialCharacters = True
-                ' Setting s past the end stops the loop at the first invalid character. An empty
+                ' Setting i past the end stops the loop at the first invalid character. An empty
                 ' string returns False.
-                s = Len(psString) + 5
+                i = Len(psString) + 5
             End If
-        Next s
+        Next i
 
     End Function
 
