@@ -456,11 +456,11 @@ Implements INotifyPropertyChanged
     Public Property ViewTraceWindow() As Boolean
         Get
             Dim rReturn As Boolean = False
-            If _ViewTraceWindow.ToString.ToUpper = "TRUE" Then
+            If _ViewTraceWindow.ToUpper = "TRUE" Then
                 rReturn = True
             ElseIf _ViewTraceWindow = "1" Then
                 rReturn = True
-            ElseIf _ViewTraceWindow.ToString.ToUpper = "FALSE" Then
+            ElseIf _ViewTraceWindow.ToUpper = "FALSE" Then
                 rReturn = False
             ElseIf _ViewTraceWindow = "0" Then
                 rReturn = False
@@ -523,11 +523,11 @@ Implements INotifyPropertyChanged
         Get
             Dim rReturn As Boolean
 
-            If _MaximizeAutoCAD.ToString.ToUpper = "TRUE" Then
+            If _MaximizeAutoCAD.ToUpper = "TRUE" Then
                 rReturn = True
             ElseIf _MaximizeAutoCAD = "1" Then
                 rReturn = True
-            ElseIf _MaximizeAutoCAD.ToString.ToUpper = "FALSE" Then
+            ElseIf _MaximizeAutoCAD.ToUpper = "FALSE" Then
                 rReturn = False
             ElseIf _MaximizeAutoCAD = "0" Then
                 rReturn = False
