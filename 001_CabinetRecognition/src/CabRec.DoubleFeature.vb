@@ -805,12 +805,11 @@ Partial Public Class CabRec
                             End If
                         End If
                     End If
-                    ' Entries from the third on take their depth from the top of entry 1 and the
-                    ' bottom of entry 2. FirstFeature is set just before the test, so the CutOut
-                    ' and Hole_..._Thru names are the ones produced.
+                    ' Entries from the third on take their depth from the top of entry 1 down to
+                    ' their own bottom. FirstFeature, set at the start for a feature that passes
+                    ' through the part, picks the CutOut and Hole_..._Thru names.
                     If i >= 3 Then
-                        entinfo.Depth = Abs(top - bottom)
-                        FirstFeature = True
+                        entinfo.Depth = Abs(top - entinfo.SolidExtents.MinPoint.Z)
                         If circle.Diameter - MaxDrillDiameter > 0.01 Then
                             If FirstFeature = True Then
                                 NewLayer = "CutOut" & "_" & FormatNumber(ConvertToMeasure(circle.Diameter), Decs) & "_" & FormatNumber(ConvertToMeasure(entinfo.Depth), Decs)
@@ -872,7 +871,7 @@ Partial Public Class CabRec
                     Features.Add(circle)
                     index1 = index1 + 1
                     ' top and bottom are captured only after entries 1 and 2 are processed, so
-                    ' only entries from the third on use them.
+                    ' only entries from the third on use top.
                     If i = 1 Then
                         top = entinfo.SolidExtents.MaxPoint.Z
                         If FeatInFeat And (FeatureInFeatureInfo.TouchesTop) Then top = 0
@@ -1007,9 +1006,8 @@ Partial Public Class CabRec
                             index1 = index1 + 1
                         ElseIf entinfo.EntityType = "CIRCLE" Then
                             circle = ent
-                            ' top and bottom are taken from entries 1 and 2 before the loop starts.
-                            entinfo.Depth = Abs(top - bottom)
-                            FirstFeature = True
+                            ' top is taken from entry 1 before the loop starts.
+                            entinfo.Depth = Abs(top - entinfo.SolidExtents.MinPoint.Z)
                             circle.Thickness = -entinfo.Depth
                             circle.Center = New Point3d(circle.Center.X, circle.Center.Y, 0)
                             If circle.Diameter - MaxDrillDiameter > 0.01 Then

@@ -73,6 +73,19 @@ Public Class RecognitionRulesTests
     End Sub
 
     <Fact>
+    Public Sub AHoleBelowTwoCounterboresStopsAtItsOwnFloor()
+        ' two counterbores 0.1 and 0.2 deep, below them a hole 0.2 deep that ends 0.25 above the back
+        Dim panel = Cut(Box(24, 30, 0.75, 0, 0, 0), Drill(12, 12, 0.65, 0.1, 0.625), Drill(12, 12, 0.45, 0.2, 0.375), Drill(12, 12, 0.25, 0.2))
+
+        Recognize(panel)
+
+        ' the hole is blind: its circle starts on the top face and extrudes down to the hole's floor
+        Dim hole = ModelSpace(Of Circle)("Hole_").Single()
+        Assert.Equal("Hole_0.2500_0.5000", hole.Layer)
+        Assert.Equal(0.25, hole.Center.Z + hole.Normal.Z * hole.Thickness, 4)
+    End Sub
+
+    <Fact>
     Public Sub DuplicatesAreTheSamePanelTurnedOrStoodUpButNotWithOtherFeatures()
         Dim shelf = Box(22, 12, 0.75, 0, 0, 0)
         Dim turned = Box(22, 12, 0.75, 30, 0, 0)
