@@ -246,7 +246,10 @@ Partial Public Class CabRec
                 End If
 
                 ''20100402 start
-            ElseIf brp.Faces.Count = 6 And zcoll.Count = 1 And TopFound = True And BotFound = False Then
+            End If
+            ' Six-face solids also go through the block above, which leaves middle False for a
+            ' bled cone.
+            If brp.Faces.Count = 6 And zcoll.Count = 1 And TopFound = True And BotFound = False And BledConeShape = False Then
                 ''20100402 end
                 ' boss something wrong sometime
                 middle = True
