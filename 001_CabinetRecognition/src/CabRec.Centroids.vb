@@ -180,8 +180,8 @@ Partial Public Class CabRec
                     ' Points are paired by index only, with no reversed order tried, so both
                     ' outlines must run the same way round.
                     For j = 0 To part1.OutsidePointsCol.Count - 1
-                        If Not SupportFunctions.ArePointsSimilar(part1.OutsidePointsCol(j), part2.OutsidePointsCol(j), res1) And
-                            Abs(part1.OutsideBulgeCol(j) - part2.OutsideBulgeCol(j)) < res1 Then
+                        If Not SupportFunctions.ArePointsSimilar(part1.OutsidePointsCol(j), part2.OutsidePointsCol(j), res1) Or
+                            Abs(part1.OutsideBulgeCol(j) - part2.OutsideBulgeCol(j)) > res1 Then
                             ChkCentroids = False
                             Exit Function
                         End If

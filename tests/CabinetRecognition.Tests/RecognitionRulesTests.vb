@@ -101,4 +101,33 @@ Public Class RecognitionRulesTests
         Assert.NotEqual(names(0), names(3))
     End Sub
 
+    ''' <summary>EXTRUDE of a closed polyline as PLINE draws it with arcs: x, y and the bulge of the edge from that point.</summary>
+    Private Shared Function ExtrudedArcs(height As Double, ParamArray xyb() As Double) As Solid3d
+        Dim pl As New Polyline()
+        For i = 0 To xyb.Length - 1 Step 3
+            pl.AddVertexAt(i \ 3, New Point2d(xyb(i), xyb(i + 1)), xyb(i + 2), 0, 0)
+        Next
+        pl.Closed = True
+        Dim reg = CType(Region.CreateFromCurves(New DBObjectCollection From {pl})(0), Region)
+        Dim s As New Solid3d()
+        s.Extrude(reg, height, 0)
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub PanelsWithTheSameCornersButOtherArcsAreNotDuplicates()
+        ' the same corners, area, length and volume: both halves of each end hollowed, or one half of each end deeper
+        Dim bothHalves = ExtrudedArcs(0.75, 0, 0, -0.02, 12, 0, -0.02, 24, 0, 0, 24, 30, -0.02, 12, 30, -0.02, 0, 30, 0)
+        Dim oneHalf = ExtrudedArcs(0.75, 40, 0, -0.03999, 52, 0, 0, 64, 0, 0, 64, 30, -0.03999, 52, 30, 0, 40, 30, 0)
+        Dim turned = ExtrudedArcs(0.75, 80, 0, -0.02, 92, 0, -0.02, 104, 0, 0, 104, 30, -0.02, 92, 30, -0.02, 80, 30, 0)
+        turned.TransformBy(Matrix3d.Rotation(Math.PI / 2, Vector3d.ZAxis, New Point3d(80, 0, 0)))
+        Dim rec = Recognize(bothHalves, oneHalf, turned)
+
+        rec.HideShowDups(False)
+
+        ' only the turned copy is a duplicate
+        Dim visible = {bothHalves, oneHalf, turned}.Select(Function(s) ModelSpace(Of Solid3d)().Single(Function(x) x.Handle = s.Handle).Visible)
+        Assert.Equal({True, True, False}, visible)
+    End Sub
+
 End Class
