@@ -507,6 +507,7 @@ Partial Public Class CabRec
                             For Each vert As Vertex In Face.Loops(0).Vertices
                                 If p1.DistanceTo(vert.Point) > MaxDist Then
                                     Pt2 = vert.Point
+                                    MaxDist = p1.DistanceTo(vert.Point)
                                 End If
                             Next
                             Dim pl2 As New Plane(p1, XDir4)
