@@ -458,6 +458,7 @@ EndFaceCheck:
                             cutSucceeded = True
                         Catch ex As SystemException
                             cutSucceeded = False
+                            Cont = False
                         End Try
                         If cutSucceeded = True Then
                             Cont = True
