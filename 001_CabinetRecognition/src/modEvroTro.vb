@@ -520,7 +520,6 @@ Module modEvroTro
                 idcol1.Add(BT2(blkName2))
                 Dim destDB As Database = DWG.Database
                 destDB.WblockCloneObjects(idcol1, destDB.BlockTableId, New IdMapping, DuplicateRecordCloning.Ignore, False)
-                destDB.Dispose()
                 blkName = blkName2
             ElseIf ent.Layer.ToUpper.Contains("MIRRORED") Then
                 Dim blkName1 As String = blkName & "_Mirrored"
@@ -530,7 +529,6 @@ Module modEvroTro
                     ' With Ignore, a same-named definition already in the drawing is kept, so this
                     ' variant loads only once per drawing.
                     blkDWG.WblockCloneObjects(idcol1, destDB.BlockTableId, New IdMapping, DuplicateRecordCloning.Ignore, False)
-                    destDB.Dispose()
                     blkName = blkName1
                 ElseIf BT2.Has(blkName) Then
                     idcol1.Add(BT2(blkName))
@@ -538,14 +536,12 @@ Module modEvroTro
                     ' With Replace, the drawing's definition is redefined from the file on each
                     ' call.
                     blkDWG.WblockCloneObjects(idcol1, destDB.BlockTableId, New IdMapping, DuplicateRecordCloning.Replace, False)
-                    destDB.Dispose()
                     blkName = blkName
                 End If
             ElseIf BT2.Has(blkName) Then
                 idcol1.Add(BT2(blkName))
                 Dim destDB As Database = DWG.Database
                 blkDWG.WblockCloneObjects(idcol1, destDB.BlockTableId, New IdMapping, DuplicateRecordCloning.Replace, False)
-                destDB.Dispose()
                 blkName = blkName
             Else
                 ' This makes the file's whole model space a block named blkName.
