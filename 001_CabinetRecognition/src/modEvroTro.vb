@@ -1560,14 +1560,17 @@ Module modEvroTro
         p = p.MultiplyBy(1 / p.Length)
         p = p.RotateBy(-Math.PI)
         p = p.MultiplyBy(0.3 * Settings.Units)
-        ' This adds a lead-in vertex 0.3 × Units beyond the pocket's last point, pointing against
-        ' the outline's start-to-p1 direction. The reversal then makes it the first point of the
-        ' path.
-        Dim newpoint As Point2d = New Point2d(Pline2.EndPoint.X + p.X, Pline2.EndPoint.Y + p.Y)
-        Pline2.AddVertexAt(Pline2.NumberOfVertices, newpoint, 0, 0, 0)
-        Pline2.ReverseCurve()
-        Pline2.Thickness = -zT
-        AddZALVEBEXToolPath(Pline2, LayerName, BTR2, newDB, newBTR, newLT)
+        ' When at least one pass was collected, this adds a lead-in vertex 0.3 × Units beyond the
+        ' pocket's last point, pointing against the outline's start-to-p1 direction. The reversal
+        ' then makes it the first point of the path.
+        Dim newpoint As Point2d
+        If pts.Count > 0 Then
+            newpoint = New Point2d(Pline2.EndPoint.X + p.X, Pline2.EndPoint.Y + p.Y)
+            Pline2.AddVertexAt(Pline2.NumberOfVertices, newpoint, 0, 0, 0)
+            Pline2.ReverseCurve()
+            Pline2.Thickness = -zT
+            AddZALVEBEXToolPath(Pline2, LayerName, BTR2, newDB, newBTR, newLT)
+        End If
 
 
         v = Pline1.StartPoint.GetVectorTo(p1)
