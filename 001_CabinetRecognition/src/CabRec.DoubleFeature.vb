@@ -773,7 +773,6 @@ Partial Public Class CabRec
             Dim index1 As Integer = 0
 
             Dim top As Double = 0
-            Dim bottom As Double = 0
             ' Every piece produced a circle, so this is a round stepped feature. Entries are
             ' handled in the order of solids: CutOutSolid, LastSolid, then the rest.
             If countFixture = solids.Count Then
@@ -870,18 +869,15 @@ Partial Public Class CabRec
                     circle.TransformBy(mat)
                     Features.Add(circle)
                     index1 = index1 + 1
-                    ' top and bottom are captured only after entries 1 and 2 are processed, so
-                    ' only entries from the third on use top.
+                    ' top is captured only after entry 1 is processed, so only entries from the
+                    ' third on use it.
                     If i = 1 Then
                         top = entinfo.SolidExtents.MaxPoint.Z
                         If FeatInFeat And (FeatureInFeatureInfo.TouchesTop) Then top = 0
-                    ElseIf i = 2 Then
-                        bottom = entinfo.SolidExtents.MinPoint.Z
                     End If
                 Next
             ElseIf countPoly = 2 Then
                 top = entitiesinfolist(1).SolidExtents.MaxPoint.Z
-                bottom = entitiesinfolist(2).SolidExtents.MinPoint.Z
 
 
                 For i = 1 To entitiesinfolist.Count
@@ -1042,8 +1038,6 @@ Partial Public Class CabRec
 
                     If i = 1 Then
                         top = entinfo.SolidExtents.MaxPoint.Z
-                    ElseIf i = 2 Then
-                        bottom = entinfo.SolidExtents.MinPoint.Z
                     End If
                 Next
             End If
