@@ -107,11 +107,7 @@ Public Class RecognitionRulesTests
         For i = 0 To xyb.Length - 1 Step 3
             pl.AddVertexAt(i \ 3, New Point2d(xyb(i), xyb(i + 1)), xyb(i + 2), 0, 0)
         Next
-        pl.Closed = True
-        Dim reg = CType(Region.CreateFromCurves(New DBObjectCollection From {pl})(0), Region)
-        Dim s As New Solid3d()
-        s.Extrude(reg, height, 0)
-        Return s
+        Return Extruded(height, pl)
     End Function
 
     <Fact>

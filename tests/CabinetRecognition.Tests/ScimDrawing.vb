@@ -20,6 +20,11 @@ Public Module ScimDrawing
         For i = 0 To xy.Length - 1 Step 2
             pl.AddVertexAt(i \ 2, New Point2d(xy(i), xy(i + 1)), 0, 0, 0)
         Next
+        Return Extruded(height, pl)
+    End Function
+
+    ''' <summary>EXTRUDE of the polyline, closed, by the height.</summary>
+    Public Function Extruded(height As Double, pl As Polyline) As Solid3d
         pl.Closed = True
         Dim reg = CType(Region.CreateFromCurves(New DBObjectCollection From {pl})(0), Region)
         Dim s As New Solid3d()
