@@ -462,9 +462,10 @@ Partial Module SupportFunctions
             _CurrentProfileEnt.IntersectWith(pline, Intersect.OnBothOperands, pt3dCol, IntPtr.Zero, IntPtr.Zero)
 
             If pt3dCol.Count > 0 Then
-                ' Inserting before position 1 puts each crossing solid ahead of earlier ones. The
-                ' key is the ObjectId text, so a repeated ID makes Collection.Add throw.
-                dummyColl.Add(idBool, idBool.ToString, 1)
+                ' Inserting before position 1 puts each crossing solid ahead of earlier ones; an
+                ' empty collection has no position 1, so the first is appended. The key is the
+                ' ObjectId text, so a repeated ID makes Collection.Add throw.
+                If dummyColl.Count = 0 Then dummyColl.Add(idBool, idBool.ToString) Else dummyColl.Add(idBool, idBool.ToString, 1)
                 OutsideIntersectingFeatureCount += 1
             Else
                 dummyColl.Add(idBool, idBool.ToString)
