@@ -31,7 +31,7 @@ Public Class ACADHost
     ''' </summary>
     Public Event TerminateACADEvent()
 
-    Public Event GetVariableEvent(var As String)
+    Public Event GetVariableEvent(var As String, ByRef val As String)
 
     Public Event SetVariableEvent(var As String, val As String)
     Public Event ZoomExtentsEvent()
@@ -140,7 +140,9 @@ Public Class ACADHost
     End Sub
 
     Private Function IWCFAcad_GetVariable(var As String) As String Implements IWCFAcad.GetVariable
-        RaiseEvent GetVariableEvent(var)
+        Dim val As String = Nothing
+        RaiseEvent GetVariableEvent(var, val)
+        Return val
     End Function
 
     Private Sub IWCFAcad_SetVariable(var As String, val As String) Implements IWCFAcad.SetVariable

@@ -57,6 +57,21 @@ Public Class ChannelTests
     End Sub
 
     <Fact>
+    Public Sub ACAD_GetVariable_ClientGetsTheHandlersValue()
+        Dim host As New ACADHost("net.pipe://localhost/ACAD/T18")
+        host.StartWCFTransmitter()
+        AddHandler host.GetVariableEvent, Sub(v As String, ByRef value As String) value = If(v = "FILEDIA", "0", "")
+        Dim client As New ACADClient("net.pipe://localhost/ACAD/T18")
+        Try
+            Connect(host, client)
+            Assert.Equal("0", client.GetVariable("FILEDIA"))
+        Finally
+            client.StopTransmittingAsync(True)
+            host.StopWCFTransmitter()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AutoCIM_ConfigurationReachesHostAndStatusReachesClient()
         Dim host As New AutoCIMHost("net.pipe://localhost/AutoCIM/T3")
         host.StartWCFTransmitter()
