@@ -36,7 +36,7 @@ Public Class ACADHost
     Public Event SetVariableEvent(var As String, val As String)
     Public Event ZoomExtentsEvent()
     Public Event ActiveDocSendCommandEvent(val As String)
-    Public Event GetSingleDocumentModeEvent()
+    Public Event GetSingleDocumentModeEvent(ByRef Mode As Boolean)
     Public Event SetDocumentModeEvent(Mode As Boolean)
     Public Event ReturnStringEvent(psInputString As String)
 
@@ -158,7 +158,9 @@ Public Class ACADHost
     End Sub
 
     Private Function IWCFAcad_GetSingleDocumentMode() As Boolean Implements IWCFAcad.GetSingleDocumentMode
-        RaiseEvent GetSingleDocumentModeEvent()
+        Dim Mode As Boolean = False
+        RaiseEvent GetSingleDocumentModeEvent(Mode)
+        Return Mode
     End Function
 
     Private Sub IWCFAcad_SetDocumentMode(Mode As Boolean) Implements IWCFAcad.SetDocumentMode
