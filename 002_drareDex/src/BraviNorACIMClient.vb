@@ -275,6 +275,7 @@ Public MustInherit Class BravinorACIMClient
     Private Sub InitializeServiceWireCallBackHost(HostServiceChannel As String)
         Dim CurrentMethod As String = System.Reflection.MethodBase.GetCurrentMethod().Name
         Try
+            If NphostNameCallBack IsNot Nothing Then NphostNameCallBack.Close()
             NphostNameCallBack = New NamedPipes.NpHost(HostServiceChannel, logger, stats)
             NphostNameCallBack.AddService(Of IWCFSolidCimCallbacks)(Me)
             NphostNameCallBack.Open()

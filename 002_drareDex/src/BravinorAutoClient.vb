@@ -203,6 +203,7 @@ Public MustInherit Class BravinorAutoClient
         Dim sCurrentProcedure As String = System.Reflection.MethodBase.GetCurrentMethod.Name
 
         Try
+            If NphostNameCallBack IsNot Nothing Then NphostNameCallBack.Close()
             NphostNameCallBack = New ServiceWire.NamedPipes.NpHost(HostServiceChannel, logger, stats)
 
             ' If the runtime instance does not implement IWCFSolidCimCallbacks the CType throws

@@ -216,6 +216,7 @@ Public MustInherit Class BravinorServiceWireAutoCADClient
 
 
     Public Sub InitializeServiceWireCallBackHost(HostServiceChannel As String)
+        If NphostNameCallBack IsNot Nothing Then NphostNameCallBack.Close()
         NphostNameCallBack = New NamedPipes.NpHost(HostServiceChannel, logger, stats)
         ' Me is registered as the IWCFACADCallbacks service, so the instance must implement that
         ' interface.

@@ -205,6 +205,7 @@ Public MustInherit Class BravinorServiceWireAutomationClient
     ''' </summary>
     Public Sub InitializeServiceWireCallBackHost(HostServiceChannel As String)
 
+        If NphostNameCallBack IsNot Nothing Then NphostNameCallBack.Close()
         NphostNameCallBack = New NpHost(HostServiceChannel, logger, stats, Nothing, Nothing)
         NphostNameCallBack.AddService(Of IWCFAutomationCallbacks)(Me)
         NphostNameCallBack.Open()

@@ -243,6 +243,7 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
     Public Sub DisposeWCF(ByVal disposing As Boolean)
     End Sub
     Public Sub InitializeServiceWireCallBackHost(ByVal HostServiceChannel As String)
+        If NphostNameCallBack IsNot Nothing Then NphostNameCallBack.Close()
         NphostNameCallBack = New NamedPipes.NpHost(HostServiceChannel, logger, stats)
         ' The cast throws InvalidCastException if the derived class does not implement
         ' IWCFSolidCimCallbacks.

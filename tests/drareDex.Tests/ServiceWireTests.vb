@@ -85,6 +85,43 @@ Public Class ServiceWireTests
         End Function
     End Class
 
+    ''' <summary>A BravinorACIMClient with no host to reach: its attempts repeat.</summary>
+    Private Class RetryACIMClient
+        Inherits BravinorACIMClient
+        Implements IWCFSolidCimCallbacks
+
+        Public Sub New(ByVal channel As String)
+            MyBase.New(channel, False, "SolidCIM")
+        End Sub
+
+        Protected Overrides Sub CreateChannel(ServiceChannel As String)
+        End Sub
+
+        Public Sub SendSCIMCommMessage(sMessage As String) Implements IWCFSolidCimCallbacks.SendSCIMCommMessage
+        End Sub
+        Public Sub HostInitiatedShutdown() Implements IWCFSolidCimCallbacks.HostInitiatedShutdown
+        End Sub
+        Public Sub HeartBeatReceived() Implements IWCFSolidCimCallbacks.HeartBeatReceived
+        End Sub
+        Public Sub ContactReceived(userMessage As String) Implements IWCFSolidCimCallbacks.ContactReceived
+        End Sub
+        Public Sub SendingErrorData(sMessage As String) Implements IWCFSolidCimCallbacks.SendingErrorData
+        End Sub
+        Public Sub SendingMessage(sMessage As String) Implements IWCFSolidCimCallbacks.SendingMessage
+        End Sub
+        Public Sub ContactConfirmed(bConfirmed As Boolean) Implements IWCFSolidCimCallbacks.ContactConfirmed
+        End Sub
+        Public Sub SCIMComplete() Implements IWCFSolidCimCallbacks.SCIMComplete
+        End Sub
+        Public Sub UpdateInterfaceProgress(dProgress As Double, sProcess As String, sProgressText As String) Implements IWCFSolidCimCallbacks.UpdateInterfaceProgress
+        End Sub
+        Public Sub UpdateTotalProgress(dProgress As Double, sProcess As String) Implements IWCFSolidCimCallbacks.UpdateTotalProgress
+        End Sub
+        Public Function ReturnString(psInputString As String) As String Implements IWCFSolidCimCallbacks.ReturnString
+            Return psInputString
+        End Function
+    End Class
+
     <Fact>
     Public Sub SolidCIM_OverServiceWirePipes()
         Dim host As New PipeSCIMHost("SolidCIM_T11")
@@ -99,6 +136,20 @@ Public Class ServiceWireTests
         Finally
             client.StopTransmittingAsync(True)
             host.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ACIMClient_RetriesWithoutHost_CloseTheCallbackHostTheyReplace()
+        Dim client As New RetryACIMClient("ACIM_T19")
+        Try
+            client.StartTransmittingAsync()
+            Assert.True(Wait.Until(Function() client.NphostNameCallBack IsNot Nothing))
+            Dim first As NpHost = client.NphostNameCallBack
+            Assert.True(Wait.Until(Function() client.NphostNameCallBack IsNot first))
+            Assert.True(CBool(GetType(NpHost).GetField("_disposed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(first)))
+        Finally
+            client.StopTransmittingAsync(True)
         End Try
     End Sub
 
