@@ -103,6 +103,15 @@ Public Class AddInTests
         Assert.Contains("'Back'", breps(3))
     End Sub
 
+    ''' <summary>UpdateProgress sets the value of the bar the dialog shows.</summary>
+    <Fact>
+    Public Sub TheProgressDialogShowsTheProgressOnItsBar()
+        Using dialog As New SECIMAddIn.ProgressDialog
+            dialog.UpdateProgress(40)
+            Assert.Equal(40, dialog.Controls(0).Controls.OfType(Of Windows.Forms.ProgressBar).Single.Value)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SettingsListsTheDocumentsPropertiesAndStartsTheSettingsProgram()
         Dim dir = TempDir()
