@@ -62,6 +62,15 @@ Public Class AcadConnectTests
         End Using
     End Sub
 
+    ''' <summary>UpdateProgress sets the value of the bar the dialog shows.</summary>
+    <Fact>
+    Public Sub TheProgressDialogShowsTheProgressOnItsBar()
+        Using dialog As New ProgressDialog
+            dialog.UpdateProgress(40)
+            Assert.Equal(40, dialog.Controls(0).Controls.OfType(Of ProgressBar).Single.Value)
+        End Using
+    End Sub
+
     ''' <summary>A part of three bodies, and AutoCAD's settings pointing at the host started in the work folder.</summary>
     Private Shared Function StartAcadSettings(fx As Fixture, ByRef kept As Dictionary(Of String, Object)) As PartDocClass
         fx.Settings(True, {}, {})

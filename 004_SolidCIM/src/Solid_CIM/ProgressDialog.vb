@@ -15,10 +15,10 @@ Public Class ProgressDialog
 
     Public Delegate Sub DelegateUpdate(ByVal progress As Integer)
     Public Sub UpdateProgress(ByVal progress As Integer)
-        If ProgressBar1.InvokeRequired Then
-            ProgressBar1.BeginInvoke(New DelegateUpdate(AddressOf UpdateDelegateImpl), progress)
+        If prgBar.InvokeRequired Then
+            prgBar.BeginInvoke(New DelegateUpdate(AddressOf UpdateDelegateImpl), progress)
         Else
-            ProgressBar1.Value = progress
+            prgBar.Value = progress
         End If
     End Sub
     Public Delegate Sub DelegateClose(ByRef dialog As Form)
@@ -35,7 +35,7 @@ Public Class ProgressDialog
     End Sub
 
     Public Sub UpdateDelegateImpl(ByVal progress As Integer)
-        ProgressBar1.Value = progress
+        prgBar.Value = progress
     End Sub
 
     Public Sub CloseDelegateImpl(ByRef dialog As Form)
