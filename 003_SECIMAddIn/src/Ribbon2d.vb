@@ -236,7 +236,12 @@ Class Ribbon2d
                         ExportIndividualParts(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), jobFolder, False)
                         objApp.ResumeMRU()
                     Else
+                        progressDlg = New ProgressDialog()
+                        progressDlg.SetProgressBarMode(ProgressDialog.eProgressBarMode.indeterminated)
+                        progressDlg.Show()
                         GetPartInfo(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), isccFileName, False)
+                        progressDlg.AddListBoxEntry("Solid-Cim Files Created")
+                        progressDlg.Update()
                     End If
 
                 End If
@@ -298,9 +303,8 @@ Class Ribbon2d
                 MsgBox(Err.Description)
                 Exit Sub
             End Try
-            ' The progress dialog is made here unless the assembly export in DalvoRixSS mode already
-            ' created one.
-            If Not DalvoRixSS Or Not documentFileName.Contains("asm") Then
+            ' The progress dialog is made here unless the assembly export already created one.
+            If Not documentFileName.Contains("asm") Then
                 progressDlg = New ProgressDialog()
                 progressDlg.SetProgressBarMode(ProgressDialog.eProgressBarMode.indeterminated)
                 progressDlg.Show()
