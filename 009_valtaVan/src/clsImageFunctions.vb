@@ -518,12 +518,12 @@ ByRef lpszFile As String) As Integer
             Using inputBitmap As Bitmap = psBitmap
 
                 ' Finding the boundary of the picture that aren't the same of the 'backgroundcolor'
-                ' The Color structure is a value, and it benefits of an overloaded operator ==   (...and != btw)
+                ' The background is compared by ARGB value: Color's = also compares the name, so Color.White never equals a read pixel
                 minX = psBitmap.Width : minY = psBitmap.Height ' start the 'minimum search' with the highest values
                 For y As Integer = 0 To psBitmap.Height - 1    ' Line by line, scan the pixels
                     For x As Integer = 0 To psBitmap.Width - 1
                         Dim pixelColor As Color = psBitmap.GetPixel(x, y)
-                        If (pixelColor <> backgroundColor And pixelColor <> Color.FromArgb(0)) Then ' is it not background/transparent ?
+                        If (pixelColor.ToArgb() <> backgroundColor.ToArgb() And pixelColor <> Color.FromArgb(0)) Then ' is it not background/transparent ?
 
                             If (x < minX) Then ' then adjust the result, a pixel with another color
                                 minX = x

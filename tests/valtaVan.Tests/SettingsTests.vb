@@ -145,4 +145,14 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CropImage_NamedWhiteBackground_IsCroppedToTheDrawing()
+        Dim bmp As New Drawing.Bitmap(40, 30)
+        Using g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+            g.Clear(Drawing.Color.White)
+            g.FillRectangle(Drawing.Brushes.Black, 10, 5, 8, 6)
+        End Using
+        Assert.Equal(New Drawing.Size(8, 6), New clsImageFunctions().CropImage(bmp, Drawing.Color.White).Size)
+    End Sub
+
 End Class
