@@ -126,8 +126,8 @@ Partial Public Class JobRecord
     End Function
 
     ''' <summary>
-    ''' Never returns Nothing despite the nullable type. Nothing takes the job default; Decimal,
-    ''' Double and other unlisted types leave 0.
+    ''' Never returns Nothing despite the nullable type. Nothing takes the job default; Double
+    ''' and other unlisted types leave 0.
     ''' </summary>
     Public Function AccNDec_(Optional objSourceData As Object = Nothing) As Integer?
         Dim intReturnValue As Integer = 0
@@ -155,7 +155,7 @@ Partial Public Class JobRecord
                 ' the catch logs it and 0 is returned.
                 intReturnValue = objSourceData
 
-            ElseIf objSourceData.GetType Is GetType(Integer) Then
+            ElseIf objSourceData.GetType Is GetType(Decimal) Then
                 intReturnValue = objSourceData
             End If
 
@@ -236,7 +236,7 @@ Partial Public Class JobRecord
 
     ''' <summary>
     ''' Never returns Nothing. A flag taken from a Boolean reads -1 for True and 0 for False.
-    ''' Decimal and other unlisted types leave 0; a Long above 2147483647 overflows, is logged, and
+    ''' Double and other unlisted types leave 0; a Long above 2147483647 overflows, is logged, and
     ''' gives 0.
     ''' </summary>
     Public Function ForceSquare_(Optional objSourceData As Object = Nothing) As Integer?
@@ -259,7 +259,7 @@ Partial Public Class JobRecord
                 intReturnValue = objSourceData
             ElseIf objSourceData.GetType Is GetType(Long) Then
                 intReturnValue = objSourceData
-            ElseIf objSourceData.GetType Is GetType(Integer) Then
+            ElseIf objSourceData.GetType Is GetType(Decimal) Then
                 intReturnValue = objSourceData
             End If
 
@@ -272,7 +272,7 @@ Partial Public Class JobRecord
 
 
     ''' <summary>
-    ''' Same conversion rules as ForceSquare_: True gives -1, unlisted types including Decimal give
+    ''' Same conversion rules as ForceSquare_: True gives -1, unlisted types including Double give
     ''' 0, and an out-of-range Long is logged and gives 0.
     ''' </summary>
     Public Function FlattenSpline_(Optional objSourceData As Object = Nothing) As Integer?
@@ -295,7 +295,7 @@ Partial Public Class JobRecord
                 intReturnValue = objSourceData
             ElseIf objSourceData.GetType Is GetType(Long) Then
                 intReturnValue = objSourceData
-            ElseIf objSourceData.GetType Is GetType(Integer) Then
+            ElseIf objSourceData.GetType Is GetType(Decimal) Then
                 intReturnValue = objSourceData
             End If
 
@@ -450,7 +450,7 @@ Partial Public Class JobRecord
     End Function
 
     ''' <summary>
-    ''' Never returns Nothing. True gives -1, non-numeric text and unlisted types including Decimal
+    ''' Never returns Nothing. True gives -1, non-numeric text and unlisted types including Double
     ''' give 0, and a Long above 2147483647 is logged and gives 0.
     ''' </summary>
     Public Function CombinePDFs_(Optional objSourceData As Object = Nothing) As Integer?
@@ -473,7 +473,7 @@ Partial Public Class JobRecord
                 intReturnValue = objSourceData
             ElseIf objSourceData.GetType Is GetType(Long) Then
                 intReturnValue = objSourceData
-            ElseIf objSourceData.GetType Is GetType(Integer) Then
+            ElseIf objSourceData.GetType Is GetType(Decimal) Then
                 intReturnValue = objSourceData
             End If
 
@@ -514,7 +514,7 @@ Partial Public Class JobRecord
     End Function
 
     ''' <summary>
-    ''' Never returns Nothing. True gives -1 and False 0; numeric text rounds half to even; Decimal
+    ''' Never returns Nothing. True gives -1 and False 0; numeric text rounds half to even; Double
     ''' and other unlisted types give 0.
     ''' </summary>
     Public Function PIPEnabled_(Optional objSourceData As Object = Nothing) As Integer?
@@ -537,7 +537,7 @@ Partial Public Class JobRecord
                 intReturnValue = objSourceData
             ElseIf objSourceData.GetType Is GetType(Long) Then
                 intReturnValue = objSourceData
-            ElseIf objSourceData.GetType Is GetType(Integer) Then
+            ElseIf objSourceData.GetType Is GetType(Decimal) Then
                 intReturnValue = objSourceData
             End If
 

@@ -85,7 +85,7 @@ Partial Public Class JobRecord
    End Function
 
    ''' <summary>
-   ''' iTemp starts at 0, so a non-numeric string, an unmatched type such as Decimal, or a caught
+   ''' iTemp starts at 0, so a non-numeric string, an unmatched type such as Double, or a caught
    ''' error all return 0. The result is never Nothing.
    ''' </summary>
    Public Function EnableMaterialTypeStacking_(Optional ByVal objSourceData As Object = Nothing) As Integer?
@@ -114,7 +114,7 @@ Partial Public Class JobRecord
                ' An Int64 outside the Int32 range makes CInt throw an OverflowException. It is
                ' reported, and 0 is returned.
                iTemp = CInt(objSourceData)
-            ElseIf objSourceData.GetType Is GetType(Int32) Then
+            ElseIf objSourceData.GetType Is GetType(Decimal) Then
                iTemp = CInt(objSourceData)
             End If
          End If

@@ -125,6 +125,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub AJobGetterConvertsADecimalValue()
+        Dim job As New JobRecord(New JobDefault(), False)
+        Assert.Equal(3, job.AccNDec_(3D).Value)
+        Assert.Equal(1, job.EnableMaterialTypeStacking_(1D).Value)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
     Public Sub JobDefaultsGiveABridgeRadiusOf015InAGermanCulture()
         Dim culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
