@@ -48,7 +48,7 @@ Partial Public Class clsInterface
                 For Each mat As Material In listMissingGUID
                     ' Wraps the new GUID in braces, giving a 38-character string.
                     sGUID = "{" + Guid.NewGuid.ToString + "}"
-                    Material_Function_Update_Material_Column_MaterialGUID(CInt(sGUID))
+                    Material_Function_Update_Material_Column_MaterialGUID(CInt(mat.MaterialID))
                 Next
             End If
 

@@ -115,6 +115,14 @@ Public Class MaterialTests
     End Sub
 
     <Fact>
+    Public Sub GivesEachMaterialWithoutAGuidOne()
+        Dim id = Db.Data.Material_Function_Return_MaterialID_from_MatCode(Codes(2))
+        Db.Data.Material_Function_Utility_CheckForMissingGUIDS()
+        Assert.Equal(38, CStr(Db.Execute("SELECT MaterialGUID FROM Material WHERE MaterialID = @p0", id)).Length)
+        Db.Errors.AssertNone()
+    End Sub
+
+    <Fact>
     Public Sub AMaterialTakenOffTheListOnlyStaysInTheDatabase()
         Dim code = Db.RunTag & "-OFF"
         Assert.True(Db.Data.Material_Function_Insert_Material(New Material With {.MatCode = code, .MatDesc = "m " & Db.RunTag & " off", .Thickness = "0.75"}).ReturnStatus)
