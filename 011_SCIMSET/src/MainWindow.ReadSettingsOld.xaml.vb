@@ -470,6 +470,13 @@ Partial Public Class MainWindow
                         Contents = reader.ReadLine()
 
                     Loop
+                    ' The collected entries are applied to the layer boxes and colour buttons, as
+                    ' LinkSettings applies a settings object's list.
+                    Dim LayerColors As New System.Collections.ObjectModel.ObservableCollection(Of LayerNameAndColor)
+                    For Each Entry As LayerNameAndColorStruc In LayerRGBCollection
+                        LayerColors.Add(New LayerNameAndColor With {.Default_LayerName = Entry.SCIM_LayerName, .Custom_LayerName = Entry.USER_LayerName, .R = Entry.User_RGB(0), .G = Entry.User_RGB(1), .B = Entry.User_RGB(2)})
+                    Next
+                    Set_Colors_Layers(True, LayerColors)
                 Else
                     ' Without the colors section, this line holds the ARect value. OldVersion is
                     ' left unchanged, so the hole-layer header is still read next.
