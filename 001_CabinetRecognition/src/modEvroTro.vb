@@ -45,8 +45,8 @@ Module modEvroTro
         DB = DWG.Database
         Trans = DB.TransactionManager.StartTransaction()
 
-        ' check for existing layers
-        LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForRead)
+        ' check for existing layers; the path handlers add theirs, so the table is open for write
+        LT = Trans.GetObject(DB.LayerTableId, OpenMode.ForWrite)
 
         ' check for existing blocks
         BT = Trans.GetObject(DB.BlockTableId, OpenMode.ForRead)
