@@ -223,22 +223,18 @@ Class Ribbon2d
                     objApp = SolidEdgeCommunity.AddIn.SolidEdgeAddIn.Instance.Application
                     objAsm = CType(objApp.ActiveDocument, SolidEdgeAssembly.AssemblyDocument)
                     objOccus = objAsm.Occurrences
+                    progressDlg = New ProgressDialog()
+                    progressDlg.SetProgressBarMode(ProgressDialog.eProgressBarMode.indeterminated)
+                    progressDlg.Show()
                     ' In the mode where DalvoRixSS is True, each sheet-metal part is exported to its
                     ' own files. MRU updates are suspended while the parts are opened and closed.
                     If DalvoRixSS Then
-                        progressDlg = New ProgressDialog()
-                        progressDlg.SetProgressBarMode(ProgressDialog.eProgressBarMode.indeterminated)
-                        progressDlg.Show()
-
                         progressDlg.AddListBoxEntry("Looking for Sheet Metal Parts")
                         progressDlg.Update()
                         objApp.SuspendMRU()
                         ExportIndividualParts(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), jobFolder, False)
                         objApp.ResumeMRU()
                     Else
-                        progressDlg = New ProgressDialog()
-                        progressDlg.SetProgressBarMode(ProgressDialog.eProgressBarMode.indeterminated)
-                        progressDlg.Show()
                         GetPartInfo(CType(ObjSEDocument, SolidEdgeAssembly.AssemblyDocument), isccFileName, False)
                         progressDlg.AddListBoxEntry("Solid-Cim Files Created")
                         progressDlg.Update()
