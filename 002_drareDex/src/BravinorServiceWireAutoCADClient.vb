@@ -311,7 +311,10 @@ Public MustInherit Class BravinorServiceWireAutoCADClient
             ' the Proxy call in ConnectToWCFTransmitter falls into its general catch, which raises
             ' ChannelStartFail.
             _connected = True
+            ' Disposed after the swap, so a throw from a dead pipe still leaves the new client in use.
+            Dim oldClient As NamedPipes.NpClient(Of IWCFAcad) = WCFInterface
             WCFInterface = cfactory
+            If oldClient IsNot Nothing Then oldClient.Dispose()
         Catch ex As Exception
             Dim ExceptionInfo As String = objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, MethodName, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
             objGlobalEventHandler.EventLog_ACIM_General_Exception(ParentModule, MethodName, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name, ExceptionInfo)

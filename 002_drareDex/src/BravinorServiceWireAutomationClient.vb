@@ -302,7 +302,10 @@ Public MustInherit Class BravinorServiceWireAutomationClient
             ' Connected is True here before any contact is tested.
             ' Handle_tmConnection_Elapsed_Event overwrites it with the real result of the attempt.
             Connected = True
+            ' Disposed after the swap, so a throw from a dead pipe still leaves the new client in use.
+            Dim oldClient As NpClient(Of IWCFAutomation) = WCFInterface
             WCFInterface = newProxy
+            If oldClient IsNot Nothing Then oldClient.Dispose()
 
         Catch ex As Exception
             Dim sProcName As String = ComputerFunctionsHelper.objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, CurrentMethod, GetCurrentMethod.DeclaringType.Name)

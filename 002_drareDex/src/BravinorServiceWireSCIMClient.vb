@@ -338,7 +338,10 @@ Public MustInherit Class BravinorServiceWireSCIMClient : Implements IDisposable
             ' Handle_tmConnection_Elapsed_Event later overwrites it with the real outcome of the
             ' attempt.
             Connected = True
+            ' Disposed after the swap, so a throw from a dead pipe still leaves the new client in use.
+            Dim oldClient As NamedPipes.NpClient(Of IWCFSolidCIM) = WCFInterface
             WCFInterface = srvClient
+            If oldClient IsNot Nothing Then oldClient.Dispose()
         Catch ex As Exception
             Dim strMessage As String = objGlobalEventHandler.RecordExceptionInfo(ex, ParentModule, ProcName, System.Reflection.MethodBase.GetCurrentMethod().DeclaringType.Name)
             objGlobalEventHandler.EventLog_ACIM_General_Exception(ParentModule, ProcName,

@@ -42,11 +42,30 @@ Public Class ServiceWireTests
         End Sub
     End Class
 
+    ''' <summary>A host that refuses contact, so the client keeps retrying.</summary>
+    Private Class RefusingSCIMHost
+        Inherits PipeSCIMHost
+
+        Public Sub New(ByVal channel As String)
+            MyBase.New(channel)
+        End Sub
+
+        Protected Overrides Function AttemptContact() As Boolean
+            Return False
+        End Function
+    End Class
+
     Private Class PipeSCIMClient
         Inherits BravinorServiceWireSCIMClient
         Implements IWCFSolidCimCallbacks
 
         Public LastMessage As String
+
+        Public ReadOnly Property Pipe As NpClient(Of IWCFSolidCIM)
+            Get
+                Return WCFInterface
+            End Get
+        End Property
 
         Public Sub New(ByVal channel As String)
             MyBase.New(channel, False, "SolidCIM")
@@ -133,6 +152,22 @@ Public Class ServiceWireTests
             Assert.True(client.StartSCIM("K1.dwg"))
             Assert.False(client.StartSCIM("K1.txt"))
             Assert.Equal("started K1.txt", client.LastMessage)
+        Finally
+            client.StopTransmittingAsync(True)
+            host.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SCIMClient_RetriesAfterRefusedContact_CloseThePipeTheyReplace()
+        Dim host As New RefusingSCIMHost("SolidCIM_T20")
+        Dim client As New PipeSCIMClient("SolidCIM_T20")
+        Try
+            client.StartTransmittingAsync()
+            Assert.True(Wait.Until(Function() client.Pipe IsNot Nothing))
+            Dim first As NpClient(Of IWCFSolidCIM) = client.Pipe
+            Assert.True(Wait.Until(Function() client.Pipe IsNot first))
+            Assert.False(first.IsConnected)
         Finally
             client.StopTransmittingAsync(True)
             host.Close()
