@@ -275,14 +275,15 @@ Public Class BevelColors
     End Sub
 End Class
 ''' <summary>
-''' Reads and writes SCIMSettings as XML. Neither method throws: failures are caught and lost.
+''' Reads and writes SCIMSettings as XML. Neither method throws: a failed save is shown in a
+''' message box, and a failed read returns Nothing.
 ''' </summary>
 Public Class SettingsSerializer
     Public Sub SerializeConfiguration(sfile As String, template As Global.ValnoTia.SCIMSettings)
         Try
             ' The folder created is template.AppSettingsFolder, not the folder of sfile. A
             ' file elsewhere needs its folder to exist already, or the exception is caught and
-            ' nothing is saved.
+            ' shown, and nothing is saved.
             If Not File.Exists(sfile) Then
                 If Not Directory.Exists(template.AppSettingsFolder) Then
                     Directory.CreateDirectory(template.AppSettingsFolder)
@@ -301,7 +302,7 @@ Public Class SettingsSerializer
                 End Using
             End If
         Catch Ex As Exception
-
+            MsgBox("Settings were not saved to " & sfile & ": " & Ex.Message)
         End Try
     End Sub
 
