@@ -182,8 +182,8 @@ End Module
 
 
 ''' <summary>
-''' Either method may fail without telling the caller, because every exception is caught and
-''' dropped.
+''' Neither method throws: a failed save is shown in a message box, and a failed read returns
+''' Nothing.
 ''' </summary>
 Public Class SettingsSerializer
     Public Sub SerializeConfiguration(sfile As String, template As SCIMSettings)
@@ -191,7 +191,7 @@ Public Class SettingsSerializer
             If Not (File.Exists(sfile)) Then
                 ' This creates the folder named by template.AppSettingsFolder, not the folder in
                 ' sfile. If sfile points anywhere else, that folder must already exist or
-                ' File.Create throws.
+                ' File.Create throws and the failure is shown.
                 If Not Directory.Exists(template.AppSettingsFolder) Then
                     Directory.CreateDirectory(template.AppSettingsFolder)
                 End If
@@ -209,7 +209,7 @@ Public Class SettingsSerializer
                 End Using
             End If
         Catch ex As Exception
-
+            MsgBox("Settings were not saved to " & sfile & ": " & ex.Message, MsgBoxStyle.Critical, "Solid-CIM 3D")
         End Try
 
     End Sub

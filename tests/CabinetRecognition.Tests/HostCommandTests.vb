@@ -288,4 +288,26 @@ Public Class HostCommandTests
         Assert.True(File.Exists(app & "Solid-CIM3D.chm.started"))
     End Sub
 
+    ''' <summary>A first SCIMSET whose settings folder is missing cannot save the defaults there; the user is told.</summary>
+    <Fact>
+    Public Sub ScimSetReportsSettingsItCannotSave()
+        Dim dir = HostRun.NewFolder()
+        Dim keepDir = Environment.CurrentDirectory, fixedDir = Settings.AppSettingsFolder
+        Dim out = CaptureOutput()
+        AcadHost.MessageBoxes.Install()
+        Try
+            Environment.CurrentDirectory = dir
+            Settings.AppSettingsFolder = Path.Combine(dir, "missing") & "/"
+            CommandLine.Input = New StringReader("")
+            CommandLine.RegisterAssembly(GetType(CabRecFuncs).Assembly)
+            Core.Application.DocumentManager.Add("")
+            CommandLine.Execute("SCIMSET")
+        Finally
+            AcadHost.MessageBoxes.Uninstall()
+            Environment.CurrentDirectory = keepDir
+            Settings.AppSettingsFolder = fixedDir
+        End Try
+        Assert.Contains("[Solid-CIM 3D] Settings were not saved to " & Path.Combine(dir, "missing") & "/Settings.xml: ", out.ToString())
+    End Sub
+
 End Class
