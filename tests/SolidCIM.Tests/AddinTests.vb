@@ -59,6 +59,21 @@ Public Class AddinTests
         End Using
     End Sub
 
+    ''' <summary>Settings cannot write Settings.xml while another program holds it open; the user is told so.</summary>
+    <Fact>
+    Public Sub SettingsReportsASettingsFileItCannotWrite()
+        Using fx As New Fixture
+            fx.Settings(False, {}, {})
+            fx.App.NewPart()
+            Dim addin = Connect(fx)
+            Dim msgs As List(Of String)
+            Using held As New FileStream(Utils.AppSettingsFolder & "Settings.xml", FileMode.Open, FileAccess.Read, FileShare.Read)
+                msgs = Fixture.Messages(Sub() Assert.True(fx.App.PressCommand("Solid-Seltevia Settings")))
+            End Using
+            Assert.StartsWith("Solid-Seltevia Settings: Settings were not saved to " & Utils.AppSettingsFolder & "Settings.xml: ", msgs.First())
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Connect refuses an unsaved document with its message, and a saved one at the version gate (no
     ''' ApplicationGUID is registered here); neither writes any output.

@@ -7,8 +7,7 @@ Public Class SettingsSerializer
             ''' </summary>
             Public Sub SerializeConfiguration(ByVal sfile As String, ByVal template As SCIMSettings)
 
-                ' Every failure is swallowed, so the caller cannot tell whether the file was
-                ' written.
+                ' A failure is shown in a message box and not passed on to the caller.
                 Try
 
                     'Ensure that the target exists.
@@ -38,6 +37,7 @@ Public Class SettingsSerializer
                     End If
 
                 Catch ex As System.Exception
+                    MsgBox("Settings were not saved to " & sfile & ": " & ex.Message, vbExclamation, "Solid-Seltevia Settings")
                 End Try
 
             End Sub
