@@ -6,8 +6,8 @@ Namespace SCIMSET
 Public Class SettingsSerializer
 
     Public Sub SerializeConfiguration(sfile As String, template As SCIMSettings)
-        ' Errors are caught and dropped here, so the method returns normally whether or not the
-        ' file was written.
+        ' Errors are caught and shown in a message box here, so the method returns normally whether
+        ' or not the file was written.
         Try
             If (Not File.Exists(sfile)) Then
                 If (Not Directory.Exists(template.AppSettingsFolder)) Then
@@ -24,6 +24,7 @@ Public Class SettingsSerializer
                 End Using
             End If
         Catch ex As Exception
+            MsgBox("Settings were not saved to " & sfile & ": " & ex.Message, MsgBoxStyle.Exclamation, "Settings Not Saved")
         End Try
     End Sub
 

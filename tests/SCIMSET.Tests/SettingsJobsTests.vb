@@ -1,6 +1,7 @@
 Imports System.IO
 Imports Xunit
 Imports SCIMSET
+Imports WinForms = System.Windows.Forms
 
 Public Class SettingsJobsTests
     Implements IDisposable
@@ -121,6 +122,23 @@ Public Class SettingsJobsTests
         Dim loaded = New SettingsSerializer().DeserializeConfiguration(named)
         Assert.Equal("SHOP A", loaded.SettingsFileName)
         Assert.Equal(14.0, loaded.CubeLimit)
+    End Sub
+
+    ''' <summary>A save into a folder that is missing (the settings folder is elsewhere) is shown to the user.</summary>
+    <Fact>
+    Public Sub ASaveThatFailsIsShown()
+        Dim shown As New List(Of String)
+        Dim t As New WinForms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f In WinForms.Application.OpenForms.Cast(Of WinForms.Form).ToList()
+                                   shown.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                                   f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Call New SettingsSerializer().SerializeConfiguration(Folder & "Shop/SHOP A.xml", NewSettings())
+        t.Stop()
+        Assert.StartsWith("Settings Not Saved: Settings were not saved to " & Folder & "Shop/SHOP A.xml: ", shown.Single())
     End Sub
 
     <Fact>
