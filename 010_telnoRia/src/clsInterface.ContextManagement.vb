@@ -279,6 +279,7 @@ Partial Public Class clsInterface
             End If
         Catch ex As System.Data.Entity.Infrastructure.DbUpdateConcurrencyException
             RollBackAllChanges()
+            objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, psCallingFunction, MethodInfo.GetCurrentMethod.DeclaringType.FullName, MethodInfo.GetCurrentMethod.Name, False, ""))
         End Try
 
         dtEndTime = Now

@@ -50,6 +50,18 @@ Public Class LayerAndVariableTests
     End Sub
 
     <Fact>
+    Public Sub AnEditOfALayerDeletedElsewhereIsReportedAndUndone()
+        Dim layer As New OutsideLayer With {.OutsideLayerGUID = NewGuid(), .LayerName = Db.RunTag & "GONE", .Priority = 7}
+        Db.Data.Entity_List_OutsideLayers.Add(layer, True)
+        Db.Data.SaveChanges("test")
+        Db.Execute("DELETE FROM OutsideLayer WHERE OutsideLayerGUID = @p0", layer.OutsideLayerGUID)
+        layer.LayerName = Db.RunTag & "EDITED"
+        Db.Data.SaveChanges("test")
+        Assert.Contains("DbUpdateConcurrencyException", Db.Errors.TakeAll())
+        Assert.Equal(Db.RunTag & "GONE", layer.LayerName)
+    End Sub
+
+    <Fact>
     Public Sub AnAuditRecordTakenOffTheListOnlyStaysInTheDatabase()
         Dim text As String = Db.RunTag & "AUDIT"
         Db.Execute("INSERT INTO AuditTrail (AuditText) VALUES (@p0)", text)

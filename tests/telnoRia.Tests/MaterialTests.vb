@@ -86,6 +86,9 @@ Public Class MaterialTests
         Assert.Equal(1, Db.Data.Material_Function_Delete_Material(mat.MaterialID).ReturnValueInteger)
         Assert.False(Db.Data.Material_Function_DoesExist_By_Code(code))
         Assert.Equal(0, Db.Data.Material_Function_Delete_Material(mat.MaterialID).ReturnValueInteger)
+        ' The edited material is still tracked as modified while its row is gone, so a later save
+        ' would hit a concurrency conflict; the pending edit is dropped here.
+        Db.Data.RollBackAllChanges()
         Db.Errors.AssertNone()
     End Sub
 
