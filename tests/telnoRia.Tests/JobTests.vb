@@ -97,6 +97,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub APartStoredTwiceIsReportedAsNotSaved()
+        Dim part As New PartRecord With {.PartGUID = Guid.NewGuid().ToString("B"), .JobGUID = Guid.NewGuid().ToString("B"), .PartName = "Side", .PassedPartName = "Side", .PartNum = 1, .Qty = "1"}
+        Assert.True(Db.Data.PartRecord_Function_InsertNewRecord(part).ReturnStatus)
+        Assert.False(Db.Data.PartRecord_Function_InsertNewRecord(part).ReturnStatus)
+        Assert.Contains("PartRecord_Function_InsertNewRecord", Db.Errors.TakeAll())
+    End Sub
+
+    <Fact>
     Public Sub DeletesAJob()
         Dim guid = NewJob(Db.RunTag & " gone")
         Assert.Equal(1, Db.Data.Job_Function_DeleteJob(guid).ReturnInteger)
