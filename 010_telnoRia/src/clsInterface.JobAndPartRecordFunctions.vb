@@ -149,6 +149,7 @@ Partial Public Class clsInterface
         Catch ex As Exception
             ' Errors here and in the other methods of this class are logged and not rethrown; the
             ' caller sees only the return value in its state at the point of failure.
+            ReturnStatus.ReturnStatus = False
             objExceptHandle.ReportAndLogError(objExceptHandle.ReportErrorToGlobalHandler(ex, "", Reflection.MethodBase.GetCurrentMethod.DeclaringType.FullName, Reflection.MethodBase.GetCurrentMethod.Name, False, ""))
         End Try
         ' Return the status object.
